@@ -1,0 +1,679 @@
+Module AppGlobals
+
+    Public DbConnection As System.Data.Odbc.OdbcConnection
+
+    Public Const WorkFolderKey As String = "Folder67"
+    Public Splash As SplashForm
+    Public Log As LogWriter
+
+    Public Const ProductCode As String = "Fx"
+    Public Const SqlExeName As String = "SQLExe"
+    Public Const SystemSection As String = "system"
+    Public Const EnvironmentSettingKey As String = "動さ環境p"
+    Public Const CipherKey As String = "rGhy567ckur4t813vNmDaW35NoP"
+    Public Const UseOnlyManualFile As String = "Fsql_Manual_Useonly.pdf"
+    Public Const FreeManualFile As String = "Fsql_Manual_Free.pdf"
+    Public Const ManualFile As String = "Fsql_Manual.pdf"
+    Public Const ConnectDbManualFile As String = "Fsql_ConnectDB.pdf"
+    Public Const App6Name As String = "SQLExeApp6"
+    Public Const App7Name As String = "SQLExeApp7"
+    Public Const HelpUrl As String = "http://www.helpdesk.example/fsql"
+    Public Const EmptyValue As String = ""
+    Public Const IndexPageName As String = "index_fsql"
+    Public Const HistoryPageName As String = "history"
+    Public Const QaPageName As String = "qa"
+    Public Const ManualName As String = "Fsql_Manual"
+    Public Const SelectSamplePageName As String = "select_sample021"
+    Public Const FreeManualName As String = "Fsql_Manual_Free"
+    Public Const UseOnlyManualName As String = "Fsql_Manual_Useonly"
+    Public Const SampleMainName As String = "sample_main"
+    Public Const AllTableOutputName As String = "all_table_oupute"
+    Public Const CalendarName As String = "calendar"
+    Public Const DbAnalysisName As String = "db_kaiseki"
+    Public Const DbSelectSqlName As String = "db_selectsql"
+    Public Const ConnectDbName As String = "Fsql_ConnectDB"
+    Public Const SampleAccessName As String = "sample_db_access"
+    Public Const SampleSqlServerName As String = "sample_db_sqlsever"
+
+    'クラス
+    Public PathSettings As SqlMacroRunner
+    Public CurrentSession As PagedLookupCache
+    Public Calendar As CalendarConverter
+    Public MainIni As IniFile
+    Public CommonIni As IniFile
+    Public AppIni As IniFile
+    Public Registry As New SettingsStore(ProductCode, "")
+    Public HelpWindow As HelpIndex = New HelpIndex("")
+
+    Public ExternalProcess As System.Diagnostics.Process
+    Public ComWorkFolder As String = ""
+
+    Public IsKeyValid As Boolean = False
+    Public TestMenuDisplay As Boolean = False
+    Public DeleteWorkMdb As Boolean = True
+    Public DeleteOutFolderDll As Boolean = True
+
+    Public AccessDbFlag As Boolean = False
+    Public SqlMaintenanceAdmin As Boolean = False
+    Public HasCommandLineDb As Boolean = False
+    Public ShowProgress As Boolean = False
+    Public SimpleMenu As Boolean = False
+    Public DisplayWindowFlag As String = ""
+
+    Public ExpectedKey As String = "x67gyu"
+    Public PendingValue As String = ""
+    Public ResolvedKey As String = ""
+    Public ComputerKey As String = ""
+    Public EditionName As String = ""
+    Public SaveFolder As String = ""
+    Public XlsFixLine As Integer = 2
+    Public InputTrimMode As Integer = 2
+    Public CalendarWorkFlag As Boolean = False
+    Public EnvironmentText As String = ""
+    Public ExeSqlTextFile As String = ""
+    Public HolidayPattern As Integer = 129
+
+    Private Const EnvValueKey As String = "ENVVAL"
+
+    Private sqlHelper As New SqlBuilder
+    Private cipher As New TextCipher '暗号変換クラス
+    Private fileTool As New FileManager
+    Private dbTool As New DbAccess
+    Public UnusedCounterOne As Integer = 0
+    Public UnusedCounterTwo As Integer = 0
+    Public UnusedCounterThree As Integer = 0
+    Public StartIndex As Integer = 1
+
+    Public Sub Main()
+
+
+        Dim ida As String = My.Application.Info.AssemblyName
+        Dim rc As Integer = 0
+
+        Dim itami As String
+        Dim ReKey As String
+        Dim strMsg As String
+        Dim acons As String()
+        Dim ahensu As String() = {"", "", "", "", "", "", "", "", "", ""}
+        Dim i As Integer, I1 As Integer
+        Dim objArgs() As String, ArgsS() As String
+        Dim AppG As String = ""
+        Dim PcG As String = ""
+        Dim C_ As String
+        Dim all_eco As String
+        acons = New String(7) {}
+        all_eco = ""
+        For i = 0 To 7
+            acons(i) = ""
+        Next i
+
+        objArgs = System.Environment.GetCommandLineArgs 'オプション文字列取得
+
+        For I1 = 0 To objArgs.Length - 1
+
+            ArgsS = objArgs(I1).Split("~"c)
+
+            If ArgsS.Length = 2 Then
+                ArgsS(0) = ArgsS(0).Trim.ToUpper
+
+                Select Case ArgsS(0)
+                    Case "/KK"
+                        'アプリケーション名
+                        AppG = ArgsS(1).Trim
+
+                    Case "/KN"
+                        'パソコン名
+                        PcG = ArgsS(1).Trim
+
+                    Case "/PG"
+                        'オプション画面を表示する？
+                        If ArgsS(1).Trim = "1" Then
+                            ShowProgress = True
+                        Else
+                            ShowProgress = False
+                        End If
+
+                    Case "/DW"
+                        'ドラッグ移動する？(パス	1:する)
+                        If ArgsS(1).Trim = "1" Then
+                            DisplayWindowFlag = "1"
+                        Else
+                            DisplayWindowFlag = "0"
+                        End If
+
+                    Case "/C0"
+                        acons(0) = ArgsS(1).Trim
+                    Case "/C1"
+                        acons(1) = ArgsS(1).Trim
+                    Case "/C2"
+                        acons(2) = ArgsS(1).Trim
+                    Case "/C3"
+                        acons(3) = ArgsS(1).Trim
+                    Case "/C4"
+                        acons(4) = ArgsS(1).Trim
+                    Case "/C5"
+                        acons(5) = ArgsS(1).Trim
+                    Case "/C6"
+                        acons(6) = ArgsS(1).Trim
+                    Case "/C7"
+                        acons(7) = ArgsS(1).Trim
+                    Case "/E0"
+                        ahensu(0) = ArgsS(1).Trim
+                    Case "/E1"
+                        ahensu(1) = ArgsS(1).Trim
+                    Case "/E2"
+                        ahensu(2) = ArgsS(1).Trim
+                    Case "/E3"
+                        ahensu(3) = ArgsS(1).Trim
+                    Case "/E4"
+                        ahensu(4) = ArgsS(1).Trim
+                    Case "/E5"
+                        ahensu(5) = ArgsS(1).Trim
+                    Case "/E6"
+                        ahensu(6) = ArgsS(1).Trim
+                    Case "/E7"
+                        ahensu(7) = ArgsS(1).Trim
+                    Case "/E8"
+                        ahensu(8) = ArgsS(1).Trim
+                    Case "/E9"
+                        ahensu(9) = ArgsS(1).Trim
+                    Case "/UM"
+                        all_eco = ArgsS(1).Trim
+                    Case "/SF"
+                        SaveFolder = ArgsS(1).Trim
+
+                End Select
+            End If
+        Next I1
+
+        '２重起動チェック c0チェック初期
+        If objArgs.Length = 1 Then
+            If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
+                C_ = Process.GetCurrentProcess.ProcessName
+                If C_ = "Fsql.vshost" Then
+                Else
+                    System.Windows.Forms.MessageBox.Show("２重起動はできません。")
+                    End
+                End If
+            End If
+        End If
+
+
+        Splash = New SplashForm
+        Splash.Show()
+        Application.DoEvents()
+        itami = System.Windows.Forms.SystemInformation.ComputerName
+        ComputerKey = DbPathResolver.GetMachineKey("")
+
+        PathSettings = New SqlMacroRunner
+        Dim dmpGoF As String = PathSettings.BaseWorkFolder
+
+        rc = Registry.EnsureFolder(dmpGoF, "")
+
+        Dim aid As String = dmpGoF & "\Fsql_initial.xml"
+        Dim aid2 As String = dmpGoF & "\Fsql_iniApp.xml"
+        MainIni = New IniFile(aid)
+        AppIni = New IniFile(aid2)
+        Log = New LogWriter(dmpGoF & "\Log.txt", 0)
+
+        Log.WriteEntry(0, "開始", "処理開始")
+
+        LoadSettings()
+
+        If ComWorkFolder.Trim = "" Then
+        Else
+            PathSettings.ComWorkFolder = ComWorkFolder
+        End If
+
+        If PcG <> "" And AppG <> "" Then
+            ProductInfo.Initialize("Fsql", PcG, AppG)
+            ImportHelpers.ErrorCodeNone = LicenseService.CheckLicense()
+            If ImportHelpers.ErrorCodeNone < 0 Then
+                ImportHelpers.EnableFlag = True
+            Else
+                ImportHelpers.EnableFlag = False
+            End If
+            HasCommandLineDb = True
+        Else
+            HasCommandLineDb = False
+            ProductInfo.Initialize("Fsql", "", "")
+            ImportHelpers.ErrorCodeNone = LicenseService.CheckLicense()
+            If ImportHelpers.ErrorCodeNone < 0 Then
+                ImportHelpers.EnableFlag = True
+                Dim f1 As String = LicenseService.GetLicenseType()
+                Dim hako1So2 As Boolean = False
+
+                If f1 <> "1" Then
+                    hako1So2 = LicenseService.Activate("", "")
+                    If hako1So2 = True Then
+                        ImportHelpers.EnableFlag = False
+                        ImportHelpers.ErrorCodeNone = LicenseService.LicenseCode
+                    End If
+                End If
+            Else
+                ImportHelpers.EnableFlag = False
+            End If
+        End If
+        CommonIni = New IniFile(PathSettings.ComWorkFolder & "\Fsql_iniCom.xml")
+        LoadCommonSettings()
+
+        If ImportHelpers.EnableFlag = True Then
+            ResolvedKey = ""
+        Else
+            ReKey = MainIni.ReadSetting("sys", WorkFolderKey, "")
+            If ReKey = "0" Then
+                ReKey = ""
+            End If
+            ResolvedKey = DbPathResolver.Decode(ReKey, ComputerKey)
+        End If
+        If ResolvedKey.Trim = ExpectedKey Then
+            IsKeyValid = True
+        Else
+            IsKeyValid = False
+        End If
+        If ImportHelpers.EnableFlag = True Then
+            IsKeyValid = False
+            EditionName = "Free機能限定版"
+        Else
+            EditionName = "フル機能版"
+        End If
+        rc = MainIni.WriteSetting("sys", WorkFolderKey, DbPathResolver.Encode(ResolvedKey, ComputerKey), "")
+
+        If DisplayWindowFlag = "1" Then
+            IsKeyValid = True
+        ElseIf DisplayWindowFlag = "0" Then
+            IsKeyValid = False
+        End If
+
+        PathSettings.ExtendedDbEnabled = IsKeyValid
+
+        '環境変数を設定
+        If HasCommandLineDb = True Then
+            For I1 = 0 To 9
+                PathSettings.SetEnvironmentValue(I1, ahensu(I1))
+            Next
+
+            For I1 = 0 To 7
+                'environ8に複数の環境登録がある場合に1環境のみしか生成されない対応
+                '環境1の時だけparamの値を入れる
+                If ImportHelpers.EnableFlag = True Then
+                    If I1 = 0 Then
+                        PathSettings.SetConnectionString(I1, acons(I1))
+                    Else
+                        PathSettings.SetConnectionString(I1, "")
+                    End If
+                Else
+                    PathSettings.SetConnectionString(I1, acons(I1))
+                End If
+            Next
+
+        Else
+            For I1 = 0 To 9
+                PathSettings.SetEnvironmentValue(I1, CommonIni.ReadSetting("sys", "ENVVAL" & I1.ToString.Trim, ""))
+            Next
+
+            For I1 = 0 To 7
+                'environ8に複数の環境登録がある場合に1環境のみしか生成されない対応
+                '環境1の時だけparamの値を入れる
+                If ImportHelpers.EnableFlag = True Then
+
+                    If I1 = 0 Then
+                        strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "CnStr" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                        PathSettings.SetConnectionString(I1, strMsg)
+
+                        strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "入力画面情報" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                        PathSettings.SetDbDescription(I1, strMsg)
+                    Else
+                        strMsg = ""
+                        PathSettings.SetConnectionString(I1, strMsg)
+                        strMsg = ""
+                        PathSettings.SetDbDescription(I1, strMsg)
+                    End If
+                Else
+                    strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "CnStr" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                    PathSettings.SetConnectionString(I1, strMsg)
+
+                    strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "入力画面情報" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                    PathSettings.SetDbDescription(I1, strMsg)
+                End If
+            Next
+
+        End If
+
+        all_eco = all_eco.Trim
+
+        If all_eco <> "" Then
+            Calendar = New CalendarConverter(all_eco, 193, 20000101, 20291231, "sys0806", "sys0807")
+        ElseIf CalendarWorkFlag = True Then
+            Calendar = New CalendarConverter(HolidayPattern, 20000101, 20291231, PathSettings.ComWorkFolder)
+        Else
+            Calendar = New CalendarConverter(HolidayPattern, 20000101, 20291231, "")
+        End If
+
+        WriteEnvironmentLog()
+
+        PathSettings.OpenAllDbs(False)
+
+        Dim hako As String
+
+        hako = Registry.GetValue(ida, "DeskTopIco", "")
+        If hako.Trim = "1" Then
+        Else
+            fileTool.CreateShortcut(Application.ExecutablePath, "Fsql.lnk", 1, "", "", "")
+            rc = Registry.SetValue(ida, "DeskTopIco", "1")
+        End If
+
+        fileTool.CreateShortcut(Application.ExecutablePath, "Fsql.lnk", 5, "", "", "")
+
+        If ImportHelpers.EnableFlag = True Then
+            XlsFixLine = 0
+            InputTrimMode = 0
+            DeleteWorkMdb = True
+            DeleteOutFolderDll = True
+            AccessDbFlag = False
+            SimpleMenu = True
+        End If
+        HelpWindow.Online = True
+
+        Dim url1 As String
+        url1 = MainIni.ReadSetting("sys", "HelpURL", "http://www.helpdesk.example/fsql")
+        If url1.Trim = "" Then
+            url1 = "http://www.helpdesk.example/fsql"
+        End If
+        HelpWindow.SetHelpFolder(url1)
+
+        Dim frMa As MainForm
+        frMa = New MainForm
+        frMa.ShowDialog()
+
+
+        If DeleteWorkMdb = True Then
+            Try
+                IO.File.Delete(PathSettings.WorkDbPath)
+            Catch ex As Exception
+            End Try
+        End If
+        If DeleteOutFolderDll = True Then
+            Dim alSQL As String
+            alSQL = PathSettings.OutFolder & "\" & "*.*"
+
+            Try
+                Kill(alSQL)
+            Catch ex As Exception
+            End Try
+        End If
+
+        If ExternalProcess IsNot Nothing Then
+            If ExternalProcess.HasExited = True Then
+            Else
+                ExternalProcess.Kill()
+            End If
+        End If
+
+        '接続文字列を　固定キーで暗号化して格納
+        For li As Integer = 0 To 9
+            rc = MainIni.WriteSetting("CnStr", "CnStr" & li.ToString, cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(li), cipher.GetKeyBytes(""), 0, False), "")
+            rc = MainIni.WriteSetting("CnStr", "入力画面情報" & li.ToString, cipher.EncryptWithKeyBytes(PathSettings.GetDbDescription(li), cipher.GetKeyBytes(""), 0, False), "")
+        Next
+
+        SaveSettings()
+
+        Log.Flush()
+
+    End Sub
+
+    Public Sub SaveSettings()
+        Dim rc As Integer = MainIni.WriteSetting(SystemSection, EnvironmentSettingKey, cipher.EncryptWithKeyBytes(EnvironmentText, cipher.GetKeyBytes(""), 0, False), "")
+
+        rc = MainIni.WriteSetting("DB", "TestMenuDispFG", TestMenuDisplay, "")
+
+        rc = MainIni.WriteSetting("DB", "WorkMDBDell", DeleteWorkMdb, "")
+        rc = MainIni.WriteSetting("DB", "OutFolderDllFG", DeleteOutFolderDll, "")
+        rc = MainIni.WriteSetting("DB", "AccDBFG", AccessDbFlag, "")
+        rc = MainIni.WriteSetting("sys", "ComWorkFolder", PathSettings.ComWorkFolder, "")
+
+        rc = MainIni.WriteSetting("sys", "簡易メニューFG", SimpleMenu, "")
+        rc = MainIni.WriteSetting("sys", "ExeSQLTextFile", ExeSqlTextFile, "")
+        rc = MainIni.WriteSetting("sys", "SQLメンテナンスAdminFG", SqlMaintenanceAdmin, "")
+        rc = MainIni.WriteSetting("sys", "HelpURL", HelpWindow.HelpFolder, "")
+
+
+        '簡易版、フル機能版両方の汎用設定情報ファイルに
+        '記録する項目
+        rc = CommonIni.WriteSetting("sys", "HolidayPattern", HolidayPattern, "")
+        rc = CommonIni.WriteSetting("sys", "XlsFixLine", XlsFixLine.ToString, "")
+        rc = CommonIni.WriteSetting("sys", "InputTrimFG", InputTrimMode.ToString, "")
+
+        rc = CommonIni.WriteSetting("sys", "CalendarWorkFG", CalendarWorkFlag, "")
+
+        For hon As Integer = 0 To 9
+            rc = CommonIni.WriteSetting("sys", "ENVVAL" & hon.ToString.Trim, PathSettings.GetEnvironmentValue(hon).Trim, "")
+        Next
+
+    End Sub
+
+    Public Sub LoadSettings()
+
+        EnvironmentText = cipher.DecryptWithKeyBytes(MainIni.ReadSetting(SystemSection, EnvironmentSettingKey, ""), cipher.GetKeyBytes(""), 0, True)
+        TestMenuDisplay = MainIni.ReadSetting("DB", "TestMenuDispFG", False)
+        DeleteWorkMdb = MainIni.ReadSetting("DB", "WorkMDBDell", True)
+        DeleteOutFolderDll = MainIni.ReadSetting("DB", "OutFolderDllFG", True)
+        AccessDbFlag = MainIni.ReadSetting("DB", "AccDBFG", False)
+        ComWorkFolder = MainIni.ReadSetting("sys", "ComWorkFolder", "")
+
+        SimpleMenu = MainIni.ReadSetting("sys", "簡易メニューFG", False)
+        ExeSqlTextFile = MainIni.ReadSetting("sys", "ExeSQLTextFile", "")
+        SqlMaintenanceAdmin = MainIni.ReadSetting("sys", "SQLメンテナンスAdminFG", False)
+
+
+    End Sub
+
+    Public Sub LoadCommonSettings()
+        HolidayPattern = CommonIni.ReadSetting("sys", "HolidayPattern", 129)
+        XlsFixLine = Val(CommonIni.ReadSetting("sys", "XlsFixLine", "2"))
+
+        InputTrimMode = Val(CommonIni.ReadSetting("sys", "InputTrimFG", 2.ToString()))
+        CalendarWorkFlag = CommonIni.ReadSetting("sys", "CalendarWorkFG", False)
+
+
+    End Sub
+
+    Private Sub WriteEnvironmentLog()
+
+        Log.WriteLine("接続文字列0=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(0)))
+        Log.WriteLine("接続文字列1=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(1)))
+        Log.WriteLine("接続文字列2=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(2)))
+        Log.WriteLine("接続文字列3=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(3)))
+        Log.WriteLine("接続文字列4=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(4)))
+        Log.WriteLine("接続文字列5=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(5)))
+        Log.WriteLine("接続文字列6=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(6)))
+        Log.WriteLine("接続文字列7=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(7)))
+        Log.WriteLine("接続文字列8=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(8)))
+        Log.WriteLine("接続文字列9=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(9)))
+        Log.WriteLine("PvtVal0=" & PathSettings.GetEnvironmentValue(0).Trim)
+        Log.WriteLine("PvtVal1=" & PathSettings.GetEnvironmentValue(1).Trim)
+        Log.WriteLine("PvtVal2=" & PathSettings.GetEnvironmentValue(2).Trim)
+        Log.WriteLine("PvtVal3=" & PathSettings.GetEnvironmentValue(3).Trim)
+        Log.WriteLine("PvtVal4=" & PathSettings.GetEnvironmentValue(4).Trim)
+        Log.WriteLine("PvtVal5=" & PathSettings.GetEnvironmentValue(5).Trim)
+        Log.WriteLine("PvtVal6=" & PathSettings.GetEnvironmentValue(6).Trim)
+        Log.WriteLine("PvtVal7=" & PathSettings.GetEnvironmentValue(7).Trim)
+        Log.WriteLine("PvtVal8=" & PathSettings.GetEnvironmentValue(8).Trim)
+        Log.WriteLine("PvtVal9=" & PathSettings.GetEnvironmentValue(9).Trim)
+
+        Dim enbumen2 As System.Version
+        Dim exeWriteT2 As DateTime
+        enbumen2 = My.Application.Info.Version
+        exeWriteT2 = System.IO.File.GetLastWriteTime(Application.ExecutablePath)
+
+        Log.WriteLine("Exe名=" & System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & System.IO.Path.GetExtension(Application.ExecutablePath))
+
+        Log.WriteLine("ExeVer=" & enbumen2.Major & ". " & enbumen2.Minor & ". " & enbumen2.Build & ". " & enbumen2.Revision)
+        Log.WriteLine("Exe作成日=" & exeWriteT2.ToString)
+
+        Log.WriteLine("インストール先=" & System.Windows.Forms.Application.StartupPath)
+
+        Log.WriteLine("SQLHina=" & PathSettings.SqlTemplateFolder)
+        Log.WriteLine("SQLHinaFolder=" & PathSettings.SqlTemplateFolder)
+        Log.WriteLine("OutFolder=" & PathSettings.OutFolder)
+        Log.WriteLine("WorKFolder=" & PathSettings.BaseWorkFolder)
+        Log.WriteLine("LogFolder=" & PathSettings.LogFolder)
+        Log.WriteLine("IniFileFullPathName=" & MainIni.FilePath)
+
+        Log.WriteLine("UserName=" & System.Windows.Forms.SystemInformation.UserName)
+        Log.WriteLine("UserDomainName=" & System.Windows.Forms.SystemInformation.UserDomainName)
+        Log.WriteLine("ComputerName=" & System.Windows.Forms.SystemInformation.ComputerName)
+
+        Log.WriteLine("Network=" & System.Windows.Forms.SystemInformation.Network)
+
+
+        Log.WriteLine("BuildFrameWork=" & System.Reflection.Assembly.GetExecutingAssembly().ImageRuntimeVersion)
+        Log.WriteLine("MachineFrameWork=" & System.Runtime.InteropServices.RuntimeEnvironment.GetSystemVersion)
+
+        Log.WriteLine("OSPlatform=" & My.Computer.Info.OSPlatform)
+        Log.WriteLine("OSVersion=" & My.Computer.Info.OSVersion)
+        Log.WriteLine("OSFullName=" & My.Computer.Info.OSFullName)
+
+        Log.WriteLine("TotalPhysicalMemory=" & Format(My.Computer.Info.TotalPhysicalMemory, "#,##0"))
+        Log.WriteLine("TotalVirtualMemory=" & Format(My.Computer.Info.TotalVirtualMemory, "#,##0"))
+        Log.WriteLine("AvailablePhysicalMemory=" & Format(My.Computer.Info.AvailablePhysicalMemory, "#,##0"))
+        Log.WriteLine("AvailableVirtualMemory=" & Format(My.Computer.Info.AvailableVirtualMemory, "#,##0"))
+
+        Log.WriteSeparator("-")
+
+        Log.Flush()
+
+    End Sub
+
+    Public Function PrepareWorkFolder(ByVal dirF As String) As Integer
+        Dim aGyou As String = dirF
+        Dim bDir As String = fileTool.CollapseDoubleBackslash(aGyou & PathSettings.SqlTemplateSubfolder)
+        Dim hodu5 As String = fileTool.CollapseDoubleBackslash(aGyou & "\" & IO.Path.GetFileNameWithoutExtension(PathSettings.MasterDbPath) & IO.Path.GetExtension(PathSettings.MasterDbPath))
+        Dim rc As Integer = 0
+
+        Try
+            System.IO.Directory.CreateDirectory(aGyou)
+        Catch ex As Exception
+            MessageBox.Show("フォルダの作成に失敗しました。" + vbCrLf + vbCrLf + aGyou + vbCrLf + ex.Message, "エラーメッセージ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return -1
+        End Try
+
+        If dirF.Trim.ToUpper = PathSettings.BaseWorkFolder.Trim.ToUpper Then
+            PathSettings.SetConnectionString(7, "")
+            rc = MainIni.WriteSetting("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
+            rc = MainIni.WriteSetting("CnStr", "入力画面情報7", "", "")
+        Else
+            Dim DBGGGG As String = fileTool.CollapseDoubleBackslash(Application.StartupPath & "\SQLExeApp7_org.mdb")
+            Dim DB222 As String = fileTool.CollapseDoubleBackslash(aGyou & "\SQLExeApp7.mdb")
+
+            If IO.File.Exists(DB222) Then
+            Else
+                Try
+                    System.IO.File.Copy(DBGGGG, DB222)
+                Catch ex As Exception
+                End Try
+            End If
+
+            PathSettings.SetConnectionString(7, dbTool.BuildAccessConnectionString(DB222))
+            rc = MainIni.WriteSetting("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
+            rc = MainIni.WriteSetting("CnStr", "入力画面情報7", "", "")
+        End If
+
+        Try
+            If System.IO.Directory.Exists(bDir) Then
+            Else
+                IO.Directory.CreateDirectory(bDir)
+                fileTool.BackupFolder(PathSettings.SqlTemplateFolder, bDir, False, Nothing)
+            End If
+        Catch ex As Exception
+            MessageBox.Show("フォルダの作成に失敗しました。" + vbCrLf + vbCrLf + bDir + vbCrLf + ex.Message, "エラーメッセージ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return -1
+        End Try
+
+        rc = CopyCalendarFiles(aGyou)
+
+        Return 1
+
+    End Function
+
+    Public Function CopyCalendarFiles(ByVal dirF As String) As Integer
+
+        Dim kara As Integer = 0
+        Dim SX1 As String = ""
+        Dim K1 As Integer = 0
+        Dim filename As String = ""
+        Dim ex As String = ""
+        Dim movf As String = ""
+        K1 = 0
+
+        CalendarWorkFlag = True
+        kara = CommonIni.WriteSetting("sys", "CalendarWorkFG", CalendarWorkFlag, "")
+
+        SX1 = Calendar.GetDataFilePath(K1)
+
+        filename = IO.Path.GetFileNameWithoutExtension(SX1)
+        ex = IO.Path.GetExtension(SX1)
+
+        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+
+        Try
+            If System.IO.File.Exists(movf) Then
+            Else
+                System.IO.File.Copy(SX1, movf)
+            End If
+        Catch ex2 As Exception
+        End Try
+
+        K1 = 1
+        SX1 = Calendar.GetDataFilePath(K1)
+
+
+        filename = IO.Path.GetFileNameWithoutExtension(SX1)
+        ex = IO.Path.GetExtension(SX1)
+
+        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+        Try
+            If System.IO.File.Exists(movf) Then
+            Else
+                System.IO.File.Copy(SX1, movf)
+            End If
+        Catch ex2 As Exception
+        End Try
+
+        K1 = 2
+        SX1 = Calendar.GetDataFilePath(K1)
+
+
+        filename = IO.Path.GetFileNameWithoutExtension(SX1)
+        ex = IO.Path.GetExtension(SX1)
+
+        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+        Try
+            If System.IO.File.Exists(movf) Then
+            Else
+                System.IO.File.Copy(SX1, movf)
+            End If
+        Catch ex2 As Exception
+        End Try
+
+        SX1 = Calendar.GetWarekiFilePath()
+
+
+        filename = IO.Path.GetFileNameWithoutExtension(SX1)
+        ex = IO.Path.GetExtension(SX1)
+
+        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+        Try
+            If System.IO.File.Exists(movf) Then
+            Else
+                System.IO.File.Copy(SX1, movf)
+            End If
+        Catch ex2 As Exception
+        End Try
+
+
+        Return 1
+    End Function
+
+
+End Module

@@ -1,0 +1,21 @@
+Option Strict On
+Option Explicit On
+
+
+Imports App.Forms
+Namespace Global.Configuration
+
+    <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced), _
+     Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "10.0.0.0")> _
+    Friend NotInheritable Class AppSettings
+        Inherits Global.System.Configuration.ApplicationSettingsBase
+
+        Private Shared defaultInstance As AppSettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New AppSettings), AppSettings)
+
+        Public Shared ReadOnly Property [Default]() As AppSettings
+            Get
+                Return defaultInstance
+            End Get
+        End Property
+    End Class
+End Namespace

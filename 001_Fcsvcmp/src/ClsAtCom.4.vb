@@ -184,6 +184,26 @@ Partial Public Class ClsAtCom
     End Function
 
     ''' <summary>
+    ''' SQL文の文字列リテラル（'～'）に埋め込むためのエスケープ変換
+    ''' 「'」は「''」にする。pMySQLFg = True の場合は「\」も「\\」にする（MySQL は「\」がエスケープ文字のため）。
+    ''' 戻しは DB がリテラルを読む時に行われるため、atEscape戻しSQL は何もしない。
+    ''' 例) "O'Neil" → "O''Neil"、pMySQLFg = True で "C:\a" → "C:\\a"
+    ''' </summary>
+    Public Function atEscape変換SQL(ByVal pSrc As String, ByVal pMySQLFg As Boolean) As String
+        If pSrc Is Nothing Then
+            Return ""
+        End If
+        Dim wRTN As String = ""
+        wRTN = pSrc
+        If pMySQLFg Then
+            wRTN = wRTN.Replace("\", "\\")
+        End If
+        wRTN = wRTN.Replace("'", "''")
+
+        Return wRTN
+    End Function
+
+    ''' <summary>
     ''' There is no Nothing check here, unlike the other decoders, so Nothing is returned as
     ''' Nothing.
     ''' </summary>

@@ -3,11 +3,45 @@ Option Explicit On
 Imports System.IO
 Partial Public Class ClsAtCom
 
-    Public Const Is休日木曜日 As Integer = 16
-    Public Const Is休日金曜日 As Integer = 32
 
     Public Function VB6IniFileReadFullPathCut(ByVal IniFileName As String, ByVal Section As String, ByVal KeyWord As String, Optional ByVal pDefault As String = "") As String
         Return GetLeftStr(VB6IniFileReadFullPath(IniFileName, Section, KeyWord, pDefault), cMailDlyComment)
+    End Function
+
+    ''' <summary>
+    ''' 設定ファイル(XML)のセクション名・キー名を XML の要素名として使える形に調整する
+    ''' 要素名に使えない文字は「_xHHHH_」(XmlConvert.EncodeLocalName と同じ形)に置き換える。
+    ''' 日本語など要素名に使える文字はそのまま残す。
+    ''' 使える名前は変更しないため、調整済みの名前をもう一度通しても同じ名前になる。
+    ''' 例) "接続 設定" → "接続_x0020_設定"、"1行目" → "_x0031_行目"、"" → "_"
+    ''' </summary>
+    Public Function atXML要素調整(ByVal pName As String) As String
+        Dim sb As New System.Text.StringBuilder
+        Dim c As Char
+        Dim i As Integer = 0
+
+        If pName Is Nothing OrElse pName = "" Then
+            Return "_"
+        End If
+
+        Do While i < pName.Length
+            c = pName.Chars(i)
+            If Char.IsSurrogatePair(pName, i) Then
+                'サロゲートペアは１文字として８桁で置き換え
+                sb.Append("_x" & Char.ConvertToUtf32(pName, i).ToString("X8") & "_")
+                i = i + 2
+            Else
+                If (i = 0 AndAlso System.Xml.XmlConvert.IsStartNCNameChar(c)) _
+                    OrElse (i > 0 AndAlso System.Xml.XmlConvert.IsNCNameChar(c)) Then
+                    sb.Append(c)
+                Else
+                    sb.Append("_x" & AscW(c).ToString("X4") & "_")
+                End If
+                i = i + 1
+            End If
+        Loop
+
+        Return sb.ToString
     End Function
 
 

@@ -249,8 +249,6 @@ Partial Public Class ClsAtCom
 
     '単位系
 
-    Public Const cUnit_minchTOmm As Single = 0.254           '1インチ① (mm)
-    Public Const cUnit_mmTOminch As Single = 3.937           '1mm① (インチ)
 
     ' フォント関連
     Public Const cFont_ＭＳゴシック As String = "ＭＳ ゴシック"
@@ -1187,6 +1185,17 @@ Partial Public Class ClsAtCom
         Finally
 
         End Try
+    End Function
+
+    ''' <summary>
+    ''' 本日の日付を YYYYMMDD の整数で返す
+    ''' </summary>
+    ''' <returns>Integer 例) 2015/02/23 → 20150223</returns>
+    ''' <remarks></remarks>
+    Public Function atGetNowYYYYMMDD() As Integer
+        ' 書式文字列を使わないので、カルチャ(和暦など)に左右されない。
+        Dim dt As DateTime = DateTime.Today
+        Return dt.Year * 10000 + dt.Month * 100 + dt.Day
     End Function
 
 #End Region

@@ -818,7 +818,7 @@ Public Class ClsCSV比較ODBC
 
 
                 pStatusBar.Text = "データをグリッドに表示中。。行数=" & dt.Rows.Count & "  注意）この処理は、行数が多いと処理に時間がかかります。     " & strStatusBar
-                dgv.DataSource = vbEmpty
+                dgv.DataSource = Nothing
                 pStatusBar.Refresh()
                 Application.DoEvents()
 

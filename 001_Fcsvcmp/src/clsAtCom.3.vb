@@ -380,6 +380,23 @@ Partial Public Class ClsAtCom
     End Function
 
     ''' <summary>
+    ''' エラーメッセージ表示用に SQL文・接続文字列を整形する
+    ''' パスワード（PWD=～ / Password=～、大文字小文字は問わない）の値は「****」に伏せる。
+    ''' 例) "DSN=A;UID=sa;PWD=abc;" → "DSN=A;UID=sa;PWD=****;"
+    ''' </summary>
+    Public Function AtSQL_接続文字列表示整形(ByVal pSrc As String) As String
+        If pSrc Is Nothing Then
+            Return ""
+        End If
+
+        ' 値は "～" / '～' / {～} の囲みごと、囲み無しは「;」の前まで伏せる。
+        Return System.Text.RegularExpressions.Regex.Replace(pSrc, _
+                    "(\b(?:PWD|Password)\s*=\s*)(""[^""]*""|'[^']*'|\{[^}]*\}|[^;]*)", _
+                    "$1****", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Trim
+
+    End Function
+
+    ''' <summary>
     ''' No quote handling. The caller must size ansString for every field, or the index runs out of
     ''' range. Empty input returns 1 with ansString(0) = "".
     ''' </summary>

@@ -1,0 +1,61 @@
+#!/usr/bin/env bash
+# Build, test and start the two programs under Mono (see README.md).
+#   ./run.sh test      install what is missing, build everything, run all tests
+#   ./run.sh fcsvcmp   build and start Fcsvcmp (CSV比較)
+set -euo pipefail
+cd "$(dirname "$0")"
+ROOT=$PWD
+
+install_packages() {
+  export LANG=C.UTF-8 LC_ALL=C.UTF-8
+  local pkgs="mono-runtime libmono-system-windows-forms4.0-cil libmono-system-data4.0-cil libmono-system-xml-linq4.0-cil
+    libmono-i18n-cjk4.0-cil libmono-system-runtime-serialization4.0-cil xvfb xauth fonts-ipafont-gothic fonts-ipafont-mincho
+    locales unixodbc odbcinst libsqliteodbc"
+  local missing=""
+  for p in $pkgs; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
+  if [ -n "$missing" ]; then
+    apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $missing >/dev/null
+  fi
+  if ! locale -a | grep -qi '^ja_JP.utf8$'; then
+    sed -i 's/^# *ja_JP.UTF-8/ja_JP.UTF-8/' /etc/locale.gen; grep -q '^ja_JP.UTF-8' /etc/locale.gen || echo 'ja_JP.UTF-8 UTF-8' >> /etc/locale.gen
+    locale-gen >/dev/null
+  fi
+  [ -f /usr/lib/mono/gac/Microsoft.VisualBasic/10.0.0.0__b03f5f7f11d50a3a/Microsoft.VisualBasic.dll ] ||
+    { echo "Visual Basic run-time for Mono is missing from /usr/lib/mono/gac/Microsoft.VisualBasic"; exit 1; }
+  export LANG=ja_JP.UTF-8 LC_ALL=ja_JP.UTF-8 MONO_IOMAP=all
+}
+
+build() {
+  dotnet build "$ROOT/tests/Fcsvcmp.Tests/Fcsvcmp.Tests.vbproj" -c Debug -nologo -v q
+}
+
+run_tests() {
+  local out="$ROOT/tests/Fcsvcmp.Tests/bin/Debug/net48"
+  cp -n "$(dirname "$(readlink -f "$(command -v dotnet)")")"/sdk/*/Microsoft/Microsoft.NET.Build.Extensions/net461/lib/*.dll "$out"/ 2>/dev/null || true
+  local runner; runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+  local home; home=$(mktemp -d)
+  set +e
+  HOME="$home" xvfb-run -a mono --debug "$runner" "$out/Fcsvcmp.Tests.dll" -noshadow -parallel none -xml "$home/result.xml" 2>&1 | tee "$home/log.txt"
+  local rc=${PIPESTATUS[0]}
+  set -e
+  python3 - "$home/result.xml" "$rc" <<'PY'
+import sys, xml.etree.ElementTree as ET
+try:
+    a = ET.parse(sys.argv[1]).getroot().find("assembly")
+    total, failed = int(a.get("total")), int(a.get("failed")) + int(a.get("errors", 0))
+except Exception:
+    total, failed = 0, 1
+print(f"{total - failed} passed, {failed} failed")
+sys.exit(1 if total == 0 or failed or sys.argv[2] != "0" else 0)
+PY
+}
+
+case "${1:-}" in
+  test) install_packages; build; run_tests ;;
+  fcsvcmp)
+    install_packages
+    dotnet build "$ROOT/001_Fcsvcmp/src/Fcsvcmp.vbproj" -nologo -v q
+    exe="$ROOT/001_Fcsvcmp/src/bin/Debug/net48/Fcsvcmp.exe"
+    if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe"; else xvfb-run -a mono --debug "$exe"; fi ;;
+  *) echo "usage: $0 test|fcsvcmp"; exit 2 ;;
+esac

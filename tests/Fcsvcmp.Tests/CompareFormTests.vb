@@ -1,0 +1,118 @@
+Imports System.Drawing
+
+''' <summary>
+''' Fcsvcmp's jobs through CompareForm, the form Sub Main runs, on CSV files made for the purpose.
+''' </summary>
+Public Class CompareFormTests
+
+    Private ReadOnly _Dir As String = NewTempDir()
+    Private Shared ReadOnly Yellow As Color = ColorTranslator.FromHtml("#FFFF9F")
+
+    Private Function Left() As String
+        Return WriteCsv(_Dir, "左.csv", "コード,品名,備考", "1,りんご,""青森産, 赤""", "2,みかん,愛媛", "3,ぶどう,山梨", "4,もも,岡山")
+    End Function
+
+    Private Function Right() As String
+        Return WriteCsv(_Dir, "右.csv", "コード,品名,備考", "1,りんご,""青森産, 赤""", "2,みかん,静岡", "4,もも,岡山", "5,なし,鳥取")
+    End Function
+
+    Private Function ShowCompare(pLeft As String, pRight As String, Optional pAutoStart As Boolean = True) As CompareForm
+        Dim f As New CompareForm With {.AutoStart = pAutoStart, .SQLText = pLeft, .CSVExt = pRight}
+        f.Show()
+        Pump()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub 二つのCSVを比較し片側のみ部分一致完全一致を色と件数で示す()
+        Using f = ShowCompare(Left(), Right())
+            Assert.Equal("部分一致=1  左のみ=1  右のみ=1  左行数=4  右行数=4", f.lbl結果.Text)
+            Assert.Equal(Color.Empty, f.dgvL(0, 0).Style.BackColor)
+            Assert.Equal(Yellow, f.dgvL(2, 1).Style.BackColor)
+            Assert.Equal(Yellow, f.dgvR(2, 1).Style.BackColor)
+            Assert.Equal(Color.Empty, f.dgvL(1, 1).Style.BackColor)
+            Assert.Equal(Color.Pink, f.dgvL(1, 2).Style.BackColor)
+            Assert.Equal(Color.Pink, f.dgvR(1, 3).Style.BackColor)
+            Assert.Equal("""青森産", f.dgvL(2, 0).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 次検索は次の相違行へ移り無ければそう示す()
+        Dim L = Enumerable.Range(1, 80).Select(Function(i) i & ",品" & i).ToArray()
+        Dim R = L.ToArray()
+        R(59) = "60,変更"
+        Using f = ShowCompare(WriteCsv(_Dir, "L.csv", L), WriteCsv(_Dir, "R.csv", R))
+            f.btn次検索.PerformClick()
+            Assert.Equal(57, f.dgvL.FirstDisplayedScrollingRowIndex)
+            Assert.Equal(57, f.dgvR.FirstDisplayedScrollingRowIndex)
+            Dim Said As String = Nothing
+            AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+            f.btn次検索.PerformClick()
+            Assert.Contains("相違点は、見つかりませんでした。", Said)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 中止ボタンは確認の後で比較を止める()
+        Dim L = Enumerable.Range(1, 400).Select(Function(i) i & ",左" & i).ToArray()
+        Dim R = Enumerable.Range(1, 400).Select(Function(i) i & ",右" & (i * 7)).ToArray()
+        Using f = ShowCompare(WriteCsv(_Dir, "L.csv", L), WriteCsv(_Dir, "R.csv", R), False)
+            f.btn読込L.PerformClick()
+            f.btn読込R.PerformClick()
+            Dim Asked As String = Nothing
+            AddHandler f.lblStatusBar.TextChanged,
+                Sub()
+                    If Asked Is Nothing AndAlso f.lblStatusBar.Text.Contains("比較実行中") Then
+                        Asked = ""
+                        f.btn中止.PerformClick()
+                        AnswerMessageBox(DialogResult.Yes, Sub(t) Asked = t)
+                    End If
+                End Sub
+            f.btn比較.PerformClick()
+            Assert.Contains("中止しますか", Asked)
+            Assert.Equal("比較を中止しました。", f.lbl結果.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 重複行は隣接と離散で数える()
+        Dim p = WriteCsv(_Dir, "重複.csv", "コード,品名", "1,りんご", "1,りんご", "2,みかん", "3,ぶどう", "2,みかん")
+        Using f = ShowCompare(p, p, False)
+            f.btn読込L.PerformClick()
+            f._MenuDGVNo = ClsCSV比較ODBC.cDGVL
+            f.mnu重複行調査.PerformClick()
+            Assert.Equal("重複行=1  全行数=4", f.lbl結果.Text)
+            Assert.Equal(Color.Pink, f.dgvL(0, 1).Style.BackColor)
+            f.mnu離散重複行調査.PerformClick()
+            Assert.Equal("重複行=2  全行数=4", f.lbl結果.Text)
+            Assert.Equal(Color.Pink, f.dgvL(0, 4).Style.BackColor)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 比較対象外の列と開始行と行のCSVコピー()
+        Using f = ShowCompare(Left(), Right())
+            f._MenuCol = 2
+            f.mnu列比較対象外.PerformClick()
+            Assert.Equal(Color.Wheat, f.dgvL.Columns(2).HeaderCell.Style.BackColor)
+            f.btn比較.PerformClick()
+            Assert.StartsWith("部分一致=0  左のみ=1  右のみ=1", f.lbl結果.Text)
+            Assert.Equal(Color.Empty, f.dgvL(2, 1).Style.BackColor)
+
+            f.mnu列比較全対象.PerformClick()
+            f._MenuDGVNo = ClsCSV比較ODBC.cDGVL : f._MenuRow = 2
+            f.mnu比較開始行.PerformClick()
+            f._MenuDGVNo = ClsCSV比較ODBC.cDGVR
+            f.mnu比較開始行.PerformClick()
+            f.btn比較.PerformClick()
+            Assert.StartsWith("部分一致=0  左のみ=1  右のみ=1", f.lbl結果.Text)
+            Assert.Equal(Color.Wheat, f.dgvL.Rows(1).HeaderCell.Style.BackColor)
+
+            f._MenuDGVNo = ClsCSV比較ODBC.cDGVR : f._MenuRow = 1
+            f.mnuCSVコピー.PerformClick()
+            Assert.Equal("2,みかん,静岡,", f.lblStatusBar.Text)
+        End Using
+    End Sub
+
+End Class

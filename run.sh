@@ -10,7 +10,7 @@ install_packages() {
   export LANG=C.UTF-8 LC_ALL=C.UTF-8
   local pkgs="mono-runtime libmono-system-windows-forms4.0-cil libmono-system-data4.0-cil libmono-system-xml-linq4.0-cil
     libmono-i18n-cjk4.0-cil libmono-system-runtime-serialization4.0-cil xvfb xauth fonts-ipafont-gothic fonts-ipafont-mincho
-    locales unixodbc odbcinst libsqliteodbc"
+    locales unixodbc odbcinst libsqliteodbc cups-daemon cups-client"
   local missing=""
   for p in $pkgs; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
   if [ -n "$missing" ]; then
@@ -23,6 +23,18 @@ install_packages() {
   [ -f /usr/lib/mono/gac/Microsoft.VisualBasic/10.0.0.0__b03f5f7f11d50a3a/Microsoft.VisualBasic.dll ] ||
     { echo "Visual Basic run-time for Mono is missing from /usr/lib/mono/gac/Microsoft.VisualBasic"; exit 1; }
   export LANG=ja_JP.UTF-8 LC_ALL=ja_JP.UTF-8 MONO_IOMAP=all
+}
+
+# Stand-in printer: a CUPS queue on the backend stubs/printer/stubfile, writing each job to $STUB_PRINTER_FILE,
+# made the default printer.
+setup_printer() {
+  export STUB_PRINTER_FILE=/tmp/stub-printer/print.out
+  mkdir -p /tmp/stub-printer && chmod 777 /tmp/stub-printer
+  install -m 0700 "$ROOT/stubs/printer/stubfile" /usr/lib/cups/backend/stubfile
+  pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
+  for i in 1 2 3 4 5 6 7 8 9 10; do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
+  lpadmin -p StubPrinter -E -v "stubfile:$STUB_PRINTER_FILE" -m raw 2>/dev/null
+  lpadmin -d StubPrinter
 }
 
 build() {
@@ -51,9 +63,9 @@ PY
 }
 
 case "${1:-}" in
-  test) install_packages; build; run_tests ;;
+  test) install_packages; setup_printer; build; run_tests ;;
   fcsvcmp)
-    install_packages
+    install_packages; setup_printer
     dotnet build "$ROOT/001_Fcsvcmp/src/Fcsvcmp.vbproj" -nologo -v q
     exe="$ROOT/001_Fcsvcmp/src/bin/Debug/net48/Fcsvcmp.exe"
     if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe"; else xvfb-run -a mono --debug "$exe"; fi ;;

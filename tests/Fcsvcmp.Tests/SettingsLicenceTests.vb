@@ -5,16 +5,6 @@ Public Class SettingsLicenceTests
 
     Private ReadOnly _Dir As String = NewTempDir()
 
-    Private Function OpenSettings(f As CompareForm, pAction As Action(Of FrmCSV設定ODBC)) As FrmCSV設定ODBC
-        Dim Seen As FrmCSV設定ODBC = Nothing
-        OnForm(Of FrmCSV設定ODBC)(Sub(s)
-                                      Seen = s
-                                      pAction(s)
-                                  End Sub)
-        f.btn設定.PerformClick()
-        Return Seen
-    End Function
-
     <Fact>
     Public Sub 設定は表示され保存され次の比較で使われる()
         Dim p = WriteCsv(_Dir, "a.csv", "コード,品名,備考", "1,りんご,""青森産, 赤""")

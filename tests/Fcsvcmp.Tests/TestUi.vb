@@ -46,6 +46,19 @@ Friend Module TestUi
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function
 
+    ''' <summary>
+    ''' Opens the settings screen from CompareForm's button and runs pAction on it while it is shown.
+    ''' </summary>
+    Function OpenSettings(f As CompareForm, pAction As Action(Of FrmCSV設定ODBC)) As FrmCSV設定ODBC
+        Dim Seen As FrmCSV設定ODBC = Nothing
+        OnForm(Of FrmCSV設定ODBC)(Sub(s)
+                                      Seen = s
+                                      pAction(s)
+                                  End Sub)
+        f.btn設定.PerformClick()
+        Return Seen
+    End Function
+
     Sub Pump(Optional pTimes As Integer = 5)
         For i = 1 To pTimes
             Application.DoEvents()

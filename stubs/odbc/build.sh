@@ -1,0 +1,34 @@
+#!/usr/bin/env bash
+# Builds the Access/Excel ODBC stand-in (accessxls_odbc.c) into build/ beside this script and writes
+# build/odbcinst.ini (from the template odbcinst.ini, with absolute paths) and an empty build/odbc.ini.
+# Installs nothing: needs gcc, unixodbc-dev (headers) and libsqliteodbc. Safe to run again.
+# Its only output on stdout is the folder to use as ODBCSYSINI:
+#   export ODBCSYSINI=$(stubs/odbc/build.sh)
+set -euo pipefail
+here=$(cd "$(dirname "$0")" && pwd -P)
+out=$here/build
+lib=$out/libaccessxls_odbc.so
+
+fail() { echo "build.sh: $*" >&2; exit 1; }
+command -v gcc >/dev/null || fail "gcc is missing (Debian package gcc)"
+[ -f /usr/include/sqlext.h ] || fail "ODBC headers are missing (Debian package unixodbc-dev)"
+sqliteodbc=${SQLITEODBC:-/usr/lib/$(gcc -print-multiarch)/odbc/libsqlite3odbc.so}
+[ -f "$sqliteodbc" ] || fail "$sqliteodbc is missing (Debian package libsqliteodbc)"
+# The stand-in overrides only the ANSI SQLDriverConnect and SQLColAttribute, which the driver manager calls for
+# W calls because SQLite's driver has no W functions. Were there any, they would bypass the overrides.
+if nm -D --defined-only "$sqliteodbc" | grep -qE ' (SQLDriverConnectW|SQLColAttributeW)$'; then
+  fail "$sqliteodbc exports W functions: accessxls_odbc.c must override SQLDriverConnectW and SQLColAttributeW too"
+fi
+
+mkdir -p "$out"
+printf '*\n' > "$out/.gitignore"
+gcc -shared -fPIC -O2 -Wall -Wextra -o "$lib.tmp" "$here/accessxls_odbc.c" \
+  -DSQLITEODBC_PATH="\"$sqliteodbc\"" \
+  -Wl,--no-as-needed "$sqliteodbc" -Wl,-rpath,"$(dirname "$sqliteodbc")" -ldl
+mv -f "$lib.tmp" "$lib"
+
+ini=""
+while IFS= read -r line || [ -n "$line" ]; do ini+="${line//@DRIVER@/$lib}"$'\n'; done < "$here/odbcinst.ini"
+printf '%s' "$ini" > "$out/odbcinst.ini"
+: > "$out/odbc.ini"
+echo "$out"

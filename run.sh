@@ -10,7 +10,7 @@ install_packages() {
   export LANG=C.UTF-8 LC_ALL=C.UTF-8
   local pkgs="mono-runtime libmono-system-windows-forms4.0-cil libmono-system-data4.0-cil libmono-system-xml-linq4.0-cil
     libmono-i18n-cjk4.0-cil libmono-system-runtime-serialization4.0-cil xvfb xauth fonts-ipafont-gothic fonts-ipafont-mincho
-    locales unixodbc odbcinst libsqliteodbc cups-daemon cups-client"
+    locales unixodbc odbcinst libsqliteodbc unixodbc-dev gcc cups-daemon cups-client"
   local missing=""
   for p in $pkgs; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
   if [ -n "$missing" ]; then
@@ -23,6 +23,8 @@ install_packages() {
   [ -f /usr/lib/mono/gac/Microsoft.VisualBasic/10.0.0.0__b03f5f7f11d50a3a/Microsoft.VisualBasic.dll ] ||
     { echo "Visual Basic run-time for Mono is missing from /usr/lib/mono/gac/Microsoft.VisualBasic"; exit 1; }
   export LANG=ja_JP.UTF-8 LC_ALL=ja_JP.UTF-8 MONO_IOMAP=all
+  # Access/Excel ODBC stand-in (stubs/odbc): built here, registered in the project's own odbcinst.ini
+  ODBCSYSINI=$("$ROOT/stubs/odbc/build.sh"); export ODBCSYSINI
 }
 
 # Stand-in printer: a CUPS queue on the backend stubs/printer/stubfile, writing each job to $STUB_PRINTER_FILE,

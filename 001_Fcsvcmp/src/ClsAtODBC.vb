@@ -249,6 +249,15 @@ Public Class ClsAtODBC
 
     End Function
 
+    ''' <summary>
+    ''' Lists the tables of pCn's database (for Excel, the sheets) through the ODBC catalog (SQLTables),
+    ''' as a table whose TABLE_NAME column holds the names, like GetSchema("Tables").
+    ''' </summary>
+    Public Function GetSchemaTables(ByVal pCn As OdbcConnection) As DataTable
+        Return _ODBCカタログ取得(pCn.ConnectionString, _
+                                 Function(hStmt) SQLTablesW(hStmt, Nothing, 0, Nothing, 0, Nothing, 0, Nothing, 0))
+    End Function
+
     '**************************************************************************************
     '**  ODBCカタログ関数（ドライバーマネージャー直接呼出し）
     '**  OdbcConnection.GetSchema は Mono では使えないため、SQLColumnsW 等を直接呼ぶ。
@@ -291,6 +300,10 @@ Public Class ClsAtODBC
     <DllImport("odbc32.dll", CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
     Private Shared Function SQLColumnsW(ByVal StatementHandle As IntPtr, ByVal CatalogName As String, ByVal NameLength1 As Short, ByVal SchemaName As String, ByVal NameLength2 As Short, _
                                         ByVal TableName As String, ByVal NameLength3 As Short, ByVal ColumnName As String, ByVal NameLength4 As Short) As Short
+    End Function
+    <DllImport("odbc32.dll", CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
+    Private Shared Function SQLTablesW(ByVal StatementHandle As IntPtr, ByVal CatalogName As String, ByVal NameLength1 As Short, ByVal SchemaName As String, ByVal NameLength2 As Short, _
+                                       ByVal TableName As String, ByVal NameLength3 As Short, ByVal TableType As String, ByVal NameLength4 As Short) As Short
     End Function
     <DllImport("odbc32.dll", CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
     Private Shared Function SQLNumResultCols(ByVal StatementHandle As IntPtr, ByRef ColumnCount As Short) As Short

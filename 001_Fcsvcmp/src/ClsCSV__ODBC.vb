@@ -1304,8 +1304,8 @@ Public Class ClsCSV比較ODBC
             Return -1
         End If
 
-        ' データベースのテーブル一覧を取得
-        dt = cn.GetSchema("Tables")
+        ' データベースのテーブル一覧を取得（Mono では GetSchema が使えないため ODBC カタログから）
+        dt = New ClsAtODBC().GetSchemaTables(cn)
 
         rowCounter = 0
         ' With no worksheets the array keeps one empty entry and the count is 0, so callers must

@@ -5,7 +5,8 @@
  * is registered under their names (see build.sh, which writes odbcinst.ini) and forwards every call to SQLite's
  * ODBC driver (Debian package libsqliteodbc, libsqlite3odbc.so). So an ".mdb", ".xls" or ".xlsx" file named in
  * DBQ= is an SQLite database file (created when missing), not a real Access or Excel file, and SQL that only
- * Access or Excel understands (IIf(), Format(), [Sheet1$A1:B9] ranges, ...) fails with SQLite's error.
+ * Access or Excel understands (SELECT TOP n, Format(), Nz(), #2024/01/31#, [Sheet1$A1:B9] ranges, ...) fails
+ * with SQLite's error.
  *
  * How it forwards: the library is linked with -Wl,--no-as-needed against libsqlite3odbc.so, so that library is a
  * DT_NEEDED dependency. unixODBC's driver manager loads a driver with lt_dlopen() and looks each ODBC function up
@@ -20,15 +21,22 @@
  *                     sizeof(SQLWCHAR), and Mono divides that by 2 to get characters: with SQLite's UTF-8 byte
  *                     count a Japanese column name such as 品名 came back padded with NUL characters.
  *
- * No SQLDriverConnectW or SQLColAttributeW is defined: Debian's libsqlite3odbc.so has no W (Unicode) functions,
- * so unixODBC converts a W call (Mono makes only W calls) to UTF-8 and calls the ANSI function, that is, the two
- * above. If the SQLite driver ever exported W functions, the driver manager would call them directly and bypass
- * this file; build.sh refuses to build in that case.
+ * No SQLDriverConnectW or SQLColAttributeW is defined. Debian's libsqlite3odbc.so has no W (Unicode) functions,
+ * so unixODBC converts each W call (Mono makes only W calls) to UTF-8 and calls the ANSI function, that is, the
+ * two above. Defining SQLDriverConnectW here would break everything: after a driver's own SQLDriverConnectW,
+ * unixODBC marks the connection as one with a Unicode driver and then demands the W form of every later call
+ * (SQLExecDirectW: "IM001 Driver does not support this function"). build.sh refuses to build if SQLite's driver
+ * ever exports SQLDriverConnectW or SQLColAttributeW, which the driver manager would call directly, bypassing
+ * this file.
+ *
+ * Known limit (unixODBC 2.3.11, not this file): in SQLDriverConnectW for an ANSI driver the driver manager
+ * converts the connection string into a buffer of one byte per character; iconv fails on any non-ASCII
+ * character and it falls back to keeping the low byte of each one, so DBQ=/tmp/表.xls arrives here as
+ * DBQ=/tmp/h.xls. Keep the DBQ paths ASCII. SQL text, names and data are converted correctly.
  *
  * The real functions are taken from a dlopen() handle of libsqlite3odbc.so (already loaded as our dependency, so
  * the same copy), never from the global scope, where unixODBC's own SQLDriverConnect could be found instead.
  */
-#define _GNU_SOURCE
 #include <dlfcn.h>
 #include <stdio.h>
 #include <stdlib.h>
@@ -77,49 +85,58 @@ static int ieq_prefix(const char *s, const char *prefix)
 }
 
 /*
- * A copy of the connection string IN (LEN bytes) with every attribute keyword DBQ (any case, at the start or
- * after ';', spaces allowed around it) replaced by Database. Values in braces, {...;...}, are skipped whole.
+ * A copy of the connection string IN (LEN bytes) with every attribute DBQ=value (keyword in any case, at the start
+ * or after ';') written as Database=value. SQLite's driver takes keys and values literally, so the spaces around
+ * that keyword and around its value are dropped. Values in braces, {...;...}, are copied whole.
  */
 static char *rewrite_dbq(const char *in, size_t len)
 {
     char *out = malloc(len * 2 + 16); /* each "DBQ=" (4 bytes) grows by 5 */
     size_t i = 0, o = 0;
-    int at_key = 1;
+    int at_key = 1, in_dbq = 0;
     if (!out) return NULL;
-    while (i < len) {
+    while (i <= len) {
+        if (in_dbq && (i == len || in[i] == ';')) { /* end of an unbraced DBQ value: drop its trailing spaces */
+            while (o > 0 && (out[o - 1] == ' ' || out[o - 1] == '\t')) o--;
+            in_dbq = 0;
+        }
+        if (i == len) break;
         if (at_key) {
-            while (i < len && (in[i] == ' ' || in[i] == '\t')) out[o++] = in[i++];
-            if (len - i >= 3 && ieq_prefix(in + i, "DBQ")) {
-                size_t j = i + 3;
-                while (j < len && (in[j] == ' ' || in[j] == '\t')) j++;
+            size_t k = i, j;
+            at_key = 0;
+            while (k < len && (in[k] == ' ' || in[k] == '\t')) k++;
+            if (len - k >= 3 && ieq_prefix(in + k, "DBQ")) {
+                for (j = k + 3; j < len && (in[j] == ' ' || in[j] == '\t'); j++) ;
                 if (j < len && in[j] == '=') {
-                    memcpy(out + o, "Database", 8);
-                    o += 8;
-                    i += 3;
+                    memcpy(out + o, "Database=", 9);
+                    o += 9;
+                    for (i = j + 1; i < len && (in[i] == ' ' || in[i] == '\t'); i++) ;
+                    if (i < len && in[i] == '{') goto braces;
+                    in_dbq = 1;
                 }
             }
-            at_key = 0;
             continue;
         }
         if (in[i] == ';') {
             at_key = 1;
         } else if (in[i] == '=') {
-            /* a value in braces may hold ';': copy it whole ("}}" is an escaped '}') */
             out[o++] = in[i++];
             while (i < len && (in[i] == ' ' || in[i] == '\t')) out[o++] = in[i++];
-            if (i < len && in[i] == '{') {
-                out[o++] = in[i++];
-                while (i < len) {
-                    if (in[i] == '}') {
-                        if (i + 1 < len && in[i + 1] == '}') { out[o++] = in[i++]; out[o++] = in[i++]; continue; }
-                        break;
-                    }
-                    out[o++] = in[i++];
-                }
-            }
+            if (i < len && in[i] == '{') goto braces;
             continue;
         }
         out[o++] = in[i++];
+        continue;
+    braces: /* a value in braces may hold ';': copy it whole, up to its '}' ("}}" is an escaped '}') */
+        out[o++] = in[i++];
+        while (i < len) {
+            if (in[i] == '}') {
+                if (i + 1 < len && in[i + 1] == '}') { out[o++] = in[i++]; out[o++] = in[i++]; continue; }
+                out[o++] = in[i++];
+                break;
+            }
+            out[o++] = in[i++];
+        }
     }
     out[o] = '\0';
     return out;

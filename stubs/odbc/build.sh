@@ -14,10 +14,10 @@ command -v gcc >/dev/null || fail "gcc is missing (Debian package gcc)"
 [ -f /usr/include/sqlext.h ] || fail "ODBC headers are missing (Debian package unixodbc-dev)"
 sqliteodbc=${SQLITEODBC:-/usr/lib/$(gcc -print-multiarch)/odbc/libsqlite3odbc.so}
 [ -f "$sqliteodbc" ] || fail "$sqliteodbc is missing (Debian package libsqliteodbc)"
-# The stand-in overrides only the ANSI SQLDriverConnect and SQLColAttribute, which the driver manager calls for
-# W calls because SQLite's driver has no W functions. Were there any, they would bypass the overrides.
+# The stand-in overrides only the ANSI SQLDriverConnect and SQLColAttribute, which unixODBC calls for W calls
+# because SQLite's driver has no W functions. Were there any, unixODBC would call them and bypass the overrides.
 if nm -D --defined-only "$sqliteodbc" | grep -qE ' (SQLDriverConnectW|SQLColAttributeW)$'; then
-  fail "$sqliteodbc exports W functions: accessxls_odbc.c must override SQLDriverConnectW and SQLColAttributeW too"
+  fail "$sqliteodbc exports W functions, which would bypass accessxls_odbc.c: the stand-in needs rework"
 fi
 
 mkdir -p "$out"

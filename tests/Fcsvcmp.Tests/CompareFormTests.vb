@@ -38,6 +38,17 @@ Public Class CompareFormTests
     End Sub
 
     <Fact>
+    Public Sub 無いファイルは読込まずそう示す()
+        Using f = ShowCompare(Path.Combine(_Dir, "無い.csv"), Right(), False)
+            Dim Said As String = Nothing
+            AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+            Assert.Equal(-1, f.ファイル読込(ClsCSV比較ODBC.cDGVL))
+            Assert.Contains("指定されたファイルが、存在しません。", Said)
+            Assert.Equal(0, f.dgvL.ColumnCount)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 次検索は次の相違行へ移り無ければそう示す()
         Dim L = Enumerable.Range(1, 80).Select(Function(i) i & ",品" & i).ToArray()
         Dim R = L.ToArray()

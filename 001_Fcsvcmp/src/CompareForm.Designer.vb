@@ -93,7 +93,6 @@ Partial Class CompareForm
         Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SplitContainer1.Panel1.Controls.Add(Me.dgvL)
         Me.SplitContainer1.Panel2.Controls.Add(Me.dgvR)
-        Me.SplitContainer1.SplitterDistance = 460
         Me.lblStatusBar.Name = "lblStatusBar"
         Me.lblStatusBar.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.lblStatusBar.Height = 20

@@ -134,6 +134,11 @@ Public Class CompareForm
         lblStatusBar.Text = "画面印刷が終了しました。"
     End Sub
 
+    Private Sub SplitContainer1_SizeChanged(sender As Object, e As EventArgs) Handles SplitContainer1.SizeChanged
+        '左右のグリッドを同じ幅にする
+        If SplitContainer1.Width > 2 Then SplitContainer1.SplitterDistance = SplitContainer1.Width \ 2
+    End Sub
+
     Private Sub dgvL_Scroll(sender As Object, e As ScrollEventArgs) Handles dgvL.Scroll
         CSVGDV.HScroll(ClsCSV比較ODBC.cDGVL)
     End Sub

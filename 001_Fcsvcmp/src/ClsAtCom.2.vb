@@ -934,6 +934,74 @@ Partial Public Class ClsAtCom
         Return atCutString(pSrc & q, pSjisLength, Nothing)
     End Function
 
+    '-----------------------------
+    '##Pad_Leftにて埋める（右寄せ）  ----　半角で計算
+    '  例) ("12", 5) → "   12"、("12", 5, "0") → "00012"
+    '-----------------------------
+    Public Function atPadleft(ByVal pSrc As String, ByVal pSjisLength As Integer, Optional ByVal pPadStr As Char = Chr(32)) As String
+        If pSrc Is Nothing Then pSrc = ""
+        ' 指定幅以上の文字列は切らずにそのまま返す（atPadright と同じ）。
+        Dim wLen As Integer = atGetLengthSJis(pSrc)
+        If wLen >= pSjisLength Then Return pSrc
+        Return New String(pPadStr, pSjisLength - wLen) & pSrc
+    End Function
+
+    '-----------------------------
+    '##数値を書式文字列で文字列にする
+    '  例) (7, "0") → "7"、(7, "00") → "07"、(1234, "#,0") → "1,234"
+    '-----------------------------
+    Public Function AtIntToStrFormat(ByVal pInt As Integer, ByVal pFormat As String) As String
+        If pFormat Is Nothing OrElse pFormat = "" Then Return pInt.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        Return pInt.ToString(pFormat, System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    '-----------------------------
+    '##「キー=値;キー=値;」形式の文字列からキーの値を取り出す（接続文字列など）
+    '  キーは大文字小文字を区別しない。値の前後の空白と {～} "～" の囲みは取り除く。
+    '  区切り文字は {～} "～" の中では区切りとみなさない。キーが無ければ ""。
+    '  例) ("Driver={x};DBQ=C:\a.mdb;PWD={p;w}", "pwd") → "p;w"
+    '-----------------------------
+    Public Function atGetKeyValue(ByVal pSrc As String, ByVal pKey As String, Optional ByVal p代入文字 As String = "=", Optional ByVal p区切文字 As String = ";") As String
+        If pSrc Is Nothing OrElse pKey Is Nothing Then Return ""
+        If p代入文字 Is Nothing OrElse p代入文字 = "" Then p代入文字 = "="
+        If p区切文字 Is Nothing OrElse p区切文字 = "" Then p区切文字 = ";"
+        Dim wKey As String = pKey.Trim.ToUpper
+
+        Dim wItems As New List(Of String)
+        Dim wStart As Integer = 0
+        Dim wClose As Char = ChrW(0)
+        Dim i As Integer = 0
+        Do While i < pSrc.Length
+            Dim c As Char = pSrc.Chars(i)
+            If wClose <> ChrW(0) Then
+                If c = wClose Then wClose = ChrW(0)
+            ElseIf c = "{"c Then
+                wClose = "}"c
+            ElseIf c = """"c Then
+                wClose = """"c
+            ElseIf String.CompareOrdinal(pSrc, i, p区切文字, 0, p区切文字.Length) = 0 Then
+                wItems.Add(pSrc.Substring(wStart, i - wStart))
+                i += p区切文字.Length
+                wStart = i
+                Continue Do
+            End If
+            i += 1
+        Loop
+        wItems.Add(pSrc.Substring(wStart))
+
+        For Each wItem As String In wItems
+            Dim wPos As Integer = wItem.IndexOf(p代入文字)
+            If wPos < 0 Then Continue For
+            If wItem.Substring(0, wPos).Trim.ToUpper <> wKey Then Continue For
+            Dim wVal As String = wItem.Substring(wPos + p代入文字.Length).Trim
+            If wVal.Length >= 2 AndAlso ((wVal.StartsWith("{") And wVal.EndsWith("}")) Or (wVal.StartsWith("""") And wVal.EndsWith(""""))) Then
+                wVal = wVal.Substring(1, wVal.Length - 2)
+            End If
+            Return wVal
+        Next
+        Return ""
+    End Function
+
 #Region "-- 2014.04.02  文字列 ⇒ Web表示用"
     Public Function WebStr(ByVal pSrc As String) As String
         ' The Web and Lan variants differ only in the Boolean passed to atEscape変換SQL.

@@ -1198,6 +1198,176 @@ Partial Public Class ClsAtCom
         Return dt.Year * 10000 + dt.Month * 100 + dt.Day
     End Function
 
+    ''' <summary>
+    ''' 現在日時を「yyyy/MM/dd HH:mm:ss」の文字列で返す（ログ・エクセルの日付欄・使用日時の記録用）
+    ''' 19文字。文字列のまま並べても日時順になる。
+    ''' </summary>
+    ''' <returns>String 例) 2015/02/23 09:05:07</returns>
+    Public Function atGetNow日時文字列() As String
+        ' 和暦カルチャでも西暦で出すため InvariantCulture で書式化する。
+        Return DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' 現在日時を「yyMMddHHmmss」の12桁の数字で返す（更新日時 text(12) の記録・ロット番号用）
+    ''' </summary>
+    ''' <returns>String 例) 2015/02/23 09:05:07 → 150223090507</returns>
+    Public Function atGetNowYYMMDDHHMMSS() As String
+        Return DateTime.Now.ToString("yyMMddHHmmss", System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' YYYYMMDD の整数を日付に変換する。日付として正しくなければ False
+    ''' </summary>
+    Private Function atYYYYMMDDToDate(ByVal pYMD As Integer, ByRef pDate As DateTime) As Boolean
+        Dim y As Integer = pYMD \ 10000
+        Dim m As Integer = (pYMD \ 100) Mod 100
+        Dim d As Integer = pYMD Mod 100
+        If y < 1 Or y > 9999 Or m < 1 Or m > 12 Or d < 1 Then Return False
+        If d > DateTime.DaysInMonth(y, m) Then Return False
+        pDate = New DateTime(y, m, d)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' YYYYMMDD の整数を日付の文字列にする
+    ''' p桁揃FG = True : 「2015/02/03」  False : 「2015/2/3」
+    ''' 日付として正しくない数値は ""。
+    ''' </summary>
+    Public Function at日付文字列(ByVal pYMD As Integer, Optional ByVal p桁揃FG As Boolean = True) As String
+        Dim dt As DateTime
+        If Not atYYYYMMDDToDate(pYMD, dt) Then Return ""
+        If p桁揃FG Then
+            Return dt.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture)
+        Else
+            Return dt.ToString("yyyy/M/d", System.Globalization.CultureInfo.InvariantCulture)
+        End If
+    End Function
+
+    ''' <summary>
+    ''' YYYYMMDD の整数に日数を加算する（マイナスは減算）。日付として正しくない数値は 0 を返す。
+    ''' 例) (20150228, 1) → 20150301
+    ''' </summary>
+    Public Function at日付加算日(ByVal pYMD As Integer, ByVal pAdd As Integer) As Integer
+        Dim dt As DateTime
+        If Not atYYYYMMDDToDate(pYMD, dt) Then Return 0
+        Try
+            dt = dt.AddDays(pAdd)
+        Catch ex As ArgumentOutOfRangeException
+            Return 0
+        End Try
+        Return dt.Year * 10000 + dt.Month * 100 + dt.Day
+    End Function
+
+    ''' <summary>
+    ''' YYYYMMDD の整数に月数を加算する。月末を超える日は月末になる。
+    ''' 例) (20150131, 1) → 20150228
+    ''' </summary>
+    Public Function at日付加算月(ByVal pYMD As Integer, ByVal pAdd As Integer) As Integer
+        Dim dt As DateTime
+        If Not atYYYYMMDDToDate(pYMD, dt) Then Return 0
+        Try
+            dt = dt.AddMonths(pAdd)
+        Catch ex As ArgumentOutOfRangeException
+            Return 0
+        End Try
+        Return dt.Year * 10000 + dt.Month * 100 + dt.Day
+    End Function
+
+    ''' <summary>
+    ''' YYYYMMDD の整数に年数を加算する。2/29 は平年では 2/28 になる。
+    ''' 例) (20160229, 1) → 20170228
+    ''' </summary>
+    Public Function at日付加算年(ByVal pYMD As Integer, ByVal pAdd As Integer) As Integer
+        Dim dt As DateTime
+        If Not atYYYYMMDDToDate(pYMD, dt) Then Return 0
+        Try
+            dt = dt.AddYears(pAdd)
+        Catch ex As ArgumentOutOfRangeException
+            Return 0
+        End Try
+        Return dt.Year * 10000 + dt.Month * 100 + dt.Day
+    End Function
+
+    ''' <summary>
+    ''' 日付の文字列を YYYYMMDD の整数にする
+    ''' 「2015/2/3」「2015-02-03」「2015.02.03」「2015年2月3日」「20150203」（後ろに時刻があっても可）を受け付ける。
+    ''' 日付として読めなければ 0。
+    ''' </summary>
+    Public Function at日付文字数値化(ByVal pSrc As String) As Integer
+        If pSrc Is Nothing Then Return 0
+        ' 全角の数字・区切りは半角にして読む（StrConv は日本語ロケール以外で例外になるため使わない）
+        Dim wk As String = ""
+        For Each c As Char In pSrc
+            If c >= "０"c And c <= "９"c Then
+                wk &= ChrW(AscW(c) - AscW("０"c) + AscW("0"c))
+            ElseIf c = "／"c Then
+                wk &= "/"
+            ElseIf c = "－"c Then
+                wk &= "-"
+            ElseIf c = "．"c Then
+                wk &= "."
+            Else
+                wk &= c
+            End If
+        Next
+        wk = wk.Trim
+        Dim y, m, d As Integer
+        Dim mt As System.Text.RegularExpressions.Match
+
+        ' 区切り付き（年は4桁）
+        mt = System.Text.RegularExpressions.Regex.Match(wk, "^(\d{4})\s*[/\-\.年]\s*(\d{1,2})\s*[/\-\.月]\s*(\d{1,2})\s*日?(?:$|[\sT])")
+        If mt.Success Then
+            y = CInt(mt.Groups(1).Value)
+            m = CInt(mt.Groups(2).Value)
+            d = CInt(mt.Groups(3).Value)
+        Else
+            ' 区切り無し 8桁
+            mt = System.Text.RegularExpressions.Regex.Match(wk, "^(\d{4})(\d{2})(\d{2})(?:$|\s)")
+            If Not mt.Success Then Return 0
+            y = CInt(mt.Groups(1).Value)
+            m = CInt(mt.Groups(2).Value)
+            d = CInt(mt.Groups(3).Value)
+        End If
+
+        Dim dt As DateTime
+        If Not atYYYYMMDDToDate(y * 10000 + m * 100 + d, dt) Then Return 0
+        Return y * 10000 + m * 100 + d
+    End Function
+
+    ''' <summary>
+    ''' 休日パターン（ビット）を曜日ごとのチェックに展開する
+    ''' ビット: 日=1, 月=2, 火=4, 水=8, 木=16, 金=32, 土=64, 祝祭日=128 （例: 129 = 日曜と祝祭日）
+    ''' </summary>
+    Public Sub at曜日パターン展開(ByVal pPattern As Integer, ByRef p日 As Boolean, ByRef p月 As Boolean, ByRef p火 As Boolean, ByRef p水 As Boolean, _
+                                 ByRef p木 As Boolean, ByRef p金 As Boolean, ByRef p土 As Boolean, ByRef p祝 As Boolean)
+        p日 = (pPattern And 1) <> 0
+        p月 = (pPattern And 2) <> 0
+        p火 = (pPattern And 4) <> 0
+        p水 = (pPattern And 8) <> 0
+        p木 = (pPattern And 16) <> 0
+        p金 = (pPattern And 32) <> 0
+        p土 = (pPattern And 64) <> 0
+        p祝 = (pPattern And 128) <> 0
+    End Sub
+
+    ''' <summary>
+    ''' 曜日ごとのチェックから休日パターン（ビット）を作成する。at曜日パターン展開 の逆。
+    ''' </summary>
+    Public Sub at曜日パターン作成(ByRef pPattern As Integer, ByVal p日 As Boolean, ByVal p月 As Boolean, ByVal p火 As Boolean, ByVal p水 As Boolean, _
+                                 ByVal p木 As Boolean, ByVal p金 As Boolean, ByVal p土 As Boolean, ByVal p祝 As Boolean)
+        pPattern = 0
+        If p日 Then pPattern = pPattern Or 1
+        If p月 Then pPattern = pPattern Or 2
+        If p火 Then pPattern = pPattern Or 4
+        If p水 Then pPattern = pPattern Or 8
+        If p木 Then pPattern = pPattern Or 16
+        If p金 Then pPattern = pPattern Or 32
+        If p土 Then pPattern = pPattern Or 64
+        If p祝 Then pPattern = pPattern Or 128
+    End Sub
+
+
 #End Region
 
 End Class

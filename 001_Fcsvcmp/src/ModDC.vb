@@ -1,7 +1,7 @@
 Imports System.Text
 Imports System.Security.Cryptography
 
-Module ModDC
+Public Module ModDC
 
     Public Const dc_ClsVersion As String = "1.0.0.0,   2015/09/10"
 
@@ -86,12 +86,12 @@ Module ModDC
                 Select Case pCalcNo
                     Case cCalc_Normal
                         '------------------------
-                        Tmp00 = data(i) - pKey(KeyIndex)
+                        Tmp00 = CInt(data(i)) - pKey(KeyIndex)
                         Tmp00 = (Tmp00 + 65536) And 255
                         ret(i) = CByte(Tmp00)
                     Case cCalc_Hineri
                         '------------------------
-                        Tmp00 = data(i) - pKey(KeyIndex) - pre - (pre >> 2)
+                        Tmp00 = CInt(data(i)) - pKey(KeyIndex) - pre - (pre >> 2)
                         Tmp00 = (Tmp00 + 65536) And 255
                         ret(i) = CByte(Tmp00)
                         pre = data(i)
@@ -153,10 +153,10 @@ Module ModDC
             End If
             Select Case pCalcNo
                 Case cCalc_Normal
-                    tmp00 = (Z(i) + _Key01(KeyIndex)) And 255
+                    tmp00 = (CInt(Z(i)) + _Key01(KeyIndex)) And 255
                     buffer(i) = CByte(tmp00)
                 Case cCalc_Hineri
-                    tmp00 = (Z(i) + pKey(KeyIndex) + pre + (pre >> 2)) And 255
+                    tmp00 = (CInt(Z(i)) + pKey(KeyIndex) + pre + (pre >> 2)) And 255
                     buffer(i) = CByte(tmp00)
                     pre = tmp00
             End Select

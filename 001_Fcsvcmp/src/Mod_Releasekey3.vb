@@ -51,6 +51,9 @@ Public Module Mod_Releasekey3
     Public Function Releasekey3_復号化(pSrc As String) As String
         Return _Releasekey3.復号化(pSrc)
     End Function
+    Public Function Releasekey3_Version() As String
+        Return ClsReleasekey3.ClsVersion
+    End Function
     Private Class ClsReleasekey3
         Public Const ClsVersion As String = "2.0.0.3,   2015/09/19"
         Private Bc_試用期間終了間際_ As String = "rHFo8Vt+85ecfKvWWBDMIv4Xy+xLfphjJiU="

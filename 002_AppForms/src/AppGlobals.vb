@@ -4,7 +4,7 @@ Module AppGlobals
 
     Public Const WorkFolderKey As String = "Folder67"
     Public Splash As SplashForm
-    Public Log As LogWriter
+    Public Log As ClsAtLapTime
 
     Public Const ProductCode As String = "Fx"
     Public Const SqlExeName As String = "SQLExe"
@@ -39,10 +39,10 @@ Module AppGlobals
     Public PathSettings As SqlMacroRunner
     Public CurrentSession As PagedLookupCache
     Public Calendar As CalendarConverter
-    Public MainIni As IniFile
-    Public CommonIni As IniFile
-    Public AppIni As IniFile
-    Public Registry As New SettingsStore(ProductCode, "")
+    Public MainIni As ClsAtINIFileIO
+    Public CommonIni As ClsAtINIFileIO
+    Public AppIni As ClsAtINIFileIO
+    Public Registry As New ClsAtRegistry(ProductCode, "")
     Public HelpWindow As HelpIndex = New HelpIndex("")
 
     Public ExternalProcess As System.Diagnostics.Process
@@ -75,7 +75,7 @@ Module AppGlobals
 
     Private Const EnvValueKey As String = "ENVVAL"
 
-    Private sqlHelper As New SqlBuilder
+    Private sqlHelper As New ClsAtCom
     Private cipher As New TextCipher '暗号変換クラス
     Private fileTool As New FileManager
     Private dbTool As New DbAccess
@@ -203,20 +203,20 @@ Module AppGlobals
         Splash.Show()
         Application.DoEvents()
         itami = System.Windows.Forms.SystemInformation.ComputerName
-        ComputerKey = DbPathResolver.GetMachineKey("")
+        ComputerKey = ModDC.DcGetMachineID("")
 
         PathSettings = New SqlMacroRunner
         Dim dmpGoF As String = PathSettings.BaseWorkFolder
 
-        rc = Registry.EnsureFolder(dmpGoF, "")
+        rc = Registry.RegInstallFolderSet(dmpGoF, "")
 
         Dim aid As String = dmpGoF & "\Fsql_initial.xml"
         Dim aid2 As String = dmpGoF & "\Fsql_iniApp.xml"
-        MainIni = New IniFile(aid)
-        AppIni = New IniFile(aid2)
-        Log = New LogWriter(dmpGoF & "\Log.txt", 0)
+        MainIni = New ClsAtINIFileIO(aid)
+        AppIni = New ClsAtINIFileIO(aid2)
+        Log = New ClsAtLapTime(dmpGoF & "\Log.txt", 0)
 
-        Log.WriteEntry(0, "開始", "処理開始")
+        Log.Lap(0, "開始", "処理開始")
 
         LoadSettings()
 
@@ -226,8 +226,8 @@ Module AppGlobals
         End If
 
         If PcG <> "" And AppG <> "" Then
-            ProductInfo.Initialize("Fsql", PcG, AppG)
-            ImportHelpers.ErrorCodeNone = LicenseService.CheckLicense()
+            Mod_Releasekey3.Releasekey3_new("Fsql", PcG, AppG)
+            ImportHelpers.ErrorCodeNone = Mod_Releasekey3.Releasekey3_OK()
             If ImportHelpers.ErrorCodeNone < 0 Then
                 ImportHelpers.EnableFlag = True
             Else
@@ -236,35 +236,35 @@ Module AppGlobals
             HasCommandLineDb = True
         Else
             HasCommandLineDb = False
-            ProductInfo.Initialize("Fsql", "", "")
-            ImportHelpers.ErrorCodeNone = LicenseService.CheckLicense()
+            Mod_Releasekey3.Releasekey3_new("Fsql", "", "")
+            ImportHelpers.ErrorCodeNone = Mod_Releasekey3.Releasekey3_OK()
             If ImportHelpers.ErrorCodeNone < 0 Then
                 ImportHelpers.EnableFlag = True
-                Dim f1 As String = LicenseService.GetLicenseType()
+                Dim f1 As String = Mod_Releasekey3.Releasekey3_認証画面過去表示()
                 Dim hako1So2 As Boolean = False
 
                 If f1 <> "1" Then
-                    hako1So2 = LicenseService.Activate("", "")
+                    hako1So2 = Mod_Releasekey3.Releasekey3_解除キー登録画面表示("", "")
                     If hako1So2 = True Then
                         ImportHelpers.EnableFlag = False
-                        ImportHelpers.ErrorCodeNone = LicenseService.LicenseCode
+                        ImportHelpers.ErrorCodeNone = Mod_Releasekey3.Releasekey3_OK()
                     End If
                 End If
             Else
                 ImportHelpers.EnableFlag = False
             End If
         End If
-        CommonIni = New IniFile(PathSettings.ComWorkFolder & "\Fsql_iniCom.xml")
+        CommonIni = New ClsAtINIFileIO(PathSettings.ComWorkFolder & "\Fsql_iniCom.xml")
         LoadCommonSettings()
 
         If ImportHelpers.EnableFlag = True Then
             ResolvedKey = ""
         Else
-            ReKey = MainIni.ReadSetting("sys", WorkFolderKey, "")
+            ReKey = MainIni.Read("sys", WorkFolderKey, "")
             If ReKey = "0" Then
                 ReKey = ""
             End If
-            ResolvedKey = DbPathResolver.Decode(ReKey, ComputerKey)
+            ResolvedKey = ModDC.Dp(ReKey, ComputerKey)
         End If
         If ResolvedKey.Trim = ExpectedKey Then
             IsKeyValid = True
@@ -277,7 +277,7 @@ Module AppGlobals
         Else
             EditionName = "フル機能版"
         End If
-        rc = MainIni.WriteSetting("sys", WorkFolderKey, DbPathResolver.Encode(ResolvedKey, ComputerKey), "")
+        rc = MainIni.Write("sys", WorkFolderKey, ModDC.Ep(ResolvedKey, ComputerKey), "")
 
         If DisplayWindowFlag = "1" Then
             IsKeyValid = True
@@ -309,7 +309,7 @@ Module AppGlobals
 
         Else
             For I1 = 0 To 9
-                PathSettings.SetEnvironmentValue(I1, CommonIni.ReadSetting("sys", "ENVVAL" & I1.ToString.Trim, ""))
+                PathSettings.SetEnvironmentValue(I1, CommonIni.Read("sys", "ENVVAL" & I1.ToString.Trim, ""))
             Next
 
             For I1 = 0 To 7
@@ -318,10 +318,10 @@ Module AppGlobals
                 If ImportHelpers.EnableFlag = True Then
 
                     If I1 = 0 Then
-                        strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "CnStr" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                        strMsg = cipher.DecryptWithKeyBytes(MainIni.Read("CnStr", "CnStr" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
                         PathSettings.SetConnectionString(I1, strMsg)
 
-                        strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "入力画面情報" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                        strMsg = cipher.DecryptWithKeyBytes(MainIni.Read("CnStr", "入力画面情報" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
                         PathSettings.SetDbDescription(I1, strMsg)
                     Else
                         strMsg = ""
@@ -330,10 +330,10 @@ Module AppGlobals
                         PathSettings.SetDbDescription(I1, strMsg)
                     End If
                 Else
-                    strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "CnStr" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                    strMsg = cipher.DecryptWithKeyBytes(MainIni.Read("CnStr", "CnStr" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
                     PathSettings.SetConnectionString(I1, strMsg)
 
-                    strMsg = cipher.DecryptWithKeyBytes(MainIni.ReadSetting("CnStr", "入力画面情報" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
+                    strMsg = cipher.DecryptWithKeyBytes(MainIni.Read("CnStr", "入力画面情報" & I1.ToString, ""), cipher.GetKeyBytes(""), 0, True)
                     PathSettings.SetDbDescription(I1, strMsg)
                 End If
             Next
@@ -356,11 +356,11 @@ Module AppGlobals
 
         Dim hako As String
 
-        hako = Registry.GetValue(ida, "DeskTopIco", "")
+        hako = Registry.AtRegistryRead(ida, "DeskTopIco", "")
         If hako.Trim = "1" Then
         Else
             fileTool.CreateShortcut(Application.ExecutablePath, "Fsql.lnk", 1, "", "", "")
-            rc = Registry.SetValue(ida, "DeskTopIco", "1")
+            rc = Registry.AtRegistrySet(ida, "DeskTopIco", "1")
         End If
 
         fileTool.CreateShortcut(Application.ExecutablePath, "Fsql.lnk", 5, "", "", "")
@@ -376,7 +376,7 @@ Module AppGlobals
         HelpWindow.Online = True
 
         Dim url1 As String
-        url1 = MainIni.ReadSetting("sys", "HelpURL", "http://www.helpdesk.example/fsql")
+        url1 = MainIni.Read("sys", "HelpURL", "http://www.helpdesk.example/fsql")
         If url1.Trim = "" Then
             url1 = "http://www.helpdesk.example/fsql"
         End If
@@ -412,136 +412,136 @@ Module AppGlobals
 
         '接続文字列を　固定キーで暗号化して格納
         For li As Integer = 0 To 9
-            rc = MainIni.WriteSetting("CnStr", "CnStr" & li.ToString, cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(li), cipher.GetKeyBytes(""), 0, False), "")
-            rc = MainIni.WriteSetting("CnStr", "入力画面情報" & li.ToString, cipher.EncryptWithKeyBytes(PathSettings.GetDbDescription(li), cipher.GetKeyBytes(""), 0, False), "")
+            rc = MainIni.Write("CnStr", "CnStr" & li.ToString, cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(li), cipher.GetKeyBytes(""), 0, False), "")
+            rc = MainIni.Write("CnStr", "入力画面情報" & li.ToString, cipher.EncryptWithKeyBytes(PathSettings.GetDbDescription(li), cipher.GetKeyBytes(""), 0, False), "")
         Next
 
         SaveSettings()
 
-        Log.Flush()
+        Log.Write()
 
     End Sub
 
     Public Sub SaveSettings()
-        Dim rc As Integer = MainIni.WriteSetting(SystemSection, EnvironmentSettingKey, cipher.EncryptWithKeyBytes(EnvironmentText, cipher.GetKeyBytes(""), 0, False), "")
+        Dim rc As Integer = MainIni.Write(SystemSection, EnvironmentSettingKey, cipher.EncryptWithKeyBytes(EnvironmentText, cipher.GetKeyBytes(""), 0, False), "")
 
-        rc = MainIni.WriteSetting("DB", "TestMenuDispFG", TestMenuDisplay, "")
+        rc = MainIni.Write("DB", "TestMenuDispFG", TestMenuDisplay, "")
 
-        rc = MainIni.WriteSetting("DB", "WorkMDBDell", DeleteWorkMdb, "")
-        rc = MainIni.WriteSetting("DB", "OutFolderDllFG", DeleteOutFolderDll, "")
-        rc = MainIni.WriteSetting("DB", "AccDBFG", AccessDbFlag, "")
-        rc = MainIni.WriteSetting("sys", "ComWorkFolder", PathSettings.ComWorkFolder, "")
+        rc = MainIni.Write("DB", "WorkMDBDell", DeleteWorkMdb, "")
+        rc = MainIni.Write("DB", "OutFolderDllFG", DeleteOutFolderDll, "")
+        rc = MainIni.Write("DB", "AccDBFG", AccessDbFlag, "")
+        rc = MainIni.Write("sys", "ComWorkFolder", PathSettings.ComWorkFolder, "")
 
-        rc = MainIni.WriteSetting("sys", "簡易メニューFG", SimpleMenu, "")
-        rc = MainIni.WriteSetting("sys", "ExeSQLTextFile", ExeSqlTextFile, "")
-        rc = MainIni.WriteSetting("sys", "SQLメンテナンスAdminFG", SqlMaintenanceAdmin, "")
-        rc = MainIni.WriteSetting("sys", "HelpURL", HelpWindow.HelpFolder, "")
+        rc = MainIni.Write("sys", "簡易メニューFG", SimpleMenu, "")
+        rc = MainIni.Write("sys", "ExeSQLTextFile", ExeSqlTextFile, "")
+        rc = MainIni.Write("sys", "SQLメンテナンスAdminFG", SqlMaintenanceAdmin, "")
+        rc = MainIni.Write("sys", "HelpURL", HelpWindow.HelpFolder, "")
 
 
         '簡易版、フル機能版両方の汎用設定情報ファイルに
         '記録する項目
-        rc = CommonIni.WriteSetting("sys", "HolidayPattern", HolidayPattern, "")
-        rc = CommonIni.WriteSetting("sys", "XlsFixLine", XlsFixLine.ToString, "")
-        rc = CommonIni.WriteSetting("sys", "InputTrimFG", InputTrimMode.ToString, "")
+        rc = CommonIni.Write("sys", "HolidayPattern", HolidayPattern, "")
+        rc = CommonIni.Write("sys", "XlsFixLine", XlsFixLine.ToString, "")
+        rc = CommonIni.Write("sys", "InputTrimFG", InputTrimMode.ToString, "")
 
-        rc = CommonIni.WriteSetting("sys", "CalendarWorkFG", CalendarWorkFlag, "")
+        rc = CommonIni.Write("sys", "CalendarWorkFG", CalendarWorkFlag, "")
 
         For hon As Integer = 0 To 9
-            rc = CommonIni.WriteSetting("sys", "ENVVAL" & hon.ToString.Trim, PathSettings.GetEnvironmentValue(hon).Trim, "")
+            rc = CommonIni.Write("sys", "ENVVAL" & hon.ToString.Trim, PathSettings.GetEnvironmentValue(hon).Trim, "")
         Next
 
     End Sub
 
     Public Sub LoadSettings()
 
-        EnvironmentText = cipher.DecryptWithKeyBytes(MainIni.ReadSetting(SystemSection, EnvironmentSettingKey, ""), cipher.GetKeyBytes(""), 0, True)
-        TestMenuDisplay = MainIni.ReadSetting("DB", "TestMenuDispFG", False)
-        DeleteWorkMdb = MainIni.ReadSetting("DB", "WorkMDBDell", True)
-        DeleteOutFolderDll = MainIni.ReadSetting("DB", "OutFolderDllFG", True)
-        AccessDbFlag = MainIni.ReadSetting("DB", "AccDBFG", False)
-        ComWorkFolder = MainIni.ReadSetting("sys", "ComWorkFolder", "")
+        EnvironmentText = cipher.DecryptWithKeyBytes(MainIni.Read(SystemSection, EnvironmentSettingKey, ""), cipher.GetKeyBytes(""), 0, True)
+        TestMenuDisplay = MainIni.Read("DB", "TestMenuDispFG", False)
+        DeleteWorkMdb = MainIni.Read("DB", "WorkMDBDell", True)
+        DeleteOutFolderDll = MainIni.Read("DB", "OutFolderDllFG", True)
+        AccessDbFlag = MainIni.Read("DB", "AccDBFG", False)
+        ComWorkFolder = MainIni.Read("sys", "ComWorkFolder", "")
 
-        SimpleMenu = MainIni.ReadSetting("sys", "簡易メニューFG", False)
-        ExeSqlTextFile = MainIni.ReadSetting("sys", "ExeSQLTextFile", "")
-        SqlMaintenanceAdmin = MainIni.ReadSetting("sys", "SQLメンテナンスAdminFG", False)
+        SimpleMenu = MainIni.Read("sys", "簡易メニューFG", False)
+        ExeSqlTextFile = MainIni.Read("sys", "ExeSQLTextFile", "")
+        SqlMaintenanceAdmin = MainIni.Read("sys", "SQLメンテナンスAdminFG", False)
 
 
     End Sub
 
     Public Sub LoadCommonSettings()
-        HolidayPattern = CommonIni.ReadSetting("sys", "HolidayPattern", 129)
-        XlsFixLine = Val(CommonIni.ReadSetting("sys", "XlsFixLine", "2"))
+        HolidayPattern = CommonIni.Read("sys", "HolidayPattern", 129)
+        XlsFixLine = Val(CommonIni.Read("sys", "XlsFixLine", "2"))
 
-        InputTrimMode = Val(CommonIni.ReadSetting("sys", "InputTrimFG", 2.ToString()))
-        CalendarWorkFlag = CommonIni.ReadSetting("sys", "CalendarWorkFG", False)
+        InputTrimMode = Val(CommonIni.Read("sys", "InputTrimFG", 2.ToString()))
+        CalendarWorkFlag = CommonIni.Read("sys", "CalendarWorkFG", False)
 
 
     End Sub
 
     Private Sub WriteEnvironmentLog()
 
-        Log.WriteLine("接続文字列0=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(0)))
-        Log.WriteLine("接続文字列1=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(1)))
-        Log.WriteLine("接続文字列2=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(2)))
-        Log.WriteLine("接続文字列3=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(3)))
-        Log.WriteLine("接続文字列4=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(4)))
-        Log.WriteLine("接続文字列5=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(5)))
-        Log.WriteLine("接続文字列6=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(6)))
-        Log.WriteLine("接続文字列7=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(7)))
-        Log.WriteLine("接続文字列8=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(8)))
-        Log.WriteLine("接続文字列9=" & sqlHelper.MaskPassword(PathSettings.GetConnectionString(9)))
-        Log.WriteLine("PvtVal0=" & PathSettings.GetEnvironmentValue(0).Trim)
-        Log.WriteLine("PvtVal1=" & PathSettings.GetEnvironmentValue(1).Trim)
-        Log.WriteLine("PvtVal2=" & PathSettings.GetEnvironmentValue(2).Trim)
-        Log.WriteLine("PvtVal3=" & PathSettings.GetEnvironmentValue(3).Trim)
-        Log.WriteLine("PvtVal4=" & PathSettings.GetEnvironmentValue(4).Trim)
-        Log.WriteLine("PvtVal5=" & PathSettings.GetEnvironmentValue(5).Trim)
-        Log.WriteLine("PvtVal6=" & PathSettings.GetEnvironmentValue(6).Trim)
-        Log.WriteLine("PvtVal7=" & PathSettings.GetEnvironmentValue(7).Trim)
-        Log.WriteLine("PvtVal8=" & PathSettings.GetEnvironmentValue(8).Trim)
-        Log.WriteLine("PvtVal9=" & PathSettings.GetEnvironmentValue(9).Trim)
+        Log.Add("接続文字列0=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(0)))
+        Log.Add("接続文字列1=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(1)))
+        Log.Add("接続文字列2=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(2)))
+        Log.Add("接続文字列3=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(3)))
+        Log.Add("接続文字列4=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(4)))
+        Log.Add("接続文字列5=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(5)))
+        Log.Add("接続文字列6=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(6)))
+        Log.Add("接続文字列7=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(7)))
+        Log.Add("接続文字列8=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(8)))
+        Log.Add("接続文字列9=" & sqlHelper.AtSQL_接続文字列表示整形(PathSettings.GetConnectionString(9)))
+        Log.Add("PvtVal0=" & PathSettings.GetEnvironmentValue(0).Trim)
+        Log.Add("PvtVal1=" & PathSettings.GetEnvironmentValue(1).Trim)
+        Log.Add("PvtVal2=" & PathSettings.GetEnvironmentValue(2).Trim)
+        Log.Add("PvtVal3=" & PathSettings.GetEnvironmentValue(3).Trim)
+        Log.Add("PvtVal4=" & PathSettings.GetEnvironmentValue(4).Trim)
+        Log.Add("PvtVal5=" & PathSettings.GetEnvironmentValue(5).Trim)
+        Log.Add("PvtVal6=" & PathSettings.GetEnvironmentValue(6).Trim)
+        Log.Add("PvtVal7=" & PathSettings.GetEnvironmentValue(7).Trim)
+        Log.Add("PvtVal8=" & PathSettings.GetEnvironmentValue(8).Trim)
+        Log.Add("PvtVal9=" & PathSettings.GetEnvironmentValue(9).Trim)
 
         Dim enbumen2 As System.Version
         Dim exeWriteT2 As DateTime
         enbumen2 = My.Application.Info.Version
         exeWriteT2 = System.IO.File.GetLastWriteTime(Application.ExecutablePath)
 
-        Log.WriteLine("Exe名=" & System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & System.IO.Path.GetExtension(Application.ExecutablePath))
+        Log.Add("Exe名=" & System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) & System.IO.Path.GetExtension(Application.ExecutablePath))
 
-        Log.WriteLine("ExeVer=" & enbumen2.Major & ". " & enbumen2.Minor & ". " & enbumen2.Build & ". " & enbumen2.Revision)
-        Log.WriteLine("Exe作成日=" & exeWriteT2.ToString)
+        Log.Add("ExeVer=" & enbumen2.Major & ". " & enbumen2.Minor & ". " & enbumen2.Build & ". " & enbumen2.Revision)
+        Log.Add("Exe作成日=" & exeWriteT2.ToString)
 
-        Log.WriteLine("インストール先=" & System.Windows.Forms.Application.StartupPath)
+        Log.Add("インストール先=" & System.Windows.Forms.Application.StartupPath)
 
-        Log.WriteLine("SQLHina=" & PathSettings.SqlTemplateFolder)
-        Log.WriteLine("SQLHinaFolder=" & PathSettings.SqlTemplateFolder)
-        Log.WriteLine("OutFolder=" & PathSettings.OutFolder)
-        Log.WriteLine("WorKFolder=" & PathSettings.BaseWorkFolder)
-        Log.WriteLine("LogFolder=" & PathSettings.LogFolder)
-        Log.WriteLine("IniFileFullPathName=" & MainIni.FilePath)
+        Log.Add("SQLHina=" & PathSettings.SqlTemplateFolder)
+        Log.Add("SQLHinaFolder=" & PathSettings.SqlTemplateFolder)
+        Log.Add("OutFolder=" & PathSettings.OutFolder)
+        Log.Add("WorKFolder=" & PathSettings.BaseWorkFolder)
+        Log.Add("LogFolder=" & PathSettings.LogFolder)
+        Log.Add("IniFileFullPathName=" & MainIni.IniFileFullPathName)
 
-        Log.WriteLine("UserName=" & System.Windows.Forms.SystemInformation.UserName)
-        Log.WriteLine("UserDomainName=" & System.Windows.Forms.SystemInformation.UserDomainName)
-        Log.WriteLine("ComputerName=" & System.Windows.Forms.SystemInformation.ComputerName)
+        Log.Add("UserName=" & System.Windows.Forms.SystemInformation.UserName)
+        Log.Add("UserDomainName=" & System.Windows.Forms.SystemInformation.UserDomainName)
+        Log.Add("ComputerName=" & System.Windows.Forms.SystemInformation.ComputerName)
 
-        Log.WriteLine("Network=" & System.Windows.Forms.SystemInformation.Network)
+        Log.Add("Network=" & System.Windows.Forms.SystemInformation.Network)
 
 
-        Log.WriteLine("BuildFrameWork=" & System.Reflection.Assembly.GetExecutingAssembly().ImageRuntimeVersion)
-        Log.WriteLine("MachineFrameWork=" & System.Runtime.InteropServices.RuntimeEnvironment.GetSystemVersion)
+        Log.Add("BuildFrameWork=" & System.Reflection.Assembly.GetExecutingAssembly().ImageRuntimeVersion)
+        Log.Add("MachineFrameWork=" & System.Runtime.InteropServices.RuntimeEnvironment.GetSystemVersion)
 
-        Log.WriteLine("OSPlatform=" & My.Computer.Info.OSPlatform)
-        Log.WriteLine("OSVersion=" & My.Computer.Info.OSVersion)
-        Log.WriteLine("OSFullName=" & My.Computer.Info.OSFullName)
+        Log.Add("OSPlatform=" & My.Computer.Info.OSPlatform)
+        Log.Add("OSVersion=" & My.Computer.Info.OSVersion)
+        Log.Add("OSFullName=" & My.Computer.Info.OSFullName)
 
-        Log.WriteLine("TotalPhysicalMemory=" & Format(My.Computer.Info.TotalPhysicalMemory, "#,##0"))
-        Log.WriteLine("TotalVirtualMemory=" & Format(My.Computer.Info.TotalVirtualMemory, "#,##0"))
-        Log.WriteLine("AvailablePhysicalMemory=" & Format(My.Computer.Info.AvailablePhysicalMemory, "#,##0"))
-        Log.WriteLine("AvailableVirtualMemory=" & Format(My.Computer.Info.AvailableVirtualMemory, "#,##0"))
+        Log.Add("TotalPhysicalMemory=" & Format(My.Computer.Info.TotalPhysicalMemory, "#,##0"))
+        Log.Add("TotalVirtualMemory=" & Format(My.Computer.Info.TotalVirtualMemory, "#,##0"))
+        Log.Add("AvailablePhysicalMemory=" & Format(My.Computer.Info.AvailablePhysicalMemory, "#,##0"))
+        Log.Add("AvailableVirtualMemory=" & Format(My.Computer.Info.AvailableVirtualMemory, "#,##0"))
 
-        Log.WriteSeparator("-")
+        Log.LineSP("-")
 
-        Log.Flush()
+        Log.Write()
 
     End Sub
 
@@ -560,8 +560,8 @@ Module AppGlobals
 
         If dirF.Trim.ToUpper = PathSettings.BaseWorkFolder.Trim.ToUpper Then
             PathSettings.SetConnectionString(7, "")
-            rc = MainIni.WriteSetting("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
-            rc = MainIni.WriteSetting("CnStr", "入力画面情報7", "", "")
+            rc = MainIni.Write("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
+            rc = MainIni.Write("CnStr", "入力画面情報7", "", "")
         Else
             Dim DBGGGG As String = fileTool.CollapseDoubleBackslash(Application.StartupPath & "\SQLExeApp7_org.mdb")
             Dim DB222 As String = fileTool.CollapseDoubleBackslash(aGyou & "\SQLExeApp7.mdb")
@@ -575,8 +575,8 @@ Module AppGlobals
             End If
 
             PathSettings.SetConnectionString(7, dbTool.BuildAccessConnectionString(DB222))
-            rc = MainIni.WriteSetting("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
-            rc = MainIni.WriteSetting("CnStr", "入力画面情報7", "", "")
+            rc = MainIni.Write("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
+            rc = MainIni.Write("CnStr", "入力画面情報7", "", "")
         End If
 
         Try
@@ -607,7 +607,7 @@ Module AppGlobals
         K1 = 0
 
         CalendarWorkFlag = True
-        kara = CommonIni.WriteSetting("sys", "CalendarWorkFG", CalendarWorkFlag, "")
+        kara = CommonIni.Write("sys", "CalendarWorkFG", CalendarWorkFlag, "")
 
         SX1 = Calendar.GetDataFilePath(K1)
 

@@ -67,7 +67,7 @@ Public Class BarCodeWriter
     Protected ME_u_NewRec As BarCodeRecord = Nothing
 
     '==============================================================================
-    Private ME_fn_Com As New SqlBuilder
+    Private ME_fn_Com As New ClsAtCom
 
     '　DB接続はインスタンス化の前に済ませておく事。
     Public Sub New(ByRef App_ns__cn_PRIRELIA As System.Data.Odbc.OdbcConnection)
@@ -489,10 +489,10 @@ Public Class BarCodeWriter
         ' Unlike the four-key Read, this leaves GR_Dat, ME_u_BadRec and ME_b_Update untouched.
         ' _DpSelectSQL still copies a found row into ME_u_NewRec.
         l_c_SQL = "select * from " & ME_c_Tab & " "
-        l_c_SQL = l_c_SQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY1.Trim, 20, False))
+        l_c_SQL = l_c_SQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY1.Trim, 20, False))
         l_c_SQL = l_c_SQL & "   and TickCount = " & App_ns__x_KY2
-        l_c_SQL = l_c_SQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY3.Trim, 10, False))
-        l_c_SQL = l_c_SQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY4.Trim, 30, False))
+        l_c_SQL = l_c_SQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY3.Trim, 10, False))
+        l_c_SQL = l_c_SQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY4.Trim, 30, False))
         '
         l_i_rtn = _DpSelectSQL(l_c_SQL, App_ns__rs_Dat)
         ' _ClearPrm runs only after the query, because the parameters must stay on the command
@@ -528,13 +528,13 @@ Public Class BarCodeWriter
         '
         Call _ClearPrm()
         l_c_SQL = "select * from " & ME_c_Tab & " "
-        l_c_SQL = l_c_SQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY1.Trim, 20, False))
+        l_c_SQL = l_c_SQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY1.Trim, 20, False))
         ' TickCount goes into the text as a literal, not as a parameter, so it takes no position.
         ' This query carries three parameters, @p0 LotNo, @p1 作業種別 and @p2 CNAME, bound to the
         ' three "?" in that order.
         l_c_SQL = l_c_SQL & "   and TickCount = " & App_ns__x_KY2
-        l_c_SQL = l_c_SQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY3.Trim, 10, False))
-        l_c_SQL = l_c_SQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY4.Trim, 30, False))
+        l_c_SQL = l_c_SQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY3.Trim, 10, False))
+        l_c_SQL = l_c_SQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY4.Trim, 30, False))
         '
         l_u_Dat = Nothing
         l_i_rtn = _DpSelectSQL(l_c_SQL, l_u_Dat)
@@ -762,7 +762,7 @@ Public Class BarCodeWriter
             ' A reader still open from an earlier sequence is closed first, which also blanks
             ' GR_Dat and ME_u_BadRec.
             l_i_Ret = _drClose()
-            ME_c_Sql = ME_fn_Com.geo(App_ns__c_Sql, ME_c_Tab)
+            ME_c_Sql = ME_fn_Com.AtSQL_Select文補完(App_ns__c_Sql, ME_c_Tab)
             ME_cmCMND = New System.Data.Odbc.OdbcCommand(ME_c_Sql, ME_cnPRIRELIA)
             ' The reader command is new for each sequence and is disposed by _drClose.
             ME_drList = ME_cmCMND.ExecuteReader()
@@ -929,8 +929,8 @@ Public Class BarCodeWriter
         '
         Try
             ' Only the where part from gen is used. The count always runs against ME_c_Tab.
-            ME_fn_Com.gen(App_ns__c_FLD, l_c_Sel, l_c_From, l_c_Where)
-            l_c_SQL = "Select count(*)  from " & ME_c_Tab & " " & ME_fn_Com.gep(l_c_Where)
+            ME_fn_Com.AtSQL_Select文分解(App_ns__c_FLD, l_c_Sel, l_c_From, l_c_Where)
+            l_c_SQL = "Select count(*)  from " & ME_c_Tab & " " & ME_fn_Com.AtSQL_Where句作成(l_c_Where)
             '
             ME_cmCMNDwt.CommandText = l_c_SQL
             ' Runs on the write command, so it is part of any open transaction.
@@ -1242,10 +1242,10 @@ Exit_Sb:
         ' With the four-column primary key at most one row matches, so the count reduces to 0 or 1
         ' below.
         l_c_errSQL = "select count(*) from " & ME_c_Tab & " "
-        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY1.Trim, 20, False))
+        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY1.Trim, 20, False))
         l_c_errSQL = l_c_errSQL & "   and TickCount = " & App_ns__x_KY2
-        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY3.Trim, 10, False))
-        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY4.Trim, 30, False))
+        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY3.Trim, 10, False))
+        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY4.Trim, 30, False))
         l_c_errSQL = l_c_errSQL & ";"
         '
         Try
@@ -1318,10 +1318,10 @@ Exit_Sb:
         ' Tests the record's own key. _UpdateOrInsert uses the result to choose between insert (0)
         ' and full update (1).
         l_c_errSQL = l_c_errSQL & "select count(*) " & " from " & ME_c_Tab & " "
-        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.LotNo.Trim, 20, False))
+        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.LotNo.Trim, 20, False))
         l_c_errSQL = l_c_errSQL & "   and TickCount = " & App_ns__rs_Dat.TickCount
-        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.作業種別.Trim, 10, False))
-        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.CNAME.Trim, 30, False))
+        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.作業種別.Trim, 10, False))
+        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.CNAME.Trim, 30, False))
         l_c_errSQL = l_c_errSQL & ";"
         '
         Try
@@ -1361,10 +1361,10 @@ Exit_Sb:
         Call _ClearPrm()
         ' Same test on GR_Dat's key, used by SaveData and UpdateOrInsert with no arguments.
         l_c_errSQL = l_c_errSQL & "select count(*) " & " from " & ME_c_Tab & " "
-        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(GR_Dat.LotNo.Trim, 20, False))
+        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.LotNo.Trim, 20, False))
         l_c_errSQL = l_c_errSQL & "   and TickCount = " & GR_Dat.TickCount
-        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(GR_Dat.作業種別.Trim, 10, False))
-        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(GR_Dat.CNAME.Trim, 30, False))
+        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.作業種別.Trim, 10, False))
+        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.CNAME.Trim, 30, False))
         l_c_errSQL = l_c_errSQL & ";"
         '
         Try
@@ -1407,25 +1407,25 @@ Exit_Sb:
         ' ApBar_001_Y10.
         l_c_ErrSQL = l_c_ErrSQL & "Insert Into " & ME_c_Tab & " " & ME_c_FLDs & " Values ("
         'LotNo
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.LotNo, 20, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.LotNo, 20, False)) & ME_c_Comma
         'TickCount
         l_c_ErrSQL = l_c_ErrSQL & CStr(App_ns__rs_Dat.TickCount) & ME_c_Comma
         '作業種別
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.作業種別, 10, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.作業種別, 10, False)) & ME_c_Comma
         'CNAME
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.CNAME, 30, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.CNAME, 30, False)) & ME_c_Comma
         '確認区分
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.確認区分, 5, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.確認区分, 5, False)) & ME_c_Comma
         'BarCode01
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode01, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode01, 250, False)) & ME_c_Comma
         'BarCode02
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode02, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode02, 250, False)) & ME_c_Comma
         'BarCode03
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode03, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode03, 250, False)) & ME_c_Comma
         'BarCode04
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode04, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode04, 250, False)) & ME_c_Comma
         'BarCode05
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode05, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode05, 250, False)) & ME_c_Comma
         'CheckFG_01
         l_c_ErrSQL = l_c_ErrSQL & CStr(App_ns__rs_Dat.CheckFG_01) & ME_c_Comma
         'CheckFG_02
@@ -1437,27 +1437,27 @@ Exit_Sb:
         'CheckFG_確認
         l_c_ErrSQL = l_c_ErrSQL & CStr(App_ns__rs_Dat.CheckFG_確認) & ME_c_Comma
         '相手方情報
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.相手方情報, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.相手方情報, 250, False)) & ME_c_Comma
         'ApBar_001_Y01
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y01, 20, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y01, 20, False)) & ME_c_Comma
         'ApBar_001_Y02
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y02, 20, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y02, 20, False)) & ME_c_Comma
         'ApBar_001_Y03
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y03, 30, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y03, 30, False)) & ME_c_Comma
         'ApBar_001_Y04
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y04, 50, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y04, 50, False)) & ME_c_Comma
         'ApBar_001_Y05
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y05, 100, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y05, 100, False)) & ME_c_Comma
         'ApBar_001_Y06
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y06, 100, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y06, 100, False)) & ME_c_Comma
         'ApBar_001_Y07
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y07, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y07, 250, False)) & ME_c_Comma
         'ApBar_001_Y08
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y08, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y08, 250, False)) & ME_c_Comma
         'ApBar_001_Y09
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y09, 1000, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y09, 1000, False)) & ME_c_Comma
         'ApBar_001_Y10
-        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y10, 1000, False))
+        l_c_ErrSQL = l_c_ErrSQL & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y10, 1000, False))
         '
         l_c_ErrSQL = l_c_ErrSQL & ")" & ";"
 
@@ -1496,25 +1496,25 @@ Exit_Sb:
         ' row is rewritten where it stands.
         l_c_ErrSQL = l_c_ErrSQL & "Update " & ME_c_Tab & " Set "
         'LotNo
-        l_c_ErrSQL = l_c_ErrSQL & "LotNo= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.LotNo, 20, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "LotNo= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.LotNo, 20, False)) & ME_c_Comma
         'TickCount
         l_c_ErrSQL = l_c_ErrSQL & "TickCount= " & CStr(App_ns__rs_Dat.TickCount) & ME_c_Comma
         '作業種別
-        l_c_ErrSQL = l_c_ErrSQL & "作業種別= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.作業種別, 10, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "作業種別= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.作業種別, 10, False)) & ME_c_Comma
         'CNAME
-        l_c_ErrSQL = l_c_ErrSQL & "CNAME= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.CNAME, 30, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "CNAME= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.CNAME, 30, False)) & ME_c_Comma
         '確認区分
-        l_c_ErrSQL = l_c_ErrSQL & "確認区分= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.確認区分, 5, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "確認区分= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.確認区分, 5, False)) & ME_c_Comma
         'BarCode01
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode01= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode01, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode01= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode01, 250, False)) & ME_c_Comma
         'BarCode02
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode02= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode02, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode02= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode02, 250, False)) & ME_c_Comma
         'BarCode03
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode03= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode03, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode03= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode03, 250, False)) & ME_c_Comma
         'BarCode04
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode04= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode04, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode04= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode04, 250, False)) & ME_c_Comma
         'BarCode05
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode05= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode05, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode05= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode05, 250, False)) & ME_c_Comma
         'CheckFG_01
         l_c_ErrSQL = l_c_ErrSQL & "CheckFG_01= " & CStr(App_ns__rs_Dat.CheckFG_01) & ME_c_Comma
         'CheckFG_02
@@ -1526,34 +1526,34 @@ Exit_Sb:
         'CheckFG_確認
         l_c_ErrSQL = l_c_ErrSQL & "CheckFG_確認= " & CStr(App_ns__rs_Dat.CheckFG_確認) & ME_c_Comma
         '相手方情報
-        l_c_ErrSQL = l_c_ErrSQL & "相手方情報= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.相手方情報, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "相手方情報= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.相手方情報, 250, False)) & ME_c_Comma
         'ApBar_001_Y01
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y01, 20, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y01, 20, False)) & ME_c_Comma
         'ApBar_001_Y02
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y02, 20, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y02, 20, False)) & ME_c_Comma
         'ApBar_001_Y03
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y03, 30, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y03, 30, False)) & ME_c_Comma
         'ApBar_001_Y04
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y04, 50, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y04, 50, False)) & ME_c_Comma
         'ApBar_001_Y05
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y05, 100, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y05, 100, False)) & ME_c_Comma
         'ApBar_001_Y06
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y06, 100, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y06, 100, False)) & ME_c_Comma
         'ApBar_001_Y07
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y07, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y07, 250, False)) & ME_c_Comma
         'ApBar_001_Y08
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y08, 250, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y08, 250, False)) & ME_c_Comma
         'ApBar_001_Y09
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y09, 1000, False)) & ME_c_Comma
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y09, 1000, False)) & ME_c_Comma
         'ApBar_001_Y10
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y10, 1000, False))
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y10, 1000, False))
         '
-        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.LotNo.Trim, 20, False))
+        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.LotNo.Trim, 20, False))
         ' The SET values take the first positions and these key values follow, matching their
         ' order in the text.
         l_c_ErrSQL = l_c_ErrSQL & "   and TickCount = " & App_ns__rs_Dat.TickCount
-        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.作業種別.Trim, 10, False))
-        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.CNAME.Trim, 30, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.作業種別.Trim, 10, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.CNAME.Trim, 30, False))
         l_c_ErrSQL = l_c_ErrSQL & ";"
 
         ' Returns ExecuteNonQuery's count. 0 means no row had this key, so nothing was written.
@@ -1590,7 +1590,7 @@ Exit_Sb:
             ' Each column is compared with App_ns__rs_KyDat and set only when it differs. A key
             ' column that differs moves the row, because the WHERE below uses App_ns__rs_KyDat's
             ' keys.
-            l_c_SetSQL = l_c_SetSQL & "LotNo= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.LotNo, 20, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "LotNo= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.LotNo, 20, False)) & ME_c_Comma
         End If
         'TickCount
         If App_ns__rs_Dat.TickCount <> App_ns__rs_KyDat.TickCount Then
@@ -1598,35 +1598,35 @@ Exit_Sb:
         End If
         '作業種別
         If App_ns__rs_Dat.作業種別 <> App_ns__rs_KyDat.作業種別 Then
-            l_c_SetSQL = l_c_SetSQL & "作業種別= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.作業種別, 10, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "作業種別= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.作業種別, 10, False)) & ME_c_Comma
         End If
         'CNAME
         If App_ns__rs_Dat.CNAME <> App_ns__rs_KyDat.CNAME Then
-            l_c_SetSQL = l_c_SetSQL & "CNAME= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.CNAME, 30, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "CNAME= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.CNAME, 30, False)) & ME_c_Comma
         End If
         '確認区分
         If App_ns__rs_Dat.確認区分 <> App_ns__rs_KyDat.確認区分 Then
-            l_c_SetSQL = l_c_SetSQL & "確認区分= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.確認区分, 5, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "確認区分= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.確認区分, 5, False)) & ME_c_Comma
         End If
         'BarCode01
         If App_ns__rs_Dat.BarCode01 <> App_ns__rs_KyDat.BarCode01 Then
-            l_c_SetSQL = l_c_SetSQL & "BarCode01= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode01, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "BarCode01= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode01, 250, False)) & ME_c_Comma
         End If
         'BarCode02
         If App_ns__rs_Dat.BarCode02 <> App_ns__rs_KyDat.BarCode02 Then
-            l_c_SetSQL = l_c_SetSQL & "BarCode02= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode02, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "BarCode02= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode02, 250, False)) & ME_c_Comma
         End If
         'BarCode03
         If App_ns__rs_Dat.BarCode03 <> App_ns__rs_KyDat.BarCode03 Then
-            l_c_SetSQL = l_c_SetSQL & "BarCode03= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode03, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "BarCode03= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode03, 250, False)) & ME_c_Comma
         End If
         'BarCode04
         If App_ns__rs_Dat.BarCode04 <> App_ns__rs_KyDat.BarCode04 Then
-            l_c_SetSQL = l_c_SetSQL & "BarCode04= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode04, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "BarCode04= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode04, 250, False)) & ME_c_Comma
         End If
         'BarCode05
         If App_ns__rs_Dat.BarCode05 <> App_ns__rs_KyDat.BarCode05 Then
-            l_c_SetSQL = l_c_SetSQL & "BarCode05= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.BarCode05, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "BarCode05= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.BarCode05, 250, False)) & ME_c_Comma
         End If
         'CheckFG_01
         If App_ns__rs_Dat.CheckFG_01 <> App_ns__rs_KyDat.CheckFG_01 Then
@@ -1650,50 +1650,50 @@ Exit_Sb:
         End If
         '相手方情報
         If App_ns__rs_Dat.相手方情報 <> App_ns__rs_KyDat.相手方情報 Then
-            l_c_SetSQL = l_c_SetSQL & "相手方情報= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.相手方情報, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "相手方情報= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.相手方情報, 250, False)) & ME_c_Comma
         End If
         'ApBar_001_Y01
         If App_ns__rs_Dat.ApBar_001_Y01 <> App_ns__rs_KyDat.ApBar_001_Y01 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y01, 20, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y01, 20, False)) & ME_c_Comma
         End If
         'ApBar_001_Y02
         If App_ns__rs_Dat.ApBar_001_Y02 <> App_ns__rs_KyDat.ApBar_001_Y02 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y02, 20, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y02, 20, False)) & ME_c_Comma
         End If
         'ApBar_001_Y03
         If App_ns__rs_Dat.ApBar_001_Y03 <> App_ns__rs_KyDat.ApBar_001_Y03 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y03, 30, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y03, 30, False)) & ME_c_Comma
         End If
         'ApBar_001_Y04
         If App_ns__rs_Dat.ApBar_001_Y04 <> App_ns__rs_KyDat.ApBar_001_Y04 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y04, 50, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y04, 50, False)) & ME_c_Comma
         End If
         'ApBar_001_Y05
         If App_ns__rs_Dat.ApBar_001_Y05 <> App_ns__rs_KyDat.ApBar_001_Y05 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y05, 100, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y05, 100, False)) & ME_c_Comma
         End If
         'ApBar_001_Y06
         If App_ns__rs_Dat.ApBar_001_Y06 <> App_ns__rs_KyDat.ApBar_001_Y06 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y06, 100, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y06, 100, False)) & ME_c_Comma
         End If
         'ApBar_001_Y07
         If App_ns__rs_Dat.ApBar_001_Y07 <> App_ns__rs_KyDat.ApBar_001_Y07 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y07, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y07, 250, False)) & ME_c_Comma
         End If
         'ApBar_001_Y08
         If App_ns__rs_Dat.ApBar_001_Y08 <> App_ns__rs_KyDat.ApBar_001_Y08 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y08, 250, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y08, 250, False)) & ME_c_Comma
         End If
         'ApBar_001_Y09
         If App_ns__rs_Dat.ApBar_001_Y09 <> App_ns__rs_KyDat.ApBar_001_Y09 Then
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y09, 1000, False)) & ME_c_Comma
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y09, 1000, False)) & ME_c_Comma
         End If
         'ApBar_001_Y10
         If App_ns__rs_Dat.ApBar_001_Y10 <> App_ns__rs_KyDat.ApBar_001_Y10 Then
             ' ApBar_001_Y10 is last in the list and adds no comma.
-            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.ApBar_001_Y10, 1000, False))
+            l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.ApBar_001_Y10, 1000, False))
         End If
-        l_c_SetSQL = ME_fn_Com.gai(l_c_SetSQL, ME_c_Comma)
+        l_c_SetSQL = ME_fn_Com.atStrRightIsDell(l_c_SetSQL, ME_c_Comma)
         'No fld's To Update
         If l_c_SetSQL = "" Then
             ' Nothing to update: 0 is returned and no SQL is sent.
@@ -1705,10 +1705,10 @@ Exit_Sb:
 
         ' Key values come from App_ns__rs_KyDat and are added after the SET parameters, in text
         ' order.
-        l_c_SetSQL = l_c_SetSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__rs_KyDat.LotNo.Trim, 20, False))
+        l_c_SetSQL = l_c_SetSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_KyDat.LotNo.Trim, 20, False))
         l_c_SetSQL = l_c_SetSQL & "   and TickCount = " & App_ns__rs_KyDat.TickCount
-        l_c_SetSQL = l_c_SetSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__rs_KyDat.作業種別.Trim, 10, False))
-        l_c_SetSQL = l_c_SetSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__rs_KyDat.CNAME.Trim, 30, False))
+        l_c_SetSQL = l_c_SetSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_KyDat.作業種別.Trim, 10, False))
+        l_c_SetSQL = l_c_SetSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_KyDat.CNAME.Trim, 30, False))
         l_c_SetSQL = l_c_SetSQL & ";"
 
         l_i_rtn = _SQLExe(l_c_SetSQL, l_c_ErrMsg)
@@ -1744,25 +1744,25 @@ Exit_Sb:
         ' start at zero.
         Call _ClearPrm()
         'LotNo
-        l_c_ErrSQL = l_c_ErrSQL & "LotNo= " & _Prm(ME_fn_Com.fyt(GR_Dat.LotNo, 20, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "LotNo= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.LotNo, 20, False)) & ","
         'TickCount
         l_c_ErrSQL = l_c_ErrSQL & "TickCount= " & GR_Dat.TickCount & ","
         '作業種別
-        l_c_ErrSQL = l_c_ErrSQL & "作業種別= " & _Prm(ME_fn_Com.fyt(GR_Dat.作業種別, 10, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "作業種別= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.作業種別, 10, False)) & ","
         'CNAME
-        l_c_ErrSQL = l_c_ErrSQL & "CNAME= " & _Prm(ME_fn_Com.fyt(GR_Dat.CNAME, 30, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "CNAME= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.CNAME, 30, False)) & ","
         '確認区分
-        l_c_ErrSQL = l_c_ErrSQL & "確認区分= " & _Prm(ME_fn_Com.fyt(GR_Dat.確認区分, 5, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "確認区分= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.確認区分, 5, False)) & ","
         'BarCode01
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode01= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode01, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode01= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode01, 250, False)) & ","
         'BarCode02
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode02= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode02, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode02= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode02, 250, False)) & ","
         'BarCode03
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode03= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode03, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode03= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode03, 250, False)) & ","
         'BarCode04
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode04= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode04, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode04= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode04, 250, False)) & ","
         'BarCode05
-        l_c_ErrSQL = l_c_ErrSQL & "BarCode05= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode05, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "BarCode05= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode05, 250, False)) & ","
         'CheckFG_01
         l_c_ErrSQL = l_c_ErrSQL & "CheckFG_01= " & GR_Dat.CheckFG_01 & ","
         'CheckFG_02
@@ -1774,32 +1774,32 @@ Exit_Sb:
         'CheckFG_確認
         l_c_ErrSQL = l_c_ErrSQL & "CheckFG_確認= " & GR_Dat.CheckFG_確認 & ","
         '相手方情報
-        l_c_ErrSQL = l_c_ErrSQL & "相手方情報= " & _Prm(ME_fn_Com.fyt(GR_Dat.相手方情報, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "相手方情報= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.相手方情報, 250, False)) & ","
         'ApBar_001_Y01
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y01, 20, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y01, 20, False)) & ","
         'ApBar_001_Y02
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y02, 20, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y02, 20, False)) & ","
         'ApBar_001_Y03
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y03, 30, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y03, 30, False)) & ","
         'ApBar_001_Y04
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y04, 50, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y04, 50, False)) & ","
         'ApBar_001_Y05
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y05, 100, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y05, 100, False)) & ","
         'ApBar_001_Y06
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y06, 100, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y06, 100, False)) & ","
         'ApBar_001_Y07
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y07, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y07, 250, False)) & ","
         'ApBar_001_Y08
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y08, 250, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y08, 250, False)) & ","
         'ApBar_001_Y09
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y09, 1000, False)) & ","
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y09, 1000, False)) & ","
         'ApBar_001_Y10
-        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y10, 1000, False))
+        l_c_ErrSQL = l_c_ErrSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y10, 1000, False))
         '
-        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(GR_Dat.LotNo.Trim, 20, False))
+        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.LotNo.Trim, 20, False))
         l_c_ErrSQL = l_c_ErrSQL & "   and TickCount = " & GR_Dat.TickCount
-        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(GR_Dat.作業種別.Trim, 10, False))
-        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(GR_Dat.CNAME.Trim, 30, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.作業種別.Trim, 10, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.CNAME.Trim, 30, False))
         l_c_ErrSQL = l_c_ErrSQL & ";"
 
         l_i_rtn = _SQLExe(l_c_ErrSQL, l_c_ErrMsg)
@@ -1831,25 +1831,25 @@ Exit_Sb:
         l_c_SetSQL = ""
         Call _ClearPrm()
         'LotNo
-        If GR_Dat.LotNo <> ME_u_BadRec.LotNo Then l_c_SetSQL = l_c_SetSQL & "LotNo= " & _Prm(ME_fn_Com.fyt(GR_Dat.LotNo, 20, False)) & ","
+        If GR_Dat.LotNo <> ME_u_BadRec.LotNo Then l_c_SetSQL = l_c_SetSQL & "LotNo= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.LotNo, 20, False)) & ","
         'TickCount
         If GR_Dat.TickCount <> ME_u_BadRec.TickCount Then l_c_SetSQL = l_c_SetSQL & "TickCount= " & GR_Dat.TickCount & ","
         '作業種別
-        If GR_Dat.作業種別 <> ME_u_BadRec.作業種別 Then l_c_SetSQL = l_c_SetSQL & "作業種別= " & _Prm(ME_fn_Com.fyt(GR_Dat.作業種別, 10, False)) & ","
+        If GR_Dat.作業種別 <> ME_u_BadRec.作業種別 Then l_c_SetSQL = l_c_SetSQL & "作業種別= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.作業種別, 10, False)) & ","
         'CNAME
-        If GR_Dat.CNAME <> ME_u_BadRec.CNAME Then l_c_SetSQL = l_c_SetSQL & "CNAME= " & _Prm(ME_fn_Com.fyt(GR_Dat.CNAME, 30, False)) & ","
+        If GR_Dat.CNAME <> ME_u_BadRec.CNAME Then l_c_SetSQL = l_c_SetSQL & "CNAME= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.CNAME, 30, False)) & ","
         '確認区分
-        If GR_Dat.確認区分 <> ME_u_BadRec.確認区分 Then l_c_SetSQL = l_c_SetSQL & "確認区分= " & _Prm(ME_fn_Com.fyt(GR_Dat.確認区分, 5, False)) & ","
+        If GR_Dat.確認区分 <> ME_u_BadRec.確認区分 Then l_c_SetSQL = l_c_SetSQL & "確認区分= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.確認区分, 5, False)) & ","
         'BarCode01
-        If GR_Dat.BarCode01 <> ME_u_BadRec.BarCode01 Then l_c_SetSQL = l_c_SetSQL & "BarCode01= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode01, 250, False)) & ","
+        If GR_Dat.BarCode01 <> ME_u_BadRec.BarCode01 Then l_c_SetSQL = l_c_SetSQL & "BarCode01= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode01, 250, False)) & ","
         'BarCode02
-        If GR_Dat.BarCode02 <> ME_u_BadRec.BarCode02 Then l_c_SetSQL = l_c_SetSQL & "BarCode02= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode02, 250, False)) & ","
+        If GR_Dat.BarCode02 <> ME_u_BadRec.BarCode02 Then l_c_SetSQL = l_c_SetSQL & "BarCode02= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode02, 250, False)) & ","
         'BarCode03
-        If GR_Dat.BarCode03 <> ME_u_BadRec.BarCode03 Then l_c_SetSQL = l_c_SetSQL & "BarCode03= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode03, 250, False)) & ","
+        If GR_Dat.BarCode03 <> ME_u_BadRec.BarCode03 Then l_c_SetSQL = l_c_SetSQL & "BarCode03= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode03, 250, False)) & ","
         'BarCode04
-        If GR_Dat.BarCode04 <> ME_u_BadRec.BarCode04 Then l_c_SetSQL = l_c_SetSQL & "BarCode04= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode04, 250, False)) & ","
+        If GR_Dat.BarCode04 <> ME_u_BadRec.BarCode04 Then l_c_SetSQL = l_c_SetSQL & "BarCode04= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode04, 250, False)) & ","
         'BarCode05
-        If GR_Dat.BarCode05 <> ME_u_BadRec.BarCode05 Then l_c_SetSQL = l_c_SetSQL & "BarCode05= " & _Prm(ME_fn_Com.fyt(GR_Dat.BarCode05, 250, False)) & ","
+        If GR_Dat.BarCode05 <> ME_u_BadRec.BarCode05 Then l_c_SetSQL = l_c_SetSQL & "BarCode05= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.BarCode05, 250, False)) & ","
         'CheckFG_01
         If GR_Dat.CheckFG_01 <> ME_u_BadRec.CheckFG_01 Then l_c_SetSQL = l_c_SetSQL & "CheckFG_01= " & GR_Dat.CheckFG_01 & ","
         'CheckFG_02
@@ -1861,27 +1861,27 @@ Exit_Sb:
         'CheckFG_確認
         If GR_Dat.CheckFG_確認 <> ME_u_BadRec.CheckFG_確認 Then l_c_SetSQL = l_c_SetSQL & "CheckFG_確認= " & GR_Dat.CheckFG_確認 & ","
         '相手方情報
-        If GR_Dat.相手方情報 <> ME_u_BadRec.相手方情報 Then l_c_SetSQL = l_c_SetSQL & "相手方情報= " & _Prm(ME_fn_Com.fyt(GR_Dat.相手方情報, 250, False)) & ","
+        If GR_Dat.相手方情報 <> ME_u_BadRec.相手方情報 Then l_c_SetSQL = l_c_SetSQL & "相手方情報= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.相手方情報, 250, False)) & ","
         'ApBar_001_Y01
-        If GR_Dat.ApBar_001_Y01 <> ME_u_BadRec.ApBar_001_Y01 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y01, 20, False)) & ","
+        If GR_Dat.ApBar_001_Y01 <> ME_u_BadRec.ApBar_001_Y01 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y01= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y01, 20, False)) & ","
         'ApBar_001_Y02
-        If GR_Dat.ApBar_001_Y02 <> ME_u_BadRec.ApBar_001_Y02 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y02, 20, False)) & ","
+        If GR_Dat.ApBar_001_Y02 <> ME_u_BadRec.ApBar_001_Y02 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y02= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y02, 20, False)) & ","
         'ApBar_001_Y03
-        If GR_Dat.ApBar_001_Y03 <> ME_u_BadRec.ApBar_001_Y03 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y03, 30, False)) & ","
+        If GR_Dat.ApBar_001_Y03 <> ME_u_BadRec.ApBar_001_Y03 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y03= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y03, 30, False)) & ","
         'ApBar_001_Y04
-        If GR_Dat.ApBar_001_Y04 <> ME_u_BadRec.ApBar_001_Y04 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y04, 50, False)) & ","
+        If GR_Dat.ApBar_001_Y04 <> ME_u_BadRec.ApBar_001_Y04 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y04= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y04, 50, False)) & ","
         'ApBar_001_Y05
-        If GR_Dat.ApBar_001_Y05 <> ME_u_BadRec.ApBar_001_Y05 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y05, 100, False)) & ","
+        If GR_Dat.ApBar_001_Y05 <> ME_u_BadRec.ApBar_001_Y05 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y05= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y05, 100, False)) & ","
         'ApBar_001_Y06
-        If GR_Dat.ApBar_001_Y06 <> ME_u_BadRec.ApBar_001_Y06 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y06, 100, False)) & ","
+        If GR_Dat.ApBar_001_Y06 <> ME_u_BadRec.ApBar_001_Y06 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y06= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y06, 100, False)) & ","
         'ApBar_001_Y07
-        If GR_Dat.ApBar_001_Y07 <> ME_u_BadRec.ApBar_001_Y07 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y07, 250, False)) & ","
+        If GR_Dat.ApBar_001_Y07 <> ME_u_BadRec.ApBar_001_Y07 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y07= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y07, 250, False)) & ","
         'ApBar_001_Y08
-        If GR_Dat.ApBar_001_Y08 <> ME_u_BadRec.ApBar_001_Y08 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y08, 250, False)) & ","
+        If GR_Dat.ApBar_001_Y08 <> ME_u_BadRec.ApBar_001_Y08 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y08= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y08, 250, False)) & ","
         'ApBar_001_Y09
-        If GR_Dat.ApBar_001_Y09 <> ME_u_BadRec.ApBar_001_Y09 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y09, 1000, False)) & ","
+        If GR_Dat.ApBar_001_Y09 <> ME_u_BadRec.ApBar_001_Y09 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y09= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y09, 1000, False)) & ","
         'ApBar_001_Y10
-        If GR_Dat.ApBar_001_Y10 <> ME_u_BadRec.ApBar_001_Y10 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.fyt(GR_Dat.ApBar_001_Y10, 1000, False))
+        If GR_Dat.ApBar_001_Y10 <> ME_u_BadRec.ApBar_001_Y10 Then l_c_SetSQL = l_c_SetSQL & "ApBar_001_Y10= " & _Prm(ME_fn_Com.atCutStringSQL(GR_Dat.ApBar_001_Y10, 1000, False))
         '末尾の","を取り除く
         l_c_SetSQL = l_c_SetSQL.Trim
         ' Every column except ApBar_001_Y10 adds a trailing comma, and the last comma is dropped
@@ -1902,10 +1902,10 @@ Exit_Sb:
         ' The WHERE uses the keys as read (ME_u_BadRec), not GR_Dat, so a changed LotNo,
         ' TickCount, 作業種別 or CNAME moves the row that was read instead of missing it. These
         ' parameters are added after the SET ones, matching their order in the text.
-        l_c_SetSQL = l_c_SetSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(ME_u_BadRec.LotNo.Trim, 20, False))
+        l_c_SetSQL = l_c_SetSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(ME_u_BadRec.LotNo.Trim, 20, False))
         l_c_SetSQL = l_c_SetSQL & "   and TickCount = " & ME_u_BadRec.TickCount
-        l_c_SetSQL = l_c_SetSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(ME_u_BadRec.作業種別.Trim, 10, False))
-        l_c_SetSQL = l_c_SetSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(ME_u_BadRec.CNAME.Trim, 30, False))
+        l_c_SetSQL = l_c_SetSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(ME_u_BadRec.作業種別.Trim, 10, False))
+        l_c_SetSQL = l_c_SetSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(ME_u_BadRec.CNAME.Trim, 30, False))
         l_c_SetSQL = l_c_SetSQL & ";"
 
         l_i_rtn = _SQLExe(l_c_SetSQL, l_c_ErrMsg)
@@ -1998,10 +1998,10 @@ Exit_Sb:
         l_c_ErrSQL = l_c_ErrSQL & "Delete from " & ME_c_Tab & " "
         ' Deletes by the keys in ME_u_BadRec, the row as read, so edits to GR_Dat's keys do not
         ' change which row goes.
-        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(ME_u_BadRec.LotNo.Trim, 20, False))
+        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(ME_u_BadRec.LotNo.Trim, 20, False))
         l_c_ErrSQL = l_c_ErrSQL & "   and TickCount = " & ME_u_BadRec.TickCount
-        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(ME_u_BadRec.作業種別.Trim, 10, False))
-        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(ME_u_BadRec.CNAME.Trim, 30, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(ME_u_BadRec.作業種別.Trim, 10, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(ME_u_BadRec.CNAME.Trim, 30, False))
         l_c_ErrSQL = l_c_ErrSQL & ";"
 
         ' Returns the rows deleted. 0 means the row was already gone.
@@ -2031,10 +2031,10 @@ Exit_Sb:
         l_c_ErrSQL = ""
         Call _ClearPrm()
         l_c_ErrSQL = l_c_ErrSQL & "Delete from " & ME_c_Tab & " "
-        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.LotNo.Trim, 20, False))
+        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.LotNo.Trim, 20, False))
         l_c_ErrSQL = l_c_ErrSQL & "   and TickCount = " & App_ns__rs_Dat.TickCount
-        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.作業種別.Trim, 10, False))
-        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__rs_Dat.CNAME.Trim, 30, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.作業種別.Trim, 10, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__rs_Dat.CNAME.Trim, 30, False))
         l_c_ErrSQL = l_c_ErrSQL & ";"
 
         l_i_rtn = _SQLExe(l_c_ErrSQL, l_c_ErrMsg)
@@ -2065,10 +2065,10 @@ Exit_Sb:
         l_c_ErrSQL = ""
         Call _ClearPrm()
         l_c_ErrSQL = l_c_ErrSQL & "Delete from " & ME_c_Tab & " "
-        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY1.Trim, 20, False))
+        l_c_ErrSQL = l_c_ErrSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY1.Trim, 20, False))
         l_c_ErrSQL = l_c_ErrSQL & "   and TickCount = " & App_ns__x_KY2
-        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY3.Trim, 10, False))
-        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY4.Trim, 30, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY3.Trim, 10, False))
+        l_c_ErrSQL = l_c_ErrSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY4.Trim, 30, False))
         l_c_ErrSQL = l_c_ErrSQL & ";"
 
         l_i_rtn = _SQLExe(l_c_ErrSQL, l_c_ErrMsg)
@@ -2102,10 +2102,10 @@ Exit_Sb:
         '
         Call _ClearPrm()
         l_c_errSQL = String.Concat(l_c_SQL)
-        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY1.Trim, 20, False))
+        l_c_errSQL = l_c_errSQL & " where LotNo = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY1.Trim, 20, False))
         l_c_errSQL = l_c_errSQL & "   and TickCount = " & App_ns__x_KY2
-        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY3.Trim, 10, False))
-        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.fyt(App_ns__x_KY4.Trim, 30, False))
+        l_c_errSQL = l_c_errSQL & "   and 作業種別 = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY3.Trim, 10, False))
+        l_c_errSQL = l_c_errSQL & "   and CNAME = " & _Prm(ME_fn_Com.atCutStringSQL(App_ns__x_KY4.Trim, 30, False))
 
         Try
             ' The three key parameters stay on the command until Finally clears them.
@@ -2243,11 +2243,11 @@ Exit_Sb:
         Dim l_i_rtn As Integer
         Dim l_c_errSQL As String = ""
         '
-        If ME_fn_Com.gfa(Me.ME_cnPRIRELIA.ConnectionString) = 1 Then
+        If ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = 1 Then
             ' A gfa result of 1 runs the Access DDL and 2 the SQL Server DDL. Any other value
             ' creates nothing.
             l_i_rtn = _SQLExe(_GetCreateTabAccess(), l_c_errSQL)
-        ElseIf ME_fn_Com.gfa(Me.ME_cnPRIRELIA.ConnectionString) = 2 Then
+        ElseIf ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = 2 Then
             l_i_rtn = _SQLExe(_GetCreateTabSQLServer(), l_c_errSQL)
         Else
             Return "DB が、SQLServer でも Access でもない。"
@@ -2374,7 +2374,7 @@ Exit_Sb:
                               ByVal App_ns__c_Dir As String, _
                               Optional ByRef App_ns__c_Msg As String = Nothing) As Integer
         '
-        App_ns__c_Dir = ME_fn_Com.gfj(App_ns__c_Dir)
+        App_ns__c_Dir = ME_fn_Com.AtSQL_接続文字列取出(App_ns__c_Dir)
         '
         If Not IsNothing(App_ns__c_Msg) Then
             ' Passing any string for App_ns__c_Msg, even "", sends the failure text there instead
@@ -2399,9 +2399,9 @@ Exit_Sb:
             End If
             '
             If Not IsNothing(App_ns__c_Msg) Then
-                App_ns__c_Msg = "DBのオープンに失敗しました。on DBOpen" & vbCrLf & ME_fn_Com.gfd(App_ns__c_Dir) & vbCrLf & ex.Message
+                App_ns__c_Msg = "DBのオープンに失敗しました。on DBOpen" & vbCrLf & ME_fn_Com.AtSQL_接続文字列表示整形(App_ns__c_Dir) & vbCrLf & ex.Message
             Else
-                MsgBox("DBのオープンに失敗しました。on DBOpen" & vbCrLf & ME_fn_Com.gfd(App_ns__c_Dir) & vbCrLf & ex.Message)
+                MsgBox("DBのオープンに失敗しました。on DBOpen" & vbCrLf & ME_fn_Com.AtSQL_接続文字列表示整形(App_ns__c_Dir) & vbCrLf & ex.Message)
             End If
             '
             Return -1

@@ -63,9 +63,9 @@ Public Class BarcodeCheckForm
         O1_Lno = _productionLotNo
         O1_SagyosyubetuTxt = _checkType
 
-        AppGlobals.Connections.setOpenCon(_connectionIndex, 1, False)
+        AppGlobals.PathSettings.OpenDb(_connectionIndex, 1, False)
 
-        O2_Lno = Me.getLotNo(AppGlobals.Connections.getCon(_connectionIndex), _workType, O1_KakuninKubunShimeiTxt)
+        O2_Lno = Me.getLotNo(AppGlobals.PathSettings.GetConnection(_connectionIndex), _workType, O1_KakuninKubunShimeiTxt)
 
         If _checkType.Trim = "本番" Then
             TitleLabel.Text = "バーコードを、２度読みして確認する  (本番から呼出)"
@@ -116,14 +116,14 @@ Public Class BarcodeCheckForm
         ' LotNo, is taken from the pick.
         Dim strSQL As String = "select DISTINCT LotNo,作業種別,確認区分 from ApBar_001 Where 作業種別 = '" & SqlText(_workType.Trim) & "' " & " and 確認区分='本番' " & " order by LotNo desc;"
 
-        AppGlobals.Connections.setOpenCon(_connectionIndex, 1, False)
-        n = Global.Configuration.AppHost.FormRegistry.SelectBox.CommandExecuteselectBox(AppGlobals.Connections.getCon(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
+        AppGlobals.PathSettings.OpenDb(_connectionIndex, 1, False)
+        n = My.Forms.SelectBox.CommandExecuteselectBox(AppGlobals.PathSettings.GetConnection(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
 
         ' n is above 0 only when a row was picked. Otherwise the text box keeps its value.
         If n > 0 Then
             ProductionLotNoTextBox.Text = CStr(Values(0))
         End If
-        Global.Configuration.AppHost.FormRegistry.SelectBox.Dispose()
+        My.Forms.SelectBox.Dispose()
 
     End Sub
 #End Region
@@ -136,22 +136,22 @@ Public Class BarcodeCheckForm
         Dim Values() As Object = {}
         Dim strSQL As String = "select DISTINCT LotNo,作業種別,確認区分 from ApBar_001 Where 作業種別 = '" & SqlText(_workType.Trim) & "' " & " and 確認区分='確認' " & " order by LotNo desc;"
 
-        AppGlobals.Connections.setOpenCon(_connectionIndex, 1, False)
-        n = Global.Configuration.AppHost.FormRegistry.SelectBox.CommandExecuteselectBox(AppGlobals.Connections.getCon(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
+        AppGlobals.PathSettings.OpenDb(_connectionIndex, 1, False)
+        n = My.Forms.SelectBox.CommandExecuteselectBox(AppGlobals.PathSettings.GetConnection(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
 
 
-        AppGlobals.Connections.setCloseCon(_connectionIndex)
+        AppGlobals.PathSettings.CloseDb(_connectionIndex)
         If n > 0 Then
             ConfirmationLotNoTextBox.Text = CStr(Values(0))
         End If
-        Global.Configuration.AppHost.FormRegistry.SelectBox.Dispose()
+        My.Forms.SelectBox.Dispose()
 
     End Sub
 #End Region
 
     Private Sub btnチェック実行_Click(sender As Object, e As EventArgs) Handles RunCheckButton.Click
-        AppGlobals.Connections.setOpenCon(_connectionIndex, 1, False)
-        Me.チェック実行(AppGlobals.Connections.getCon(_connectionIndex))
+        AppGlobals.PathSettings.OpenDb(_connectionIndex, 1, False)
+        Me.チェック実行(AppGlobals.PathSettings.GetConnection(_connectionIndex))
         StatusBarLabel.Text = ""
     End Sub
 

@@ -23,7 +23,7 @@ Public Class ContinuousImportForm
     Public _appName As String = My.Application.Info.AssemblyName
     Public _logSuffix As String = ""
     Private Initファイル名 As String = "InPort"
-    Dim Log標準 As New SqlBuilder
+    Dim Log標準 As New ClsAtCom
     Dim ODBCx_Read As New DbAccess
     Dim YesNOEncode As New TextCipher
     Dim ODBCx_gyou As New OdbcCsvService
@@ -37,7 +37,7 @@ Public Class ContinuousImportForm
         Dim X軸描画位置 As Integer = 0
 
         Initファイル名 = Initファイル名 + _logSuffix
-        AppGlobals.Registry.LOG出力_from_INI_SYUTOKU(Me, _appName, Initファイル名)
+        AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, _appName, Initファイル名, Me.Width, Me.Height)
 
         '---------- 初期値設定
         '-- コンボボックス　設定
@@ -82,7 +82,7 @@ Public Class ContinuousImportForm
         End If
         ' 終了
 
-        AppGlobals.Registry.LOG出力_to_INI_TOROKU(Me, _appName, Initファイル名)
+        AppGlobals.Registry.AtRegistry画面表示位置保存(Me, _appName, Initファイル名)
         Me.Dispose()
 
     End Sub
@@ -274,14 +274,14 @@ Public Class ContinuousImportForm
 
                 If Winp.Length = 2 Then
                     呼出先Kind = Winp(0)
-                    CSVファイル名 = Log標準.Wファイル名_Cut(Wフォルダー, "\") + "\" + Log標準.Wファイル名_Cut(Winp(1), ".XLS") + ".XLS"
+                    CSVファイル名 = Log標準.atStrRightIsDell(Wフォルダー, "\") + "\" + Log標準.atStrRightIsDell(Winp(1), ".XLS") + ".XLS"
                 Else
                     If Winp(0).ToUpper.IndexOf("SELECT") >= 0 Then
                         呼出先Kind = Winp(0)
-                        CSVファイル名 = Log標準.Wファイル名_Cut(Wフォルダー, "\") + "\" + Log標準.Wファイル名SQL抽出(Winp(0)) + ".XLS"
+                        CSVファイル名 = Log標準.atStrRightIsDell(Wフォルダー, "\") + "\" + Log標準.AtSQL_ファイル名作成(Winp(0)) + ".XLS"
                     Else
                         呼出先Kind = Winp(0)
-                        CSVファイル名 = Log標準.Wファイル名_Cut(Wフォルダー, "\") + "\" + Winp(0).Trim + ".XLS"
+                        CSVファイル名 = Log標準.atStrRightIsDell(Wフォルダー, "\") + "\" + Winp(0).Trim + ".XLS"
                     End If
                 End If
 
@@ -361,7 +361,7 @@ Public Class ContinuousImportForm
 
                 End If
 
-                W取込シート = Log標準.Wファイル名_Cut(W取込シート, "$")
+                W取込シート = Log標準.atStrRightIsDell(W取込シート, "$")
 
                 Lbx結果.Items.Add("****   No " & XLStableSU & "  *************************  " & 呼出先Kind)
 
@@ -492,10 +492,10 @@ Public Class ContinuousImportForm
 
                 If Winp.Length = 2 Then
                     SYUBETU = Winp(0).Trim
-                    CSVファイル名 = Log標準.Wファイル名_Cut(Wフォルダー, "\") + "\" + Log標準.Wファイル名_Cut(Winp(1), ".csv") + ".csv"
+                    CSVファイル名 = Log標準.atStrRightIsDell(Wフォルダー, "\") + "\" + Log標準.atStrRightIsDell(Winp(1), ".csv") + ".csv"
                 Else
                     SYUBETU = Winp(0)
-                    CSVファイル名 = Log標準.Wファイル名_Cut(Wフォルダー, "\") + "\" + Winp(0).Trim + ".csv"
+                    CSVファイル名 = Log標準.atStrRightIsDell(Wフォルダー, "\") + "\" + Winp(0).Trim + ".csv"
                 End If
 
                 _lblStatusBar.Text = ""
@@ -663,7 +663,7 @@ Public Class ContinuousImportForm
 
                     If i = 1 And CSVタイトルの行数 = 1 Then
                         If Angougata <> "" Then
-                            iret = 鍵Seed.NextKey()
+                            iret = 鍵Seed.NextValue()
                         End If
                     Else
                         If i Mod 50 = 0 AndAlso Refhyouji3 IsNot Nothing Then
@@ -677,10 +677,10 @@ Public Class ContinuousImportForm
                         If Readstr.Trim <> "" Then
 
                             If Angougata <> "" Then
-                                Readstr = YesNOEncode.DecryptWithKeyBytes(Readstr, 鍵Bytes, 鍵Seed.NextKey(), True)
+                                Readstr = YesNOEncode.DecryptWithKeyBytes(Readstr, 鍵Bytes, 鍵Seed.NextValue(), True)
                             End If
 
-                            dblHenkan = Log標準.CSV行分割(Readstr, item_tence, EscapeType, Encode, ",")
+                            dblHenkan = Log標準.atCSV分解(Readstr, item_tence, EscapeType, Encode, ",")
                             If item_tence.Length <> インポートテーブル属性 Then
                                 MsgBox("書き込み先テーブルの項目数と、ＣＳＶの項目数が一致しません  " & vbCrLf & _
                                 "ＤＢ項目数=" & インポートテーブル属性 & "   テーブル名=" & テーブル名 & vbCrLf & "CSV 項目数=" & dblHenkan & "   行の内容=" & Readstr)
@@ -701,10 +701,10 @@ Public Class ContinuousImportForm
                                     vareable = vareable & ","
                                 End If
                                 If Read列属性(wcou2).項目種類 = 1 Then
-                                    vareable = vareable & "'" & Log標準.項目文字長追加(item_tence(wcou2), Read列属性(wcou2).項目長, False) & "'"
+                                    vareable = vareable & "'" & Log標準.atCutStringSQL(item_tence(wcou2), Read列属性(wcou2).項目長, False) & "'"
                                 ElseIf Read列属性(wcou2).SQL型 = 93 Then
                                     If CheckDate Then
-                                        vareable = vareable & Log標準.日付文字整数化(item_tence(wcou2))
+                                        vareable = vareable & Log標準.AtSQL_日付値(item_tence(wcou2))
                                     Else
                                         vareable = vareable & item_tence(wcou2)
                                     End If

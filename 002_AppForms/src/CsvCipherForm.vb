@@ -6,7 +6,7 @@ Public Class CsvCipherForm
     Public _modeIndex As Integer = 0
     Protected _note As String = ""
     Const c処理名 = "CsvBcode"
-    Dim d As New SqlBuilder    '画面座標
+    Dim d As New ClsAtCom    '画面座標
     Dim p暗号化 As New DbAccess
     Dim c暗号 As New TextCipher
     Dim f As New FileManager
@@ -23,7 +23,7 @@ Public Class CsvCipherForm
         y = SystemInformation.WorkingArea.Height    'デスクトップの高さ
         With Me
             ' Example: a 1920x1040 working area and a 550x248 form give (685, 396).
-            .Location = New System.Drawing.Point(d.dキャスト変換_int((x - Me.Width) / 2), d.dキャスト変換_int((y - Me.Height) / 2)) '画面中央にする
+            .Location = New System.Drawing.Point(d.atCInt((x - Me.Width) / 2), d.atCInt((y - Me.Height) / 2)) '画面中央にする
 
             'フォーム初期設定
             If (WindowTitle <> "") Then Me.Text = WindowTitle Else Me.Text = "CSV 暗号化 復号化   "

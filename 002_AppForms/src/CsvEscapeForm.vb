@@ -5,7 +5,7 @@ Public Class CsvEscapeForm
 
 #Region "メソッド、変数"
 
-    Private formHelper As New SqlBuilder
+    Private formHelper As New ClsAtCom
 
     Private Const str_CR移行 As String = "{'CR}"
     Private Const str_LF移行 As String = "{'LF}"
@@ -28,7 +28,7 @@ Public Class CsvEscapeForm
 
 #Region "フォーム・ロード"
     Private Sub Frm_CsvEscape_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        formHelper.gik(Me, 1)
+        formHelper.atフォーム画面表示(Me, 1)
 
         Me.StatusBarLabel.Text = ""
 
@@ -97,7 +97,7 @@ Public Class CsvEscapeForm
         Dim str_Fname As String
         Dim str_ExtName As String
 
-        formHelper.gip("変換開始", Me.StatusBarLabel)
+        formHelper.atStatusBar("変換開始", Me.StatusBarLabel)
 
         str_Dir = Path.GetDirectoryName(str_CsvFolder)
         str_Fname = Path.GetFileNameWithoutExtension(str_CsvFolder)
@@ -150,7 +150,7 @@ Public Class CsvEscapeForm
 
                 While sr_新.Peek() >= 0
                     cntr += 1
-                    formHelper.gip(cntr & ": 変換中。。", Me.StatusBarLabel)
+                    formHelper.atStatusBar(cntr & ": 変換中。。", Me.StatusBarLabel)
 
                     ' ReadLine splits only on real line breaks and WriteLine ends each line with
                     ' CRLF. Breaks restored from codes stay inside the line.
@@ -170,7 +170,7 @@ Public Class CsvEscapeForm
             End Using
         End Using
 
-        formHelper.gip("終了", Me.StatusBarLabel)
+        formHelper.atStatusBar("終了", Me.StatusBarLabel)
         MessageBox.Show("終了しました。", "", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
 
     End Sub

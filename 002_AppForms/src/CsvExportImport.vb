@@ -6,7 +6,7 @@ Imports System.Data.Odbc
 ''' </summary>
 Module CsvExportImport
 
-    Private builder As New SqlBuilder()
+    Private builder As New ClsAtCom()
     Private files As New FileManager()
     Private csv As New OdbcCsvService()
     Private cipher As New FileCipher(2)

@@ -53,7 +53,7 @@ Public Class DbAnalysisForm
     ''' Holds LoadTableData's result: the 1-based number of the statement that loaded, or 0.
     ''' </summary>
     Private LoadedCount As Integer = 0
-    Private SqlTool As New SqlBuilder
+    Private SqlTool As New ClsAtCom
     Private DbTool As New DbAccess
     Private DataTool As New DataHelper
     Private FileTool As New FileManager
@@ -303,7 +303,7 @@ Public Class DbAnalysisForm
         '------------------------------------
         '   1 取得レコード数をセット
         '------------------------------------
-        s = Me.SqlTool.ToInteger(Me.RowCountComboBox.Text)
+        s = Me.SqlTool.atCInt(Me.RowCountComboBox.Text)
         ' Non-numeric, zero or negative combo text falls back to 10 rows.
         If s < 1 Then
             s = 10
@@ -683,7 +683,7 @@ Public Class DbAnalysisForm
         If r > 0 Then
             Dim fnm0 As String
             fnm0 = System.IO.Path.GetFileNameWithoutExtension(Fnm)
-            r = Me.ExcelTool.WriteExcelFile(Fnm, fnm0, "", "", "", Me.SqlTool.GetExcelFormat(), Me.StatusBarLabel, False, 14, True, 1, 1)
+            r = Me.ExcelTool.WriteExcelFile(Fnm, fnm0, "", "", "", Me.SqlTool.atGetNow日時文字列(), Me.StatusBarLabel, False, 14, True, 1, 1)
 
             System.Diagnostics.Process.Start(Fnm)
         End If
@@ -1245,7 +1245,7 @@ Public Class DbAnalysisForm
         Dim js As Integer
         ' Enabling and disabling write the same sys/Folder67 key and differ only in the first
         ' value passed to Encode. The change takes effect after a restart.
-        js = AppGlobals.MainIni.WriteSetting("sys", "Folder67", DbPathResolver.Encode(AppGlobals.ExpectedKey, AppGlobals.ComputerKey), "")
+        js = AppGlobals.MainIni.Write("sys", "Folder67", ModDC.Ep(AppGlobals.ExpectedKey, AppGlobals.ComputerKey), "")
         MessageBox.Show("６，７番DBが使用可能になりました。" & vbCrLf & "【要注意】このDB番号は、更新可能です。" & vbCrLf & vbCrLf & "設定編集 -> 詳細設定 -> ［DB設定］タブ で接続設定して下さい。" & vbCrLf & vbCrLf & _
             vbCrLf & _
             "一端、システムを再起動して下さい。" & vbCrLf & vbCrLf, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1256,7 +1256,7 @@ Public Class DbAnalysisForm
         '   機能　：　6,7番DBを無効にする。
         '--------------------------------------------------------------------------
         Dim js As Integer
-        js = AppGlobals.MainIni.WriteSetting("sys", "Folder67", DbPathResolver.Encode(AppGlobals.PendingValue, AppGlobals.ComputerKey), "")
+        js = AppGlobals.MainIni.Write("sys", "Folder67", ModDC.Ep(AppGlobals.PendingValue, AppGlobals.ComputerKey), "")
         MessageBox.Show("一端、システムを再起動して下さい。", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
     End Sub

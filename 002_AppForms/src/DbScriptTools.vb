@@ -6,7 +6,7 @@ Module DbScriptTools
     ''' <summary>
     ''' These three helpers are created once and shared by every function in the module.
     ''' </summary>
-    Dim builder As New SqlBuilder
+    Dim builder As New ClsAtCom
     Dim db As New DbAccess
     Dim fileMgr As New FileManager
 
@@ -46,7 +46,7 @@ Module DbScriptTools
 
         ' gfg gets ';' as the separator and fills both strSql and sqlCount. sqlCount is used only
         ' for this empty check; the loop runs over strSql.Length.
-        builder.gfg(sqlText, ";", strSql, sqlCount)
+        builder.AtSQL_分割(sqlText, ";", strSql, sqlCount)
         ' Leaves before any command or transaction exists. errorLog gets a copy of resultLog,
         ' which by then also holds the whole input text.
         If sqlCount = 0 Then
@@ -70,10 +70,10 @@ Module DbScriptTools
 
         For CntCol = 0 To strSql.Length - 1
             ' ☆ SQL文は、半角ブランクを消去 ＆ 全大文字に変換
-            sqlLine = builder.gfo(strSql(CntCol))
+            sqlLine = builder.AtSQL_CommentCutCR(strSql(CntCol))
             ' Entries for which gfh returns 1 are skipped without a number, so lineNo counts only
             ' statements that were run.
-            If builder.gfh(sqlLine) <> 1 Then
+            If builder.AtSQL_SQL文種別(sqlLine) <> 1 Then
                 '★★非空白★★
                 '実行すべき、SQL文があった場合
 
@@ -216,7 +216,7 @@ Module DbScriptTools
 
         ' Every parameter entry ends with a comma. Before this line, two columns give ' Byval
         ' pCODE As String, Byval pQTY As integer,'.
-        paramList = builder.gai(paramList, ",")
+        paramList = builder.atStrRightIsDell(paramList, ",")
         result = ""
         ' Output order: header, ValSet with its assignments, a blank line, the field declarations,
         ' then End Structure.
@@ -352,46 +352,46 @@ Module DbScriptTools
                     If columns(cnt).hpu < 256 Then
                         ' The same gch arguments, 15 for the name and 45 for the line, are used by
                         ' every branch of every dialect below.
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " text(" & columns(cnt).hpu.ToString & ")"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text(" & columns(cnt).hpu.ToString & ")"
                     Else
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " memo"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " memo"
                     End If
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -10, -1
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " memo"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " memo"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -7, -6, 5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " short"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " short"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -5, 4
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " INTEGER"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " INTEGER"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 2, 3
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " currency"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " currency"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 7
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " single"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " single"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 6, 8
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " Double"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " Double"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 91, 92, 93
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " datetime"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " datetime"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
                     ' The raw hpt text becomes the type. The line always ends ' NULL,' even for a
                     ' key column, followed by a SQL comment asking for manual correction.
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " " & columns(cnt).hpt
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
 
-                    script = script & builder.gch(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
+                    script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
         ' With key columns the constraint line comes last and has no comma, so the comma after the
@@ -403,7 +403,7 @@ Module DbScriptTools
             script = script & "  CONSTRAINT  " & escapedTable & "index PRIMARY KEY (" & pkList & ") " & vbCrLf
         Else
             ' 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除く
-            script = builder.gai(script.Trim, ",")
+            script = builder.atStrRightIsDell(script.Trim, ",")
         End If
         script = script & "  );" & vbCrLf
 
@@ -481,54 +481,54 @@ Module DbScriptTools
                 Case -9, -8, 1, 12
                     ' Example: hpu 4999 gives varchar(4999); hpu 5000 gives text.
                     If columns(cnt).hpu < 5000 Then
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " varchar(" & columns(cnt).hpu.ToString & ")"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).hpu.ToString & ")"
                     Else
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
                     End If
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -10, -1
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -7, -6, 5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " int"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " int"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 4
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " int"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " int"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " bigint"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " bigint"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 2, 3
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " money"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " money"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 7
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " real"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " real"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 6, 8
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " float"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " float"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 91, 92, 93
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " datetime"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " datetime"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " " & columns(cnt).hpt
-                    script = script & builder.gch(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
         If pkList.Trim <> "" Then
             script = script & "  PRIMARY KEY  (" & pkList & ") " & vbCrLf
         Else
             ' 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除く
-            script = builder.gai(script.Trim, ",")
+            script = builder.atStrRightIsDell(script.Trim, ",")
         End If
         script = script & "  );" & vbCrLf
 
@@ -601,54 +601,54 @@ Module DbScriptTools
                 Case -9, -8, 1, 12
                     ' Example: hpu 255 gives char(255); hpu 256 gives text.
                     If columns(cnt).hpu < 256 Then
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " char(" & columns(cnt).hpu.ToString & ")"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " char(" & columns(cnt).hpu.ToString & ")"
                     Else
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
                     End If
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -10, -1
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -7, -6, 5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " int"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " int"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 4
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " int"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " int"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " bigint"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " bigint"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 2, 3
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " DECIMAL"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " DECIMAL"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 7
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " FLOAT"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " FLOAT"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 6, 8
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " REAL"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " REAL"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 91, 92, 93
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " datetime"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " datetime"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " " & columns(cnt).hpt
-                    script = script & builder.gch(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
         If pkList.Trim <> "" Then
             script = script & "  PRIMARY KEY  (" & pkList & ") " & vbCrLf
         Else
             ' 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除く
-            script = builder.gai(script.Trim, ",")
+            script = builder.atStrRightIsDell(script.Trim, ",")
         End If
         ' The table options sit on the closing line. Switching to the cp932 line means commenting
         ' this one out, so only one closing parenthesis stays active.
@@ -725,49 +725,49 @@ Module DbScriptTools
             Select Case columns(cnt).hps
                 Case -9, -8, 1, 12
                     If columns(cnt).hpu < 256 Then
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " char(" & columns(cnt).hpu.ToString & ")"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " char(" & columns(cnt).hpu.ToString & ")"
                     Else
 
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
                     End If
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -10, -1
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -7, -6, 5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " int"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " int"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 4
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " int"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " int"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " bigint"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " bigint"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 2, 3
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " DECIMAL"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " DECIMAL"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
 
                 Case 7
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " FLOAT"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " FLOAT"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 6, 8
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " REAL"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " REAL"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 91, 92, 93
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " datetime"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " datetime"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " " & columns(cnt).hpt
-                    script = script & builder.gch(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
         ' These templates end with a comma and come before the key line, so once uncommented they
@@ -778,7 +778,7 @@ Module DbScriptTools
             script = script & "  PRIMARY KEY  (" & pkList & ") " & vbCrLf
         Else
             ' 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除く
-            script = builder.gai(script.Trim, ",")
+            script = builder.atStrRightIsDell(script.Trim, ",")
         End If
         script = script & "  )  " & vbCrLf
         script = script & " -- PCTFREE 20 PCTUSED 60 INITRANS 2 MAXTRANS 255   " & vbCrLf
@@ -858,47 +858,47 @@ Module DbScriptTools
                 Case -9, -8, 1, 12
                     ' Example: hpu 4095 gives varchar(4095); hpu 4096 gives text.
                     If columns(cnt).hpu < 4096 Then
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " varchar(" & columns(cnt).hpu.ToString & ")"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).hpu.ToString & ")"
                     Else
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
                     End If
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -10, -1
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " text"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -7, -6, 5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " integer"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " integer"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 4
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " integer"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " integer"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " bigint"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " bigint"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 2, 3
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " DECIMAL(15.4)"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " DECIMAL(15.4)"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 7
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " float4"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " float4"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 6, 8
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " float8"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " float8"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 91, 92, 93
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " timestamp"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " timestamp"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " " & columns(cnt).hpt
-                    script = script & builder.gch(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
         script = script & " -- CHECK (<field??> IS NOT NULL),  " & vbCrLf
@@ -907,7 +907,7 @@ Module DbScriptTools
             script = script & "constraint " & escapedTable.Trim & "_Kye PRIMARY KEY  (" & pkList & ") " & vbCrLf
         Else
             ' 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除く
-            script = builder.gai(script.Trim, ",")
+            script = builder.atStrRightIsDell(script.Trim, ",")
         End If
         script = script & "  ); " & vbCrLf
         script = script & "    -- 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除いて下さい。 " & vbCrLf
@@ -981,47 +981,47 @@ Module DbScriptTools
                 Case -9, -8, 1, 12
                     ' Both branches write TEXT, so the 4096 test has no effect on the output.
                     If columns(cnt).hpu < 4096 Then
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " TEXT"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " TEXT"
                     Else
-                        columnLine = "    " & builder.gch(escapedColumn, 15) & " TEXT"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " TEXT"
                     End If
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -10, -1
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " TEXT"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " TEXT"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -7, -6, 5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " INTEGER"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " INTEGER"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 4
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " INTEGER"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " INTEGER"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case -5
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " INTEGER"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " INTEGER"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 2, 3
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " NUMERIC"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " NUMERIC"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 7
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " REAL"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " REAL"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 6, 8
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " REAL"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " REAL"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case 91, 92, 93
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " NONE"
-                    script = script & builder.gch(columnLine, 45) & nullClause & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " NONE"
+                    script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.gch(escapedColumn, 15) & " " & columns(cnt).hpt
-                    script = script & builder.gch(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
         If pkList.Trim <> "" Then
@@ -1030,7 +1030,7 @@ Module DbScriptTools
             script = script & "constraint " & escapedTable.Trim & "_Kye PRIMARY KEY  (" & pkList & ") " & vbCrLf
         Else
             ' 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除く
-            script = builder.gai(script.Trim, ",")
+            script = builder.atStrRightIsDell(script.Trim, ",")
         End If
         script = script & "  ); " & vbCrLf
         script = script & "    -- 注意：最後の行のフィールド定義末尾の 「，」（カンマ）は、取り除いて下さい。 " & vbCrLf
@@ -1250,7 +1250,7 @@ Module DbScriptTools
                             ' the zeros followed by '123', together with 5. A 6-character value
                             ' with hqb 5 is kept as read.
                             If padValue.Length <= columns(CntCom).hqb Then
-                                data(CntCom) = builder.fzt("0000000000000000000000000000000000" & padValue.Trim, columns(CntCom).hqb)
+                                data(CntCom) = builder.atStrRight("0000000000000000000000000000000000" & padValue.Trim, columns(CntCom).hqb)
                             End If
                         End If
 
@@ -1395,7 +1395,7 @@ Module DbScriptTools
 
                         ' This chain is the one ExecuteInsertRow binds, so the text shown on
                         ' failure carries the value that was sent.
-                        wk_SQL = wk_SQL & mp_MarkZen & builder.gbn(builder.ggr(builder.fyt(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False), zeroPad), False) & mp_MarkZen
+                        wk_SQL = wk_SQL & mp_MarkZen & builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False), zeroPad), False) & mp_MarkZen
 
                     Case 2
                         wk_SQL = wk_SQL & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
@@ -1406,7 +1406,7 @@ Module DbScriptTools
                 End Select
             Next
 
-            wk_SQL = builder.gai(wk_SQL, ",")
+            wk_SQL = builder.atStrRightIsDell(wk_SQL, ",")
             wk_SQL = wk_SQL & ")"
 
             BuildInsertStatement = wk_SQL
@@ -1447,7 +1447,7 @@ Module DbScriptTools
                 Case 0
                     wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_data(CntCom).ToString
                 Case 1
-                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_MarkZen & builder.fyt(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False) & mp_MarkZen
+                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_MarkZen & builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False) & mp_MarkZen
                 Case 2
                     wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
                 Case Else
@@ -1461,7 +1461,7 @@ Module DbScriptTools
                     Case 0
                         wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_data(CntCom).ToString
                     Case 1
-                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_MarkZen & builder.fyt(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False) & mp_MarkZen
+                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_MarkZen & builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False) & mp_MarkZen
                     Case 2
                         wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
                     Case Else
@@ -1473,9 +1473,9 @@ Module DbScriptTools
 
         wf_SQL_PK = wf_SQL_PK.Trim
 
-        wf_SQL_PK = builder.gai(wf_SQL_PK, "and")
+        wf_SQL_PK = builder.atStrRightIsDell(wf_SQL_PK, "and")
 
-        wf_SQL_data = builder.gai(wf_SQL_data, ",")
+        wf_SQL_data = builder.atStrRightIsDell(wf_SQL_data, ",")
 
         If rd_PkNum > 0 Then
             BuildUpdateStatement = wf_SQL_data & " Where " & wf_SQL_PK
@@ -1526,7 +1526,7 @@ Module DbScriptTools
 
         wf_SQL_data = wf_SQL_data.Trim
 
-        wf_SQL_data = builder.gai(wf_SQL_data, "and")
+        wf_SQL_data = builder.atStrRightIsDell(wf_SQL_data, "and")
 
         wf_SQL_All = wf_SQL & " Where " & wf_SQL_data
 
@@ -1571,7 +1571,7 @@ Module DbScriptTools
 
         ' Entries have the form 'table' or 'table:excluded columns'. GenerateUpdateScript passes
         ' the same ':' to gae for the part after it, so both calls must use the same separator.
-        Return builder.gab(mp_Str, ":")
+        Return builder.atStrSpritLeft(mp_Str, ":")
 
     End Function
 
@@ -1583,7 +1583,7 @@ Module DbScriptTools
     ''' </summary>
     Private Function RowParameterValue(ByVal column As DbAccess.ColumnInfo, ByVal value As Object) As Object
         If db.hdh(column.hps) = 1 Then
-            Return builder.fyt(value.ToString.Trim, column.hpu, False)
+            Return builder.atCutStringSQL(value.ToString.Trim, column.hpu, False)
         End If
         If value Is Nothing Then Return DBNull.Value
         Return value
@@ -1605,7 +1605,7 @@ Module DbScriptTools
                     If CntCom > 0 Then marks = marks & ","
                     marks = marks & "?"
                     If db.hdh(columns(CntCom).hps) = 1 Then
-                        command.Parameters.AddWithValue("?", builder.gbn(builder.ggr(builder.fyt(data(CntCom).ToString.Trim, columns(CntCom).hpu, False), zeroPad), False))
+                        command.Parameters.AddWithValue("?", builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(data(CntCom).ToString.Trim, columns(CntCom).hpu, False), zeroPad), False))
                     Else
                         command.Parameters.AddWithValue("?", RowParameterValue(columns(CntCom), data(CntCom)))
                     End If
@@ -1843,11 +1843,11 @@ Module DbScriptTools
 
         ' 制御情報の出力
         fileMgr.WriteLog(outputFile, "-- =====================================================", True, False, "shift_jis")
-        fileMgr.WriteLog(outputFile, "-- " & builder.gcq() & "  " & tableList, True, False, "shift_jis")
+        fileMgr.WriteLog(outputFile, "-- " & builder.atGetNow日時文字列() & "  " & tableList, True, False, "shift_jis")
         fileMgr.WriteLog(outputFile, "-- =====================================================", True, False, "shift_jis")
         If deleteFile IsNot Nothing Then
             fileMgr.WriteLog(deleteFile, "-- =====================================================", True, False, "shift_jis")
-            fileMgr.WriteLog(deleteFile, "-- 【削除SQL文】" & builder.gcq() & "  " & tableList, True, False, "shift_jis")
+            fileMgr.WriteLog(deleteFile, "-- 【削除SQL文】" & builder.atGetNow日時文字列() & "  " & tableList, True, False, "shift_jis")
             fileMgr.WriteLog(deleteFile, "-- =====================================================", True, False, "shift_jis")
         End If
 
@@ -1899,7 +1899,7 @@ Module DbScriptTools
 
         ' The total adds Delete statements to rows written by the update or insert pass. In diff
         ' mode each changed row counts once but produces two statements.
-        builder.gip(statusLabel, "完了 削除=" & deleteTotal & "  更新=" & updateTotal)
+        builder.atStatusBar(statusLabel, "完了 削除=" & deleteTotal & "  更新=" & updateTotal)
         Return (deleteTotal + updateTotal)
 
     End Function
@@ -1979,7 +1979,7 @@ Module DbScriptTools
         checkSql = ""
         ' tableSpec is 'table' or 'table:n_n_...'. Example: 'ITEM:2_5' reads table ITEM and leaves
         ' the second and fifth columns out of the comparison.
-        excludeSpec = builder.gae(tableSpec, ":")
+        excludeSpec = builder.atStrSpritRight(tableSpec, ":")
         tableName = GetTableName(tableSpec)
         excludeColumns = Nothing
 
@@ -2444,15 +2444,15 @@ Module DbScriptTools
                 Case 0
                     valueList = valueList & reader(col).ToString
                 Case 1
-                    valueList = valueList & "'" & builder.ggt(reader(col).ToString.Trim) & "'"
+                    valueList = valueList & "'" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
                 Case 2
                     If Not isAccess Then
-                        valueList = valueList & "'" & builder.gbn(reader(col).ToString.Trim, False) & "'"
+                        valueList = valueList & "'" & builder.atEscape変換SQL(reader(col).ToString.Trim, False) & "'"
                     Else
                         valueList = valueList & "#" & reader(col).ToString.Trim & "#"
                     End If
                 Case Else
-                    valueList = valueList & "'" & builder.ggt(reader(col).ToString.Trim) & "'"
+                    valueList = valueList & "'" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
             End Select
             idx = idx + 1
         Next
@@ -2489,15 +2489,15 @@ Module DbScriptTools
                     Case 0
                         whereText = whereText & columns(col).hpr & "=" & reader(col).ToString
                     Case 1
-                        whereText = whereText & columns(col).hpr & "='" & builder.ggt(reader(col).ToString.Trim) & "'"
+                        whereText = whereText & columns(col).hpr & "='" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
                     Case 2
                         If Not isAccess Then
-                            whereText = whereText & columns(col).hpr & "='" & builder.gbn(reader(col).ToString.Trim, False) & "'"
+                            whereText = whereText & columns(col).hpr & "='" & builder.atEscape変換SQL(reader(col).ToString.Trim, False) & "'"
                         Else
                             whereText = whereText & columns(col).hpr & "=#" & reader(col).ToString.Trim & "#"
                         End If
                     Case Else
-                        whereText = whereText & columns(col).hpr & "='" & builder.ggt(reader(col).ToString.Trim) & "'"
+                        whereText = whereText & columns(col).hpr & "='" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
                 End Select
                 pkCount = pkCount + 1
             End If

@@ -1,7 +1,7 @@
 Module ExcelImportScripts
 
     Private columns() As DbAccess.ColumnInfo = New DbAccess.ColumnInfo() {}
-    Private sqlBuilder As New SqlBuilder
+    Private sqlBuilder As New ClsAtCom
     Private dbAccess As New DbAccess
     Private dataHelper As New DataHelper
     Private configReader As New ConfigReader

@@ -20,7 +20,7 @@ Public Class ExportForm
     ''' </summary>
     Const _commonKey As String = "CsvXls連続Export"
 
-    Private _sqlBuilder As New SqlBuilder
+    Private _sqlBuilder As New ClsAtCom
     Private _dbAccess As New DbAccess
     Private _fileManager As New FileManager
     Private _csvService As New OdbcCsvService
@@ -37,7 +37,7 @@ Public Class ExportForm
 
         ' This centres the form first as a fallback. funMainScreenLoad then moves it to the saved
         ' position when that position fits.
-        Me.Location = New Point(_sqlBuilder.ToInt((wkW - Me.Width) / 2), _sqlBuilder.ToInt((wkH - Me.Height) / 2))
+        Me.Location = New Point(_sqlBuilder.atCInt((wkW - Me.Width) / 2), _sqlBuilder.atCInt((wkH - Me.Height) / 2))
 
         Call funMainScreenLoad()
 
@@ -141,7 +141,7 @@ Public Class ExportForm
         '
         If _outputFolder.Trim = "" Then
             ' The ini value is used only when the caller did not set _outputFolder before Load.
-            _outputFolder = AppGlobals.MainIni.ReadSetting(_commonKey, "OutFolder", "")
+            _outputFolder = AppGlobals.MainIni.Read(_commonKey, "OutFolder", "")
         End If
 
     End Sub
@@ -157,45 +157,45 @@ Public Class ExportForm
 
         '縦位置
         ScN = ""
-        ScN = AppGlobals.MainIni.ReadSetting(_commonKey, "FmTop", "")
+        ScN = AppGlobals.MainIni.Read(_commonKey, "FmTop", "")
         Dim tp As Integer
 
         If ScN.Trim = "" Then
-            tp = _sqlBuilder.ToInt((wkH - Me.Height) / 2)
+            tp = _sqlBuilder.atCInt((wkH - Me.Height) / 2)
         Else
-            tp = _sqlBuilder.ToInt(ScN)
+            tp = _sqlBuilder.atCInt(ScN)
         End If
 
         '横位置
-        ScN = AppGlobals.MainIni.ReadSetting(_commonKey, "FmLeft", "")
+        ScN = AppGlobals.MainIni.Read(_commonKey, "FmLeft", "")
         Dim lf As Integer
 
         If ScN.Trim = "" Then
-            lf = _sqlBuilder.ToInt((wkW - Me.Width) / 2)
+            lf = _sqlBuilder.atCInt((wkW - Me.Width) / 2)
         Else
-            lf = _sqlBuilder.ToInt(ScN)
+            lf = _sqlBuilder.atCInt(ScN)
         End If
 
         '幅
-        ScN = AppGlobals.MainIni.ReadSetting(_commonKey, "FmWidth", "1000")
+        ScN = AppGlobals.MainIni.Read(_commonKey, "FmWidth", "1000")
         Dim fWidth As Integer
-        fWidth = _sqlBuilder.ToInt(ScN)
+        fWidth = _sqlBuilder.atCInt(ScN)
 
         '高さ
-        ScN = AppGlobals.MainIni.ReadSetting(_commonKey, "FmHeight", "700")
+        ScN = AppGlobals.MainIni.Read(_commonKey, "FmHeight", "700")
         Dim fHeight As Integer
-        fHeight = _sqlBuilder.ToInt(ScN)
+        fHeight = _sqlBuilder.atCInt(ScN)
 
         'フォームポジション
 
         If tp < 0 Or tp > wkH - Me.Height Then
-            Me.Top = _sqlBuilder.ToInt((wkH - Me.Height) / 2)
+            Me.Top = _sqlBuilder.atCInt((wkH - Me.Height) / 2)
         Else
             Me.Top = tp
         End If
 
         If lf < 0 Or lf > wkW - Me.Width Then
-            Me.Left = _sqlBuilder.ToInt((wkW - Me.Width) / 2)
+            Me.Left = _sqlBuilder.atCInt((wkW - Me.Width) / 2)
         Else
             Me.Left = lf
         End If
@@ -208,7 +208,7 @@ Public Class ExportForm
         Dim ScN As Integer
         ' The text box contents are saved as they stand, including a folder the user dropped there
         ' or typed in.
-        ScN = AppGlobals.MainIni.WriteSetting(_commonKey, "OutFolder", Me.OutputFileTextBox.Text, "")
+        ScN = AppGlobals.MainIni.Write(_commonKey, "OutFolder", Me.OutputFileTextBox.Text, "")
 
     End Sub
     Private Sub funフォームポジションClose()
@@ -216,10 +216,10 @@ Public Class ExportForm
 
         ' Str puts a leading space before non-negative numbers, so the value is trimmed before it
         ' is saved.
-        ScN = AppGlobals.MainIni.WriteSetting(_commonKey, "FmTop", Str(Me.Top).Trim, "")
-        ScN = AppGlobals.MainIni.WriteSetting(_commonKey, "FmLeft", Str(Me.Left).Trim, "")
-        ScN = AppGlobals.MainIni.WriteSetting(_commonKey, "FmWidth", Str(Me.Width).Trim, "")
-        ScN = AppGlobals.MainIni.WriteSetting(_commonKey, "FmHeight", Str(Me.Height).Trim, "")
+        ScN = AppGlobals.MainIni.Write(_commonKey, "FmTop", Str(Me.Top).Trim, "")
+        ScN = AppGlobals.MainIni.Write(_commonKey, "FmLeft", Str(Me.Left).Trim, "")
+        ScN = AppGlobals.MainIni.Write(_commonKey, "FmWidth", Str(Me.Width).Trim, "")
+        ScN = AppGlobals.MainIni.Write(_commonKey, "FmHeight", Str(Me.Height).Trim, "")
 
 
     End Sub
@@ -244,7 +244,7 @@ Public Class ExportForm
         Dim wkDir As String
         Dim wkExt As String
         '
-        wkFile = _sqlBuilder.fgfTrim(argIn)
+        wkFile = _sqlBuilder.AtSQL_ファイル名作成(argIn)
         wkDir = Path.GetDirectoryName(argfile)
         wkName = Path.GetFileNameWithoutExtension(argfile)
         wkExt = Path.GetExtension(argfile)
@@ -432,13 +432,13 @@ Public Class ExportForm
                 cntAll = cntAll + 1
                 If OutRec.Length = 2 Then   'テーブル名指定
                     strSQL = "select * from " & OutRec(0)
-                    strOUTFILENAME = _sqlBuilder.RemoveSuffix(argOUT, "\") & "\" & _sqlBuilder.RemoveSuffix(OutRec(1), ".csv") & ".csv"
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.atStrRightIsDell(OutRec(1), ".csv") & ".csv"
                 ElseIf OutRec(0).ToUpper.IndexOf("SELECT") >= 0 Then
                     strSQL = OutRec(0)
-                    strOUTFILENAME = _sqlBuilder.RemoveSuffix(argOUT, "\") & "\" & _sqlBuilder.fgfTrim(OutRec(0)) & ".csv"
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.AtSQL_ファイル名作成(OutRec(0)) & ".csv"
                 Else
                     strSQL = "select * from " & OutRec(0)
-                    strOUTFILENAME = _sqlBuilder.RemoveSuffix(argOUT, "\") & "\" & OutRec(0).Trim & ".csv"
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & OutRec(0).Trim & ".csv"
                 End If
 
                 _fileManager.ArchiveFile(strOUTFILENAME, 10)
@@ -551,13 +551,13 @@ Public Class ExportForm
                 If OutRec.Length = 2 Then   'テーブル名指定
                     strSQL = "select * from " & OutRec(0)
                     ' The extension is always .XLS, whatever the version combo box shows.
-                    strOUTFILENAME = _sqlBuilder.RemoveSuffix(argOUT, "\") & "\" & _sqlBuilder.RemoveSuffix(OutRec(1), ".XLS") & ".XLS"
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.atStrRightIsDell(OutRec(1), ".XLS") & ".XLS"
                 ElseIf OutRec(0).ToUpper.IndexOf("SELECT") >= 0 Then
                     strSQL = OutRec(0)
-                    strOUTFILENAME = _sqlBuilder.RemoveSuffix(argOUT, "\") & "\" & _sqlBuilder.fgfTrim(OutRec(0)) & ".XLS"
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.AtSQL_ファイル名作成(OutRec(0)) & ".XLS"
                 Else
                     strSQL = "select * from " & OutRec(0)
-                    strOUTFILENAME = _sqlBuilder.RemoveSuffix(argOUT, "\") & "\" & OutRec(0).Trim & ".XLS"
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & OutRec(0).Trim & ".XLS"
                 End If
 
                 '

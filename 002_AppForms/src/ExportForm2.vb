@@ -15,7 +15,7 @@ Public Class ExportForm2
     ''' <summary>ツール名称</summary>
     Private Const ToolName As String = "CsvXlsExport"
     ''' <summary>メソッド汎用クラス</summary>
-    Private Ck As New SqlBuilder
+    Private Ck As New ClsAtCom
     ''' <summary>ファイル処理クラス</summary>
     Private Chk As New FileManager
     ''' <summary>DB用クラス</summary>
@@ -35,7 +35,7 @@ Public Class ExportForm2
         Dim Height1 As Integer = SystemInformation.WorkingArea.Height
 
         'フォームを画面に対して中央になるようにする
-        Me.Location = New Point(Ck.tFix((Width1 - Me.Width) / 2), Ck.tFix((Height1 - Me.Height) / 2))
+        Me.Location = New Point(Ck.atCInt((Width1 - Me.Width) / 2), Ck.atCInt((Height1 - Me.Height) / 2))
 
         'フォーム上部座標及び高さを設定ファイルより読み取り、設定する。
         GamenIniRead()
@@ -206,7 +206,7 @@ Public Class ExportForm2
         If _outFileName.Trim() = "" Then
             ' The ini is used only when the caller set no name; a caller-supplied _outFileName
             ' wins.
-            _outFileName = AppGlobals.MainIni.ReadSetting(ToolName, "OutFileName", "")
+            _outFileName = AppGlobals.MainIni.Read(ToolName, "OutFileName", "")
         End If
 
     End Sub
@@ -228,48 +228,48 @@ Public Class ExportForm2
 
         '==============================================================
         ' フォームTOPが書かれていない時
-        BufText = AppGlobals.MainIni.ReadSetting(ToolName, "FmTop", "")
+        BufText = AppGlobals.MainIni.Read(ToolName, "FmTop", "")
         ' An empty FmTop entry centres the form vertically; FmLeft below works the same way.
         If BufText.Trim() = "" Then
 
             'フォームを画面に対して中央になるようにする
-            FmTop = Ck.tFix((Height1 - Me.Height) / 2)
+            FmTop = Ck.atCInt((Height1 - Me.Height) / 2)
 
         Else
-            FmTop = Ck.tFix(BufText)
+            FmTop = Ck.atCInt(BufText)
         End If
 
         '==============================================================
         ' フォームLeftが書かれていない時
-        BufText = AppGlobals.MainIni.ReadSetting(ToolName, "FmLeft", "")
+        BufText = AppGlobals.MainIni.Read(ToolName, "FmLeft", "")
         If BufText.Trim() = "" Then
             'フォームを画面に対して中央になるようにする
-            FmLeft = Ck.tFix((Width1 - Me.Width) / 2)
+            FmLeft = Ck.atCInt((Width1 - Me.Width) / 2)
         Else
-            FmLeft = Ck.tFix(BufText)
+            FmLeft = Ck.atCInt(BufText)
         End If
 
         '==============================================================
         ' フォームWidthが書かれていない時
-        BufText = AppGlobals.MainIni.ReadSetting(ToolName, "FmWidth", "1000")
-        FmWidth = Ck.tFix(BufText)
+        BufText = AppGlobals.MainIni.Read(ToolName, "FmWidth", "1000")
+        FmWidth = Ck.atCInt(BufText)
 
         '==============================================================
         ' フォーム高さが書かれていない時
-        BufText = AppGlobals.MainIni.ReadSetting(ToolName, "FmHeight", "700")
-        FmHeight = Ck.tFix(BufText)
+        BufText = AppGlobals.MainIni.Read(ToolName, "FmHeight", "700")
+        FmHeight = Ck.atCInt(BufText)
 
 
         ' A saved position outside the working area is discarded. With a working height of 1040
         ' and a form height of 400, a saved top of 700 exceeds 640, so the form is recentred.
         If FmTop < 0 Or FmTop > Height1 - Me.Height Then
-            Me.Top = Ck.tFix((Height1 - Me.Height) / 2)
+            Me.Top = Ck.atCInt((Height1 - Me.Height) / 2)
         Else
             Me.Top = FmTop
         End If
 
         If FmLeft < 0 Or FmLeft > Width1 - Me.Width Then
-            Me.Left = Ck.tFix((Width1 - Me.Width) / 2)
+            Me.Left = Ck.atCInt((Width1 - Me.Width) / 2)
         Else
             Me.Left = FmLeft
         End If
@@ -288,7 +288,7 @@ Public Class ExportForm2
         GamenIniWriteJob()
 
         '出力ファイル名をファイルへ書き込む。
-        JobCode = AppGlobals.MainIni.WriteSetting(ToolName, "OutFileName", OutFileTextBox.Text, "")
+        JobCode = AppGlobals.MainIni.Write(ToolName, "OutFileName", OutFileTextBox.Text, "")
 
     End Sub
 
@@ -307,23 +307,23 @@ Public Class ExportForm2
         ' Str puts a leading space before non-negative numbers (Str(120) is " 120"). Trim makes
         ' the ini value "120".
         lngDataValue = Str(Me.Top).Trim()
-        JobCode = AppGlobals.MainIni.WriteSetting(ToolName, Item, lngDataValue, SearchText)
+        JobCode = AppGlobals.MainIni.Write(ToolName, Item, lngDataValue, SearchText)
 
         'フォームLeftをファイルへ書き込む。
         Item = "FmLeft"
         lngDataValue = Str(Me.Left).Trim()
-        JobCode = AppGlobals.MainIni.WriteSetting(ToolName, Item, lngDataValue, SearchText)
+        JobCode = AppGlobals.MainIni.Write(ToolName, Item, lngDataValue, SearchText)
 
 
         'フォームWidthをファイルへ書き込む。
         Item = "FmWidth"
         lngDataValue = Str(Me.Width).Trim()
-        JobCode = AppGlobals.MainIni.WriteSetting(ToolName, Item, lngDataValue, SearchText)
+        JobCode = AppGlobals.MainIni.Write(ToolName, Item, lngDataValue, SearchText)
 
         'フォーム高さをファイルへ書き込む。
         Item = "FmHeight"
         lngDataValue = Str(Me.Height).Trim()
-        JobCode = AppGlobals.MainIni.WriteSetting(ToolName, Item, lngDataValue, SearchText)
+        JobCode = AppGlobals.MainIni.Write(ToolName, Item, lngDataValue, SearchText)
 
 
     End Sub
@@ -438,7 +438,7 @@ Public Class ExportForm2
 
 
         'タイトルに「、」などがあると出力エラーするのでタイトルをファイル名とする時は除去する。
-        Dim Title2 As String = Ck.StrEn(Title1)
+        Dim Title2 As String = Ck.AtSQL_ファイル名作成(Title1)
         FileDiv4 = Chk.GetPathType(OutFileName1)
         ExtFlg = True
         ' A return value of 2 makes the whole input count as the folder. The title is appended
@@ -621,7 +621,7 @@ Public Class ExportForm2
         End If
 
         '罫線を引く or 引かない時呼ばれる    旧様式による。
-        rtncd = AppGlobals.MainIni.WriteSetting("InExport", "Xls_AddLine", CStr(ImportHelpers.DefaultIntValue), "")
+        rtncd = AppGlobals.MainIni.Write("InExport", "Xls_AddLine", CStr(ImportHelpers.DefaultIntValue), "")
 
         '出力処理
         If CsvRadio.Checked Then
@@ -917,7 +917,7 @@ Public Class ExportForm2
         If EscapeString = "" Then
             MessageBox.Show("未作成 又は なし", "", MessageBoxButtons.OK, MessageBoxIcon.None)
         Else
-            rtncode = Global.Configuration.AppHost.FormRegistry.TextDialog.DisplayListBox(EscapeString, 1, True, "", 600, 300)
+            rtncode = My.Forms.TextDialog.DisplayListBox(EscapeString, 1, True, "", 600, 300)
         End If
 
     End Sub

@@ -5,7 +5,7 @@ Imports System.IO
 
 Module ExportHelper
 
-    Private clsHt As SqlBuilder = New SqlBuilder
+    Private clsHt As ClsAtCom = New ClsAtCom
     Private clsSq As DbAccess = New DbAccess
     Private clsFl As FileManager = New FileManager
     Private clsXL As ExcelExporter = New ExcelExporter
@@ -79,7 +79,7 @@ Module ExportHelper
         End If
 
         Dim rssheetname As String = IO.Path.GetFileNameWithoutExtension(ris)
-        Dim ress As Integer = clsXL.WriteExcelFile(ris, rssheetname, "", "", "", clsHt.gcq(), rsende, False, 14, True, 1, 1)
+        Dim ress As Integer = clsXL.WriteExcelFile(ris, rssheetname, "", "", "", clsHt.atGetNow日時文字列(), rsende, False, 14, True, 1, 1)
 
         System.Diagnostics.Process.Start(ris)
         rsende.Text = "エクセル出力成功 件数= " & CStr(ri2)
@@ -126,7 +126,7 @@ Module ExportHelper
         ' Column info is read from the source connection ri before copying. SELECT INTO does not
         ' carry the primary key, so these flags are needed to restore it.
         ri2 = clsSq.hdf(clsSql.GetConnectionString(CInt(Val(ri))), rs1, rud, ro, True, False)
-        clsHt.gip(rs1 & " テーブル削除中。", rsende)
+        clsHt.atStatusBar(rs1 & " テーブル削除中。", rsende)
         rsCol = " DROP Table " & rs1
         ' Errors are ignored, so a target table that does not exist yet does not stop the copy.
         Try
@@ -136,24 +136,24 @@ Module ExportHelper
 
         End Try
 
-        clsHt.gip(rs1 & " データ抽出中。", rsende)
+        clsHt.atStatusBar(rs1 & " データ抽出中。", rsende)
 
         Dim rscar(0) As String
         ' The new table is created under rbase, the connection the DROP used, and is filled from
         ' rs1 on connection ri.
         rscar(0) = "$(" & rbase & ")" & "select * into " & rs1 & " from " & "$(" & ri.ToString & ")." & rs1.Trim
         ri2 = clsSql.ExecuteStatements(rscar, bcar, 2, Nothing, Nothing, "", rsende, ro)
-        clsHt.gip("", rsende)
+        clsHt.atStatusBar("", rsende)
 
         If ri2 < 0 Then
             Return ri2
         End If
 
-        clsHt.gip(rs1 & " プライマリーキーセット中。", rsende)
+        clsHt.atStatusBar(rs1 & " プライマリーキーセット中。", rsende)
         ' The key result does not change the return value. The copy counts as successful even if
         ' the key cannot be set.
         Dim riKey As Integer = SetPrimaryKey(clsSql, rud, rs1, rbase)
-        clsHt.gip("", rsende)
+        clsHt.atStatusBar("", rsende)
 
         Return ri2
     End Function

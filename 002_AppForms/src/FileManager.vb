@@ -30,7 +30,7 @@ Public Class FileManager
 
     Private Const SystemSubFolder As String = "\At"      'システム　ファイル用　サブフォルダ名
 
-    Protected _helper As New SqlBuilder
+    Protected _helper As New ClsAtCom
 
     '-------------------------------------------------------------------------------------------------
     '  動作モード区分
@@ -230,8 +230,8 @@ Public Class FileManager
         Dim result As String
         result = ""
 
-        result = _helper.gan(mask, ".", "\.")
-        result = _helper.gan(result, "*", ".*")
+        result = _helper.atReplaceLS(mask, ".", "\.")
+        result = _helper.atReplaceLS(result, "*", ".*")
 
         Return result
 
@@ -250,8 +250,8 @@ Public Class FileManager
         If withHeader = True Then
             Dim header As String
             header = ""
-            header = header & "--- " & Global.Configuration.AppHost.AppInfo.Info.AssemblyName & " - " & Str(Global.Configuration.AppHost.AppInfo.Info.Version.Major) & ":" & Str(Global.Configuration.AppHost.AppInfo.Info.Version.Minor) & ":" _
-            & Str(Global.Configuration.AppHost.AppInfo.Info.Version.Revision) & " --------"
+            header = header & "--- " & My.Application.Info.AssemblyName & " - " & Str(My.Application.Info.Version.Major) & ":" & Str(My.Application.Info.Version.Minor) & ":" _
+            & Str(My.Application.Info.Version.Revision) & " --------"
             header = header & System.DateTime.Now.ToString("yyyyMMdd") & ":" & System.DateTime.Now.ToString("HHmmss") _
                                                     & "  ----------------------"
             ' The header goes through the same retry path as the text and so becomes its own line
@@ -273,7 +273,7 @@ Public Class FileManager
 
         result = 0
 
-        ' Up to 101 attempts, with SqlBuilder.Sleep(100) between them, for a log held open
+        ' Up to 101 attempts, with ClsAtCom.Sleep(100) between them, for a log held open
         ' elsewhere. Only the last error is shown, once, and nothing is thrown.
         For retry As Integer = 0 To 100
             result = TryWriteLog(logPath, text, append, errorMessage, encodingName)
@@ -281,7 +281,7 @@ Public Class FileManager
             If result > 0 Then
                 Exit Sub
             End If
-            SqlBuilder.Sleep(100)
+            ClsAtCom.Sleep(100)
         Next
 
         MsgBox(errorMessage)
@@ -517,8 +517,8 @@ Public Class FileManager
                                                         , ByVal destName As String, Optional ByVal overwrite As Boolean = False) As Integer
         Dim srcPath, dstPath As String
 
-        srcPath = _helper.gai(sourceFolder, "\") & "\" & _helper.gaj(sourceName, "￥")
-        dstPath = _helper.gai(destFolder, "\") & "\" & _helper.gaj(destName, "￥")
+        srcPath = _helper.atStrRightIsDell(sourceFolder, "\") & "\" & _helper.atStrLeftIsDell(sourceName, "￥")
+        dstPath = _helper.atStrRightIsDell(destFolder, "\") & "\" & _helper.atStrLeftIsDell(destName, "￥")
 
         ' Without overwrite, an existing destination returns 0 before any copy is tried.
         If overwrite = False Then
@@ -649,7 +649,7 @@ Public Class FileManager
                 ' count.
                 If outStream Is Nothing Then
                     partNo = partNo + 1
-                    partName = filePath & suffix & _helper.fzt("00000" & partNo.ToString, 3)
+                    partName = filePath & suffix & _helper.atStrRight("00000" & partNo.ToString, 3)
                     outStream = New System.IO.FileStream(partName, System.IO.FileMode.Create, System.IO.FileAccess.Write)
                     recordCount = 0
                 End If
@@ -758,7 +758,7 @@ Public Class FileManager
             ' partCount must be the value SplitFile returned. Parts beyond it are ignored, and a
             ' smaller count yields a shorter file without error.
             For partNo As Integer = 1 To partCount
-                partName = filePath & suffix & _helper.fzt("00000" & partNo.ToString, 3)
+                partName = filePath & suffix & _helper.atStrRight("00000" & partNo.ToString, 3)
                 '-----------------------------------------------------
                 '  元ファイルがあるかを確認
                 '-----------------------------------------------------
@@ -953,13 +953,13 @@ Public Class FileManager
 
         fullPath = fullPath.Trim
 
-        driveMark = _helper.gaa(fullPath, 1, 2)
+        driveMark = _helper.atStrMidPt(fullPath, 1, 2)
 
         Dim restPath As String = ""
 
         If driveMark = ":" & separator Then
-            result = _helper.fzz(fullPath, 0, 1) & ":" & separator
-            restPath = _helper.fzw(fullPath, 3)
+            result = _helper.atStrMid(fullPath, 0, 1) & ":" & separator
+            restPath = _helper.atStrLeftDell(fullPath, 3)
         Else
             result = ""
             restPath = fullPath
@@ -1217,7 +1217,7 @@ Public Class FileManager
             Case 3
                 Return charCount + extName.Length
             Case Else
-                Return _helper.fyu(fullName)
+                Return _helper.atGetLengthSJis(fullName)
         End Select
 
     End Function
@@ -1395,9 +1395,9 @@ Public Class FileManager
 
         Dim result As String = ""
 
-        baseFolder = _helper.gai(baseFolder, "\")
+        baseFolder = _helper.atStrRightIsDell(baseFolder, "\")
 
-        result = _helper.gaj(fullPath, baseFolder)
+        result = _helper.atStrLeftIsDell(fullPath, baseFolder)
 
         Return result
     End Function
@@ -1409,11 +1409,11 @@ Public Class FileManager
     Public Function SplitPath(ByVal fullPath As String) As String()
 
         fullPath = fullPath.Trim
-        If _helper.fzu(fullPath, 2) = "\\" Then
-            fullPath = _helper.fzw(fullPath, 2)
+        If _helper.atStrLeft(fullPath, 2) = "\\" Then
+            fullPath = _helper.atStrLeftDell(fullPath, 2)
         End If
 
-        fullPath = _helper.gai(fullPath, "\")
+        fullPath = _helper.atStrRightIsDell(fullPath, "\")
 
         Dim String_Array() As String = Nothing
         String_Array = Split(fullPath, "\")
@@ -1435,7 +1435,7 @@ Public Class FileManager
 
         Try
 
-            fullFolder = _helper.gai(fullFolder, "\")
+            fullFolder = _helper.atStrRightIsDell(fullFolder, "\")
             delimita1 = "\"     'フォルダの区切り文字
 
             '  一番右の ”\” or “:” を取得する
@@ -1479,18 +1479,18 @@ Public Class FileManager
         Dim myTop As String
         myTop = ""
 
-        fullFolder = _helper.gai(fullFolder, "\")
+        fullFolder = _helper.atStrRightIsDell(fullFolder, "\")
 
         '  一番右の ”\” を取得する
         left_pos = fullFolder.LastIndexOf("\")
 
         If left_pos < 0 Then
 
-            myTop = _helper.gai(fullFolder, "\")
+            myTop = _helper.atStrRightIsDell(fullFolder, "\")
 
-            If myTop.IndexOf(":") > 0 Or _helper.fzu(myTop, 2) = "\\" Then
+            If myTop.IndexOf(":") > 0 Or _helper.atStrLeft(myTop, 2) = "\\" Then
             Else
-                myTop = _helper.gak(myTop, "\")
+                myTop = _helper.atStrLeftIsAdd(myTop, "\")
             End If
 
             Return myTop
@@ -1498,9 +1498,9 @@ Public Class FileManager
 
         myTop = fullFolder.Substring(left_pos, fullFolder.Length - left_pos)
 
-        myTop = _helper.gai(myTop, "\")
+        myTop = _helper.atStrRightIsDell(myTop, "\")
 
-        myTop = _helper.gak(myTop, "\")
+        myTop = _helper.atStrLeftIsAdd(myTop, "\")
 
         Return myTop
 
@@ -2216,8 +2216,8 @@ Public Class FileManager
         Dim destsmode As Boolean = False
         Dim destsuffix As String
 
-        If _helper.fzt(destination, 1) = "\" Then
-            destination = _helper.gai(destination, "\")
+        If _helper.atStrRight(destination, 1) = "\" Then
+            destination = _helper.atStrRightIsDell(destination, "\")
             destsmode = True
         End If
 
@@ -2360,7 +2360,7 @@ Public Class FileManager
         ' folder, never the file.
         Dim startupPath As String
         startupPath = Application.StartupPath
-        driveLetter = _helper.gab(startupPath, ":")
+        driveLetter = _helper.atStrSpritLeft(startupPath, ":")
 
         If driveLetter.Length = 1 Then
             Dim driveRoot As String
@@ -2445,13 +2445,13 @@ Public Class FileManager
         ' Last resort. With no fileName, the application directory is returned unconditionally.
         ' With a fileName, it is returned only when that file sits directly in it, not under
         ' folderName.
-        FindFolderPath = Global.Configuration.AppHost.AppInfo.Info.DirectoryPath
+        FindFolderPath = My.Application.Info.DirectoryPath
 
         If fileName = "" Then
             Exit Function
         End If
 
-        candidatePath = Global.Configuration.AppHost.AppInfo.Info.DirectoryPath & "\" & fileName
+        candidatePath = My.Application.Info.DirectoryPath & "\" & fileName
         If System.IO.File.Exists(candidatePath) Then
             Exit Function
         End If
@@ -2614,7 +2614,7 @@ L0:
 
             End If
 
-            _helper.gip("フォルダ調査中 " & fileCount & "/" & checkedCount & "/" & size & ":" & vc_file.FullName, messageLabel)
+            _helper.atStatusBar("フォルダ調査中 " & fileCount & "/" & checkedCount & "/" & size & ":" & vc_file.FullName, messageLabel)
 
         Next
 
@@ -2694,7 +2694,7 @@ L0:
 
 
                             '　入力パスーサーチ開始パス
-                            entries(entries.Length - 1).RelativePath = _helper.gaj(_helper.gaj(paths(wk1).Trim, pPreFolder.Trim), "\")
+                            entries(entries.Length - 1).RelativePath = _helper.atStrLeftIsDell(_helper.atStrLeftIsDell(paths(wk1).Trim, pPreFolder.Trim), "\")
 
                             hitFile = hitFile + 1
 
@@ -2771,7 +2771,7 @@ L0:
             pos_r = -1
             Dim pos1, pos2 As Integer
             For pos1 = 0 To wk99.Length - 1
-                _helper.gip("ファイルリスト取得中。。Mask=" & wk99(pos1) & " ：" & folder, messageLabel)
+                _helper.atStatusBar("ファイルリスト取得中。。Mask=" & wk99(pos1) & " ：" & folder, messageLabel)
 
                 If topOnly = True Then
                     retstr = System.IO.Directory.GetFiles(folder, wk99(pos1) _
@@ -2789,7 +2789,7 @@ L0:
                 Next
 
             Next
-            _helper.gip("調整中。。", messageLabel)
+            _helper.atStatusBar("調整中。。", messageLabel)
 
             cmp01 = StringComparer.OrdinalIgnoreCase
 
@@ -2805,7 +2805,7 @@ L0:
                 End If
 
             End If
-            _helper.gip("", messageLabel)
+            _helper.atStatusBar("", messageLabel)
 
             ' Nothing is returned when no file matched, and also on any error.
             Return returnList
@@ -3760,7 +3760,7 @@ L0:
                 Case 1
                     vef1 = insertText & wkFileName1
                 Case 2
-                    vef1 = _helper.fzu(wkFileName1, position - 1) & insertText & _helper.fzz(wkFileName1, position - 1, wkFileName1.Length - position + 1)
+                    vef1 = _helper.atStrLeft(wkFileName1, position - 1) & insertText & _helper.atStrMid(wkFileName1, position - 1, wkFileName1.Length - position + 1)
                 Case 3
                     vef1 = wkFileName1 & insertText
             End Select
@@ -3811,7 +3811,7 @@ L0:
         fileNo = 0
         testPath = ""
 
-        folderPath = _helper.gal(folderPath, "\")
+        folderPath = _helper.atStrRightIsAdd(folderPath, "\")
 
         If Directory.Exists(folderPath) Then
         Else
@@ -3938,13 +3938,13 @@ L0:
             wkpath = System.IO.Path.GetDirectoryName(posfiles(posf4))
             wkpathfile = System.IO.Path.GetFileNameWithoutExtension(posfiles(posf4))
             wkext = System.IO.Path.GetExtension(posfiles(posf4))
-            wkpathfile2 = NormalizePath(pDest & "\" & _helper.gaj(wkpath & "\", pSrc) & "\")
+            wkpathfile2 = NormalizePath(pDest & "\" & _helper.atStrLeftIsDell(wkpath & "\", pSrc) & "\")
 
             System.IO.Directory.CreateDirectory(wkpathfile2)
             wkwk2 = NormalizePath(wkpathfile2 & "\" & wkpathfile & wkext)
 
             Try
-                _helper.gip("BkUp " & posf4 & "：" & wkwk2, messageLabel)
+                _helper.atStatusBar("BkUp " & posf4 & "：" & wkwk2, messageLabel)
                 ' With overwrite every file is copied; without it, existing targets are kept. The
                 ' first copy failure stops the run, with earlier copies left in place.
                 If overwrite = True Then
@@ -4008,8 +4008,8 @@ L0:
         If mode <> "追加" Then
 
             Dim header As String
-            header = "--- " & Global.Configuration.AppHost.AppInfo.Info.AssemblyName & " - " & Str(Global.Configuration.AppHost.AppInfo.Info.Version.Major) & ":" & Str(Global.Configuration.AppHost.AppInfo.Info.Version.Minor) & ":" _
-            & Str(Global.Configuration.AppHost.AppInfo.Info.Version.Revision) & " --------"
+            header = "--- " & My.Application.Info.AssemblyName & " - " & Str(My.Application.Info.Version.Major) & ":" & Str(My.Application.Info.Version.Minor) & ":" _
+            & Str(My.Application.Info.Version.Revision) & " --------"
             header = header & System.DateTime.Now.ToString("yyyyMMdd") & ":" & System.DateTime.Now.ToString("HHmmss") _
                                                     & "  ----------------------"
             header = header & headerText
@@ -4074,8 +4074,8 @@ L0:
         Try
             Dim wkdate As Date
             wkdate = System.IO.File.GetLastWriteTime(filePath)
-            datePart = _helper.fzd(wkdate.ToString("yyyyMMdd"))
-            timePart = _helper.fzd(wkdate.ToString("HHmmss"))
+            datePart = _helper.atCInt(wkdate.ToString("yyyyMMdd"))
+            timePart = _helper.atCInt(wkdate.ToString("HHmmss"))
             Return 1
         Catch ex As Exception
             ' On failure both outputs are also set to 0.
@@ -4318,7 +4318,7 @@ L0:
     Private Function RegisterFolders(ByVal dataFolder As String, Optional ByVal appName As String = "") As Integer
 
         If appName.Trim = "" Then
-            appName = Global.Configuration.AppHost.AppInfo.Info.AssemblyName
+            appName = My.Application.Info.AssemblyName
         End If
 
         Dim keyPath As String
@@ -4342,7 +4342,7 @@ L0:
             Return -1
         End If
 
-        retint = Me.SetRegistryValue(keyPath, InstallDateKey, _helper.gci().ToString)
+        retint = Me.SetRegistryValue(keyPath, InstallDateKey, _helper.atGetNowYYYYMMDD().ToString)
 
         Return retint
 

@@ -28,7 +28,7 @@ Module GridAggregates
     Public Const CountUpper As String = "COUNT"
     Public Const MinUpper As String = "MIN"
     Public Const MaxUpper As String = "MAX"
-    Dim m_builder As New SqlBuilder
+    Dim m_builder As New ClsAtCom
 
     Public Structure AggregateColumn
         Dim IsSelected As Boolean      '印刷対象区分
@@ -64,7 +64,7 @@ Module GridAggregates
         End If
 
         For I As Integer = 0 To p_data.RowCount - 1
-            v_val = m_builder.fzd(p_data(p_sort_col, I).Value)
+            v_val = m_builder.atCInt(p_data(p_sort_col, I).Value)
             If v_cnt < v_val Then v_cnt = v_val
         Next
 
@@ -96,7 +96,7 @@ Module GridAggregates
                 p_data(p_sort_col, I).Value = ""
             End If
 
-            lcnt = m_builder.fzd(p_data(p_sort_col, I).Value)
+            lcnt = m_builder.atCInt(p_data(p_sort_col, I).Value)
             If v_max < lcnt Then v_max = lcnt
         Next
 
@@ -110,7 +110,7 @@ Module GridAggregates
             chk = 999999999
             idx = -1
             For J = 0 To p_data.RowCount - 1
-                lcnt = m_builder.fzd(p_data(p_sort_col, J).Value)
+                lcnt = m_builder.atCInt(p_data(p_sort_col, J).Value)
                 If what < lcnt And chk > lcnt Then
                     If p_data(0, J).Value = True Then
                         chk = lcnt

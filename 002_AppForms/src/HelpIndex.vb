@@ -7,7 +7,7 @@ Option Strict On
 ''' <remarks></remarks>
 Partial Public Class HelpIndex
 
-    Dim clsHt As SqlBuilder = New SqlBuilder
+    Dim clsHt As ClsAtCom = New ClsAtCom
     Dim clsFl As FileManager = New FileManager
 
     ''' <summary>
@@ -27,7 +27,7 @@ Partial Public Class HelpIndex
     Public Entries() As HelpEntry = New HelpEntry() {}
 
     ''' <summary>
-    ''' miBaiCNT is the number of download attempts, and miWAIT is passed to clsHt.fyr after each
+    ''' miBaiCNT is the number of download attempts, and miWAIT is passed to clsHt.AtSleep after each
     ''' failed one.
     ''' </summary>
     Private Const miBaiCNT As Integer = 3
@@ -102,16 +102,31 @@ Partial Public Class HelpIndex
         ' A result of 0 or more ends the loop at once. A negative result counts as a failure, so
         ' at most 3 attempts are made.
         For ii = 0 To miBaiCNT - 1
-            Dim ires As Integer = hqw(rs, rb, rsEr)
+            Dim ires As Integer = GetTextFile(rs, rb, rsEr)
             If ires >= 0 Then
                 Return ires
             Else
-                clsHt.fyr(miWAIT)
+                clsHt.AtSleep(miWAIT)
             End If
         Next
         ' Shown only after all miBaiCNT attempts have failed.
         MessageBox.Show("Error on ClsHttpUpDown.GetTextFile" & vbCrLf & vbCrLf & rsEr, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Return -1
+    End Function
+
+    ''' <summary>
+    ''' One download of rs to the local file rb: 1 on success, -1 with the message in rsEr.
+    ''' </summary>
+    Private Function GetTextFile(ByVal rs As String, ByVal rb As String, ByRef rsEr As String) As Integer
+        Try
+            Using client As New System.Net.WebClient
+                client.DownloadFile(rs, rb)
+            End Using
+            Return 1
+        Catch ex As Exception
+            rsEr = ex.Message
+            Return -1
+        End Try
     End Function
 
     ''' <summary>
@@ -131,25 +146,25 @@ Partial Public Class HelpIndex
         End If
 
         With clsHt
-            .gip("ヘルプ 表示中。。", rsende)
+            .atStatusBar("ヘルプ 表示中。。", rsende)
 
             Dim riRes As Integer = 0
             ' The index is loaded once and kept until SetHelpFolder resets mbIndexInit. A load
             ' that yields 0 entries counts as a failure.
             If mbIndexInit = False Then
-                clsHt.gip("ヘルプ 初期化中", rsende)
+                clsHt.atStatusBar("ヘルプ 初期化中", rsende)
                 riRes = InitHelpIndex(msHelpPath)
                 If riRes > 0 Then
                     mbIndexInit = True
                 Else
                     mbIndexInit = False
                     mbFlg = False
-                    clsHt.gip("ヘルプ 初期化失敗", rsende)
+                    clsHt.atStatusBar("ヘルプ 初期化失敗", rsende)
                     Return -1
                 End If
             End If
 
-            clsHt.gip("ヘルプ URL準備", rsende)
+            clsHt.atStatusBar("ヘルプ URL準備", rsende)
 
             ' BuildHelpUrl returns "" when help is off, the folder is blank, the key is not in the
             ' index, or the URL scheme differs from the folder's.
@@ -159,19 +174,19 @@ Partial Public Class HelpIndex
                                 "Kye= " & rs & vbCrLf & _
                                 "URL= " & rsTmpURL _
                                 , "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                clsHt.gip("", rsende)
+                clsHt.atStatusBar("", rsende)
                 Return 0
             End If
             If rsTmpURL.IndexOf("\") >= 0 Then rsTmpURL = """" & rsTmpURL & """"
 
             Try
-                clsHt.gip("ヘルプ 表示中。Process.Start", rsende)
+                clsHt.atStatusBar("ヘルプ 表示中。Process.Start", rsende)
                 rsTmpURL = rsTmpURL.Trim
                 ' A URL with "#" is split, and the part after it is passed as the argument. A file
                 ' name passed to Process.Start has to name the page alone, without the anchor.
                 If rsTmpURL.IndexOf("#") >= 0 Then
-                    Dim ris As String = clsHt.gab(rsTmpURL, "#")
-                    Dim ris2 As String = clsHt.gae(rsTmpURL, "#")
+                    Dim ris As String = clsHt.atStrSpritLeft(rsTmpURL, "#")
+                    Dim ris2 As String = clsHt.atStrSpritRight(rsTmpURL, "#")
                     System.Diagnostics.Process.Start(ris, "#" & ris2)
                 Else
                     System.Diagnostics.Process.Start(rsTmpURL.Trim)
@@ -181,7 +196,7 @@ Partial Public Class HelpIndex
                 MessageBox.Show("Error on ClsHttpUpDown.DispHelpIndex" & vbCrLf & vbCrLf & _
                                 ex.Message _
                                 , "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                clsHt.gip("", rsende)
+                clsHt.atStatusBar("", rsende)
                 riRes = -1
             End Try
             Return riRes
@@ -197,7 +212,7 @@ Partial Public Class HelpIndex
     Public Function DownloadHelpIndex(ByVal rs As String) As Integer
         ' Every download overwrites the same file in the "Ft" subfolder under the assembly's
         ' app-data folder.
-        Dim rrsTmpPath As String = clsFl.CreateAppDataSubFolder(Global.Configuration.AppHost.AppInfo.Info.AssemblyName, "Ft")
+        Dim rrsTmpPath As String = clsFl.CreateAppDataSubFolder(My.Application.Info.AssemblyName, "Ft")
         msTmpPath = rrsTmpPath & "\_tmpHttpUpDown.txt"
 
         Dim ri As Integer = 0
@@ -234,7 +249,7 @@ Partial Public Class HelpIndex
         rs1 = Split(rs, vbCrLf)
         Dim ri As Integer = 0
         For ii = 0 To rs1.Length - 1
-            Dim ris2 As String = clsHt.gab(rs1(ii), "'")
+            Dim ris2 As String = clsHt.atStrSpritLeft(rs1(ii), "'")
             Dim rs2() As String = Split(ris2, "=")
             If rs2.Length >= 2 Then
                 ' Each line of the form key=url[=note] adds one entry, and lines without "=" are
@@ -293,8 +308,8 @@ Partial Public Class HelpIndex
         rs = FindUrl(rsBig)
         If rs = "" Then Return ""
         ' This writes back to the field, so HelpFolder returns the adjusted value afterwards.
-        msHelpPath = clsHt.gai(msHelpPath, msUlidsp)
-        rs = clsHt.gak(rs, msUlidsp)  '/gj/ActionList.htm#Ctl-TbTekiyoCD
+        msHelpPath = clsHt.atStrRightIsDell(msHelpPath, msUlidsp)
+        rs = clsHt.atStrLeftIsAdd(rs, msUlidsp)  '/gj/ActionList.htm#Ctl-TbTekiyoCD
 
         ris = msHelpPath & rs
         If bUl = True Then
@@ -356,8 +371,8 @@ Partial Public Class HelpIndex
             End If
         Next
 
-        If clsHt.fzu(rs, 1) <> rs2 Then
-            ris = clsHt.gaj(ris, rs2)
+        If clsHt.atStrLeft(rs, 1) <> rs2 Then
+            ris = clsHt.atStrLeftIsDell(ris, rs2)
         End If
 
         Return ris
@@ -377,11 +392,11 @@ Partial Public Class HelpIndex
         ' The same backslash test as BuildHelpUrl decides whether helpindex.txt is read locally or
         ' downloaded.
         If msHelpPath.IndexOf("\") >= 0 Then
-            ris = clsHt.gai(msHelpPath, "\") & HELP_INX_FILE_KEY1
+            ris = clsHt.atStrRightIsDell(msHelpPath, "\") & HELP_INX_FILE_KEY1
             ris = ris.Replace("/", "\")
             ri = LoadIndexFromFile(ris)
         Else
-            ris = clsHt.gai(msHelpPath, "/") & HELP_INX_FILE_KEY1
+            ris = clsHt.atStrRightIsDell(msHelpPath, "/") & HELP_INX_FILE_KEY1
             ris = ris.Replace("\", "/")
             ri = DownloadHelpIndex(ris)
         End If
@@ -407,7 +422,7 @@ Partial Public Class HelpIndex
 
         Dim ri As Integer = 0
         For ii = 0 To rsTmp.Length - 1
-            Dim ris2 As String = clsHt.gab(rsTmp(ii), "'")
+            Dim ris2 As String = clsHt.atStrSpritLeft(rsTmp(ii), "'")
             Dim rsTmp2() As String = Split(ris2, "=")
             If rsTmp2.Length >= 2 Then
                 ReDim Preserve rs1(ri)

@@ -31,7 +31,7 @@ Friend Module ImportHelpers
     Public MaxRetryCount As Integer = 10
     Public ErrorCodeNone As Integer = -9
 
-    Private builder As New SqlBuilder()
+    Private builder As New ClsAtCom()
     Private accessor As New DbAccess()
 
     ''' <summary>
@@ -72,7 +72,7 @@ Friend Module ImportHelpers
         Dim s2 As String
         Dim s5 As String
 
-        s2 = "$(V" + builder.gca(isc, "0") + ")"
+        s2 = "$(V" + builder.AtIntToStrFormat(isc, "0") + ")"
 
         str検索式条件txt = ""
         str伝票IdxTxt = ""
@@ -149,15 +149,15 @@ Friend Module ImportHelpers
         Dim str分離mdb_passwd As String
 
         '接続が Access でないとき
-        If accessor.hcx(AppGlobals.Connections.goq(idx介在Combo番号)) <> 1 Then
+        If accessor.hcx(AppGlobals.PathSettings.GetConnectionString(idx介在Combo番号)) <> 1 Then
             MessageBox.Show("指定されたDBは、Access でありません。" & vbCrLf & vbCrLf & "又は、DSN 接続をされています。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return 0
         End If
-        str分離mdb_connect = builder.gfm(AppGlobals.Connections.goq(idx介在Combo番号), "DBQ", "=", ";")
-        str分離mdb_passwd = builder.gfm(AppGlobals.Connections.goq(idx介在Combo番号), "PWD", "=", ";")
+        str分離mdb_connect = builder.atGetKeyValue(AppGlobals.PathSettings.GetConnectionString(idx介在Combo番号), "DBQ", "=", ";")
+        str分離mdb_passwd = builder.atGetKeyValue(AppGlobals.PathSettings.GetConnectionString(idx介在Combo番号), "PWD", "=", ";")
 
         '最適化の為にAccess アクセスがブロックされるので closeする-------------------------------------------------------------------
-        AppGlobals.Connections.gom(idx介在Combo番号)
+        AppGlobals.PathSettings.CloseDb(idx介在Combo番号)
 
         If idx介在Combo番号 = 8 Then
             Call accessor.hcm(AppGlobals.DbConnection, Nothing)
@@ -174,11 +174,11 @@ Friend Module ImportHelpers
 
         最適化結果 = AccessDatabaseHelper.imk(str分離mdb_connect, str分離mdb_passwd, 3, Nothing)
         '接続オープン
-        rc = AppGlobals.Connections.gol(idx介在Combo番号, 1, False)
+        rc = AppGlobals.PathSettings.OpenDb(idx介在Combo番号, 1, False)
 
         '最適化の為にAccess アクセスがブロックされるので open する-------------------------------------------------------------------
         If idx介在Combo番号 = 8 Then
-            rc = accessor.hcl(AppGlobals.DbConnection, AppGlobals.Connections.goq(8), Nothing)
+            rc = accessor.hcl(AppGlobals.DbConnection, AppGlobals.PathSettings.GetConnectionString(8), Nothing)
             AppGlobals.CurrentSession = New PagedLookupCache(AppGlobals.DbConnection)
         End If
         If Not 表示項目Txt Is Nothing Then
@@ -209,7 +209,7 @@ Friend Module ImportHelpers
             値 += ITEMs(isc).hqb.ToString + ";"
         Next
 
-        Return AppGlobals.ConfigStore.lt(CodeSizeSettingKey, イベント名, 値, "")
+        Return AppGlobals.MainIni.Write(CodeSizeSettingKey, イベント名, 値, "")
 
     End Function
 
@@ -220,7 +220,7 @@ Friend Module ImportHelpers
         Dim sp() As String
         イベント名 = シート番号.ToString + "_" + EXCEL名.Trim()
 
-        値 = AppGlobals.ConfigStore.htf(CodeSizeSettingKey, イベント名, "")
+        値 = AppGlobals.MainIni.Read(CodeSizeSettingKey, イベント名, "")
 
         LoadCodeSize = 0
         If 値.Trim() = "" Then
@@ -230,7 +230,7 @@ Friend Module ImportHelpers
         sp = Split(値, ";")
         For isc = 0 To ITEMs.Length - 1
             If isc <= sp.Length - 1 Then
-                ITEMs(isc).hqb = builder.fzd(sp(isc))
+                ITEMs(isc).hqb = builder.atCInt(sp(isc))
             End If
         Next
 

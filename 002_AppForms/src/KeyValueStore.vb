@@ -46,7 +46,7 @@ Public Class KeyValueStore
     Protected Saved As KeyValueRecord = Nothing
     Protected SelectModeCode As Integer = 1
     Protected UpdateModeCode As Integer = 1
-    Private Builder As SqlBuilder = New SqlBuilder()
+    Private Builder As ClsAtCom = New ClsAtCom()
 
     ''' <summary>
     ''' テーブル情報を考慮して、クラスを呼び出す
@@ -367,9 +367,9 @@ Public Class KeyValueStore
         Dim strSQL As String = ""
 
         strSQL = "select * from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(asT1.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(asT2.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(asT3.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(asT1.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(asT2.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(asT3.Trim, 250, False) & "'"
 
         iRet = QuerySingle(strSQL, aData)
 
@@ -508,7 +508,7 @@ Public Class KeyValueStore
         Dim iRet As Integer = 0
         Try
             iRet = CloseReaderSafely()
-            LastSql = Builder.geo(asSQL, Table)
+            LastSql = Builder.AtSQL_Select文補完(asSQL, Table)
             ReadCommand = New OdbcCommand(LastSql, Connection)
             Reader = ReadCommand.ExecuteReader()
         Catch ex As Exception
@@ -595,8 +595,8 @@ Public Class KeyValueStore
         strSQL = ""
         ' SQL 実行
         Try
-            Builder.gen(asWhere, strWork, strSQLLog, strSQLWhere)
-            strSQL = "Select count(*)  from " & Me.Table & " " & Builder.gep(strSQLWhere)
+            Builder.AtSQL_Select文分解(asWhere, strWork, strSQLLog, strSQLWhere)
+            strSQL = "Select count(*)  from " & Me.Table & " " & Builder.AtSQL_Where句作成(strSQLWhere)
             WriteCommand.CommandText = strSQL
             Ret = WriteCommand.ExecuteScalar()
 
@@ -627,23 +627,23 @@ Public Class KeyValueStore
         strSQLAdd = ""
 
         If Current.Purpose <> Loaded.Purpose Then
-            strSQLAdd = strSQLAdd & "使用目的= '" & Builder.fyt(Current.Purpose, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "使用目的= '" & Builder.atCutStringSQL(Current.Purpose, 100, False) & "'" & ","
         End If
 
         If Current.InputItemId <> Loaded.InputItemId Then
-            strSQLAdd = strSQLAdd & "入力項目ID= '" & Builder.fyt(Current.InputItemId, 250, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "入力項目ID= '" & Builder.atCutStringSQL(Current.InputItemId, 250, False) & "'" & ","
         End If
 
         If Current.KeyName <> Loaded.KeyName Then
-            strSQLAdd = strSQLAdd & "Key名称= '" & Builder.fyt(Current.KeyName, 250, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "Key名称= '" & Builder.atCutStringSQL(Current.KeyName, 250, False) & "'" & ","
         End If
 
         If Current.Name <> Loaded.Name Then
-            strSQLAdd = strSQLAdd & "名称= '" & Builder.fyt(Current.Name, 1000, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "名称= '" & Builder.atCutStringSQL(Current.Name, 1000, False) & "'" & ","
         End If
 
         If Current.UsedAt <> Loaded.UsedAt Then
-            strSQLAdd = strSQLAdd & "使用日時= '" & Builder.fyt(Current.UsedAt, 20, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "使用日時= '" & Builder.atCutStringSQL(Current.UsedAt, 20, False) & "'" & ","
         End If
 
         If Current.Category <> Loaded.Category Then
@@ -651,79 +651,79 @@ Public Class KeyValueStore
         End If
 
         If Current.Reserved1 <> Loaded.Reserved1 Then
-            strSQLAdd = strSQLAdd & "ST901_予備1= '" & Builder.fyt(Current.Reserved1, 3000, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備1= '" & Builder.atCutStringSQL(Current.Reserved1, 3000, False) & "'" & ","
         End If
 
         If Current.Reserved2 <> Loaded.Reserved2 Then
-            strSQLAdd = strSQLAdd & "ST901_予備2= '" & Builder.fyt(Current.Reserved2, 200, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備2= '" & Builder.atCutStringSQL(Current.Reserved2, 200, False) & "'" & ","
         End If
 
         If Current.Reserved3 <> Loaded.Reserved3 Then
-            strSQLAdd = strSQLAdd & "ST901_予備3= '" & Builder.fyt(Current.Reserved3, 200, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備3= '" & Builder.atCutStringSQL(Current.Reserved3, 200, False) & "'" & ","
         End If
 
         If Current.Reserved4 <> Loaded.Reserved4 Then
-            strSQLAdd = strSQLAdd & "ST901_予備4= '" & Builder.fyt(Current.Reserved4, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備4= '" & Builder.atCutStringSQL(Current.Reserved4, 100, False) & "'" & ","
         End If
 
         If Current.Reserved5 <> Loaded.Reserved5 Then
-            strSQLAdd = strSQLAdd & "ST901_予備5= '" & Builder.fyt(Current.Reserved5, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備5= '" & Builder.atCutStringSQL(Current.Reserved5, 100, False) & "'" & ","
         End If
 
         If Current.Reserved6 <> Loaded.Reserved6 Then
-            strSQLAdd = strSQLAdd & "ST901_予備6= '" & Builder.fyt(Current.Reserved6, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備6= '" & Builder.atCutStringSQL(Current.Reserved6, 100, False) & "'" & ","
         End If
 
         If Current.Reserved7 <> Loaded.Reserved7 Then
-            strSQLAdd = strSQLAdd & "ST901_予備7= '" & Builder.fyt(Current.Reserved7, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備7= '" & Builder.atCutStringSQL(Current.Reserved7, 100, False) & "'" & ","
         End If
 
         If Current.Reserved8 <> Loaded.Reserved8 Then
-            strSQLAdd = strSQLAdd & "ST901_予備8= '" & Builder.fyt(Current.Reserved8, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備8= '" & Builder.atCutStringSQL(Current.Reserved8, 100, False) & "'" & ","
         End If
 
         If Current.Reserved9 <> Loaded.Reserved9 Then
-            strSQLAdd = strSQLAdd & "ST901_予備9= '" & Builder.fyt(Current.Reserved9, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備9= '" & Builder.atCutStringSQL(Current.Reserved9, 100, False) & "'" & ","
         End If
 
         If Current.Reserved10 <> Loaded.Reserved10 Then
-            strSQLAdd = strSQLAdd & "ST901_予備10= '" & Builder.fyt(Current.Reserved10, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備10= '" & Builder.atCutStringSQL(Current.Reserved10, 100, False) & "'" & ","
         End If
 
         If Current.Reserved11 <> Loaded.Reserved11 Then
-            strSQLAdd = strSQLAdd & "ST901_予備11= '" & Builder.fyt(Current.Reserved11, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備11= '" & Builder.atCutStringSQL(Current.Reserved11, 100, False) & "'" & ","
         End If
 
         If Current.Reserved12 <> Loaded.Reserved12 Then
-            strSQLAdd = strSQLAdd & "ST901_予備12= '" & Builder.fyt(Current.Reserved12, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備12= '" & Builder.atCutStringSQL(Current.Reserved12, 100, False) & "'" & ","
         End If
 
         If Current.Reserved13 <> Loaded.Reserved13 Then
-            strSQLAdd = strSQLAdd & "ST901_予備13= '" & Builder.fyt(Current.Reserved13, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備13= '" & Builder.atCutStringSQL(Current.Reserved13, 100, False) & "'" & ","
         End If
 
         If Current.Reserved14 <> Loaded.Reserved14 Then
-            strSQLAdd = strSQLAdd & "ST901_予備14= '" & Builder.fyt(Current.Reserved14, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備14= '" & Builder.atCutStringSQL(Current.Reserved14, 100, False) & "'" & ","
         End If
 
         If Current.Reserved15 <> Loaded.Reserved15 Then
-            strSQLAdd = strSQLAdd & "ST901_予備15= '" & Builder.fyt(Current.Reserved15, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備15= '" & Builder.atCutStringSQL(Current.Reserved15, 100, False) & "'" & ","
         End If
 
         If Current.Reserved16 <> Loaded.Reserved16 Then
-            strSQLAdd = strSQLAdd & "ST901_予備16= '" & Builder.fyt(Current.Reserved16, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備16= '" & Builder.atCutStringSQL(Current.Reserved16, 100, False) & "'" & ","
         End If
 
         If Current.Reserved17 <> Loaded.Reserved17 Then
-            strSQLAdd = strSQLAdd & "ST901_予備17= '" & Builder.fyt(Current.Reserved17, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備17= '" & Builder.atCutStringSQL(Current.Reserved17, 100, False) & "'" & ","
         End If
 
         If Current.Reserved18 <> Loaded.Reserved18 Then
-            strSQLAdd = strSQLAdd & "ST901_予備18= '" & Builder.fyt(Current.Reserved18, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備18= '" & Builder.atCutStringSQL(Current.Reserved18, 100, False) & "'" & ","
         End If
 
         If Current.Reserved19 <> Loaded.Reserved19 Then
-            strSQLAdd = strSQLAdd & "ST901_予備19= '" & Builder.fyt(Current.Reserved19, 100, False) & "'"
+            strSQLAdd = strSQLAdd & "ST901_予備19= '" & Builder.atCutStringSQL(Current.Reserved19, 100, False) & "'"
         End If
 
 
@@ -741,9 +741,9 @@ Public Class KeyValueStore
 
         strSQL = strSQL & strSQLAdd
 
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(Loaded.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(Loaded.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(Loaded.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(Loaded.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(Loaded.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(Loaded.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         iRet = ExecuteNonQuery(strSQL, strMsg)
@@ -783,9 +783,9 @@ Public Class KeyValueStore
 
         strSQL = ""
         strSQL = strSQL & "Delete from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(Loaded.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(Loaded.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(Loaded.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(Loaded.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(Loaded.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(Loaded.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         iRet = ExecuteNonQuery(strSQL, strMsg)
@@ -1075,9 +1075,9 @@ ErrorHandler:
         Dim Ret As Integer = 0
 
         strSQL = "select count(*) from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(asT1.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(asT2.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(asT3.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(asT1.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(asT2.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(asT3.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         ' SQL 実行
@@ -1124,9 +1124,9 @@ ErrorHandler:
 
         strSQL = ""
         strSQL = strSQL & "select count(*)  from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(aData.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(aData.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(aData.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(aData.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(aData.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(aData.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         ' SQL 実行
@@ -1153,9 +1153,9 @@ ErrorHandler:
 
         strSQL = ""
         strSQL = strSQL & "select count(*)  from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(Me.Current.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(Me.Current.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(Me.Current.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(Me.Current.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(Me.Current.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(Me.Current.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         ' SQL 実行
@@ -1181,31 +1181,31 @@ ErrorHandler:
         strSQL = ""
         strSQL = strSQL & "Insert Into " & Me.Table & " (使用目的,入力項目ID,Key名称,名称,使用日時,区分,ST901_予備1,ST901_予備2,ST901_予備3,ST901_予備4,ST901_予備5,ST901_予備6,ST901_予備7,ST901_予備8,ST901_予備9,ST901_予備10,ST901_予備11,ST901_予備12,ST901_予備13,ST901_予備14,ST901_予備15,ST901_予備16,ST901_予備17,ST901_予備18,ST901_予備19) Values ("
 
-        strSQL = strSQL & "'" & Builder.fyt(aData.Purpose, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.InputItemId, 250, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.KeyName, 250, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Name, 1000, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.UsedAt, 20, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Purpose, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.InputItemId, 250, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.KeyName, 250, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Name, 1000, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.UsedAt, 20, False) & "'" & ","
         strSQL = strSQL & aData.Category & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved1, 3000, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved2, 200, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved3, 200, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved4, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved5, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved6, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved7, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved8, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved9, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved10, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved11, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved12, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved13, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved14, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved15, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved16, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved17, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved18, 100, False) & "'" & ","
-        strSQL = strSQL & "'" & Builder.fyt(aData.Reserved19, 100, False) & "'"
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved1, 3000, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved2, 200, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved3, 200, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved4, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved5, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved6, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved7, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved8, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved9, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved10, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved11, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved12, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved13, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved14, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved15, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved16, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved17, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved18, 100, False) & "'" & ","
+        strSQL = strSQL & "'" & Builder.atCutStringSQL(aData.Reserved19, 100, False) & "'"
 
         strSQL = strSQL & ");"
 
@@ -1230,34 +1230,34 @@ ErrorHandler:
 
         strSQL = ""
         strSQL = strSQL & "Update " & Me.Table & " Set "
-        strSQL = strSQL & "使用目的= '" & Builder.fyt(aData.Purpose, 100, False) & "'" & ","
-        strSQL = strSQL & "入力項目ID= '" & Builder.fyt(aData.InputItemId, 250, False) & "'" & ","
-        strSQL = strSQL & "Key名称= '" & Builder.fyt(aData.KeyName, 250, False) & "'" & ","
-        strSQL = strSQL & "名称= '" & Builder.fyt(aData.Name, 1000, False) & "'" & ","
-        strSQL = strSQL & "使用日時= '" & Builder.fyt(aData.UsedAt, 20, False) & "'" & ","
+        strSQL = strSQL & "使用目的= '" & Builder.atCutStringSQL(aData.Purpose, 100, False) & "'" & ","
+        strSQL = strSQL & "入力項目ID= '" & Builder.atCutStringSQL(aData.InputItemId, 250, False) & "'" & ","
+        strSQL = strSQL & "Key名称= '" & Builder.atCutStringSQL(aData.KeyName, 250, False) & "'" & ","
+        strSQL = strSQL & "名称= '" & Builder.atCutStringSQL(aData.Name, 1000, False) & "'" & ","
+        strSQL = strSQL & "使用日時= '" & Builder.atCutStringSQL(aData.UsedAt, 20, False) & "'" & ","
         strSQL = strSQL & "区分= " & aData.Category & ","
-        strSQL = strSQL & "ST901_予備1= '" & Builder.fyt(aData.Reserved1, 3000, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備2= '" & Builder.fyt(aData.Reserved2, 200, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備3= '" & Builder.fyt(aData.Reserved3, 200, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備4= '" & Builder.fyt(aData.Reserved4, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備5= '" & Builder.fyt(aData.Reserved5, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備6= '" & Builder.fyt(aData.Reserved6, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備7= '" & Builder.fyt(aData.Reserved7, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備8= '" & Builder.fyt(aData.Reserved8, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備9= '" & Builder.fyt(aData.Reserved9, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備10= '" & Builder.fyt(aData.Reserved10, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備11= '" & Builder.fyt(aData.Reserved11, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備12= '" & Builder.fyt(aData.Reserved12, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備13= '" & Builder.fyt(aData.Reserved13, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備14= '" & Builder.fyt(aData.Reserved14, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備15= '" & Builder.fyt(aData.Reserved15, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備16= '" & Builder.fyt(aData.Reserved16, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備17= '" & Builder.fyt(aData.Reserved17, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備18= '" & Builder.fyt(aData.Reserved18, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備19= '" & Builder.fyt(aData.Reserved19, 100, False) & "'"
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(aData.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(aData.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(aData.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & "ST901_予備1= '" & Builder.atCutStringSQL(aData.Reserved1, 3000, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備2= '" & Builder.atCutStringSQL(aData.Reserved2, 200, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備3= '" & Builder.atCutStringSQL(aData.Reserved3, 200, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備4= '" & Builder.atCutStringSQL(aData.Reserved4, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備5= '" & Builder.atCutStringSQL(aData.Reserved5, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備6= '" & Builder.atCutStringSQL(aData.Reserved6, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備7= '" & Builder.atCutStringSQL(aData.Reserved7, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備8= '" & Builder.atCutStringSQL(aData.Reserved8, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備9= '" & Builder.atCutStringSQL(aData.Reserved9, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備10= '" & Builder.atCutStringSQL(aData.Reserved10, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備11= '" & Builder.atCutStringSQL(aData.Reserved11, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備12= '" & Builder.atCutStringSQL(aData.Reserved12, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備13= '" & Builder.atCutStringSQL(aData.Reserved13, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備14= '" & Builder.atCutStringSQL(aData.Reserved14, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備15= '" & Builder.atCutStringSQL(aData.Reserved15, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備16= '" & Builder.atCutStringSQL(aData.Reserved16, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備17= '" & Builder.atCutStringSQL(aData.Reserved17, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備18= '" & Builder.atCutStringSQL(aData.Reserved18, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備19= '" & Builder.atCutStringSQL(aData.Reserved19, 100, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(aData.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(aData.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(aData.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         iRet = ExecuteNonQuery(strSQL, strMsg)
@@ -1286,23 +1286,23 @@ ErrorHandler:
 
         strSQLAdd = ""
         If dm1.Purpose <> dm2.Purpose Then
-            strSQLAdd = strSQLAdd & "使用目的= '" & Builder.fyt(dm1.Purpose, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "使用目的= '" & Builder.atCutStringSQL(dm1.Purpose, 100, False) & "'" & ","
         End If
 
         If dm1.InputItemId <> dm2.InputItemId Then
-            strSQLAdd = strSQLAdd & "入力項目ID= '" & Builder.fyt(dm1.InputItemId, 250, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "入力項目ID= '" & Builder.atCutStringSQL(dm1.InputItemId, 250, False) & "'" & ","
         End If
 
         If dm1.KeyName <> dm2.KeyName Then
-            strSQLAdd = strSQLAdd & "Key名称= '" & Builder.fyt(dm1.KeyName, 250, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "Key名称= '" & Builder.atCutStringSQL(dm1.KeyName, 250, False) & "'" & ","
         End If
 
         If dm1.Name <> dm2.Name Then
-            strSQLAdd = strSQLAdd & "名称= '" & Builder.fyt(dm1.Name, 1000, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "名称= '" & Builder.atCutStringSQL(dm1.Name, 1000, False) & "'" & ","
         End If
 
         If dm1.UsedAt <> dm2.UsedAt Then
-            strSQLAdd = strSQLAdd & "使用日時= '" & Builder.fyt(dm1.UsedAt, 20, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "使用日時= '" & Builder.atCutStringSQL(dm1.UsedAt, 20, False) & "'" & ","
         End If
 
         If dm1.Category <> dm2.Category Then
@@ -1310,83 +1310,83 @@ ErrorHandler:
         End If
 
         If dm1.Reserved1 <> dm2.Reserved1 Then
-            strSQLAdd = strSQLAdd & "ST901_予備1= '" & Builder.fyt(dm1.Reserved1, 3000, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備1= '" & Builder.atCutStringSQL(dm1.Reserved1, 3000, False) & "'" & ","
         End If
 
         If dm1.Reserved2 <> dm2.Reserved2 Then
-            strSQLAdd = strSQLAdd & "ST901_予備2= '" & Builder.fyt(dm1.Reserved2, 200, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備2= '" & Builder.atCutStringSQL(dm1.Reserved2, 200, False) & "'" & ","
         End If
 
         If dm1.Reserved3 <> dm2.Reserved3 Then
-            strSQLAdd = strSQLAdd & "ST901_予備3= '" & Builder.fyt(dm1.Reserved3, 200, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備3= '" & Builder.atCutStringSQL(dm1.Reserved3, 200, False) & "'" & ","
         End If
 
         If dm1.Reserved4 <> dm2.Reserved4 Then
-            strSQLAdd = strSQLAdd & "ST901_予備4= '" & Builder.fyt(dm1.Reserved4, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備4= '" & Builder.atCutStringSQL(dm1.Reserved4, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved5 <> dm2.Reserved5 Then
-            strSQLAdd = strSQLAdd & "ST901_予備5= '" & Builder.fyt(dm1.Reserved5, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備5= '" & Builder.atCutStringSQL(dm1.Reserved5, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved6 <> dm2.Reserved6 Then
-            strSQLAdd = strSQLAdd & "ST901_予備6= '" & Builder.fyt(dm1.Reserved6, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備6= '" & Builder.atCutStringSQL(dm1.Reserved6, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved7 <> dm2.Reserved7 Then
-            strSQLAdd = strSQLAdd & "ST901_予備7= '" & Builder.fyt(dm1.Reserved7, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備7= '" & Builder.atCutStringSQL(dm1.Reserved7, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved8 <> dm2.Reserved8 Then
-            strSQLAdd = strSQLAdd & "ST901_予備8= '" & Builder.fyt(dm1.Reserved8, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備8= '" & Builder.atCutStringSQL(dm1.Reserved8, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved9 <> dm2.Reserved9 Then
-            strSQLAdd = strSQLAdd & "ST901_予備9= '" & Builder.fyt(dm1.Reserved9, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備9= '" & Builder.atCutStringSQL(dm1.Reserved9, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved10 <> dm2.Reserved10 Then
-            strSQLAdd = strSQLAdd & "ST901_予備10= '" & Builder.fyt(dm1.Reserved10, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備10= '" & Builder.atCutStringSQL(dm1.Reserved10, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved11 <> dm2.Reserved11 Then
-            strSQLAdd = strSQLAdd & "ST901_予備11= '" & Builder.fyt(dm1.Reserved11, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備11= '" & Builder.atCutStringSQL(dm1.Reserved11, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved12 <> dm2.Reserved12 Then
-            strSQLAdd = strSQLAdd & "ST901_予備12= '" & Builder.fyt(dm1.Reserved12, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備12= '" & Builder.atCutStringSQL(dm1.Reserved12, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved13 <> dm2.Reserved13 Then
-            strSQLAdd = strSQLAdd & "ST901_予備13= '" & Builder.fyt(dm1.Reserved13, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備13= '" & Builder.atCutStringSQL(dm1.Reserved13, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved14 <> dm2.Reserved14 Then
-            strSQLAdd = strSQLAdd & "ST901_予備14= '" & Builder.fyt(dm1.Reserved14, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備14= '" & Builder.atCutStringSQL(dm1.Reserved14, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved15 <> dm2.Reserved15 Then
-            strSQLAdd = strSQLAdd & "ST901_予備15= '" & Builder.fyt(dm1.Reserved15, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備15= '" & Builder.atCutStringSQL(dm1.Reserved15, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved16 <> dm2.Reserved16 Then
-            strSQLAdd = strSQLAdd & "ST901_予備16= '" & Builder.fyt(dm1.Reserved16, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備16= '" & Builder.atCutStringSQL(dm1.Reserved16, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved17 <> dm2.Reserved17 Then
-            strSQLAdd = strSQLAdd & "ST901_予備17= '" & Builder.fyt(dm1.Reserved17, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備17= '" & Builder.atCutStringSQL(dm1.Reserved17, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved18 <> dm2.Reserved18 Then
-            strSQLAdd = strSQLAdd & "ST901_予備18= '" & Builder.fyt(dm1.Reserved18, 100, False) & "'" & ","
+            strSQLAdd = strSQLAdd & "ST901_予備18= '" & Builder.atCutStringSQL(dm1.Reserved18, 100, False) & "'" & ","
         End If
 
         If dm1.Reserved19 <> dm2.Reserved19 Then
-            strSQLAdd = strSQLAdd & "ST901_予備19= '" & Builder.fyt(dm1.Reserved19, 100, False) & "'"
+            strSQLAdd = strSQLAdd & "ST901_予備19= '" & Builder.atCutStringSQL(dm1.Reserved19, 100, False) & "'"
         End If
 
 
-        strSQLAdd = Builder.gai(strSQLAdd, ",")
+        strSQLAdd = Builder.atStrRightIsDell(strSQLAdd, ",")
 
         If strSQLAdd = "" Then
             Return 0
@@ -1394,9 +1394,9 @@ ErrorHandler:
 
         strSQL = strSQL & strSQLAdd
 
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(dm2.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(dm2.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(dm2.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(dm2.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(dm2.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(dm2.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         iRet = ExecuteNonQuery(strSQL, strMsg)
@@ -1420,34 +1420,34 @@ ErrorHandler:
 
         strSQL = ""
         strSQL = strSQL & "Update " & Me.Table & " Set "
-        strSQL = strSQL & "使用目的= '" & Builder.fyt(Current.Purpose, 100, False) & "'" & ","
-        strSQL = strSQL & "入力項目ID= '" & Builder.fyt(Current.InputItemId, 250, False) & "'" & ","
-        strSQL = strSQL & "Key名称= '" & Builder.fyt(Current.KeyName, 250, False) & "'" & ","
-        strSQL = strSQL & "名称= '" & Builder.fyt(Current.Name, 1000, False) & "'" & ","
-        strSQL = strSQL & "使用日時= '" & Builder.fyt(Current.UsedAt, 20, False) & "'" & ","
+        strSQL = strSQL & "使用目的= '" & Builder.atCutStringSQL(Current.Purpose, 100, False) & "'" & ","
+        strSQL = strSQL & "入力項目ID= '" & Builder.atCutStringSQL(Current.InputItemId, 250, False) & "'" & ","
+        strSQL = strSQL & "Key名称= '" & Builder.atCutStringSQL(Current.KeyName, 250, False) & "'" & ","
+        strSQL = strSQL & "名称= '" & Builder.atCutStringSQL(Current.Name, 1000, False) & "'" & ","
+        strSQL = strSQL & "使用日時= '" & Builder.atCutStringSQL(Current.UsedAt, 20, False) & "'" & ","
         strSQL = strSQL & "区分= " & Current.Category & ","
-        strSQL = strSQL & "ST901_予備1= '" & Builder.fyt(Current.Reserved1, 3000, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備2= '" & Builder.fyt(Current.Reserved2, 200, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備3= '" & Builder.fyt(Current.Reserved3, 200, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備4= '" & Builder.fyt(Current.Reserved4, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備5= '" & Builder.fyt(Current.Reserved5, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備6= '" & Builder.fyt(Current.Reserved6, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備7= '" & Builder.fyt(Current.Reserved7, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備8= '" & Builder.fyt(Current.Reserved8, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備9= '" & Builder.fyt(Current.Reserved9, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備10= '" & Builder.fyt(Current.Reserved10, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備11= '" & Builder.fyt(Current.Reserved11, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備12= '" & Builder.fyt(Current.Reserved12, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備13= '" & Builder.fyt(Current.Reserved13, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備14= '" & Builder.fyt(Current.Reserved14, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備15= '" & Builder.fyt(Current.Reserved15, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備16= '" & Builder.fyt(Current.Reserved16, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備17= '" & Builder.fyt(Current.Reserved17, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備18= '" & Builder.fyt(Current.Reserved18, 100, False) & "'" & ","
-        strSQL = strSQL & "ST901_予備19= '" & Builder.fyt(Current.Reserved19, 100, False) & "'"
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(Current.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(Current.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(Current.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & "ST901_予備1= '" & Builder.atCutStringSQL(Current.Reserved1, 3000, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備2= '" & Builder.atCutStringSQL(Current.Reserved2, 200, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備3= '" & Builder.atCutStringSQL(Current.Reserved3, 200, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備4= '" & Builder.atCutStringSQL(Current.Reserved4, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備5= '" & Builder.atCutStringSQL(Current.Reserved5, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備6= '" & Builder.atCutStringSQL(Current.Reserved6, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備7= '" & Builder.atCutStringSQL(Current.Reserved7, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備8= '" & Builder.atCutStringSQL(Current.Reserved8, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備9= '" & Builder.atCutStringSQL(Current.Reserved9, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備10= '" & Builder.atCutStringSQL(Current.Reserved10, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備11= '" & Builder.atCutStringSQL(Current.Reserved11, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備12= '" & Builder.atCutStringSQL(Current.Reserved12, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備13= '" & Builder.atCutStringSQL(Current.Reserved13, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備14= '" & Builder.atCutStringSQL(Current.Reserved14, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備15= '" & Builder.atCutStringSQL(Current.Reserved15, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備16= '" & Builder.atCutStringSQL(Current.Reserved16, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備17= '" & Builder.atCutStringSQL(Current.Reserved17, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備18= '" & Builder.atCutStringSQL(Current.Reserved18, 100, False) & "'" & ","
+        strSQL = strSQL & "ST901_予備19= '" & Builder.atCutStringSQL(Current.Reserved19, 100, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(Current.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(Current.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(Current.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         iRet = ExecuteNonQuery(strSQL, strMsg)
@@ -1497,9 +1497,9 @@ ErrorHandler:
 
         strSQL = ""
         strSQL = strSQL & "Delete from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(aData.Purpose.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(aData.InputItemId.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(aData.KeyName.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(aData.Purpose.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(aData.InputItemId.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(aData.KeyName.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         iRet = ExecuteNonQuery(strSQL, strMsg)
@@ -1523,9 +1523,9 @@ ErrorHandler:
 
         strSQL = ""
         strSQL = strSQL & "Delete from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(asT1.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(asT2.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(asT3.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(asT1.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(asT2.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(asT3.Trim, 250, False) & "'"
         strSQL = strSQL & ";"
 
         iRet = ExecuteNonQuery(strSQL, strMsg)
@@ -1549,9 +1549,9 @@ ErrorHandler:
         Dim strSQL As String
 
         strSQL = "select " & asField & " from " & Me.Table & " "
-        strSQL = strSQL & " where 使用目的 = '" & Builder.fyt(asT1.Trim, 100, False) & "'"
-        strSQL = strSQL & "   and 入力項目ID = '" & Builder.fyt(asT2.Trim, 250, False) & "'"
-        strSQL = strSQL & "   and Key名称 = '" & Builder.fyt(asT3.Trim, 250, False) & "'"
+        strSQL = strSQL & " where 使用目的 = '" & Builder.atCutStringSQL(asT1.Trim, 100, False) & "'"
+        strSQL = strSQL & "   and 入力項目ID = '" & Builder.atCutStringSQL(asT2.Trim, 250, False) & "'"
+        strSQL = strSQL & "   and Key名称 = '" & Builder.atCutStringSQL(asT3.Trim, 250, False) & "'"
 
         Try
             WriteCommand.CommandText = strSQL
@@ -1630,9 +1630,9 @@ ErrorHandler:
         Dim iRet As Integer
         Dim strMsg As String = ""
 
-        If Builder.gfa(WriteConnection.ConnectionString) = 1 Then
+        If Builder.AtSQL_DB区分取得(WriteConnection.ConnectionString) = 1 Then
             iRet = ExecuteNonQuery(BuildAccessCreateSql(), strMsg)
-        ElseIf Builder.gfa(WriteConnection.ConnectionString) = 2 Then
+        ElseIf Builder.AtSQL_DB区分取得(WriteConnection.ConnectionString) = 2 Then
             iRet = ExecuteNonQuery(BuildSqlServerCreateSql(), strMsg)
         Else
             Return "DB が、SQLServer でも Access でもない。"
@@ -1754,7 +1754,7 @@ ErrorHandler:
     End Function
 
     Protected Function OpenConnection(ByRef cn As OdbcConnection, ByVal cnstr As String, Optional ByRef asErr As String = Nothing) As Integer
-        cnstr = Builder.gfj(cnstr)
+        cnstr = Builder.AtSQL_接続文字列取出(cnstr)
         If Not IsNothing(asErr) Then
             asErr = ""
         End If
@@ -1767,9 +1767,9 @@ ErrorHandler:
         Catch ex As Exception
             If cn IsNot Nothing Then cn.Dispose()
             If Not IsNothing(asErr) Then
-                asErr = "DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.gfd(cnstr) & vbCrLf & ex.Message
+                asErr = "DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.AtSQL_接続文字列表示整形(cnstr) & vbCrLf & ex.Message
             Else
-                Call MsgBox("DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.gfd(cnstr) & vbCrLf & ex.Message)
+                Call MsgBox("DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.AtSQL_接続文字列表示整形(cnstr) & vbCrLf & ex.Message)
             End If
             Return -1
         End Try

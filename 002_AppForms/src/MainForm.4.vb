@@ -280,7 +280,7 @@ Partial Public Class MainForm
     '
     Private Sub OnRegisterKeyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegisterKeyButton.Click
         Dim flg As Boolean
-        flg = LicenseService.PromptRegistrationKey("解除キーを登録して下さい。", "")
+        flg = Mod_Releasekey3.Releasekey3_解除キー登録画面表示("解除キーを登録して下さい。", "")
         ' After a successful registration the trim mode becomes 3, so later runs trim inputs at
         ' both ends.
         If flg = True Then
@@ -353,7 +353,7 @@ Partial Public Class MainForm
         Dim iRet, iRet2 As Integer
         ' A filter result of 0 runs the xls export (page 2). Any other result is handled by
         ' ApplyGridFilterResult.
-        iRet = Global.Configuration.AppHost.FormRegistry.ActiveGridFilter.ApplyFilter(ResultGrid)
+        iRet = My.Forms.ActiveGridFilter.ApplyFilter(ResultGrid)
         iRet2 = 0
         If iRet = 0 Then
             iRet2 = ShowPanel(2, True)
@@ -630,14 +630,14 @@ Partial Public Class MainForm
         envCode = Trim(envCode)
         ' Every key lives in the ini section "ex01" plus the trimmed environment code, so code "A"
         ' uses section "ex01A". The database number defaults to 8.
-        _connectionNo = CInt(AppGlobals.AppIni.ReadValue("ex01" + envCode, "KenDB番号", CStr(8)))
-        TwelfthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ex01_作業種別名", "作業種別 " + envCode)
-        FifteenthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ex01_追加条件名1", "追加条件1")
-        FourteenthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ex01_追加条件名2", "追加条件2")
-        ThirteenthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ex01_追加条件名3", "追加条件3")
-        EleventhTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ex01_抽出条件1", "")
-        TenthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ex01_抽出条件2", "")
-        NinthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ex01_抽出条件3", "")
+        _connectionNo = CInt(AppGlobals.AppIni.Read("ex01" + envCode, "KenDB番号", CStr(8)))
+        TwelfthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ex01_作業種別名", "作業種別 " + envCode)
+        FifteenthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ex01_追加条件名1", "追加条件1")
+        FourteenthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ex01_追加条件名2", "追加条件2")
+        ThirteenthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ex01_追加条件名3", "追加条件3")
+        EleventhTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ex01_抽出条件1", "")
+        TenthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ex01_抽出条件2", "")
+        NinthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ex01_抽出条件3", "")
         EleventhTextBox.Visible = True
         TenthTextBox.Visible = True
         NinthTextBox.Visible = True
@@ -652,15 +652,15 @@ Partial Public Class MainForm
         If ThirteenthTextBox.Text.Trim() = "" Then
             NinthTextBox.Visible = False
         End If
-        ThirdTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "ProofListItem", "LotNo,TickCount,作業種別,確認区分,BarCode01,BarCode02,BarCode03,BarCode04,CheckFG_01,CheckFG_02,CheckFG_03,CheckFG_04,CheckFG_確認")
+        ThirdTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "ProofListItem", "LotNo,TickCount,作業種別,確認区分,BarCode01,BarCode02,BarCode03,BarCode04,CheckFG_01,CheckFG_02,CheckFG_03,CheckFG_04,CheckFG_確認")
         ' A stored empty value falls back to the default column list, so this setting never stays
         ' blank.
         If ThirdTextBox.Text.Trim() = "" Then
             ThirdTextBox.Text = "LotNo,TickCount,作業種別,確認区分,BarCode01,BarCode02,BarCode03,BarCode04,CheckFG_01,CheckFG_02,CheckFG_03,CheckFG_04,CheckFG_確認"
         End If
-        FourthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "更新SQL", "")
-        EighthTextBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "バッチSQL", "")
-        SecondComboBox.Text = AppGlobals.AppIni.ReadValue("ex01" + envCode, "BarCode入力項目数", "1")
+        FourthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "更新SQL", "")
+        EighthTextBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "バッチSQL", "")
+        SecondComboBox.Text = AppGlobals.AppIni.Read("ex01" + envCode, "BarCode入力項目数", "1")
         ' _columnStart is the number of barcode boxes per record.
         _columnStart = _settingsStore.ToInt(SecondComboBox.Text)
         ClearBarcodeInputs()
@@ -673,18 +673,18 @@ Partial Public Class MainForm
     Private Sub SaveSettings(ByVal envCode As String)
         Dim iRet As Integer = 0
         envCode = Trim(envCode)
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "KenDB番号", CStr(_connectionNo), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ex01_作業種別名", TwelfthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ex01_追加条件名1", FifteenthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ex01_追加条件名2", FourteenthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ex01_追加条件名3", ThirteenthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ex01_抽出条件1", EleventhTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ex01_抽出条件2", TenthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ex01_抽出条件3", NinthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "ProofListItem", ThirdTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "更新SQL", FourthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "バッチSQL", EighthTextBox.Text.Trim(), "")
-        iRet = AppGlobals.AppIni.WriteValue("ex01" + envCode, "BarCode入力項目数", SecondComboBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "KenDB番号", CStr(_connectionNo), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ex01_作業種別名", TwelfthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ex01_追加条件名1", FifteenthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ex01_追加条件名2", FourteenthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ex01_追加条件名3", ThirteenthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ex01_抽出条件1", EleventhTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ex01_抽出条件2", TenthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ex01_抽出条件3", NinthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "ProofListItem", ThirdTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "更新SQL", FourthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "バッチSQL", EighthTextBox.Text.Trim(), "")
+        iRet = AppGlobals.AppIni.Write("ex01" + envCode, "BarCode入力項目数", SecondComboBox.Text.Trim(), "")
     End Sub
 
     Private Sub OnSettingKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirdComboBox.SelectedIndexChanged

@@ -109,14 +109,14 @@ Partial Public Class MainForm
         '   ロット一覧表示
         Dim Ret As Integer
         AppGlobals.PathSettings.OpenDb(Me._connectionNo, 1, False)
-        Ret = Global.Configuration.AppHost.FormRegistry.SelectForm.ShowSelect(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Prm, "", -1, 1, "", 400, 300)
+        Ret = My.Forms.SelectForm.ShowSelect(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Prm, "", -1, 1, "", 400, 300)
         AppGlobals.PathSettings.CloseDb(Me._connectionNo)
         If Ret > 0 Then
             SecondTextBox.Text = Prm(0)
         End If
 
         ' The shared select form is disposed after every use, whatever the dialog returned.
-        Global.Configuration.AppHost.FormRegistry.SelectForm.Dispose()
+        My.Forms.SelectForm.Dispose()
 
     End Sub
 
@@ -617,7 +617,7 @@ Partial Public Class MainForm
         ClearSettingsDisplay()
 
         '   編集対象データ選択
-        _currentSlotNo = CInt(Val(AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "Now作業番号", "1")))
+        _currentSlotNo = CInt(Val(AppGlobals.AppIni.Read("ex02Ex02_作業環境", "Now作業番号", "1")))
         ' ClearSettingsDisplay has just blanked all seven slots through ResetAllSlots. They must
         ' be reloaded from the ini before any index below is read.
         LoadAllSlots()
@@ -778,23 +778,23 @@ Partial Public Class MainForm
 
         ' Each key name here must match its counterpart in SaveSlot, or saved settings will not
         ' load back.
-        _slots(ia - 1).WorkName = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "作業番号名" + ib, "")
-        _slots(ia - 1).DbNo = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "DB番号" + ib, "")
-        _slots(ia - 1).TableName = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "TableName" + ib, "")
-        _slots(ia - 1).CreateFlag = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "CreateFG" + ib, "1")
-        _slots(ia - 1).CreateTableSql = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "CreateTable" + ib, "")
-        _slots(ia - 1).PostReadSql = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "読込後SQL" + ib, "")
-        _slots(ia - 1).SqlSpareA = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "SQL_YobiA" + ib, "")
-        _slots(ia - 1).SqlSpareB = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "SQL_YobiB" + ib, "")
-        _slots(ia - 1).SqlSpareC = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "SQL_YobiC" + ib, "")
-        _slots(ia - 1).ButtonSpareA = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "Btn_YobiA" + ib, "")
-        _slots(ia - 1).ButtonSpareB = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "Btn_YobiB" + ib, "")
-        _slots(ia - 1).ButtonSpareC = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "Btn_YobiC" + ib, "")
-        _slots(ia - 1).Where01 = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "lblWhere01" + ib, "")
-        _slots(ia - 1).Where02 = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "lblWhere02" + ib, "")
-        _slots(ia - 1).Where03 = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "lblWhere03" + ib, "")
-        _slots(ia - 1).ExcelFileName = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "InXLSFileName" + ib, "")
-        _slots(ia - 1).SheetName = AppGlobals.AppIni.GetValue("ex02Ex02_作業環境", "XLSSheet" + ib, "")
+        _slots(ia - 1).WorkName = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "作業番号名" + ib, "")
+        _slots(ia - 1).DbNo = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "DB番号" + ib, "")
+        _slots(ia - 1).TableName = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "TableName" + ib, "")
+        _slots(ia - 1).CreateFlag = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "CreateFG" + ib, "1")
+        _slots(ia - 1).CreateTableSql = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "CreateTable" + ib, "")
+        _slots(ia - 1).PostReadSql = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "読込後SQL" + ib, "")
+        _slots(ia - 1).SqlSpareA = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "SQL_YobiA" + ib, "")
+        _slots(ia - 1).SqlSpareB = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "SQL_YobiB" + ib, "")
+        _slots(ia - 1).SqlSpareC = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "SQL_YobiC" + ib, "")
+        _slots(ia - 1).ButtonSpareA = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "Btn_YobiA" + ib, "")
+        _slots(ia - 1).ButtonSpareB = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "Btn_YobiB" + ib, "")
+        _slots(ia - 1).ButtonSpareC = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "Btn_YobiC" + ib, "")
+        _slots(ia - 1).Where01 = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "lblWhere01" + ib, "")
+        _slots(ia - 1).Where02 = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "lblWhere02" + ib, "")
+        _slots(ia - 1).Where03 = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "lblWhere03" + ib, "")
+        _slots(ia - 1).ExcelFileName = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "InXLSFileName" + ib, "")
+        _slots(ia - 1).SheetName = AppGlobals.AppIni.Read("ex02Ex02_作業環境", "XLSSheet" + ib, "")
 
     End Sub
 
@@ -823,23 +823,23 @@ Partial Public Class MainForm
         ib = _settingsStore.PadNumber(ia, "0")
 
         ' Values are trimmed on save, and the SetValue codes are not acted on.
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "作業番号名" + ib, _slots(ia - 1).WorkName.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "DB番号" + ib, _slots(ia - 1).DbNo.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "TableName" + ib, _slots(ia - 1).TableName.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "CreateFG" + ib, _slots(ia - 1).CreateFlag.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "CreateTable" + ib, _slots(ia - 1).CreateTableSql.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "読込後SQL" + ib, _slots(ia - 1).PostReadSql.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "SQL_YobiA" + ib, _slots(ia - 1).SqlSpareA.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "SQL_YobiB" + ib, _slots(ia - 1).SqlSpareB.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "SQL_YobiC" + ib, _slots(ia - 1).SqlSpareC.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "Btn_YobiA" + ib, _slots(ia - 1).ButtonSpareA.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "Btn_YobiB" + ib, _slots(ia - 1).ButtonSpareB.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "Btn_YobiC" + ib, _slots(ia - 1).ButtonSpareC.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "lblWhere01" + ib, _slots(ia - 1).Where01.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "lblWhere02" + ib, _slots(ia - 1).Where02.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "lblWhere03" + ib, _slots(ia - 1).Where03.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "InXLSFileName" + ib, _slots(ia - 1).ExcelFileName.Trim, "")
-        Cd = AppGlobals.AppIni.SetValue("ex02Ex02_作業環境", "XLSSheet" + ib, _slots(ia - 1).SheetName.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "作業番号名" + ib, _slots(ia - 1).WorkName.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "DB番号" + ib, _slots(ia - 1).DbNo.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "TableName" + ib, _slots(ia - 1).TableName.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "CreateFG" + ib, _slots(ia - 1).CreateFlag.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "CreateTable" + ib, _slots(ia - 1).CreateTableSql.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "読込後SQL" + ib, _slots(ia - 1).PostReadSql.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "SQL_YobiA" + ib, _slots(ia - 1).SqlSpareA.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "SQL_YobiB" + ib, _slots(ia - 1).SqlSpareB.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "SQL_YobiC" + ib, _slots(ia - 1).SqlSpareC.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "Btn_YobiA" + ib, _slots(ia - 1).ButtonSpareA.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "Btn_YobiB" + ib, _slots(ia - 1).ButtonSpareB.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "Btn_YobiC" + ib, _slots(ia - 1).ButtonSpareC.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "lblWhere01" + ib, _slots(ia - 1).Where01.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "lblWhere02" + ib, _slots(ia - 1).Where02.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "lblWhere03" + ib, _slots(ia - 1).Where03.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "InXLSFileName" + ib, _slots(ia - 1).ExcelFileName.Trim, "")
+        Cd = AppGlobals.AppIni.Write("ex02Ex02_作業環境", "XLSSheet" + ib, _slots(ia - 1).SheetName.Trim, "")
 
     End Sub
 

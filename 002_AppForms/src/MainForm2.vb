@@ -52,19 +52,19 @@ Public Class MainForm2
 
     Private FM_CopyBuff() As Object = {} ' 行コピー時の待避データ
     Dim mODBC_SQL_SelectFG As Boolean = True ' SQL の 　　.Select 部　実行用
-    Dim mbg As SqlBuilder = New SqlBuilder
+    Dim mbg As ClsAtCom = New ClsAtCom
     Dim mbn As DbAccess = New DbAccess
     Dim mbo As DataHelper = New DataHelper
     Protected _gridHelper As ConfigReader = New ConfigReader
     Private mbp As New FileManager
 
     Private Sub FrmDGV_ViewerODBC_Load(sender As Object, e As System.EventArgs) Handles Me.Load
-        mbg.mSelect_ComboView(Me, _projectFilePath, True, "")
-        AppGlobals.Registry.mCfWinDef(Me, _appName, CVB_DGV_IOP, 1000, 700, 0, 0)
+        mbg.atフォームタイトル表示(Me, _projectFilePath, True, "")
+        AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, _appName, CVB_DGV_IOP, 1000, 700, 0, 0)
         If _outputFolderSetting.Trim <> "" Then
             CsvImportDefFolder = _outputFolderSetting
         Else
-            CsvImportDefFolder = System.IO.Path.GetDirectoryName(AppGlobals.MainIni.FilePath) & "\Out"
+            CsvImportDefFolder = System.IO.Path.GetDirectoryName(AppGlobals.MainIni.IniFileFullPathName) & "\Out"
         End If
         System.IO.Directory.CreateDirectory(CsvImportDefFolder)
 
@@ -102,7 +102,7 @@ Public Class MainForm2
             e.Cancel = True
         End If
 
-        AppGlobals.Registry.mCfWinSave(Me, _appName, CVB_DGV_IOP)
+        AppGlobals.Registry.AtRegistry画面表示位置保存(Me, _appName, CVB_DGV_IOP)
         Me_formSaveIni()
     End Sub
 
@@ -113,31 +113,31 @@ Public Class MainForm2
 
     Private Sub Me_formLoadIni()
         '  iniファイルより抽出　//////////////////////////////////////////////////////////////////////////////
-        CnString = AppGlobals.Registry.mINI_Fields8(_appName, CVB_DGV_IOP, CVB_DGV_CnString, CVB_DGV_CnStrKEY, 30)
-        CnStr要素 = AppGlobals.Registry.mINI_Fields8(_appName, CVB_DGV_IOP, CVB_DGV_CnString, CVB_DGV_CnStr要素, 30)
+        CnString = AppGlobals.Registry.AtRegistryReadArr(_appName, CVB_DGV_IOP, CVB_DGV_CnString, CVB_DGV_CnStrKEY, 30)
+        CnStr要素 = AppGlobals.Registry.AtRegistryReadArr(_appName, CVB_DGV_IOP, CVB_DGV_CnString, CVB_DGV_CnStr要素, 30)
 
-        CsvXlsExpFName = AppGlobals.MainIni.ReadSetting(CVB_DGV_IOP, "ExportFileName", "")
-        CsvImpFileName = AppGlobals.MainIni.ReadSetting(CVB_DGV_IOP, "InportFileName", "")
-        CsvXlsExpFolder = AppGlobals.MainIni.ReadSetting(CVB_DGV_IOP, "ExportFolder", "")
-        CsvImpFolder = AppGlobals.MainIni.ReadSetting(CVB_DGV_IOP, "InportFolder", "")
+        CsvXlsExpFName = AppGlobals.MainIni.Read(CVB_DGV_IOP, "ExportFileName", "")
+        CsvImpFileName = AppGlobals.MainIni.Read(CVB_DGV_IOP, "InportFileName", "")
+        CsvXlsExpFolder = AppGlobals.MainIni.Read(CVB_DGV_IOP, "ExportFolder", "")
+        CsvImpFolder = AppGlobals.MainIni.Read(CVB_DGV_IOP, "InportFolder", "")
     End Sub
 
 
     Private Sub Me_formLoadIni_P()
         '  iniファイルより抽出　//////////////////////////////////////////////////////////////////////////////
-        CnString = AppGlobals.MainIni.ReadSettingArray(CVB_DGV_ID, "CnString")
-        CnStr要素 = AppGlobals.MainIni.ReadSettingArray(CVB_DGV_ID, "CnStr要素")
-        CsvXlsExpFName = AppGlobals.MainIni.ReadSetting("InExport", "ExportFileName", "")
-        CsvImpFileName = AppGlobals.MainIni.ReadSetting("InExport", "InportFileName", "")
-        CsvXlsExpFolder = AppGlobals.MainIni.ReadSetting("InExport", "ExportFolder", "")
-        CsvImpFolder = AppGlobals.MainIni.ReadSetting("InExport", "InportFolder", "")
+        CnString = AppGlobals.MainIni.ReadArr(CVB_DGV_ID, "CnString")
+        CnStr要素 = AppGlobals.MainIni.ReadArr(CVB_DGV_ID, "CnStr要素")
+        CsvXlsExpFName = AppGlobals.MainIni.Read("InExport", "ExportFileName", "")
+        CsvImpFileName = AppGlobals.MainIni.Read("InExport", "InportFileName", "")
+        CsvXlsExpFolder = AppGlobals.MainIni.Read("InExport", "ExportFolder", "")
+        CsvImpFolder = AppGlobals.MainIni.Read("InExport", "InportFolder", "")
 
-        ImportHelpers.DefaultIntValue = CInt(Val(AppGlobals.MainIni.ReadSetting("InExport", "Xls_AddLine", "0")))
+        ImportHelpers.DefaultIntValue = CInt(Val(AppGlobals.MainIni.Read("InExport", "Xls_AddLine", "0")))
 
-        AppGlobals.UnusedCounterOne = CInt(Val(AppGlobals.MainIni.ReadSetting("sys", "AutoCmpFG", "0")))
-        AppGlobals.UnusedCounterTwo = CInt(Val(AppGlobals.MainIni.ReadSetting("sys", "AddPKey", "0")))
-        AppGlobals.UnusedCounterThree = CInt(Val(AppGlobals.MainIni.ReadSetting("sys", "AddCRLF", "1")))
-        AppGlobals.StartIndex = CInt(Val(AppGlobals.MainIni.ReadSetting("sys", "OrderByFG", "1")))
+        AppGlobals.UnusedCounterOne = CInt(Val(AppGlobals.MainIni.Read("sys", "AutoCmpFG", "0")))
+        AppGlobals.UnusedCounterTwo = CInt(Val(AppGlobals.MainIni.Read("sys", "AddPKey", "0")))
+        AppGlobals.UnusedCounterThree = CInt(Val(AppGlobals.MainIni.Read("sys", "AddCRLF", "1")))
+        AppGlobals.StartIndex = CInt(Val(AppGlobals.MainIni.Read("sys", "OrderByFG", "1")))
     End Sub
 
     Private Sub Me_formSaveIni()
@@ -156,25 +156,25 @@ Public Class MainForm2
 
         '   コンボボックスから SELECT文の選択保存
         If openCnString.Trim <> "" Then
-            ret = mbg.mFMD_ConStr_CutPhase(openCnString)
+            ret = mbg.AtSQL_接続文字列表示整形(openCnString)
             If ret.Trim <> "" Then
-                RtCd = AppGlobals.MainIni.mINI_Combo_Save(CVB_DGV_SQL_ID, ret.Trim, Me.CmbSQL, "")
+                RtCd = AppGlobals.MainIni.WriteCmb(CVB_DGV_SQL_ID, ret.Trim, Me.CmbSQL, "")
             End If
             openCnString = ""
         End If
-        RtCd = AppGlobals.MainIni.WriteSettingArray("DGV_Viewer", "CnString", CnString, "")
-        RtCd = AppGlobals.MainIni.WriteSettingArray("DGV_Viewer", "CnStr要素", CnStr要素, "")
-        RtCd = AppGlobals.MainIni.WriteSetting("InExport", "ExportFileName", CsvXlsExpFName, "")
-        RtCd = AppGlobals.MainIni.WriteSetting("InExport", "InportFileName", CsvImpFileName, "")
-        RtCd = AppGlobals.MainIni.WriteSetting("InExport", "ExportFolder", CsvXlsExpFolder, "")
-        RtCd = AppGlobals.MainIni.WriteSetting("InExport", "InportFolder", CsvImpFolder, "")
+        RtCd = AppGlobals.MainIni.WriteArr("DGV_Viewer", "CnString", CnString, "")
+        RtCd = AppGlobals.MainIni.WriteArr("DGV_Viewer", "CnStr要素", CnStr要素, "")
+        RtCd = AppGlobals.MainIni.Write("InExport", "ExportFileName", CsvXlsExpFName, "")
+        RtCd = AppGlobals.MainIni.Write("InExport", "InportFileName", CsvImpFileName, "")
+        RtCd = AppGlobals.MainIni.Write("InExport", "ExportFolder", CsvXlsExpFolder, "")
+        RtCd = AppGlobals.MainIni.Write("InExport", "InportFolder", CsvImpFolder, "")
 
-        RtCd = AppGlobals.MainIni.WriteSetting("InExport", "Xls_AddLine", CStr(ImportHelpers.DefaultIntValue), "")
+        RtCd = AppGlobals.MainIni.Write("InExport", "Xls_AddLine", CStr(ImportHelpers.DefaultIntValue), "")
 
-        RtCd = AppGlobals.MainIni.WriteSetting("sys", "AutoCmpFG", AppGlobals.UnusedCounterOne.ToString, "")
-        RtCd = AppGlobals.MainIni.WriteSetting("sys", "AddPKey", AppGlobals.UnusedCounterTwo.ToString, "")
-        RtCd = AppGlobals.MainIni.WriteSetting("sys", "AddCRLF", AppGlobals.UnusedCounterThree.ToString, "")
-        RtCd = AppGlobals.MainIni.WriteSetting("sys", "OrderByFG", AppGlobals.StartIndex.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "AutoCmpFG", AppGlobals.UnusedCounterOne.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "AddPKey", AppGlobals.UnusedCounterTwo.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "AddCRLF", AppGlobals.UnusedCounterThree.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "OrderByFG", AppGlobals.StartIndex.ToString, "")
     End Sub
 
     Private Sub FrmDGV_ViewerODBC_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
@@ -244,7 +244,7 @@ Public Class MainForm2
             Return -1
         End If
 
-        If mbg.mFMD_SqlText_Check(Me.CmbSQL.Text.Trim, DbKey) = 0 Then
+        If mbg.AtSQL_Select文判定(Me.CmbSQL.Text.Trim, DbKey) = 0 Then
             MessageBox.Show("Select文でないので、実行できません。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return 0
         End If
@@ -263,7 +263,7 @@ Public Class MainForm2
 
         Me.dgv_main.Visible = False
         Me.dgv_main.Columns.Clear()
-        RtCd = mbo.mODBC_PrintOut_PutAdo(mOdbcCn, mbg.mReRep_SQLtext(Me.CmbSQL), Me.dgv_main, True, Nothing, Nothing, _rowFetchLimit, True)
+        RtCd = mbo.mODBC_PrintOut_PutAdo(mOdbcCn, mbg.atCmb_項目追加(Me.CmbSQL), Me.dgv_main, True, Nothing, Nothing, _rowFetchLimit, True)
 
         _gridHelper.jVariantCmp(Me.dgv_main)
 
@@ -314,7 +314,7 @@ Public Class MainForm2
     End Sub
     '削除
     Private Sub btn削除_Click(sender As System.Object, e As System.EventArgs) Handles btn削除.Click
-        mbg.mSelect_ComboRemove(Me.CmbSQL, Me.CmbSQL.Text)
+        mbg.atCmb_項目削除(Me.CmbSQL, Me.CmbSQL.Text)
         Me.CmbSQL.Text = ""
     End Sub
     Private Sub dgv_main_CellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgv_main.CellMouseDown
@@ -362,9 +362,9 @@ Public Class MainForm2
         End If
 
         If openCnString.Trim <> "" Then
-            DB定義 = mbg.mFMD_ConStr_CutPhase(openCnString)
+            DB定義 = mbg.AtSQL_接続文字列表示整形(openCnString)
             If DB定義.Trim <> "" Then
-                RtCd = AppGlobals.MainIni.mINI_Combo_Save(CVB_DGV_SQL_ID, DB定義.Trim, Me.CmbSQL, "")
+                RtCd = AppGlobals.MainIni.WriteCmb(CVB_DGV_SQL_ID, DB定義.Trim, Me.CmbSQL, "")
             End If
             openCnString = ""
         End If
@@ -377,8 +377,8 @@ Public Class MainForm2
 
         openCnString = ConStr
 
-        CnString = mbg.mDim_Set_Str(CnString, ConStr, 30, True)
-        CnStr要素 = mbg.mDim_Set_Str(CnStr要素, FromID, 30, True)
+        CnString = mbg.atArrAdd(CnString, ConStr, 30, True)
+        CnStr要素 = mbg.atArrAdd(CnStr要素, FromID, 30, True)
 
         mFM_MODBC_ArrData = New DbAccess.DbItem() {}
         RtCd = mbn.mRead_ODBC_DBfrom(mOdbcCn, mFM_MODBC_ArrData, "", Nothing, False)
@@ -386,10 +386,10 @@ Public Class MainForm2
         Me.dgv_main.Columns.Clear()
         Me_formLoadADO()
 
-        DB定義 = mbg.mFMD_ConStr_CutPhase(openCnString)
+        DB定義 = mbg.AtSQL_接続文字列表示整形(openCnString)
 
-        AppGlobals.MainIni.mINI_Combo_Add(CVB_DGV_SQL_ID, DB定義, Me.CmbSQL)
-        mbg.mSelect_ComboView(Me, _projectFilePath, True, DB定義)
+        AppGlobals.MainIni.ReadCmb(CVB_DGV_SQL_ID, DB定義, Me.CmbSQL)
+        mbg.atフォームタイトル表示(Me, _projectFilePath, True, DB定義)
         Me.txt絞込履歴.Text = ""
         Me.lblStatusBar.Text = "データベース  オープン成功  " & DB定義
         Return 1
@@ -410,7 +410,7 @@ Public Class MainForm2
         Me.ToolStripCombo接続先選択.Items.Clear()
 
         For JJ As Integer = 0 To CnString.Length - 1
-            Me.ToolStripCombo接続先選択.Items.Add(mbg.mFMD_ConStr_CutPhase(CnString(JJ)))
+            Me.ToolStripCombo接続先選択.Items.Add(mbg.AtSQL_接続文字列表示整形(CnString(JJ)))
         Next
         Me.ToolStripCombo接続先選択.Text = Me.ToolStripCombo接続先選択.Items(0).ToString
     End Sub
@@ -474,7 +474,7 @@ Public Class MainForm2
             If mODBC_SQL_SelectFG Then
                 If mbn.mODBC_GetDbKind(mOdbcCn) = 8 Then
                     TableName = TableDlg.mRetValues(0).trim
-                    TableName = mbg.mStr_CutKey(TableName, "$")
+                    TableName = mbg.atStrRightIsDell(TableName, "$")
                     Me.CmbSQL.Text = "select * from [" & TableName & "$]"
                 Else
                     Me.CmbSQL.Text = "select * from [" & TableDlg.mRetValues(0) & "]" & OrderStr
@@ -514,7 +514,7 @@ Public Class MainForm2
     Private Sub ToolStripMenuフィールド一覧_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuフィールド一覧.Click
         Dim RtCd As Integer
         Dim FM_FldLis As DbAccess.ColumnInfo() = New DbAccess.ColumnInfo() {}
-        Dim SQL_String As String = mbg.mReChange_SqlTableFmName(Me.CmbSQL.Text)
+        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim ListFrm As SqlViewerForm
         Dim ListText As String
 
@@ -574,7 +574,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu解除キー登録_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu解除キー登録.Click
-        LicenseService.mESC_KeyMSG("解除キーを登録します", "")
+        Mod_Releasekey3.Releasekey3_解除キー登録画面表示("解除キーを登録します", "")
     End Sub
 
     Private Sub ToolStripMenuデータ型判定_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuデータ型判定.Click
@@ -586,7 +586,7 @@ Public Class MainForm2
         For ItemC = 0 To dgv_main.ColumnCount - 1
             kouho = _gridHelper.mXls_C2nt(Me.dgv_main, ItemC, 100)
             TypeStr = _gridHelper.mXls_C2T(kouho)
-            databuff = databuff & (ItemC + 1) & " " & kouho & "：" & mbg.mStr_KeyWDelete(TypeStr, 8) & dgv_main.Columns.Item(ItemC).HeaderText & vbCrLf
+            databuff = databuff & (ItemC + 1) & " " & kouho & "：" & mbg.atPadright(TypeStr, 8) & dgv_main.Columns.Item(ItemC).HeaderText & vbCrLf
         Next
 
         With New SqlViewerForm
@@ -668,10 +668,10 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu保存_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu保存.Click
-        Dim FM_TableName As String = mbg.mReGet_SqlFm_Tablekey(Me.CmbSQL.Text, "ACCESS")
+        Dim FM_TableName As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text, "ACCESS")
         Dim ret As Integer
         Dim RtCd As Integer
-        Dim SqlString As String = mbg.mReChange_SqlTableFmName(Me.CmbSQL.Text)
+        Dim SqlString As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
 
         RtCd = 0
         ret = System.Windows.Forms.MessageBox.Show("実行しますか？", _
@@ -693,7 +693,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu削除_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu削除.Click
-        Dim FM_TableName As String = mbg.mReGet_SqlFm_Tablekey(Me.CmbSQL.Text, "ACCESS")
+        Dim FM_TableName As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text, "ACCESS")
         Dim ret As Integer
         ret = System.Windows.Forms.MessageBox.Show("実行しますか？", _
               "更新", MessageBoxButtons.YesNo, _
@@ -731,7 +731,7 @@ Public Class MainForm2
         Dim FM_FldLis As DbAccess.ColumnInfo() = New DbAccess.ColumnInfo() {}
         Dim ListText As String
         Dim PKeyMark As String
-        Dim SQL_String As String = mbg.mReChange_SqlTableFmName(Me.CmbSQL.Text)
+        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim ColIdx As Integer
 
         ListText = ""
@@ -776,7 +776,7 @@ Public Class MainForm2
         Dim ListText As String
         Dim PKeyMark As String
         Dim FM_Dic As String
-        Dim SQL_String As String = mbg.mReChange_SqlTableFmName(Me.CmbSQL.Text)
+        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim ColIdx As Integer
 
         ListText = ""
@@ -817,7 +817,7 @@ Public Class MainForm2
         Dim CmpFGerr As Boolean
         Dim RetCod As Integer
         Dim aFM_FldLis As DbAccess.ColumnInfo() = New DbAccess.ColumnInfo() {}
-        Dim SQL_String As String = mbg.mReChange_SqlTableFmName(Me.CmbSQL.Text)
+        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim IdxC As Integer
 
         Find_RetCod = False
@@ -849,7 +849,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu画面印刷_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu画面印刷.Click
-        mbg.FM_PrintOut(Me)
+        mbg.AtFormHardCopy(Me)
         lblStatusBar.Text = "画面印刷が終了しました。"
     End Sub
 

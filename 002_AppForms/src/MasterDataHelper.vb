@@ -9,7 +9,7 @@ Imports System.Data.Odbc
 Module MasterDataHelper
 
     Public Placeholder As String = ""
-    Private m_SqlBuilder As New SqlBuilder
+    Private m_SqlBuilder As New ClsAtCom
     Private m_DbAccess As New DbAccess
     Private m_DataHelper As New DataHelper
     Private m_ConfigReader As New ConfigReader
@@ -26,7 +26,7 @@ Module MasterDataHelper
 
         SqlText = ""
         SqlText = SqlText & "select pCode as コード, 名称, 説明,ST902_Y01  "
-        SqlText = SqlText & "  from " & Configuration.AppHost.FormRegistry.SQLTB.MasterTable & " "
+        SqlText = SqlText & "  from " & My.Forms.SQLTB.MasterTable & " "
         ' The purpose is trimmed and its single quotes are doubled, so it stays one string literal
         ' inside the SQL.
         SqlText = SqlText & " where 使用目的= '" & siyouMokuteki.Trim.Replace("'", "''") & "' "
@@ -52,7 +52,7 @@ Module MasterDataHelper
 
         SqlText = ""
         SqlText = SqlText & "select pCode as コード, 名称, 説明 "
-        SqlText = SqlText & "  from " & Configuration.AppHost.FormRegistry.SQLTB.MasterTable & " "
+        SqlText = SqlText & "  from " & My.Forms.SQLTB.MasterTable & " "
         SqlText = SqlText & " where 使用目的= '" & siyouMokuteki.Trim.Replace("'", "''") & "' "
         If IsVisibleX = False Then
             SqlText = SqlText & "   and 表示順 <> 'X' "
@@ -75,9 +75,9 @@ Module MasterDataHelper
                           Optional ByRef kubun As String = "", Optional ByRef para2 As String = "") As Integer
 
         'ユーザー設定ファイルの検索幅をセット
-        Dim dMAXWIDTH As Integer = CInt(AppGlobals.Registry.GetUser(Configuration.AppHost.AppInfo.Info.AssemblyName, "汎用微小", "Width", 500))
+        Dim dMAXWIDTH As Integer = CInt(AppGlobals.Registry.AtRegistryRead(My.Application.Info.AssemblyName, "汎用微小", "Width", 500))
         ' Size is read from the user settings under "汎用微小", defaulting to 500 x 700.
-        Dim dMAXHEIGHT As Integer = CInt(AppGlobals.Registry.GetUser(Configuration.AppHost.AppInfo.Info.AssemblyName, "汎用微小", "Height", 700))
+        Dim dMAXHEIGHT As Integer = CInt(AppGlobals.Registry.AtRegistryRead(My.Application.Info.AssemblyName, "汎用微小", "Height", 700))
 
         'ユーザー設定ファイルの変数初期化
         Dim oSize As Integer = 0
@@ -128,9 +128,9 @@ Module MasterDataHelper
 
 
             'ユーザー設定ファイルの変数初期化(デフォルトは画面初期表示サイズになる)
-            oSize = AppGlobals.Registry.SetUser(Configuration.AppHost.AppInfo.Info.AssemblyName, "汎用微小", "Width", dMAXWIDTH)
+            oSize = AppGlobals.Registry.AtRegistrySet(My.Application.Info.AssemblyName, "汎用微小", "Width", dMAXWIDTH)
             ' The values read on entry are written back on both exit paths.
-            oSize = AppGlobals.Registry.SetUser(Configuration.AppHost.AppInfo.Info.AssemblyName, "汎用微小", "Height", dMAXHEIGHT)
+            oSize = AppGlobals.Registry.AtRegistrySet(My.Application.Info.AssemblyName, "汎用微小", "Height", dMAXHEIGHT)
 
             'インスタンスの破棄
             frm.Dispose()
@@ -139,8 +139,8 @@ Module MasterDataHelper
         End If
 
         'ユーザー設定ファイルの変数初期化(デフォルトは画面初期表示サイズになる)
-        oSize = AppGlobals.Registry.SetUser(Configuration.AppHost.AppInfo.Info.AssemblyName, "汎用微小", "Width", dMAXWIDTH)
-        oSize = AppGlobals.Registry.SetUser(Configuration.AppHost.AppInfo.Info.AssemblyName, "汎用微小", "Height", dMAXHEIGHT)
+        oSize = AppGlobals.Registry.AtRegistrySet(My.Application.Info.AssemblyName, "汎用微小", "Width", dMAXWIDTH)
+        oSize = AppGlobals.Registry.AtRegistrySet(My.Application.Info.AssemblyName, "汎用微小", "Height", dMAXHEIGHT)
 
         'インスタンスの破棄
         frm.Dispose()
@@ -188,7 +188,7 @@ Module MasterDataHelper
             ' Entries without a comma, such as the empty one after a trailing ";", are skipped.
             ' Parts after the second are ignored.
             If gkvar.Length >= 2 Then
-                siyouMokuteki = m_SqlBuilder.ReplaceText(siyouMokuteki, gkvar(0), gkvar(1))
+                siyouMokuteki = m_SqlBuilder.atReplaceLS(siyouMokuteki, gkvar(0), gkvar(1))
             End If
         Next
 
@@ -213,7 +213,7 @@ Module MasterDataHelper
         Dim SqlText As String = ""
 
         SqlText = ""
-        SqlText = SqlText & "select count(*) as r件数 from " & Configuration.AppHost.FormRegistry.SQLTB.MasterTable & " "
+        SqlText = SqlText & "select count(*) as r件数 from " & My.Forms.SQLTB.MasterTable & " "
         ' ODBC parameters are positional, so the order of the AddWithValue calls must match the
         ' order of the ? marks. The names are not used for matching.
         SqlText = SqlText & " where 使用目的= ? "

@@ -19,7 +19,7 @@ Partial Public Class MasterEditForm
     Private Const DEFAULT_TABLE As String = "ST902"
     Private Const SYSTEM_CODE As String = "ST999"
     Public ActiveTableName As String = "ST902"
-    Public AppName As String = Global.Configuration.AppHost.AppInfo.Info.AssemblyName
+    Public AppName As String = My.Application.Info.AssemblyName
 
     Private Const 定数_汎用マスタ_テーブル = "_汎用微小マスタ"
 
@@ -58,7 +58,7 @@ Partial Public Class MasterEditForm
 
     Private m_Table_Base As String = ""
 
-    Dim gts As New SqlBuilder
+    Dim gts As New ClsAtCom
     Dim gCk As New ConfigReader
     Dim gDb As New DbAccess
     Dim EdDb As New DataHelper
@@ -81,9 +81,9 @@ Partial Public Class MasterEditForm
 
         Dim fix_sql1 As String
 
-        gts.InitializeForm(Me, SettingsKey, True, "")
+        gts.atフォームタイトル表示(Me, SettingsKey, True, "")
 
-        AppGlobals.Registry.RestoreWindowPosition(Me, AppName, "_汎用微小マスタ" & m_Table_Base, FormWidth, FormHeight, 0, 0)
+        AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, AppName, "_汎用微小マスタ" & m_Table_Base, FormWidth, FormHeight, 0, 0)
 
         IsSaved = 0
 
@@ -131,7 +131,7 @@ Partial Public Class MasterEditForm
             End If
         End If
 
-        AppGlobals.Registry.SaveWindowSize(Me, AppName, "_汎用微小マスタ" & m_Table_Base)
+        AppGlobals.Registry.AtRegistry画面表示位置保存(Me, AppName, "_汎用微小マスタ" & m_Table_Base)
 
     End Sub
 
@@ -316,7 +316,7 @@ Partial Public Class MasterEditForm
                 ' check at save.
                 If fixStr.Length >= 1 Then idx桁数 = CInt(Val(fixStr(0)))
                 If fixStr.Length >= 2 Then idx文字種 = CInt(Val(fixStr(1)))
-                CodeCheckMenuItem.Text = "桁数=" & idx桁数 & "  文字種=" & gts.GetCharTypeName(idx文字種)
+                CodeCheckMenuItem.Text = "桁数=" & idx桁数 & "  文字種=" & gts.CodeCk文字種言葉(idx文字種)
             End If
             If UI.Option05.Trim <> "" Then
                 ' Option05 is a comma list naming columns 5 to 13 in order. For example "A,B"
@@ -442,7 +442,7 @@ Partial Public Class MasterEditForm
 #Region "データグリッド"
 
     Private Sub dgv_main_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles MainGrid.CellMouseDown
-        Dim filter As GridFilter = Global.Configuration.AppHost.FormRegistry.Filter
+        Dim filter As GridFilter = My.Forms.Filter
         Dim ret As Integer
 
         ret = filter.ApplyFilter(MainGrid, e, Nothing, "0 01", False, False)
@@ -471,7 +471,7 @@ Partial Public Class MasterEditForm
                 ST = MainGrid.Item(e.ColumnIndex, e.RowIndex).Value
 
                 ' The cell is updated only when the dialog returns a positive result.
-                FR = Global.Configuration.AppHost.FormRegistry.TextDialog.InputText(ST, 1, True, "", 600, 300)
+                FR = My.Forms.TextDialog.InputText(ST, 1, True, "", 600, 300)
                 If FR > 0 Then
                     MainGrid.Item(e.ColumnIndex, e.RowIndex).Value = ST
                 End If
@@ -631,7 +631,7 @@ Partial Public Class MasterEditForm
 
             ' Each row is stamped with the current tag string before validation. Any failed check
             ' still leaves the grid modified.
-            MainGrid.Item(C14_TagString, rr).Value = gts.TagString()
+            MainGrid.Item(C14_TagString, rr).Value = gts.atGetNowYYMMDDHHMMSS()
             If MainGrid.Item(C1_名称_CODE, rr).Value Is Nothing OrElse Trim(MainGrid.Item(C1_名称_CODE, rr).Value) = "" Then
                 MessageBox.Show("コード欄が未入力です。 " + vbCrLf + vbCrLf + "行数=" + (rr + 1).ToString, "マスタ編集", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 r = -1

@@ -37,7 +37,7 @@ Partial Public Class TextCipher
 
     Private Const DefaultKey As String = "5Wg7nu6KhvJKi2erb1mjAsxdf6tdGWYgbn34fj84yt8im34rtbnmopqaD"
     Private _seedText4 As String = "ky67pnmSADq4y9aDSFdfptyjguydfsdsfdsadsarewrDSFWEW3YwkEWKeqt765fdSAguyotr"
-    Protected _textHelper As New SqlBuilder
+    Protected _textHelper As New ClsAtCom
 
     Public Class KeySeed
         Private Const Multiplier As Long = 716451
@@ -47,13 +47,24 @@ Partial Public Class TextCipher
             Me._value = seed * Multiplier + Multiplier
             Me._value = Me._value Mod 10000000
         End Sub
+
+        ''' <summary>
+        ''' The key offset for the next line (0 to 255), then one step on with the constructor's
+        ''' formula. The same seed always gives the same sequence, one value per line.
+        ''' </summary>
+        Public Function NextValue() As Integer
+            Dim result As Integer = CInt(Me._value Mod 256)
+            If result < 0 Then result += 256
+            Me._value = (Me._value * Multiplier + Multiplier) Mod 10000000
+            Return result
+        End Function
     End Class
 
     Private _random As System.Random = Nothing
 
     Public Function EncryptWithNoise(ByVal text As String, Optional ByVal key As String = DefaultKey) As String
         Dim keyBytes As Byte() = GetKeyBytes(key)
-        Return imd(RandomLetters(3, 15) & "~!" & text, keyBytes, 0, False)
+        Return EncryptCore(RandomLetters(3, 15) & "~!" & text, keyBytes, 0, False)
     End Function
 
     Public Function DecryptWithNoise(ByVal text As String, Optional ByVal key As String = DefaultKey) As String
@@ -63,7 +74,7 @@ Partial Public Class TextCipher
 
     Public Function Encrypt(ByVal text As String, Optional ByVal key As String = DefaultKey) As String
         Dim keyBytes As Byte() = GetKeyBytes(key)
-        Return imd(text, keyBytes, 0, False)
+        Return EncryptCore(text, keyBytes, 0, False)
     End Function
 
     Public Function Decrypt(ByVal text As String, Optional ByVal key As String = DefaultKey) As String
@@ -73,7 +84,7 @@ Partial Public Class TextCipher
 
     '雛形スタート 2008.05.07''''''''''''''''''''''''''''''''''''''''''''''''''''
     Public Function EncryptWithKeyBytes(ByVal text As String, ByVal keyBytes() As Byte, Optional ByVal offset As Integer = 0, Optional ByVal withChecksum As Boolean = False) As String
-        Return imd(text, keyBytes, offset, withChecksum)
+        Return EncryptCore(text, keyBytes, offset, withChecksum)
     End Function
 
     Public Function DecryptWithKeyBytes(ByVal text As String, ByVal keyBytes() As Byte, Optional ByVal offset As Integer = 0, Optional ByRef isValid As Boolean = True) As String
@@ -99,16 +110,16 @@ Partial Public Class TextCipher
         builder.Length = 0
         '前後空白
         text = text.Trim
-        Do While _textHelper.fzu(text, 2) = vbCrLf
-            text = _textHelper.gaj(text, vbCrLf)
+        Do While _textHelper.atStrLeft(text, 2) = vbCrLf
+            text = _textHelper.atStrLeftIsDell(text, vbCrLf)
         Loop
-        Do While _textHelper.fzt(text, 2) = vbCrLf
-            text = _textHelper.gai(text, vbCrLf)
+        Do While _textHelper.atStrRight(text, 2) = vbCrLf
+            text = _textHelper.atStrRightIsDell(text, vbCrLf)
         Loop
 
         lines = Split(text, vbCrLf)
         For i = 0 To lines.Length - 1
-            line = imd(lines(i), keyBytes, seedGenerator.inp(), withChecksum) & vbCrLf
+            line = EncryptCore(lines(i), keyBytes, seedGenerator.NextValue(), withChecksum) & vbCrLf
             builder.Append(line)
         Next
         Return builder.ToString
@@ -127,15 +138,15 @@ Partial Public Class TextCipher
         builder.Length = 0
         '前後空白
         text = text.Trim
-        Do While _textHelper.fzu(text, 2) = vbCrLf
-            text = _textHelper.gaj(text, vbCrLf)
+        Do While _textHelper.atStrLeft(text, 2) = vbCrLf
+            text = _textHelper.atStrLeftIsDell(text, vbCrLf)
         Loop
-        Do While _textHelper.fzt(text, 2) = vbCrLf
-            text = _textHelper.gai(text, vbCrLf)
+        Do While _textHelper.atStrRight(text, 2) = vbCrLf
+            text = _textHelper.atStrRightIsDell(text, vbCrLf)
         Loop
         lines = Split(text, vbCrLf)
         For i = 0 To lines.Length - 1
-            line = DecryptCore(lines(i), keyBytes, seedGenerator.inp(), isValid) & vbCrLf
+            line = DecryptCore(lines(i), keyBytes, seedGenerator.NextValue(), isValid) & vbCrLf
             builder.Append(line)
         Next
         Return builder.ToString
@@ -196,8 +207,8 @@ Partial Public Class TextCipher
 
         checksumText = ""
 
-        checksumText = _textHelper.gae(text, "~!")
-        text = _textHelper.gab(text, "~!")
+        checksumText = _textHelper.atStrSpritRight(text, "~!")
+        text = _textHelper.atStrSpritLeft(text, "~!")
 
         Dim data() As Byte = System.Convert.FromBase64String(text)
 
@@ -235,8 +246,38 @@ Partial Public Class TextCipher
         Return System.Text.Encoding.GetEncoding(932).GetString(data)
     End Function
 
+    ''' <summary>
+    ''' The inverse of DecryptCore: Shift-JIS bytes, each plus offset plus the key byte (mod 256),
+    ''' Base64, and with withChecksum the suffix "~!" and the hex sum of the plain bytes.
+    ''' </summary>
+    Private Function EncryptCore(ByVal text As String, ByVal keyBytes() As Byte, Optional ByVal offset As Integer = 0, Optional ByVal withChecksum As Boolean = False) As String
+        Dim keyIndex As Integer = 0
+        Dim checksum As Integer = 0
+        Dim value As Integer
+        If text Is Nothing Then text = ""
+        Dim data() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(text)
+
+        For i As Integer = 0 To data.Length - 1
+            checksum += data(i)
+            Do Until checksum < 65535
+                checksum -= 65535
+            Loop
+            value = (data(i) + offset + keyBytes(keyIndex)) Mod 256
+            If value < 0 Then value += 256
+            data(i) = CByte(value)
+
+            keyIndex += 1
+            If keyIndex > keyBytes.Length - 1 Then keyIndex = 0
+        Next
+
+        Dim result As String = System.Convert.ToBase64String(data)
+        If withChecksum Then result &= "~!" & Hex(checksum)
+        Return result
+    End Function
+
     Private Function ToKeyBytes(ByVal key As String) As Byte()
         Dim i As Integer
+        If String.IsNullOrEmpty(key) Then key = DefaultKey
         Dim bytes() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(key)
         For i = 0 To bytes.Length - 1
             If bytes(i) = 0 Then

@@ -54,7 +54,7 @@ Partial Public Class OdbcConnectionForm
     Private Const CONST_ST_MySQL_PROVIDER = "Driver={mySQL ODBC 5.1 Driver}"
 
     '-------------------------------------
-    Private Cl As New SqlBuilder
+    Private Cl As New ClsAtCom
     Private P_Q_D As New DbAccess
     '-------------------------------------
 
@@ -85,11 +85,11 @@ Partial Public Class OdbcConnectionForm
         DbNumberLabel.Text = "DB番号  " & DbNumber & "  接続設定"
 
         ' The rebuild methods below join fields with "^|", and field 0 is the type code.
-        st_ARR = Cl.ghg(EncodedSettings, "^|")
+        st_ARR = Cl.at項目分解(EncodedSettings, "^|")
 
         ' An empty or blank EncodedSettings leaves the cleared defaults in place.
         If Not (EncodedSettings.Trim = "") Then
-            Select Case Cl.fzd(st_ARR(0))
+            Select Case Cl.atCInt(st_ARR(0))
                 Case 7 'DSN
 
                     ' For "7^|Sales^|SalesDSN^|sa^|pw" the four boxes get Sales, SalesDSN, sa and
@@ -191,7 +191,7 @@ Partial Public Class OdbcConnectionForm
                     ' Expects label, connection string and header flag after the code 78.
                     OtherLabelBox.Text = st_ARR(1)
                     OtherConnectionStringBox.Text = st_ARR(2)
-                    OtherHeaderCheckBox.Checked = Cl.fzs(st_ARR(3))
+                    OtherHeaderCheckBox.Checked = Cl.at真偽(st_ARR(3))
 
                     SettingsTabs.SelectedIndex = 4
 
@@ -215,7 +215,7 @@ Partial Public Class OdbcConnectionForm
 
         ' This runs on every close attempt, including Register closes and closes the user cancels
         ' with No, so the SQL Server driver history is written each time.
-        Call AppGlobals.MainIni.htd("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox, "")
+        Call AppGlobals.MainIni.WriteCmb("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox, "")
 
     End Sub
     Private Sub ConnectionString_API_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -261,11 +261,11 @@ Partial Public Class OdbcConnectionForm
         SqlServerLabelBox.Text = ""
         ' The driver text comes from the MainIni history. The built-in driver is used when none is
         ' stored.
-        Call AppGlobals.MainIni.hth("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox)
+        Call AppGlobals.MainIni.ReadCmb("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox)
         If SqlServerProviderComboBox.Text.Trim = "" Then
             SqlServerProviderComboBox.Text = "Driver={SQL Server}"
         End If
-        Call Cl.ghx(SqlServerProviderComboBox, "Driver={SQL Server}", False)
+        Call Cl.atCmb_項目追加最後(SqlServerProviderComboBox, "Driver={SQL Server}", False)
         SqlServerServerNameBox.Text = ""
         SqlServerDatabaseNameBox.Text = ""
         SqlServerUserIdBox.Text = ""
@@ -280,11 +280,11 @@ Partial Public Class OdbcConnectionForm
         '---------------------------------------------------
         'MySQL 検索条件
         MySqlLabelBox.Text = ""
-        Call AppGlobals.MainIni.hth("CnStringODBC", "MySQL", MySqlDriverComboBox)
+        Call AppGlobals.MainIni.ReadCmb("CnStringODBC", "MySQL", MySqlDriverComboBox)
         If MySqlDriverComboBox.Text.Trim = "" Then
             MySqlDriverComboBox.Text = CONST_ST_MySQL_PROVIDER
         End If
-        Call Cl.ghx(MySqlDriverComboBox, CONST_ST_MySQL_PROVIDER, False)
+        Call Cl.atCmb_項目追加最後(MySqlDriverComboBox, CONST_ST_MySQL_PROVIDER, False)
         MySqlServerNameBox.Text = ""
         MySqlDatabaseNameBox.Text = ""
         MySqlUserIdBox.Text = ""
@@ -320,8 +320,8 @@ Partial Public Class OdbcConnectionForm
     Private Function PF_DSN_SQL_CREATE(ByVal st_CnStr As String) As String
         ' The preview has the form "label::connection string". This rebuilds that pair in the
         ' shape handed back through ConnectionString.
-        Dim st_name As String = Cl.gee(Cl.gfl(st_CnStr))
-        Dim st_Svr As String = Cl.gfj(st_CnStr)
+        Dim st_name As String = Cl.AtSQL_接続ラベル調整(Cl.AtSQL_接続ラベル取出(st_CnStr))
+        Dim st_Svr As String = Cl.AtSQL_接続文字列取出(st_CnStr)
         PF_DSN_SQL_CREATE = st_name & "::" & st_Svr
 
     End Function
@@ -338,7 +338,7 @@ Partial Public Class OdbcConnectionForm
         ' Register then returns ResultDsn with EncodedSettings empty.
         If DsnNameBox.Text.Trim <> "" Then
 
-            DsnLabelBox.Text = Cl.gee(DsnLabelBox.Text.Trim)
+            DsnLabelBox.Text = Cl.AtSQL_接続ラベル調整(DsnLabelBox.Text.Trim)
             ConnectionStringBox.Text = DsnLabelBox.Text.Trim & "::" & st_CnStr
 
             EncodedSettings = CStr(7) & "^|" & DsnLabelBox.Text & "^|" & DsnNameBox.Text _
@@ -379,10 +379,10 @@ Partial Public Class OdbcConnectionForm
     End Sub
 
     Private Sub SQL確認()
-        Dim st_CnStr As String = P_Q_D.hcq(Cl.ghu(SqlServerProviderComboBox), SqlServerDatabaseNameBox.Text.Trim, SqlServerServerNameBox.Text.Trim, SqlServerUserIdBox.Text.Trim, SqlServerPasswordBox.Text.Trim, SqlServerTcpCheckBox.Checked)
+        Dim st_CnStr As String = P_Q_D.hcq(Cl.atCmb_項目追加(SqlServerProviderComboBox), SqlServerDatabaseNameBox.Text.Trim, SqlServerServerNameBox.Text.Trim, SqlServerUserIdBox.Text.Trim, SqlServerPasswordBox.Text.Trim, SqlServerTcpCheckBox.Checked)
         If SqlServerDatabaseNameBox.Text.Trim <> "" Then
 
-            SqlServerLabelBox.Text = Cl.gee(SqlServerLabelBox.Text.Trim)
+            SqlServerLabelBox.Text = Cl.AtSQL_接続ラベル調整(SqlServerLabelBox.Text.Trim)
             ConnectionStringBox.Text = SqlServerLabelBox.Text.Trim & "::" & st_CnStr
 
             ' Nine fields, indexes 0 to 8, in the order the load code reads them. Keep both sides
@@ -404,7 +404,7 @@ Partial Public Class OdbcConnectionForm
         ConnectionString = PF_DSN_SQL_CREATE(ConnectionStringBox.Text)
         ResultCode = ResultSqlServer
         ' Stores the chosen driver in the MainIni history that PF_SEL_DB_CLEAR reads next time.
-        Call AppGlobals.MainIni.htd("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox, "")
+        Call AppGlobals.MainIni.WriteCmb("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox, "")
         Me.Close()
     End Sub
 
@@ -417,11 +417,11 @@ Partial Public Class OdbcConnectionForm
         '---------------------------------------------------
         'SQL Server 検索条件
         SqlServerLabelBox.Text = ""
-        Call AppGlobals.MainIni.hth("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox)
+        Call AppGlobals.MainIni.ReadCmb("CnStringODBC", "SQLServerDriver", SqlServerProviderComboBox)
         If SqlServerProviderComboBox.Text.Trim = "" Then
             SqlServerProviderComboBox.Text = "Driver={SQL Server}"
         End If
-        Call Cl.ghx(SqlServerProviderComboBox, "Driver={SQL Server}", False)
+        Call Cl.atCmb_項目追加最後(SqlServerProviderComboBox, "Driver={SQL Server}", False)
         SqlServerServerNameBox.Text = ""
         SqlServerDatabaseNameBox.Text = ""
         SqlServerUserIdBox.Text = ""
@@ -490,10 +490,10 @@ Partial Public Class OdbcConnectionForm
 
     Private Sub MySQL確認()
         Dim st_CnStr As String = P_Q_D.hcs(MySqlServerNameBox.Text.Trim, MySqlDatabaseNameBox.Text.Trim, MySqlUserIdBox.Text.Trim, MySqlPasswordBox.Text.Trim, _
-                                           Cl.ghu(MySqlDriverComboBox), MySqlOptionBox.Text.Trim, MySqlPortBox.Text.Trim, MySqlCharacterSetComboBox.Text.Trim)
+                                           Cl.atCmb_項目追加(MySqlDriverComboBox), MySqlOptionBox.Text.Trim, MySqlPortBox.Text.Trim, MySqlCharacterSetComboBox.Text.Trim)
         If MySqlDatabaseNameBox.Text.Trim <> "" Then
 
-            MySqlLabelBox.Text = Cl.gee(MySqlLabelBox.Text.Trim)
+            MySqlLabelBox.Text = Cl.AtSQL_接続ラベル調整(MySqlLabelBox.Text.Trim)
             ConnectionStringBox.Text = MySqlLabelBox.Text.Trim & "::" & st_CnStr
 
             ' Ten fields, indexes 0 to 9. Only the character set is trimmed before it is stored.
@@ -515,7 +515,7 @@ Partial Public Class OdbcConnectionForm
         ConnectionString = PF_DSN_SQL_CREATE(ConnectionStringBox.Text)
         ResultCode = ResultMySql
         ' Stores the chosen MySQL driver in the same history under the "MySQL" key.
-        Call AppGlobals.MainIni.htd("CnStringODBC", "MySQL", MySqlDriverComboBox, "")
+        Call AppGlobals.MainIni.WriteCmb("CnStringODBC", "MySQL", MySqlDriverComboBox, "")
         Me.Close()
     End Sub
 
@@ -525,11 +525,11 @@ Partial Public Class OdbcConnectionForm
                        MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
         If RtnVal <> DialogResult.Yes Then Exit Sub
         MySqlLabelBox.Text = ""
-        Call AppGlobals.MainIni.hth("CnStringODBC", "MySQL", MySqlDriverComboBox)
+        Call AppGlobals.MainIni.ReadCmb("CnStringODBC", "MySQL", MySqlDriverComboBox)
         If MySqlDriverComboBox.Text.Trim = "" Then
             MySqlDriverComboBox.Text = CONST_ST_MySQL_PROVIDER
         End If
-        Call Cl.ghx(MySqlDriverComboBox, CONST_ST_MySQL_PROVIDER, False)
+        Call Cl.atCmb_項目追加最後(MySqlDriverComboBox, CONST_ST_MySQL_PROVIDER, False)
         MySqlServerNameBox.Text = ""
         MySqlDatabaseNameBox.Text = ""
         MySqlUserIdBox.Text = ""
@@ -565,7 +565,7 @@ Partial Public Class OdbcConnectionForm
         Dim st_ext As String = System.IO.Path.GetExtension(OtherFileLabel.Text.Trim).ToUpper()
         Dim strFileValue As String = ""
 
-        OtherLabelBox.Text = Cl.gee(OtherLabelBox.Text.Trim)
+        OtherLabelBox.Text = Cl.AtSQL_接続ラベル調整(OtherLabelBox.Text.Trim)
         ' A dropped file only takes effect when the box already holds text. With an empty box the
         ' path stays in the label, but the preview and EncodedSettings are cleared.
         If OtherConnectionStringBox.Text.Trim <> "" Then
@@ -586,7 +586,7 @@ Partial Public Class OdbcConnectionForm
             OtherConnectionStringBox.Text = strFileValue
             ConnectionStringBox.Text = OtherLabelBox.Text.Trim & "::" & strFileValue
 
-            ' The header flag is stored as "True" or "False" and read back at load through Cl.fzs.
+            ' The header flag is stored as "True" or "False" and read back at load through Cl.at真偽.
             EncodedSettings = CStr(78) & "^|" & OtherLabelBox.Text & "^|" & OtherConnectionStringBox.Text _
                      & "^|" & OtherHeaderCheckBox.Checked.ToString()
 
@@ -631,7 +631,7 @@ Partial Public Class OdbcConnectionForm
         Dim rtn As Integer
         Dim con As OdbcConnection
         ' Only the connection part of the preview is tested, never the label.
-        Dim st_CnStr As String = Cl.gfj(str)
+        Dim st_CnStr As String = Cl.AtSQL_接続文字列取出(str)
         con = New OdbcConnection
         rtn = 0
         rtn = P_Q_D.hcl(con, st_CnStr, Nothing)

@@ -12,7 +12,7 @@ Public Class OdbcCsvService
     End Structure
     Public Const DefaultPort = 5003
     Private m_useNullLiterals As Boolean = False
-    Private builder As New SqlBuilder
+    Private builder As New ClsAtCom
     Private files As New FileManager
     Private db As New DbAccess
     Private cipher As New TextCipher
@@ -168,7 +168,7 @@ Public Class OdbcCsvService
             cmd = New System.Data.Odbc.OdbcCommand(sql, connection)
             reader = cmd.ExecuteReader()
             If reader.HasRows = False Then
-                message = "一件がデータがありません。 on ODBCx_WriteToCSV" & vbCrLf & builder.ToDisplayText(sql)
+                message = "一件がデータがありません。 on ODBCx_WriteToCSV" & vbCrLf & builder.AtSQL_接続文字列表示整形(sql)
                 If reader.IsClosed = False Then reader.Close()
                 If cmd Is Nothing = False Then cmd.Dispose()
                 Return 0
@@ -207,7 +207,7 @@ Public Class OdbcCsvService
                         Else
                             value = reader.GetValue(i)
                         End If
-                        value = builder.EscapeCsvText(value, quoteMode)
+                        value = builder.atEscape変換(value, quoteMode)
                         If i > 0 Then line += separator
                         line = line & quote & value & quote
 
@@ -312,7 +312,7 @@ Public Class OdbcCsvService
             If reader.IsClosed = False Then reader.Close()
             If cmd Is Nothing = False Then cmd.Dispose()
         Catch ex As System.Exception
-            message = "CSV行の出力に失敗しました。 on ODBCx_WriteToCSV" & vbCrLf & "SQL=" & builder.ToDisplayText(sql) & vbCrLf & ex.Message
+            message = "CSV行の出力に失敗しました。 on ODBCx_WriteToCSV" & vbCrLf & "SQL=" & builder.AtSQL_接続文字列表示整形(sql) & vbCrLf & ex.Message
             Return -1
         Finally
             If writer Is Nothing = False Then
@@ -494,8 +494,8 @@ Public Class OdbcCsvService
                             cmd.Dispose()
                         End If
                         MsgBox("テーブルのデータ削除に失敗しました On ODBCx_ReadFmCSV" & vbCrLf & _
-                                              builder.ToDisplayText(deleteSql) & vbCrLf & _
-                                               builder.ToDisplayText(errText))
+                                              builder.AtSQL_接続文字列表示整形(deleteSql) & vbCrLf & _
+                                               builder.AtSQL_接続文字列表示整形(errText))
                         Return -1
                     End If
 
@@ -540,7 +540,7 @@ Public Class OdbcCsvService
                             If key <> "" Then
                                 line = cipher.DecryptWithKeyBytes(line, keyBytes, seed.NextValue(), True)
                             End If
-                            readCount = builder.SplitCsv(line, fields, splitMode, quoteMode, ",")
+                            readCount = builder.atCSV分解(line, fields, splitMode, quoteMode, ",")
                             ReDim rowValues(-1)
                             If specs Is Nothing = True Then
                                 ReDim rowValues(fields.Length)
@@ -570,9 +570,9 @@ Public Class OdbcCsvService
                                 typeName = typeNames(col)
                                 If typeName = "STRING" OrElse typeName = "CHAR" Then
                                     If normalize = True Then
-                                        values = values & "'" & builder.ToSqlText(builder.NormalizeText(rowValues(col)), columns(col).Size, False) & "'"
+                                        values = values & "'" & builder.atCutStringSQL(builder.AtKTrimR(rowValues(col)), columns(col).Size, False) & "'"
                                     Else
-                                        values = values & "'" & builder.ToSqlText(rowValues(col), columns(col).Size, False) & "'"
+                                        values = values & "'" & builder.atCutStringSQL(rowValues(col), columns(col).Size, False) & "'"
                                     End If
                                 ElseIf typeName = "DECIMAL" OrElse typeName = "CURRENCY" OrElse typeName = "DOUBLE" OrElse typeName = "SINGLE" Then
                                     If rowValues(col).Trim = "" Then
@@ -595,9 +595,9 @@ Public Class OdbcCsvService
                                 ElseIf typeName = "DATE" OrElse typeName = "DATETIME" OrElse typeName = "TIME" Then
                                     If convertDates = True Then
                                         If rowValues(col).Trim = "" Then
-                                            values = values & builder.ToSqlDate("0")
+                                            values = values & builder.AtSQL_日付値("0")
                                         Else
-                                            values = values & builder.ToSqlDate(rowValues(col))
+                                            values = values & builder.AtSQL_日付値(rowValues(col))
                                         End If
                                     Else
                                         If rowValues(col).ToUpper = "NULL" Then
@@ -659,10 +659,10 @@ Public Class OdbcCsvService
                 If specs(i).PadLength = 0 Then
                     values(i) = source(srcIndex)
                 Else
-                    values(i) = builder.TakeRight("000000000000000" & source(srcIndex), specs(i).PadLength)
+                    values(i) = builder.atStrRight("000000000000000" & source(srcIndex), specs(i).PadLength)
                 End If
                 If normalize = True Then
-                    values(i) = builder.NormalizeValue(values(i))
+                    values(i) = builder.AtKTrimR(values(i))
                 End If
                 srcIndex += 1
             End If
@@ -747,8 +747,8 @@ Public Class OdbcCsvService
                         cmd.Dispose()
                     End If
                     MsgBox("テーブルのデータ削除に失敗しました On ODBCx_ReadFmCSVSync" & vbCrLf & _
-                                          builder.ToDisplayText(deleteSql) & vbCrLf & _
-                                           builder.ToDisplayText(errText))
+                                          builder.AtSQL_接続文字列表示整形(deleteSql) & vbCrLf & _
+                                           builder.AtSQL_接続文字列表示整形(errText))
                     Return -1
                 End If
 
@@ -788,7 +788,7 @@ Public Class OdbcCsvService
                             line = cipher.DecryptWithKeyBytes(line, keyBytes, seed.NextValue(), True)
                         End If
 
-                        readCount = builder.SplitCsv(line, fields, splitMode, quoteMode, ",")
+                        readCount = builder.atCSV分解(line, fields, splitMode, quoteMode, ",")
 
                         If readCount <> fieldCount Then
                             MsgBox("書き込み先テーブルの項目数と、ＣＳＶの項目数が一致しません  " & vbCrLf & _
@@ -813,10 +813,10 @@ Public Class OdbcCsvService
                                 setList += ","
                             End If
                             If columns(col).TypeKind = 1 Or columns(col).TypeKind = 2 Then
-                                valueList = valueList & "'" & builder.ToSqlText(fields(col), columns(col).Size, False) & "'"
-                                setList = setList & columns(col).ColumnName & "='" & builder.ToSqlText(fields(col), columns(col).Size, False) & "'"
+                                valueList = valueList & "'" & builder.atCutStringSQL(fields(col), columns(col).Size, False) & "'"
+                                setList = setList & columns(col).ColumnName & "='" & builder.atCutStringSQL(fields(col), columns(col).Size, False) & "'"
                                 If columns(col).KeyOrder > 0 Then
-                                    whereList = whereList & " " & columns(col).ColumnName & "='" & builder.ToSqlText(fields(col), columns(col).Size, False) & "' and"
+                                    whereList = whereList & " " & columns(col).ColumnName & "='" & builder.atCutStringSQL(fields(col), columns(col).Size, False) & "' and"
                                 End If
                             Else
                                 valueList = valueList & fields(col)
@@ -827,7 +827,7 @@ Public Class OdbcCsvService
                             End If
                         Next
                         insertSql = insertSql & valueList & ");"
-                        whereList = builder.TrimTrailingWord(whereList.Trim, "and")
+                        whereList = builder.atStrRightIsDell(whereList.Trim, "and")
                         updateSql = updateSql & setList & " Where " & whereList
                         ret = db.ExecuteSql(cmd, insertSql, errText)
                         If ret <= -9 Then

@@ -22,12 +22,12 @@ Public Class OdbcImportForm
     Const Excel8 As String = "Excel 8.0"
     Const tmp As String = "tmp"
 
-    Public _assemblyName As String = Global.Configuration.AppHost.AppInfo.Info.AssemblyName
+    Public _assemblyName As String = My.Application.Info.AssemblyName
     Public _suffix As String = ""
 
     Dim ControlName As String = "InPort"
     Dim cmdBinds() As DbAccess.ColumnInfo = {}
-    Dim [cStr] As SqlBuilder = New SqlBuilder
+    Dim [cStr] As ClsAtCom = New ClsAtCom
     Dim cDb As DbAccess = New DbAccess
     Protected _gridHelper As GridHelper = New GridHelper
 
@@ -51,7 +51,7 @@ Public Class OdbcImportForm
         ControlName &= _suffix                         'コントロール名に付ける Suffix
 
         'ウインドウサイズ再現
-        Call AppGlobals.Registry.WidowGetSize(Me, _assemblyName, ControlName)
+        Call AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, _assemblyName, ControlName, Me.Width, Me.Height)
 
         CmbDelimiter.Items.Clear()
         CmbDelimiter.Items.Add(strComma)
@@ -80,7 +80,7 @@ Public Class OdbcImportForm
 
         ' An empty name from _lastDirectory falls back to tmp, which also stops Set_Conn from
         ' building the grid.
-        strWork = [cStr].Get_tableName(_lastDirectory)
+        strWork = [cStr].AtSQL_テーブル名取出(_lastDirectory)
         If (strWork.Trim() = "") Then
             strWork = tmp
         End If
@@ -88,11 +88,11 @@ Public Class OdbcImportForm
         rc = Set_Conn(TxtTableName.Text.Trim())
         CmbQuery.Items.Clear()
         ' Both clearing queries are built from the tmp templates and the chosen table name.
-        CmbQuery.Items.Add([cStr].Set_Qery(Sql_delete, tmp, strWork))
-        CmbQuery.Items.Add([cStr].Set_Qery(Sql_truncate, tmp, strWork))
+        CmbQuery.Items.Add([cStr].atReplaceLS(Sql_delete, tmp, strWork))
+        CmbQuery.Items.Add([cStr].atReplaceLS(Sql_truncate, tmp, strWork))
         CmbQuery.Text = CmbQuery.Items(0).ToString
 
-        KeepFileNameCheck.Checked = AppGlobals.MainIni.ToBoolean(AppGlobals.MainIni.ReadSetting("Inport", "TableNameMatch", "False"))
+        KeepFileNameCheck.Checked = AppGlobals.MainIni.StrToBoolean(AppGlobals.MainIni.Read("Inport", "TableNameMatch", "False"))
     End Sub
 
     '============================================================================================================
@@ -109,10 +109,10 @@ Public Class OdbcImportForm
             Exit Sub
         End If
 
-        rc = AppGlobals.MainIni.WriteSetting("Inport", "TableNameMatch", KeepFileNameCheck.Checked.ToString, "")
+        rc = AppGlobals.MainIni.Write("Inport", "TableNameMatch", KeepFileNameCheck.Checked.ToString, "")
 
         'ウインドウサイズ記憶
-        Call AppGlobals.Registry.WidowSetSize(Me, _assemblyName, ControlName)
+        Call AppGlobals.Registry.AtRegistry画面表示位置保存(Me, _assemblyName, ControlName)
 
         Me.Dispose()
     End Sub
@@ -411,7 +411,7 @@ Public Class OdbcImportForm
             End If
         End If
 
-        sheetName = [cStr].Set_Suffix(sheetName, "$")
+        sheetName = [cStr].atStrRightIsAdd(sheetName, "$")
         rc = cDb.Xls_Insert(_connection, TxtTableName.Text.Trim(), TxtInFileName.Text, sheetName, xlsVer, isTitle, xlsType, False, ErrMsg, LblStatusBar)
         If rc < 0 Then
             MsgBox(ErrMsg)
@@ -505,7 +505,7 @@ Public Class OdbcImportForm
             ' column built from strFldInfo. Changing either layout shifts these indices.
             colms(i).IsLiteral = Dgv(0, i).Value
             colms(i).LiteralValue = Trim(Dgv(1, i).Value)
-            colms(i).PadLength = [cStr].Gets_columnType(Dgv(1, i).Value)
+            colms(i).PadLength = [cStr].atCInt(Dgv(1, i).Value)
         Next
 
 
@@ -542,12 +542,12 @@ Public Class OdbcImportForm
                     If colms(I).PadLen = 0 Then
                         newfld(I) = flds(FldCount)
                     Else
-                        newfld(I) = [cStr].Setstring_pad("000000000000000" & flds(FldCount), colms(I).PadLen)
+                        newfld(I) = [cStr].atStrRight("000000000000000" & flds(FldCount), colms(I).PadLen)
                     End If
                     ' Trailing space removal applies only to data fields; blank column values are
                     ' already trimmed.
                     If isTrim Then
-                        newfld(I) = [cStr].Rtrim_Str(newfld(I))
+                        newfld(I) = [cStr].AtKTrimR(newfld(I))
                     End If
                     FldCount += 1
                 End If

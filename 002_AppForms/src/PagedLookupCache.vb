@@ -15,7 +15,7 @@ Partial Public Class PagedLookupCache
     Private mSaveJoken2 As Integer = 300
     Private mSaveJoken3 As Integer = 500
 
-    Private gDmDM As SqlBuilder = New SqlBuilder()
+    Private gDmDM As ClsAtCom = New ClsAtCom()
     Private gCL As DbAccess = New DbAccess()
     ''' <summary>
     ''' Only affects sSetKubunKeta calls with a count below 1, through CheckPage. CheckAllPageSizes
@@ -336,9 +336,9 @@ Partial Public Class PagedLookupCache
         Dim lRet As Integer = 0
         sSetInpTextHenkou = 0
 
-        vInpID_aft = gDmDM.gfp(vInpID_aft)
-        vInpID_aft = gDmDM.gan(vInpID_aft, ",", " ")
-        vInpID_aft = gDmDM.gan(vInpID_aft, "、", " ")
+        vInpID_aft = gDmDM.atReplaceCRLF(vInpID_aft)
+        vInpID_aft = gDmDM.atReplaceLS(vInpID_aft, ",", " ")
+        vInpID_aft = gDmDM.atReplaceLS(vInpID_aft, "、", " ")
         aWork = Split(vInpID_aft, " ")
         sSetInpTextHenkou = 0
         For lPtr = 0 To aWork.Length - 1
@@ -412,8 +412,8 @@ Partial Public Class PagedLookupCache
         ' in. The vEnd value becomes the category, which in turn picks the keep count used by
         ' CheckAllPageSizes.
         vDm.Category = vEnd
-        vDm.KeyName = gDmDM.fys(vDm.Name.Trim, 250, Nothing)
-        vDm.UsedAt = gDmDM.gcl()
+        vDm.KeyName = gDmDM.atCutString(vDm.Name.Trim, 250, Nothing)
+        vDm.UsedAt = gDmDM.atGetNow日時文字列()
 
         sSetInpText = SaveRow(vDm)
         Exit Function
@@ -554,7 +554,7 @@ Partial Public Class PagedLookupCache
                         , ByVal vKey As String _
                         , ByRef vOut As KeyValueStore.KeyValueRecord _
                         ) As Integer
-        Dim lkeyName As String = gDmDM.fys(vKey, 250, Nothing)
+        Dim lkeyName As String = gDmDM.atCutString(vKey, 250, Nothing)
         sStGetInpTextAll = 0
 
         '該当レコードを取得する

@@ -21,7 +21,7 @@ Friend Class PrintSettingsForm
     Public TopMargin As Integer = 28
     Public BottomMargin As Integer = 28
     Public VersionText As String = ""
-    Protected _numberParser As New SqlBuilder
+    Protected _numberParser As New ClsAtCom
 
 
     Private Sub FrmTablePrint印刷設定_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -36,7 +36,7 @@ Friend Class PrintSettingsForm
 
         'フォームの表示位置を決定する.
 
-        Me.Location = New System.Drawing.Point(_numberParser.fzd((workingWidth - Me.Width) / 2), _numberParser.fzd((workingHeight - Me.Height) / 2))
+        Me.Location = New System.Drawing.Point(_numberParser.atCInt((workingWidth - Me.Width) / 2), _numberParser.atCInt((workingHeight - Me.Height) / 2))
 
         ' Reset on every load, so closing without a button reports 0 even on a reused form.
         ResultCode = 0
@@ -79,17 +79,17 @@ Friend Class PrintSettingsForm
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
-        LeftMargin = _numberParser.fzd(LeftMarginTextBox.Text) * 4 '用紙の左 緩衝スペース
-        RightMargin = _numberParser.fzd(RightMarginTextBox.Text) * 4 '用紙の右 緩衝スペース
-        TopMargin = _numberParser.fzd(TopMarginTextBox.Text) * 4 '用紙の上 緩衝スペース
-        BottomMargin = _numberParser.fzd(BottomMarginTextBox.Text) * 4 '用紙の下 緩衝スペース
+        LeftMargin = _numberParser.atCInt(LeftMarginTextBox.Text) * 4 '用紙の左 緩衝スペース
+        RightMargin = _numberParser.atCInt(RightMarginTextBox.Text) * 4 '用紙の右 緩衝スペース
+        TopMargin = _numberParser.atCInt(TopMarginTextBox.Text) * 4 '用紙の上 緩衝スペース
+        BottomMargin = _numberParser.atCInt(BottomMarginTextBox.Text) * 4 '用紙の下 緩衝スペース
 
         Landscape = LandscapeCheckBox.Checked
         SelectedPaperSizeIndex = PaperSizeComboBox.SelectedIndex
-        MaxColumnChars = _numberParser.fzd(MaxColumnCharsTextBox.Text)
-        FontSize = _numberParser.fzd(FontSizeTextBox.Text)
-        DecimalDigits = _numberParser.fzd(DecimalDigitsTextBox.Text)
-        LineHeight = _numberParser.fzd(LineHeightTextBox.Text) * 4
+        MaxColumnChars = _numberParser.atCInt(MaxColumnCharsTextBox.Text)
+        FontSize = _numberParser.atCInt(FontSizeTextBox.Text)
+        DecimalDigits = _numberParser.atCInt(DecimalDigitsTextBox.Text)
+        LineHeight = _numberParser.atCInt(LineHeightTextBox.Text) * 4
 
         ResultCode = 1
 

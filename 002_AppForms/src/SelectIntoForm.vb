@@ -5,7 +5,7 @@ Partial Public Class SelectIntoForm
 
 #Region "コンストラクタ"
 
-    Private sqlHelper As New SqlBuilder
+    Private sqlHelper As New ClsAtCom
     Private db As New DbAccess
     Private gridHelper As New DataHelper
     Private fileMgr As New FileManager
@@ -56,7 +56,7 @@ Partial Public Class SelectIntoForm
     ''' </summary>
     Private Sub SelectIntoForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Call sqlHelper.InitForm(Me, 1)
+        Call sqlHelper.atフォーム画面表示(Me, 1)
 
         Me.StatusLabel.Text = ""
 
@@ -293,10 +293,10 @@ Partial Public Class SelectIntoForm
                 ' log line number.
                 LogCnt = LogCnt + 1
                 'テーブル表示
-                sqlHelper.ShowStatus(LogCnt, Me.CountLabel)
+                sqlHelper.atStatusBar(LogCnt, Me.CountLabel)
 
-                fileMgr.WriteLog(logFileName, sqlHelper.PadNumber(LogCnt.ToString, 3, " ") & ":" _
-                    & sqlHelper.PadNumber(cnt.ToString, 7, " ") & ":" & tableList(i).TableName _
+                fileMgr.WriteLog(logFileName, sqlHelper.atPadleft(LogCnt.ToString, 3, " ") & ":" _
+                    & sqlHelper.atPadleft(cnt.ToString, 7, " ") & ":" & tableList(i).TableName _
                     , True, False, "shift_jis")
 
             End If
@@ -428,9 +428,9 @@ Partial Public Class SelectIntoForm
             ' the entry that failed.
             LogCnt = LogCnt + 1
             'テーブル表示
-            sqlHelper.ShowStatus(LogCnt, Me.CountLabel)
+            sqlHelper.atStatusBar(LogCnt, Me.CountLabel)
 
-            sqlHelper.ShowStatus("定義書 出力中  " & tableList(i).TableName.Trim, Me.StatusLabel)
+            sqlHelper.atStatusBar("定義書 出力中  " & tableList(i).TableName.Trim, Me.StatusLabel)
 
             If tableList(i).TableType.ToUpper = "TABLE" Then
                 DivFlg = True
@@ -444,7 +444,7 @@ Partial Public Class SelectIntoForm
             ret = ExportHelper.FillGrid(AppGlobals.PathSettings.GetConnectionString(inpDB), tableList(i).TableName.Trim, Me.TableGrid, columnList)
             If ret < 0 Then
 
-                sqlHelper.ShowStatus("", Me.StatusLabel)
+                sqlHelper.atStatusBar("", Me.StatusLabel)
                 Return -1
             End If
 
@@ -458,18 +458,18 @@ Partial Public Class SelectIntoForm
             If ret > 0 Then
                 Dim str As String = System.IO.Path.GetFileNameWithoutExtension(defname) 'フルパス名から、ファイル名を抽出
                 Dim RefNo As Integer
-                RefNo = excel.WriteExcelFile(defname, str, "", "", "", sqlHelper.GetUserName(), Me.StatusLabel, False, 14, True, 1, 1)
-                fileMgr.WriteLog(logFileName, sqlHelper.PadNumber(LogCnt.ToString, 3, " ") & ":" & defname, True, False, "shift_jis")
+                RefNo = excel.WriteExcelFile(defname, str, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
+                fileMgr.WriteLog(logFileName, sqlHelper.atPadleft(LogCnt.ToString, 3, " ") & ":" & defname, True, False, "shift_jis")
 
             Else
                 MessageBox.Show("エクセル出力失敗", "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-                sqlHelper.ShowStatus("", Me.StatusLabel)
+                sqlHelper.atStatusBar("", Me.StatusLabel)
                 Return -1
             End If
 
         Next
 
-        sqlHelper.ShowStatus("", Me.StatusLabel)
+        sqlHelper.atStatusBar("", Me.StatusLabel)
         Call Process.Start(AppGlobals.PathSettings.DbDefinitionFolder)
         Call Process.Start(logFileName)
 
@@ -550,7 +550,7 @@ Partial Public Class SelectIntoForm
         If ret > 0 Then
             Dim str As String = System.IO.Path.GetFileNameWithoutExtension(defname) 'フルパス名から、ファイル名を抽出
             Dim RefNo As Integer
-            RefNo = excel.WriteExcelFile(defname, str, "", "", "", sqlHelper.GetUserName(), Me.StatusLabel, False, 14, True, 1, 1)
+            RefNo = excel.WriteExcelFile(defname, str, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
             Call Process.Start(defname)
             Return 1
         Else
@@ -609,8 +609,8 @@ Partial Public Class SelectIntoForm
 
         For i = 0 To tableList.Length - 1
             ' The counter shows files written so far, before this entry.
-            sqlHelper.ShowStatus(LogCnt, Me.CountLabel)
-            sqlHelper.ShowStatus("エクセル 出力中  " & tableList(i).TableName.Trim, Me.StatusLabel)
+            sqlHelper.atStatusBar(LogCnt, Me.CountLabel)
+            sqlHelper.atStatusBar("エクセル 出力中  " & tableList(i).TableName.Trim, Me.StatusLabel)
 
             TblFolderName = tableList(i).TableName.Trim
             If tableList(i).TableType.ToUpper = "TABLE" Then
@@ -637,7 +637,7 @@ Partial Public Class SelectIntoForm
                      & vbCrLf & tblname _
                     & vbCrLf & "" _
                     , "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-                    sqlHelper.ShowStatus("", Me.StatusLabel)
+                    sqlHelper.atStatusBar("", Me.StatusLabel)
                     Return -1
                 End If
 
@@ -645,7 +645,7 @@ Partial Public Class SelectIntoForm
                 ' For example, 70,000 rows gives a log line "Ovr:" plus the padded 70000, the file
                 ' name and "65500 件超えた為、スキップ".
                 If cntTbl > MaxExcelRows Then
-                    fileMgr.WriteLog(logFileName, "Ovr:" & sqlHelper.PadNumber(cntTbl.ToString, 7, " ") & ":" & ExcelFileName & " :" & MaxExcelRows.ToString & " 件超えた為、スキップ", True, False, "shift_jis")
+                    fileMgr.WriteLog(logFileName, "Ovr:" & sqlHelper.atPadleft(cntTbl.ToString, 7, " ") & ":" & ExcelFileName & " :" & MaxExcelRows.ToString & " 件超えた為、スキップ", True, False, "shift_jis")
                 Else
                     fileMgr.ArchiveFile(ExcelFileName, 3)
 
@@ -654,9 +654,9 @@ Partial Public Class SelectIntoForm
                     If ret > 0 Then
                         LogCnt = LogCnt + 1
                         Dim str As String = System.IO.Path.GetFileNameWithoutExtension(ExcelFileName) 'フルパス名から、ファイル名を抽出
-                        RefNo = excel.WriteExcelFile(ExcelFileName, str, "", "", "", sqlHelper.GetUserName(), Me.StatusLabel, False, 14, True, 1, 1)
-                        fileMgr.WriteLog(logFileName, sqlHelper.PadNumber(LogCnt.ToString, 3, " ") & ":" _
-                            & sqlHelper.PadNumber(ret.ToString, 7, " ") & ":" & ExcelFileName _
+                        RefNo = excel.WriteExcelFile(ExcelFileName, str, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
+                        fileMgr.WriteLog(logFileName, sqlHelper.atPadleft(LogCnt.ToString, 3, " ") & ":" _
+                            & sqlHelper.atPadleft(ret.ToString, 7, " ") & ":" & ExcelFileName _
                             , True, False, "shift_jis")
                     ElseIf ret = 0 Then
                         fileMgr.WriteLog(logFileName, "   :      -:" & ExcelFileName, True, False, "shift_jis")
@@ -670,7 +670,7 @@ Partial Public Class SelectIntoForm
                         & vbCrLf & "" _
                         , "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
 
-                        sqlHelper.ShowStatus("", Me.StatusLabel)
+                        sqlHelper.atStatusBar("", Me.StatusLabel)
                         Return -1
                     End If
                 End If
@@ -679,7 +679,7 @@ Partial Public Class SelectIntoForm
 
         Next
 
-        sqlHelper.ShowStatus("", Me.StatusLabel)
+        sqlHelper.atStatusBar("", Me.StatusLabel)
         ' The folder is opened only if at least one file was written; the log always opens.
         If LogCnt > 0 Then Call Process.Start(AppGlobals.PathSettings.OutFolder)
         Call Process.Start(logFileName)
@@ -767,7 +767,7 @@ Partial Public Class SelectIntoForm
                          & vbCrLf & tblname _
                         & vbCrLf & "" _
                         , "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-            sqlHelper.ShowStatus("", Me.StatusLabel)
+            sqlHelper.atStatusBar("", Me.StatusLabel)
             Return -1
         End If
 
@@ -781,7 +781,7 @@ Partial Public Class SelectIntoForm
                            & vbCrLf _
                            & "件数=" & cntTbl _
                            , "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-            sqlHelper.ShowStatus("", Me.StatusLabel)
+            sqlHelper.atStatusBar("", Me.StatusLabel)
             Return -1
         End If
 
@@ -791,7 +791,7 @@ Partial Public Class SelectIntoForm
         ret = db.ExportToExcel(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, ExcelFileName, tblname, Me.StatusLabel)
         If ret > 0 Then
             Dim str As String = System.IO.Path.GetFileNameWithoutExtension(ExcelFileName) 'フルパス名から、ファイル名を抽出
-            RefNo = excel.WriteExcelFile(ExcelFileName, str, "", "", "", sqlHelper.GetUserName(), Me.StatusLabel, False, 14, True, 1, 1)
+            RefNo = excel.WriteExcelFile(ExcelFileName, str, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
             Call Process.Start(ExcelFileName)
             Return 1
         Else
@@ -835,8 +835,8 @@ Partial Public Class SelectIntoForm
         If ret < 0 Then Return -1
 
         For i = 0 To tableList.Length - 1
-            sqlHelper.ShowStatus(LogCnt, Me.CountLabel)
-            sqlHelper.ShowStatus("CSV 出力中  " & tableList(i).TableName.Trim, Me.StatusLabel)
+            sqlHelper.atStatusBar(LogCnt, Me.CountLabel)
+            sqlHelper.atStatusBar("CSV 出力中  " & tableList(i).TableName.Trim, Me.StatusLabel)
 
             TblFolderName = tableList(i).TableName.Trim
             If tableList(i).TableType.ToUpper = "TABLE" Then
@@ -859,8 +859,8 @@ Partial Public Class SelectIntoForm
                 ret = db.ExportToCsv(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, CsvFileName, tblname, Me.StatusLabel)
                 If ret > 0 Then
                     LogCnt = LogCnt + 1
-                    fileMgr.WriteLog(logFileName, sqlHelper.PadNumber(LogCnt.ToString, 3, " ") & ":" _
-                        & sqlHelper.PadNumber(ret.ToString, 7, " ") & ":" & CsvFileName _
+                    fileMgr.WriteLog(logFileName, sqlHelper.atPadleft(LogCnt.ToString, 3, " ") & ":" _
+                        & sqlHelper.atPadleft(ret.ToString, 7, " ") & ":" & CsvFileName _
                         , True, False, "shift_jis")
                 ElseIf ret = 0 Then
                     fileMgr.WriteLog(logFileName, "   :      -:" & CsvFileName, True, False, "shift_jis")
@@ -874,14 +874,14 @@ Partial Public Class SelectIntoForm
                      & vbCrLf & "" _
                      , "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
 
-                    sqlHelper.ShowStatus("", Me.StatusLabel)
+                    sqlHelper.atStatusBar("", Me.StatusLabel)
                     Return -1
                 End If
 
             End If
         Next
 
-        sqlHelper.ShowStatus("", Me.StatusLabel)
+        sqlHelper.atStatusBar("", Me.StatusLabel)
         If LogCnt > 0 Then Call Process.Start(AppGlobals.PathSettings.OutFolder)
         Call Process.Start(logFileName)
         MessageBox.Show("csv 出力完了" _
@@ -1115,12 +1115,12 @@ Partial Public Class SelectIntoForm
         ret = Me.TableListOutput(AppGlobals.PathSettings.GetConnection(inpDB), TblList, Me.TableListGrid, OutPutFileName, Me.StatusLabel)
         If ret > 0 Then
 
-            sqlHelper.ShowStatus("  エクセル表示中。。", Me.StatusLabel)
+            sqlHelper.atStatusBar("  エクセル表示中。。", Me.StatusLabel)
             Call Process.Start(OutPutFileName)
 
         End If
 
-        sqlHelper.ShowStatus("", Me.StatusLabel)
+        sqlHelper.atStatusBar("", Me.StatusLabel)
         Return 1
 
     End Function
@@ -1133,7 +1133,7 @@ Partial Public Class SelectIntoForm
 
         Dim ret As Integer = 0
 
-        sqlHelper.ShowStatus(" テーブル一覧取得", Lbl)
+        sqlHelper.atStatusBar(" テーブル一覧取得", Lbl)
         ret = db.GetTableList(inpDBcn, TblList, "", Nothing, False)
         If ret < 0 Then Return -1
 
@@ -1158,25 +1158,25 @@ Partial Public Class SelectIntoForm
 
         Next
 
-        sqlHelper.ShowStatus(" エクセル出力中。", Lbl)
+        sqlHelper.atStatusBar(" エクセル出力中。", Lbl)
         ' The previous list workbook goes through ArchiveFile before it is rewritten.
         fileMgr.ArchiveFile(OutFileName, 3)
 
         ret = gridHelper.ExportGridToExcel(listGrid, OutFileName, Nothing, False, True, True)
         If ret > 0 Then
 
-            sqlHelper.ShowStatus("  罫線作成中。", Lbl)
+            sqlHelper.atStatusBar("  罫線作成中。", Lbl)
             Dim fn As String = System.IO.Path.GetFileNameWithoutExtension(OutFileName)
             Dim RefNo As Integer
-            RefNo = excel.WriteExcelFile(OutFileName, fn, "", "", "", sqlHelper.GetUserName(), Me.StatusLabel, False, 14, True, 1, 1)
+            RefNo = excel.WriteExcelFile(OutFileName, fn, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
 
         Else
             MessageBox.Show("エクセル出力失敗", "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-            sqlHelper.ShowStatus("", Lbl)
+            sqlHelper.atStatusBar("", Lbl)
             Return -1
         End If
 
-        sqlHelper.ShowStatus("", Lbl)
+        sqlHelper.atStatusBar("", Lbl)
         Return TblList.Length
 
     End Function

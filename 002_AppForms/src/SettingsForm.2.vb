@@ -39,24 +39,24 @@ Partial Public Class SettingsForm
         Me.UseProxyCheckBox.Checked = AppGlobals.SimpleMenu
         Me.ModeComboBox1.Text = AppGlobals.XlsFixLine.ToString
         Me.ModeComboBox2.Text = AppGlobals.InputTrimMode.ToString
-        Dim builder As SqlBuilder = _screenPrinter
+        Dim builder As ClsAtCom = _screenPrinter
         Dim pattern As Integer = AppGlobals.HolidayPattern
         ' The boxes are passed from OptionCheckBox7 down to OptionCheckBox1, then
         ' ProfileDefaultCheckBox. Keep this order in step with the parameters of
         ' ApplyHolidayPattern.
-        builder.ApplyHolidayPattern(pattern, Me.OptionCheckBox7.Checked, Me.OptionCheckBox6.Checked, Me.OptionCheckBox5.Checked, Me.OptionCheckBox4.Checked, Me.OptionCheckBox3.Checked, Me.OptionCheckBox2.Checked, Me.OptionCheckBox1.Checked, Me.ProfileDefaultCheckBox.Checked)
+        builder.at曜日パターン展開(pattern, Me.OptionCheckBox7.Checked, Me.OptionCheckBox6.Checked, Me.OptionCheckBox5.Checked, Me.OptionCheckBox4.Checked, Me.OptionCheckBox3.Checked, Me.OptionCheckBox2.Checked, Me.OptionCheckBox1.Checked, Me.ProfileDefaultCheckBox.Checked)
         Me.ModeComboBox3.Text = "M"
         ' Label indexes 0 to 9 map in order from NameLabel to ThemeLabel.
-        Me.NameLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(0))
-        Me.TimeoutLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(1))
-        Me.UserLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(2))
-        Me.HostLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(3))
-        Me.AuthorLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(4))
-        Me.ModifiedLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(5))
-        Me.OwnerLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(6))
-        Me.SizeLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(7))
-        Me.ColorLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(8))
-        Me.ThemeLabel.Text = _screenPrinter.FormatLabel(AppGlobals.PathSettings.GetLabelText(9))
+        Me.NameLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(0))
+        Me.TimeoutLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(1))
+        Me.UserLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(2))
+        Me.HostLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(3))
+        Me.AuthorLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(4))
+        Me.ModifiedLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(5))
+        Me.OwnerLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(6))
+        Me.SizeLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(7))
+        Me.ColorLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(8))
+        Me.ThemeLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(9))
         UpdateCaptionColors()
         ' Item indexes run the other way from the labels. Index 0 fills ItemTextBox10 and index 9
         ' fills ItemTextBox1, so renumbering either side breaks the pairing.
@@ -88,9 +88,9 @@ Partial Public Class SettingsForm
         Me.ProxyPortTextBox.Text = AppGlobals.PathSettings.DatabaseName
         Me.ValueTextBox8.Text = AppGlobals.PathSettings.DataFolder
         Me.ItemTextBox11.Text = AppGlobals.PathSettings.WorkFolder
-        Me.ProxyUserTextBox.Text = AppGlobals.MainIni.FilePath
-        Me.ValueTextBox7.Text = AppGlobals.CommonIni.FilePath
-        Me.ValueTextBox6.Text = AppGlobals.AppIni.FilePath
+        Me.ProxyUserTextBox.Text = AppGlobals.MainIni.IniFileFullPathName
+        Me.ValueTextBox7.Text = AppGlobals.CommonIni.IniFileFullPathName
+        Me.ValueTextBox6.Text = AppGlobals.AppIni.IniFileFullPathName
         Me.ProxyPasswordTextBox.Text = AppGlobals.PathSettings.CredentialName
         If AppGlobals.HasCommandLineDb Then
             ' Shown as fixed English words rather than Boolean.ToString, so the text does not
@@ -102,17 +102,17 @@ Partial Public Class SettingsForm
         Me.ValueTextBox5.Text = AppGlobals.EditionName
         Dim status As Integer = ImportHelpers.ErrorCodeNone
         Select Case status
-            Case LicenseService.StatusActivated
+            Case Mod_Releasekey3.cReleasekey3_認証_成功
                 Me.ValueTextBox9.Text = "認証成功"
-            Case LicenseService.StatusTrial
+            Case Mod_Releasekey3.cReleasekey3_認証_試用
                 Me.ValueTextBox9.Text = "試用期間"
-            Case LicenseService.StatusFailed
+            Case Mod_Releasekey3.cReleasekey3_認証_失敗
                 Me.ValueTextBox9.Text = "認証失敗"
-            Case LicenseService.StatusMismatch
+            Case Mod_Releasekey3.cReleasekey3_認証_相違
                 Me.ValueTextBox9.Text = "相違"
-            Case LicenseService.StatusUnregistered
+            Case Mod_Releasekey3.cReleasekey3_認証_未録
                 Me.ValueTextBox9.Text = "未登録"
-            Case LicenseService.StatusExpired
+            Case Mod_Releasekey3.cReleasekey3_認証_超過
                 Me.ValueTextBox9.Text = "期間超過"
             ' Any code outside the six known statuses is still shown, with its raw number in
             ' brackets.
@@ -149,7 +149,7 @@ Partial Public Class SettingsForm
 
             ' If the licence library fails here, the box shows "E" and the rest of the form still
             ' loads.
-            Me.ValueTextBox3.Text = LicenseService.GetVersion()
+            Me.ValueTextBox3.Text = Mod_Releasekey3.Releasekey3_Version()
         Catch ex As System.Exception
             Me.ValueTextBox3.Text = "E"
 

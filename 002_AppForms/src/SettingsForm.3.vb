@@ -110,7 +110,7 @@ Partial Public Class SettingsForm
 
     Private Sub OpenUrlInBrowser(ByVal sender As Object, ByVal e As System.EventArgs) Handles fourthActionButton.Click
         Dim StartPos As String
-        StartPos = AppGlobals.Log.ManualUrl
+        StartPos = AppGlobals.Log.LogFileName
         ' Process.Start passes the address to the shell, which opens it with its registered
         ' handler.
         System.Diagnostics.Process.Start(StartPos)
@@ -171,7 +171,7 @@ Partial Public Class SettingsForm
 
     Private Sub PrintScreen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPrint.Click
         '指定のコントロールを画面印刷する
-        _screenPrinter.PrintForm(Me)
+        _screenPrinter.AtFormHardCopy(Me)
         ' The status text is set only after PrintForm returns.
         TitleLabel.Text = "画面印刷が終了しました。"
     End Sub
@@ -332,7 +332,7 @@ Partial Public Class SettingsForm
 
     Private Sub ApplyConfig(ByVal sender As Object, ByVal e As EventArgs) Handles firstActionButton.Click
         ',新規追加，復習，優先ランク最上位，優先ランク上位，優先ランク下位，優先ランク最下位,完了済み,EXCEL対情報公開")
-        _screenPrinter.BuildPattern(AppGlobals.HolidayPattern, OptionCheckBox7.Checked, OptionCheckBox6.Checked, OptionCheckBox5.Checked, OptionCheckBox4.Checked, OptionCheckBox3.Checked, OptionCheckBox2.Checked, OptionCheckBox1.Checked, ProfileDefaultCheckBox.Checked)
+        _screenPrinter.at曜日パターン作成(AppGlobals.HolidayPattern, OptionCheckBox7.Checked, OptionCheckBox6.Checked, OptionCheckBox5.Checked, OptionCheckBox4.Checked, OptionCheckBox3.Checked, OptionCheckBox2.Checked, OptionCheckBox1.Checked, ProfileDefaultCheckBox.Checked)
         ' The settings are saved before the calendar reloads with the same HolidayPattern.
         AppGlobals.SaveSettings()
         'ヘッダー情報を再読込み（カレンダーのタイトルバーへクエリー文のセット）

@@ -216,7 +216,7 @@ Partial Public Class SettingsForm
     Private frmID As String = My.Application.Info.AssemblyName
 
     '共通保存用インスタンス等の初期化
-    Private _screenPrinter As New SqlBuilder
+    Private _screenPrinter As New ClsAtCom
     ''' <summary>
     ''' Both helpers are created by field initializers, which run before the constructor body. They
     ''' therefore exist before InitializeComponent and before any control event can fire. Each form

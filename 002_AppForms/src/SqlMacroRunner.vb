@@ -132,7 +132,7 @@ Partial Public Class SqlMacroRunner
     Private mWorkDbPath As String = ""
     Private mExeLogPath As String = Nothing ' 実行ログ
     Private mLogFilePath As String = Nothing
-    Private mSqlBuilder As SqlBuilder = New SqlBuilder()
+    Private mSqlBuilder As ClsAtCom = New ClsAtCom()
     Private mDbAccess As DbAccess = New DbAccess()
     Private mDataHelper As DataHelper = New DataHelper()
     Private mFileManager As FileManager = New FileManager()
@@ -616,7 +616,7 @@ Partial Public Class SqlMacroRunner
         '----------------------------------------------
         Dim ls_FindWord As String = ""
         For li_j As Integer = 0 To InputDefinitions.Length - 1
-            If mSqlBuilder.gez(InputDefinitions(li_j).InputData, ls_FindWord) Then
+            If mSqlBuilder.AtSQL_危険単語検査(InputDefinitions(li_j).InputData, ls_FindWord) Then
                 ls_SecuMsg = "＜＜ SQLインジェクション  危険性チェック  ＞＞"
                 ls_SecuMsg &= vbCrLf
                 ls_SecuMsg &= vbCrLf
@@ -710,7 +710,7 @@ Partial Public Class SqlMacroRunner
         ls_FindWord = ""
         ls_SecuMsg = ""
         For li_i = 0 To InputDefinitions.Length - 1
-            If mSqlBuilder.gez(InputDefinitions(li_i).InputData, ls_FindWord) Then
+            If mSqlBuilder.AtSQL_危険単語検査(InputDefinitions(li_i).InputData, ls_FindWord) Then
                 ls_SecuMsg = "＜＜ SQLインジェクション  危険性チェック  ＞＞"
                 ls_SecuMsg &= vbCrLf
                 ls_SecuMsg &= vbCrLf
@@ -1055,9 +1055,9 @@ Partial Public Class SqlMacroRunner
         Dim ls_timestr As String = DateTime.Now.ToString("yyyyMMddHHmmss").Trim
         ReDim Preserve pat_Element(pi_cn + 6)
         pat_Element(pi_cn + 0).Name = "$(YYYYMMDDHHMMSS)" : pat_Element(pi_cn + 0).Value = ls_timestr
-        pat_Element(pi_cn + 1).Name = "$(YYMMDDHHMMSS)" : pat_Element(pi_cn + 1).Value = mSqlBuilder.fzw(ls_timestr, 2)
-        pat_Element(pi_cn + 2).Name = "$(YYYYMMDD)" : pat_Element(pi_cn + 2).Value = mSqlBuilder.fzu(ls_timestr, 8)
-        pat_Element(pi_cn + 3).Name = "$(HHMMSS)" : pat_Element(pi_cn + 3).Value = mSqlBuilder.fzt(ls_timestr, 6)
+        pat_Element(pi_cn + 1).Name = "$(YYMMDDHHMMSS)" : pat_Element(pi_cn + 1).Value = mSqlBuilder.atStrLeftDell(ls_timestr, 2)
+        pat_Element(pi_cn + 2).Name = "$(YYYYMMDD)" : pat_Element(pi_cn + 2).Value = mSqlBuilder.atStrLeft(ls_timestr, 8)
+        pat_Element(pi_cn + 3).Name = "$(HHMMSS)" : pat_Element(pi_cn + 3).Value = mSqlBuilder.atStrRight(ls_timestr, 6)
         pat_Element(pi_cn + 4).Name = "$(YYYY_MM_DD_HH_MM_SS)"
         pat_Element(pi_cn + 4).Value = DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss")
         pat_Element(pi_cn + 5).Name = "$(YYYY_MM_DD)"
@@ -1139,15 +1139,15 @@ Partial Public Class SqlMacroRunner
                     ps_RtDescText = ps_RtDescText & lat_SqlLines(li_i).Substring(3, lat_SqlLines(li_i).Length - 3) & vbCrLf
                 ElseIf ls_Head = InputLineHead Then
                     ' 入力マクロ定義行の認識
-                    ps_RtInputText = ps_RtInputText & mSqlBuilder.gfn(lat_SqlLines(li_i).Substring(3, lat_SqlLines(li_i).Length - 3)).Trim & vbCrLf
+                    ps_RtInputText = ps_RtInputText & mSqlBuilder.AtSQL_CommentCut(lat_SqlLines(li_i).Substring(3, lat_SqlLines(li_i).Length - 3)).Trim & vbCrLf
                 ElseIf lat_SqlLines(li_i).Substring(0, 2) = CommentHead Then
                     ' コメント行
                 Else
                     ' SQL文の認識
-                    ps_RtSqlText = ps_RtSqlText & mSqlBuilder.gfn(lat_SqlLines(li_i)) & "  " & vbCrLf
+                    ps_RtSqlText = ps_RtSqlText & mSqlBuilder.AtSQL_CommentCut(lat_SqlLines(li_i)) & "  " & vbCrLf
                 End If
             Else
-                ls_SqlText = mSqlBuilder.gfn(lat_SqlLines(li_i)).Trim
+                ls_SqlText = mSqlBuilder.AtSQL_CommentCut(lat_SqlLines(li_i)).Trim
                 If ls_SqlText <> "" Then ps_RtSqlText = ps_RtSqlText & ls_SqlText & vbCrLf
             End If
         Next
@@ -1181,21 +1181,21 @@ Partial Public Class SqlMacroRunner
         For li_i As Integer = 0 To pat_Sql.Length - 1
             ls_TrFixStr = pat_Sql(li_i).OriginalText
             pat_Sql(li_i).DbNo = ExtractDbNo(ls_TrFixStr, 0, ls_TrFixStr)
-            ls_TrFixStr = mSqlBuilder.gan(ls_TrFixStr, vbCrLf, " ")
-            ls_TrFixStr = mSqlBuilder.gan(ls_TrFixStr, vbTab, " ")
+            ls_TrFixStr = mSqlBuilder.atReplaceLS(ls_TrFixStr, vbCrLf, " ")
+            ls_TrFixStr = mSqlBuilder.atReplaceLS(ls_TrFixStr, vbTab, " ")
             ls_TrFixStr = ExpandSystemVariables(ls_TrFixStr)
 
             If pat_Inp Is Nothing Then
             Else
                 For li_j As Integer = 0 To pat_Inp.Length - 1
-                    ls_TrFixStr = mSqlBuilder.gan(ls_TrFixStr, pat_Inp(li_j).VariableName, pat_Inp(li_j).InputData)
+                    ls_TrFixStr = mSqlBuilder.atReplaceLS(ls_TrFixStr, pat_Inp(li_j).VariableName, pat_Inp(li_j).InputData)
                 Next
             End If
 
             If pat_Inp Is Nothing Then
             Else
                 For li_k As Integer = 0 To pat_Inp.Length - 1
-                    ls_TrFixStr = mSqlBuilder.gan(ls_TrFixStr, pat_Inp(li_k).VariableName, pat_Inp(li_k).InputData)
+                    ls_TrFixStr = mSqlBuilder.atReplaceLS(ls_TrFixStr, pat_Inp(li_k).VariableName, pat_Inp(li_k).InputData)
                 Next
             End If
             pat_Sql(li_i).Sql = ls_TrFixStr
@@ -1220,17 +1220,17 @@ Partial Public Class SqlMacroRunner
             pat_Sql(li_i).DbNo = ExtractDbNo(ls_TrFixStr, 0, ls_TrFixStr)
             lat_TrFixStrs = Split(ls_TrFixStr, vbCrLf)
             For li_j As Integer = 0 To lat_TrFixStrs.Length - 1
-                lat_TrFixStrs(li_j) = mSqlBuilder.gan(lat_TrFixStrs(li_j), vbTab, " ")
+                lat_TrFixStrs(li_j) = mSqlBuilder.atReplaceLS(lat_TrFixStrs(li_j), vbTab, " ")
                 lat_TrFixStrs(li_j) = ExpandSystemVariables(lat_TrFixStrs(li_j))
                 If pat_Inp Is Nothing Then Continue For
                 For li_k As Integer = 0 To pat_Inp.Length - 1
-                    If mSqlBuilder.gba(lat_TrFixStrs(li_j), pat_Inp(li_k).VariableName) >= 0 Then
+                    If mSqlBuilder.atIndexOfLS(lat_TrFixStrs(li_j), pat_Inp(li_k).VariableName) >= 0 Then
                         ' Where キーワードが無く、空無効で入力無し
-                        If mSqlBuilder.gba(lat_TrFixStrs(li_j), "Where") < 0 And _
+                        If mSqlBuilder.atIndexOfLS(lat_TrFixStrs(li_j), "Where") < 0 And _
                                 pat_Inp(li_k).EmptyInvalid.Trim <> "" And pat_Inp(li_k).InputData.Trim = "" Then
                             lat_TrFixStrs(li_j) = ""
                         Else
-                            lat_TrFixStrs(li_j) = mSqlBuilder.gan(lat_TrFixStrs(li_j), pat_Inp(li_k).VariableName, pat_Inp(li_k).InputData)
+                            lat_TrFixStrs(li_j) = mSqlBuilder.atReplaceLS(lat_TrFixStrs(li_j), pat_Inp(li_k).VariableName, pat_Inp(li_k).InputData)
                         End If
                     End If
                 Next
@@ -1261,40 +1261,40 @@ Partial Public Class SqlMacroRunner
         ls_DbRef = ""
         ls_ConStr = ""
         Try
-            ls_CName = mSqlBuilder.git(ls_CompName)
+            ls_CName = mSqlBuilder.atマシン名加工(ls_CompName)
             ls_CompName = ls_CName
-            If Not IsNothing(ls_CompName) Then ps_Text = mSqlBuilder.gan(ps_Text, SysComputerNameOld, ls_CompName)
-            If Not IsNothing(ls_CompName) Then ps_Text = mSqlBuilder.gan(ps_Text, SysComputerName, ls_CompName)
-            If Not IsNothing(ls_CName) Then ps_Text = mSqlBuilder.gan(ps_Text, SysCName, ls_CName)
-            If Not IsNothing(ls_AppPath) Then ps_Text = mSqlBuilder.gan(ps_Text, SysAppPath, ls_AppPath)
-            If Not IsNothing(mBaseWorkFolder) Then ps_Text = mSqlBuilder.gan(ps_Text, SysWorkPath, mBaseWorkFolder)
-            If Not IsNothing(mBaseWorkFolder) Then ps_Text = mSqlBuilder.gan(ps_Text, SysWorkFolder, mBaseWorkFolder)
-            If Not IsNothing(mComWorkFolder) Then ps_Text = mSqlBuilder.gan(ps_Text, SysComWorkFolder, mComWorkFolder)
-            If Not IsNothing(mOutFolder) Then ps_Text = mSqlBuilder.gan(ps_Text, SysOutFolder, mOutFolder)
-            If Not IsNothing(mSqlTemplateFolder) Then ps_Text = mSqlBuilder.gan(ps_Text, SysSqlTemplateJp, mSqlTemplateFolder)
-            If Not IsNothing(mSqlTemplateFolder) Then ps_Text = mSqlBuilder.gan(ps_Text, SysSqlTemplate, mSqlTemplateFolder)
-            If Not IsNothing(mOutFile) Then ps_Text = mSqlBuilder.gan(ps_Text, SysOutFile, mOutFile)
-            ps_Text = mSqlBuilder.gan(ps_Text, SysMasterDb, ls_MasterRef)
-            ps_Text = mSqlBuilder.gan(ps_Text, SysWorkDb, ls_WorkRef)
-            ps_Text = mSqlBuilder.gan(ps_Text, SysM, ls_MasterRef)
-            ps_Text = mSqlBuilder.gan(ps_Text, SysW, ls_WorkRef)
-            ps_Text = mSqlBuilder.gan(ps_Text, SysDb8, ls_MasterRef)
-            ps_Text = mSqlBuilder.gan(ps_Text, SysDb9, ls_WorkRef)
+            If Not IsNothing(ls_CompName) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysComputerNameOld, ls_CompName)
+            If Not IsNothing(ls_CompName) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysComputerName, ls_CompName)
+            If Not IsNothing(ls_CName) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysCName, ls_CName)
+            If Not IsNothing(ls_AppPath) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysAppPath, ls_AppPath)
+            If Not IsNothing(mBaseWorkFolder) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysWorkPath, mBaseWorkFolder)
+            If Not IsNothing(mBaseWorkFolder) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysWorkFolder, mBaseWorkFolder)
+            If Not IsNothing(mComWorkFolder) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysComWorkFolder, mComWorkFolder)
+            If Not IsNothing(mOutFolder) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysOutFolder, mOutFolder)
+            If Not IsNothing(mSqlTemplateFolder) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysSqlTemplateJp, mSqlTemplateFolder)
+            If Not IsNothing(mSqlTemplateFolder) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysSqlTemplate, mSqlTemplateFolder)
+            If Not IsNothing(mOutFile) Then ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysOutFile, mOutFile)
+            ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysMasterDb, ls_MasterRef)
+            ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysWorkDb, ls_WorkRef)
+            ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysM, ls_MasterRef)
+            ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysW, ls_WorkRef)
+            ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysDb8, ls_MasterRef)
+            ps_Text = mSqlBuilder.atReplaceLS(ps_Text, SysDb9, ls_WorkRef)
             For li_i As Integer = 0 To 7
                 ls_DbKey = MacroVarStart & li_i.ToString.Trim & MacroVarEnd
-                ls_ConStr = mSqlBuilder.gfi(mDbSlots(li_i).ConnectionString).Trim
+                ls_ConStr = mSqlBuilder.AtSQL_接続文字列取出(mDbSlots(li_i).ConnectionString).Trim
                 If ls_ConStr <> "" Then
-                    If mSqlBuilder.gab(ls_ConStr, "DBQ").ToUpper.IndexOf("ACCESS") >= 0 And ls_ConStr.ToUpper.IndexOf("DSN") < 0 Then
+                    If mSqlBuilder.atStrSpritLeft(ls_ConStr, "DBQ").ToUpper.IndexOf("ACCESS") >= 0 And ls_ConStr.ToUpper.IndexOf("DSN") < 0 Then
                         ls_DbRef = "[" & ToAccessDatabaseRef(ls_ConStr) & "]"
                     ElseIf ls_ConStr.ToUpper.IndexOf("DSN") >= 0 Then
-                        ls_DbRef = "[ODBC;" & mSqlBuilder.gai(ls_ConStr, ";") & "]"
+                        ls_DbRef = "[ODBC;" & mSqlBuilder.atStrRightIsDell(ls_ConStr, ";") & "]"
                     Else
-                        ls_DbRef = "[エラー Select into の接続文字列設定エラー：" & mSqlBuilder.gfd(ls_ConStr) & "]"
+                        ls_DbRef = "[エラー Select into の接続文字列設定エラー：" & mSqlBuilder.AtSQL_接続文字列表示整形(ls_ConStr) & "]"
                     End If
-                    ps_Text = mSqlBuilder.gan(ps_Text, ls_DbKey, ls_DbRef)
+                    ps_Text = mSqlBuilder.atReplaceLS(ps_Text, ls_DbKey, ls_DbRef)
                 Else
                     ls_DbRef = "[エラー Select into の接続文字列設定エラー：接続設定が行われていません DB番号=" & li_i & "]"
-                    ps_Text = mSqlBuilder.gan(ps_Text, ls_DbKey, ls_DbRef)
+                    ps_Text = mSqlBuilder.atReplaceLS(ps_Text, ls_DbKey, ls_DbRef)
                 End If
             Next
             ls_Ret = ps_Text
@@ -1312,7 +1312,7 @@ Partial Public Class SqlMacroRunner
         If Not gqa(ps_ConStr) Then
             Return ps_ConStr
         End If
-        ls_Path = mSqlBuilder.gae(ps_ConStr, "DBQ=")
+        ls_Path = mSqlBuilder.atStrSpritRight(ps_ConStr, "DBQ=")
         Return "MS Access; DATABASE=" & ls_Path
     End Function
     '-------------------------------------------------------------
@@ -1327,7 +1327,7 @@ Partial Public Class SqlMacroRunner
             ls_Key = MacroVarStart & li_i.ToString.Trim & MacroVarEnd
             li_Pos = ps_Sql.IndexOf(ls_Key)
             If li_Pos >= 0 Then
-                ls_ConStr = mSqlBuilder.gfi(mDbSlots(li_i).ConnectionString).ToUpper
+                ls_ConStr = mSqlBuilder.AtSQL_接続文字列取出(mDbSlots(li_i).ConnectionString).ToUpper
                 If Not gqa(ls_ConStr) Then
                     li_Pos = ls_ConStr.IndexOf("DSN")
                     If li_Pos >= 0 Then
@@ -1365,15 +1365,15 @@ Partial Public Class SqlMacroRunner
             ls_DBNoStr = ps_FldStr.Substring(1, 1).ToUpper
             If ls_DBNoStr = "M" Then ls_DBNoStr = MasterDbNo.ToString.Trim
             If ls_DBNoStr = "W" Then ls_DBNoStr = WorkDbNo.ToString.Trim
-            li_Rerurn = mSqlBuilder.fzd(ls_DBNoStr)
-            ps_RetStr = mSqlBuilder.gfi(mSqlBuilder.fzw(ps_FldStr, 3))
+            li_Rerurn = mSqlBuilder.atCInt(ls_DBNoStr)
+            ps_RetStr = mSqlBuilder.AtSQL_接続文字列取出(mSqlBuilder.atStrLeftDell(ps_FldStr, 3))
             If li_Rerurn < 0 Or li_Rerurn > 9 Then li_Rerurn = pi_DefDbNo
         ElseIf ps_FldStr.Substring(0, 2) = "$(" And ps_FldStr.Substring(3, 1) = ")" Then
             ls_DBNoStr = ps_FldStr.Substring(2, 1).ToUpper
             If ls_DBNoStr = "M" Then ls_DBNoStr = MasterDbNo.ToString.Trim
             If ls_DBNoStr = "W" Then ls_DBNoStr = WorkDbNo.ToString.Trim
-            li_Rerurn = mSqlBuilder.fzd(ls_DBNoStr)
-            ps_RetStr = mSqlBuilder.gfi(mSqlBuilder.fzw(ps_FldStr, 4))
+            li_Rerurn = mSqlBuilder.atCInt(ls_DBNoStr)
+            ps_RetStr = mSqlBuilder.AtSQL_接続文字列取出(mSqlBuilder.atStrLeftDell(ps_FldStr, 4))
             If li_Rerurn < 0 Or li_Rerurn > 9 Then li_Rerurn = pi_DefDbNo
         Else
             ' 番号指定以外
@@ -1427,7 +1427,7 @@ Partial Public Class SqlMacroRunner
             mFileManager.WriteLog(ps_LogFilePath, CStr(pvo_ErrMsgStr), True, False, "shift_jis")
             Return 0
         End If
-        ls_MsgText = "********************************************************************** 開始 " & mSqlBuilder.gcq()
+        ls_MsgText = "********************************************************************** 開始 " & mSqlBuilder.atGetNow日時文字列()
         mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
         ls_MsgText = "* SQL文実行  " & ps_SqlFilePath
         mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
@@ -1437,12 +1437,12 @@ Partial Public Class SqlMacroRunner
         li_ErrCnt = 0
         pcl_Printer.ResetData("", "")
         For ln_ScrNo As Integer = 0 To pst_Ana.Length - 1
-            ls_SqlChk = mSqlBuilder.gan(pst_Ana(ln_ScrNo).Sql, vbCrLf, "")
+            ls_SqlChk = mSqlBuilder.atReplaceLS(pst_Ana(ln_ScrNo).Sql, vbCrLf, "")
             If ls_SqlChk.Trim <> "" Then
                 ' Log文作成
                 ls_MsgText = "=====================================================================  "
                 mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
-                ls_MsgText = "= No=" & ln_ScrNo & "  DB番号=" & pst_Ana(ln_ScrNo).DbNo & "     S=" & mSqlBuilder.gcq()
+                ls_MsgText = "= No=" & ln_ScrNo & "  DB番号=" & pst_Ana(ln_ScrNo).DbNo & "     S=" & mSqlBuilder.atGetNow日時文字列()
                 mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
                 ls_MsgText = "= OutFile=" & ps_OutFile
                 mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
@@ -1451,7 +1451,7 @@ Partial Public Class SqlMacroRunner
                 mFileManager.WriteLog(ps_LogFilePath, pst_Ana(ln_ScrNo).OriginalText, True, False, "shift_jis")
                 ls_MsgText = "--- 実行SQL文 ----------------------------------------------------------------"
                 mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
-                ls_MsgText = mSqlBuilder.gfd(pst_Ana(ln_ScrNo).Sql)
+                ls_MsgText = mSqlBuilder.AtSQL_接続文字列表示整形(pst_Ana(ln_ScrNo).Sql)
                 mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
                 li_StartTickCnt = System.Environment.TickCount And Integer.MaxValue ' 処理時間計測開始時間
                 li_Ret = RunStatement(pat_Db, pib_Exec, pst_Ana(ln_ScrNo), pi_Target, pcl_Printer, lib_TableOnly, ldt_Table, _
@@ -1476,12 +1476,12 @@ Partial Public Class SqlMacroRunner
         mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
         If li_ErrCnt > 0 Then
             ls_MsgText = "【★ 結果エラー発生】 エラー件数=" & li_ErrCnt & _
-                         "   終了 " & mSqlBuilder.gcq()
+                         "   終了 " & mSqlBuilder.atGetNow日時文字列()
             mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
             Return -1 * li_ErrCnt
         Else
             ls_MsgText = "【〇 正常終了】 エラー件数=" & li_ErrCnt & _
-                         "   終了 " & mSqlBuilder.gcq()
+                         "   終了 " & mSqlBuilder.atGetNow日時文字列()
             mFileManager.WriteLog(ps_LogFilePath, ls_MsgText, True, False, "shift_jis")
             Return 1
         End If
@@ -1536,7 +1536,7 @@ Partial Public Class SqlMacroRunner
         pvo_ErrMsgStr = ""
         If pst_Sql.Sql.Trim = "" Then Return 1
         li_PcCunt = ExtractDbNo(pst_Sql.OriginalText, 0, ls_SqlBody)
-        ls_Kind = CStr(mSqlBuilder.gex(ls_SqlBody, li_UseMode, lb_FixFlg, lb_WhUse, lb_PrUse, lb_BreakFlg, ls_Reason))
+        ls_Kind = CStr(mSqlBuilder.AtSQL_SQL文検査(ls_SqlBody, li_UseMode, lb_FixFlg, lb_WhUse, lb_PrUse, lb_BreakFlg, ls_Reason))
         '-------------------------------------------------------------
         '* 更新命令の確認
         '-------------------------------------------------------------
@@ -1559,11 +1559,11 @@ Partial Public Class SqlMacroRunner
             '-------------------------------------------------------------
             '* into文で参照する外部DBの接続文字列確認
             '-------------------------------------------------------------
-            If mSqlBuilder.gba(pst_Sql.OriginalText, " INTO ") >= 0 Then
+            If mSqlBuilder.atIndexOfLS(pst_Sql.OriginalText, " INTO ") >= 0 Then
                 If Not CheckIntoTargets(pst_Sql.OriginalText, li_ErrDbNo) Then
-                    pvo_ErrMsgStr = "★Err 外部DB参照の接続文字列が ＤＳＮ 形式になっていない。DB番号= " & li_ErrDbNo & "  接続文字列=" & mSqlBuilder.gfd(pat_Db(li_ErrDbNo).ConnectionString)
+                    pvo_ErrMsgStr = "★Err 外部DB参照の接続文字列が ＤＳＮ 形式になっていない。DB番号= " & li_ErrDbNo & "  接続文字列=" & mSqlBuilder.AtSQL_接続文字列表示整形(pat_Db(li_ErrDbNo).ConnectionString)
                     mFileManager.WriteLog(ps_LogFilePath, CStr(pvo_ErrMsgStr), True, False, "shift_jis")
-                    MessageBox.Show("<< SQL実行時エラー >>" & vbCrLf & vbCrLf & "SQL文が下記のDB番号を参照していますが、外部DB参照の接続文字列が ＤＳＮ 形式になっていない。" & vbCrLf & vbCrLf & "DB番号= " & li_ErrDbNo & vbCrLf & "  接続文字列=" & mSqlBuilder.gfd(pat_Db(li_ErrDbNo).ConnectionString), "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show("<< SQL実行時エラー >>" & vbCrLf & vbCrLf & "SQL文が下記のDB番号を参照していますが、外部DB参照の接続文字列が ＤＳＮ 形式になっていない。" & vbCrLf & vbCrLf & "DB番号= " & li_ErrDbNo & vbCrLf & "  接続文字列=" & mSqlBuilder.AtSQL_接続文字列表示整形(pat_Db(li_ErrDbNo).ConnectionString), "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return -1
                 End If
             End If
@@ -1613,7 +1613,7 @@ Partial Public Class SqlMacroRunner
                             ls_Ext = System.IO.Path.GetExtension(ps_OutFile).ToUpper
                             If ls_Ext = ".XLS" Then
                                 If pib_Exec Then
-                                    pst_Sql.Sql = mSqlBuilder.geq(pst_Sql.Sql)
+                                    pst_Sql.Sql = mSqlBuilder.AtSQL_一行化(pst_Sql.Sql)
                                     li_PcCunt = mDbAccess.hdw(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ps_OutFile, ls_ResMsg, plbl_msg)
                                     If li_PcCunt < 0 Then
                                         pvo_ErrMsgStr = "★Err エクセル出力失敗" & vbCrLf & ls_ResMsg
@@ -1626,7 +1626,7 @@ Partial Public Class SqlMacroRunner
                                                 Case 2
                                                     ls_Title = System.IO.Path.GetFileNameWithoutExtension(ps_OutFile)
                                                     li_XlsProg = mExcelExporter.WriteExcelFile(ps_OutFile, ls_Title, "", "", "", _
-                                                    mSqlBuilder.gcq(), plbl_msg, False, 14, True, 1, 1)
+                                                    mSqlBuilder.atGetNow日時文字列(), plbl_msg, False, 14, True, 1, 1)
                                                 Case 1
                                                     li_XlsProg = mExcelExporter.WriteExcelFile(ps_OutFile, "", "", "", "", _
                                                     "", Nothing, False, 14, True, 1, 1)
@@ -1697,7 +1697,7 @@ Partial Public Class SqlMacroRunner
                 If pib_Exec Then
                     li_PcCunt = mDbAccess.hdc(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ls_ResMsg)
                     If li_PcCunt < -8 Then
-                        If Not plbl_msg Is Nothing Then plbl_msg.Text = mStatusPrefix & "データ抽出中(into)失敗   " & mSqlBuilder.gfd(ls_ResMsg)
+                        If Not plbl_msg Is Nothing Then plbl_msg.Text = mStatusPrefix & "データ抽出中(into)失敗   " & mSqlBuilder.AtSQL_接続文字列表示整形(ls_ResMsg)
                         pvo_ErrMsgStr = "★Err データ抽出中(into)失敗" & vbCrLf & ls_ResMsg
                         mFileManager.WriteLog(ps_LogFilePath, CStr(pvo_ErrMsgStr), True, False, "shift_jis")
                         MessageBox.Show("<< SQL実行時エラー >>" & vbCrLf & vbCrLf & "データ抽出中(into)失敗" & vbCrLf & ls_ResMsg & vbCrLf & vbCrLf & pst_Sql.OriginalText, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1716,8 +1716,8 @@ Partial Public Class SqlMacroRunner
                 '* テーブル新規作成
                 '-------------------------------------------------------------
                 ls_SqlSet = ""
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdCreateTable).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdCreateTable).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 li_PcCunt = CreateTableCommand(ls_JtFldStr, ls_SqlSet, pvo_ErrMsgStr)
                 mFileManager.WriteLog(ps_LogFilePath, ls_SqlSet, True, False, "shift_jis")
 
@@ -1731,8 +1731,8 @@ Partial Public Class SqlMacroRunner
                 '* Recordの追加
                 '-------------------------------------------------------------
                 ls_SqlSet = ""
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdRecordAdd).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdRecordAdd).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 li_PcCunt = RecordAddCommand(ls_JtFldStr, ls_SqlSet, pvo_ErrMsgStr, plbl_msg)
                 mFileManager.WriteLog(ps_LogFilePath, ls_SqlSet, True, False, "shift_jis")
 
@@ -1746,14 +1746,14 @@ Partial Public Class SqlMacroRunner
                 '* select文の出力先指定
                 '-------------------------------------------------------------
                 If pst_Sql.Sql.Trim.ToUpper.IndexOf(CmdDestination) = 0 Then
-                    ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdDestination).Trim
+                    ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdDestination).Trim
                 ElseIf pst_Sql.Sql.Trim.ToUpper.IndexOf(CmdOutput) = 0 Then
-                    ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdOutput).Trim
+                    ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdOutput).Trim
                 Else
                     ls_JtFldStr = ""
                 End If
 
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim.ToUpper
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim.ToUpper
                 lsa_Dest = Split(ls_JtFldStr, ",")
                 If lsa_Dest.Length < 1 Then
                     Return 0
@@ -1773,7 +1773,7 @@ Partial Public Class SqlMacroRunner
                     Case "PRINTER"
                         pi_Target = PrinterTarget
                     Case Else
-                        lsa_Dest(0) = mSqlBuilder.fzu(lsa_Dest(0), 1)
+                        lsa_Dest(0) = mSqlBuilder.atStrLeft(lsa_Dest(0), 1)
                         Select Case lsa_Dest(0)
                             Case "S" : pi_Target = ScreenTarget
                             Case "E" : pi_Target = ExcelTarget
@@ -1793,8 +1793,8 @@ Partial Public Class SqlMacroRunner
                 '-------------------------------------------------------------
                 '* 出力ファイルタイトル指定
                 '-------------------------------------------------------------
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdFileTitle).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdFileTitle).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 ps_FileTitle = ls_JtFldStr
                 Return 1
             End If
@@ -1802,8 +1802,8 @@ Partial Public Class SqlMacroRunner
                 '-------------------------------------------------------------
                 '* 出力カラムタイトル指定
                 '-------------------------------------------------------------
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdColTitle).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdColTitle).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 ps_ColTitles = ls_JtFldStr
                 Return 1
             End If
@@ -1811,8 +1811,8 @@ Partial Public Class SqlMacroRunner
                 '-------------------------------------------------------------
                 '* 出力カラム表示フォーマット
                 '-------------------------------------------------------------
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdColFormat).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdColFormat).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 ps_ColFormats = ls_JtFldStr
                 Return 1
             End If
@@ -1820,8 +1820,8 @@ Partial Public Class SqlMacroRunner
                 '-------------------------------------------------------------
                 '* 印刷用紙設定
                 '-------------------------------------------------------------
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdPaperSet).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdPaperSet).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 ps_PaperSet = ls_JtFldStr
                 Return 1
             End If
@@ -1829,8 +1829,8 @@ Partial Public Class SqlMacroRunner
                 '-------------------------------------------------------------
                 '* 状況表示
                 '-------------------------------------------------------------
-                ls_JtFldStr = ExpandLineBreaks(mSqlBuilder.gae(pst_Sql.Sql, CmdStatus).Trim)
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = ExpandLineBreaks(mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdStatus).Trim)
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 mStatusPrefix = ls_JtFldStr & "： "
                 If Not plbl_msg Is Nothing Then
                     plbl_msg.Text = ls_JtFldStr
@@ -1846,10 +1846,10 @@ Partial Public Class SqlMacroRunner
                     plbl_msg.Text = mStatusPrefix & "外部プログラム実行中。。" & pst_Sql.OriginalText
                     plbl_msg.Refresh()
                 End If
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdShell).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
-                ls_ProgName = mSqlBuilder.gab(ls_JtFldStr, " ").Trim
-                ls_ProgArg = mSqlBuilder.gae(ls_JtFldStr, " ").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdShell).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
+                ls_ProgName = mSqlBuilder.atStrSpritLeft(ls_JtFldStr, " ").Trim
+                ls_ProgArg = mSqlBuilder.atStrSpritRight(ls_JtFldStr, " ").Trim
                 lpr_Proc = System.Diagnostics.Process.Start(ls_ProgName, ls_ProgArg)
                 lpr_Proc.WaitForExit()
                 If Not plbl_msg Is Nothing Then
@@ -1866,10 +1866,10 @@ Partial Public Class SqlMacroRunner
                     plbl_msg.Text = mStatusPrefix & "外部プログラム実行中。。" & pst_Sql.OriginalText
                     plbl_msg.Refresh()
                 End If
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdRunShell).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
-                ls_ProgName = mSqlBuilder.gab(ls_JtFldStr, " ").Trim
-                ls_ProgArg = mSqlBuilder.gae(ls_JtFldStr, " ").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdRunShell).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
+                ls_ProgName = mSqlBuilder.atStrSpritLeft(ls_JtFldStr, " ").Trim
+                ls_ProgArg = mSqlBuilder.atStrSpritRight(ls_JtFldStr, " ").Trim
                 System.Diagnostics.Process.Start(ls_ProgName, ls_ProgArg)
                 If Not plbl_msg Is Nothing Then
                     plbl_msg.Text = mStatusPrefix & "外部プログラム実行修了   " & pst_Sql.OriginalText
@@ -1885,8 +1885,8 @@ Partial Public Class SqlMacroRunner
                     plbl_msg.Text = mStatusPrefix & "テプラ ラベル印刷中。。" & pst_Sql.OriginalText
                     plbl_msg.Refresh()
                 End If
-                ls_JtFldStr = mSqlBuilder.gae(pst_Sql.Sql, CmdSpc9).Trim
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdSpc9).Trim
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 li_PcCunt = PrintTepraLabel(ls_JtFldStr, ps_LogFilePath, pvo_ErrMsgStr)
                 If Not plbl_msg Is Nothing Then
                     If li_PcCunt > 0 Then
@@ -1902,14 +1902,14 @@ Partial Public Class SqlMacroRunner
             '* メッセージ表示
             '-------------------------------------------------------------
             If li_UseMode > 2 And pst_Sql.Sql.Trim.ToUpper.IndexOf(CmdMessage) = 0 Then
-                ls_JtFldStr = ExpandLineBreaks(mSqlBuilder.gae(pst_Sql.Sql, CmdMessage).Trim)
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = ExpandLineBreaks(mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdMessage).Trim)
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 MessageBox.Show(ls_JtFldStr, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return 1
             End If
             If li_UseMode > 2 And pst_Sql.Sql.Trim.ToUpper.IndexOf(CmdYnMessage) = 0 Then
-                ls_JtFldStr = ExpandLineBreaks(mSqlBuilder.gae(pst_Sql.Sql, CmdYnMessage).Trim)
-                ls_JtFldStr = mSqlBuilder.gai(ls_JtFldStr, ";").Trim
+                ls_JtFldStr = ExpandLineBreaks(mSqlBuilder.atStrSpritRight(pst_Sql.Sql, CmdYnMessage).Trim)
+                ls_JtFldStr = mSqlBuilder.atStrRightIsDell(ls_JtFldStr, ";").Trim
                 li_PcCunt = MessageBox.Show(ls_JtFldStr, "", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                 If li_PcCunt <> DialogResult.Yes Then
                     Return -1
@@ -2046,9 +2046,9 @@ Partial Public Class SqlMacroRunner
             ps_ErrMsg = "Err CreateTable  パラメータの数が４個以下です。 = " & ps_Comma
             Return -1
         End If
-        li_SpDBNo = mSqlBuilder.fzd(ls_ComArr(0))
+        li_SpDBNo = mSqlBuilder.atCInt(ls_ComArr(0))
         ls_SpTable = ls_ComArr(1).Trim
-        li_DPDBNo = mSqlBuilder.fzd(ls_ComArr(2))
+        li_DPDBNo = mSqlBuilder.atCInt(ls_ComArr(2))
         ls_DpTable = ls_ComArr(3).Trim
         If ls_ComArr.Length > 4 Then
             ls_ComArr(4) = ls_ComArr(4).Trim.ToUpper
@@ -2108,9 +2108,9 @@ Partial Public Class SqlMacroRunner
             pvo_ErrMsgStr = "Err _RecordAdd処理  パラメータの数が４個以下です。 = " & ps_Comma
             Return -1
         End If
-        SPDBNo = mSqlBuilder.fzd(ls_ComArr(0))
+        SPDBNo = mSqlBuilder.atCInt(ls_ComArr(0))
         SpTable = ls_ComArr(1).Trim
-        DpDBNo = mSqlBuilder.fzd(ls_ComArr(2))
+        DpDBNo = mSqlBuilder.atCInt(ls_ComArr(2))
         DpTable = ls_ComArr(3).Trim
         If ls_ComArr.Length > 4 Then
             ls_ComArr(4) = ls_ComArr(4).Trim.ToUpper
@@ -2131,18 +2131,18 @@ Partial Public Class SqlMacroRunner
         Else
             ovwt = True
         End If
-        ret_CntAdd = mSqlBuilder.gex(SpTable, ck_SelErr, fix_flg, lb_WhUse, lb_PrUse, an_Break_Flg, ls_FosMsg)
+        ret_CntAdd = mSqlBuilder.AtSQL_SQL文検査(SpTable, ck_SelErr, fix_flg, lb_WhUse, lb_PrUse, an_Break_Flg, ls_FosMsg)
         If an_Break_Flg Or lb_PrUse Then
             pvo_ErrMsgStr = "Err _RecordAdd処理  抽出SQL文は危険です。実行できません= " & ls_FosMsg & vbCrLf & "SQL=" & SpTable
             Return -1
         End If
-        SpTable = mSqlBuilder.gan(SpTable, vbCrLf, " ")
-        SpTable = mSqlBuilder.gan(SpTable, vbTab, " ")
+        SpTable = mSqlBuilder.atReplaceLS(SpTable, vbCrLf, " ")
+        SpTable = mSqlBuilder.atReplaceLS(SpTable, vbTab, " ")
         SpTable = ExpandSystemVariables(SpTable)  'システム変数置換
         If InputDefinitions Is Nothing Then
         Else
             For fieldCt As Integer = 0 To InputDefinitions.Length - 1
-                SpTable = mSqlBuilder.gan(SpTable, InputDefinitions(fieldCt).VariableName, InputDefinitions(fieldCt).InputData)
+                SpTable = mSqlBuilder.atReplaceLS(SpTable, InputDefinitions(fieldCt).VariableName, InputDefinitions(fieldCt).InputData)
             Next
         End If
         ret_CntAdd = DbScriptTools.CopyTableRowsFromConnectionStrings(mDbSlots(SPDBNo).ConnectionString, mDbSlots(DpDBNo).ConnectionString, SpTable, DpTable, _
@@ -2154,8 +2154,8 @@ Partial Public Class SqlMacroRunner
     '　メッセージ表示用に「CRLF」を改行に変換
     '--------------------------------------------------------
     Private Function ExpandLineBreaks(ByVal ps_stMcr As String) As String
-        ps_stMcr = mSqlBuilder.gan(ps_stMcr, "CRLF", vbCrLf)
-        ps_stMcr = mSqlBuilder.gan(ps_stMcr, "crlf", vbCrLf)
+        ps_stMcr = mSqlBuilder.atReplaceLS(ps_stMcr, "CRLF", vbCrLf)
+        ps_stMcr = mSqlBuilder.atReplaceLS(ps_stMcr, "crlf", vbCrLf)
         Return ps_stMcr
     End Function
     '-------------------------------------------------------------
@@ -2171,8 +2171,8 @@ Partial Public Class SqlMacroRunner
         Dim li_MK1 As Integer, li_MK2 As Integer, li_MK1p As Integer, li_MK2p As Integer
         Dim li_WK1 As Integer, li_WK2 As Integer
         Dim ls_NjusText As String = ""
-        ps_SqlStr = mSqlBuilder.gan(ps_SqlStr, vbCrLf, " ")
-        ps_SqlStr = mSqlBuilder.gan(ps_SqlStr, vbTab, " ")
+        ps_SqlStr = mSqlBuilder.atReplaceLS(ps_SqlStr, vbCrLf, " ")
+        ps_SqlStr = mSqlBuilder.atReplaceLS(ps_SqlStr, vbTab, " ")
         ps_SqlStr = ps_SqlStr.ToUpper
         li_StartPs = ps_SqlStr.IndexOf(" INTO ")
         If li_StartPs < 0 Then
@@ -2197,35 +2197,35 @@ Partial Public Class SqlMacroRunner
             Return False
         End If
         If li_Master >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_Master - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_Master - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         If li_MK1 >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_MK1 - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_MK1 - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         If li_Work >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_Work - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_Work - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         If li_MK2 >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_MK2 - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_MK2 - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         If li_MK1p >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_MK1p - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_MK1p - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         If li_MK2p >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_MK2p - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_MK2p - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         If li_WK1 >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_WK1 - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_WK1 - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         If li_WK2 >= 0 Then
-            ls_NjusText = mSqlBuilder.gaa(ps_SqlStr, li_StartPs, li_WK2 - 1).Trim
+            ls_NjusText = mSqlBuilder.atStrMidPt(ps_SqlStr, li_StartPs, li_WK2 - 1).Trim
             If Not (ls_NjusText <> " INTO ".Trim) Then Return True
         End If
         Return False
@@ -2282,8 +2282,8 @@ Partial Public Class SqlMacroRunner
                 li_Cnt = li_Cnt + 1
                 ReDim Preserve pat_Inp(li_Cnt - 1)
                 InitInputDefinition(pat_Inp(li_Cnt - 1))
-                pat_Inp(li_Cnt - 1).RawText = mSqlBuilder.gaa(ps_InputText, li_StartPs, li_EndPs + 1)
-                pat_Inp(li_Cnt - 1).RawText = mSqlBuilder.gan(pat_Inp(li_Cnt - 1).RawText, vbCrLf, "")
+                pat_Inp(li_Cnt - 1).RawText = mSqlBuilder.atStrMidPt(ps_InputText, li_StartPs, li_EndPs + 1)
+                pat_Inp(li_Cnt - 1).RawText = mSqlBuilder.atReplaceLS(pat_Inp(li_Cnt - 1).RawText, vbCrLf, "")
                 li_Pos = li_EndPs + 1
             Next
             If pat_Inp Is Nothing Then
@@ -2304,17 +2304,17 @@ Partial Public Class SqlMacroRunner
                     If li_DefPs >= 0 Then
                         li_EndPs = pat_Inp(li_j).RawText.IndexOf(MacroDefEnd, li_DefPs + 1)
                         If li_EndPs >= 0 Then
-                            pat_Inp(li_j).InputSpec = mSqlBuilder.gaa(pat_Inp(li_j).RawText, li_DefPs, li_EndPs + 1)
+                            pat_Inp(li_j).InputSpec = mSqlBuilder.atStrMidPt(pat_Inp(li_j).RawText, li_DefPs, li_EndPs + 1)
                             ls_Def = pat_Inp(li_j).InputSpec
-                            ls_Def = mSqlBuilder.gaj(ls_Def, MacroDefStart)
-                            ls_Def = mSqlBuilder.gai(ls_Def, MacroDefEnd)
+                            ls_Def = mSqlBuilder.atStrLeftIsDell(ls_Def, MacroDefStart)
+                            ls_Def = mSqlBuilder.atStrRightIsDell(ls_Def, MacroDefEnd)
                             lsa_Items = Split(ls_Def, ";")
                             If lsa_Items.Length - 1 >= 0 Then
                                 pat_Inp(li_j).Title = lsa_Items(0)
                             End If
                             If lsa_Items.Length - 1 >= 1 Then
-                                pat_Inp(li_j).DisplayOrder = mSqlBuilder.fzd(lsa_Items(1))
-                                ls_Mode = mSqlBuilder.fzt(lsa_Items(1).ToUpper, 1)
+                                pat_Inp(li_j).DisplayOrder = mSqlBuilder.atCInt(lsa_Items(1))
+                                ls_Mode = mSqlBuilder.atStrRight(lsa_Items(1).ToUpper, 1)
                                 Select Case ls_Mode
                                     Case "N"
                                         pat_Inp(li_j).ModeCode = "N"
@@ -2338,9 +2338,9 @@ Partial Public Class SqlMacroRunner
                                     pat_Inp(li_j).SelectSql = "カレンダー表示"
                                     lib_Calendar = True
                                 Else
-                                    pat_Inp(li_j).ColumnNo = mSqlBuilder.fzd(ls_ListCol)
+                                    pat_Inp(li_j).ColumnNo = mSqlBuilder.atCInt(ls_ListCol)
                                     If lsa_Items.Length - 1 >= 5 Then
-                                        pat_Inp(li_j).DescriptionColumnNo = mSqlBuilder.fzd(lsa_Items(5))
+                                        pat_Inp(li_j).DescriptionColumnNo = mSqlBuilder.atCInt(lsa_Items(5))
                                     End If
                                     If lsa_Items.Length - 1 >= 6 Then
                                         pat_Inp(li_j).SelectSql = lsa_Items(6)
@@ -2420,8 +2420,8 @@ Partial Public Class SqlMacroRunner
             '* デフォルト値(F)処理
             '-------------------------------------------------------------
             pct_end.DefaultValue = pct_end.DefaultValue.Trim
-            ls_ConName = mSqlBuilder.fzw(pct_end.DefaultValue, 2)
-            ls_ConName = mSqlBuilder.gai(ls_ConName, ")")
+            ls_ConName = mSqlBuilder.atStrLeftDell(pct_end.DefaultValue, 2)
+            ls_ConName = mSqlBuilder.atStrRightIsDell(ls_ConName, ")")
             ls_JtmLst = Split(ls_ConName, "^")
             If ls_JtmLst.Length = 4 Then
                 pct_end.ActionMode = ls_JtmLst(0).ToUpper.Trim 'Type
@@ -2431,11 +2431,11 @@ Partial Public Class SqlMacroRunner
 
                 Select Case pct_end.ActionMode
                     Case "D"
-                        pct_end.DefaultValue = Trim(Str(mSqlBuilder.gdl(mSqlBuilder.gci(), mSqlBuilder.fzd(pct_end.Increment))))
+                        pct_end.DefaultValue = Trim(Str(mSqlBuilder.at日付加算日(mSqlBuilder.atGetNowYYYYMMDD(), mSqlBuilder.atCInt(pct_end.Increment))))
                     Case "M"
-                        pct_end.DefaultValue = Trim(Str(mSqlBuilder.gdm(mSqlBuilder.gci(), mSqlBuilder.fzd(pct_end.Increment))))
+                        pct_end.DefaultValue = Trim(Str(mSqlBuilder.at日付加算月(mSqlBuilder.atGetNowYYYYMMDD(), mSqlBuilder.atCInt(pct_end.Increment))))
                     Case "Y"
-                        pct_end.DefaultValue = Trim(Str(mSqlBuilder.gdn(mSqlBuilder.gci(), mSqlBuilder.fzd(pct_end.Increment))))
+                        pct_end.DefaultValue = Trim(Str(mSqlBuilder.at日付加算年(mSqlBuilder.atGetNowYYYYMMDD(), mSqlBuilder.atCInt(pct_end.Increment))))
                     Case "F"
                         pct_end.DefaultValue = pct_end.Increment
                     Case Else
@@ -2491,7 +2491,7 @@ Partial Public Class SqlMacroRunner
             ls_Rt = ls_Rt + "-- ------------------------------------------------" & vbCrLf
             ls_Rt = ls_Rt + "--                        実行SQL文 " & vbCrLf
             ls_Rt = ls_Rt + "-- ------------------------------------------------" & vbCrLf
-            ls_Rt = ls_Rt + mSqlBuilder.gfd(ParsedStatements(i).Sql) & vbCrLf
+            ls_Rt = ls_Rt + mSqlBuilder.AtSQL_接続文字列表示整形(ParsedStatements(i).Sql) & vbCrLf
         Next
         Return ls_Rt
     End Function

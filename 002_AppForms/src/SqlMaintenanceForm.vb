@@ -47,15 +47,15 @@ Public Class SqlMaintenanceForm
         ShowEncryptOption = False
         TempFolder = ""
         ExitCode = 0
-        AssemblyName = Configuration.AppHost.AppInfo.Info.AssemblyName
+        AssemblyName = My.Application.Info.AssemblyName
         '共通 初期化
-        _sqlTextHelper = New SqlBuilder
+        _sqlTextHelper = New ClsAtCom
         _sqlExecutor = New DbAccess
         _fileHelper = New FileManager
         Me.InitializeComponent()
     End Sub
 
-    Protected _sqlTextHelper As SqlBuilder
+    Protected _sqlTextHelper As ClsAtCom
     Protected _sqlExecutor As DbAccess
     Protected _fileHelper As FileManager
 
@@ -64,7 +64,7 @@ Public Class SqlMaintenanceForm
         Dim ix As Integer = 0
 
         Me.Text = "SQL メンテナンス"
-        Call AppGlobals.Registry.hzp(Me, AssemblyName, 画面ID, 900, 700, 0, 0)
+        Call AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, AssemblyName, 画面ID, 900, 700, 0, 0)
         Me.KeyPreview = True
 
         '(クラス名.Form_Load) 共通 初期化
@@ -93,7 +93,7 @@ Public Class SqlMaintenanceForm
         End If
 
         '(クラス名.Form_Closeing) 共通処理
-        Call AppGlobals.Registry.hzq(Me, AssemblyName, 画面ID)
+        Call AppGlobals.Registry.AtRegistry画面表示位置保存(Me, AssemblyName, 画面ID)
         Me.Hide()
     End Sub
 
@@ -510,7 +510,7 @@ Public Class SqlMaintenanceForm
         Dim 危険 As Boolean = False
         Dim 危険理由 As String = ""
 
-        _sqlTextHelper.gfg(inSql文, ";", wkSql文群, wkSql文数)
+        _sqlTextHelper.AtSQL_分割(inSql文, ";", wkSql文群, wkSql文数)
 
         If wkSql文数 = 0 Then
             MessageBox.Show("＜＜ＳＱＬ実行＞＞" & vbCrLf & vbCrLf & "実行すべき、SQL文は、一個もありませんでした。", "SQL実行", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -520,7 +520,7 @@ Public Class SqlMaintenanceForm
 
         For wkInt = 0 To wkSql文群.Length - 1
             一行ずつの処理(wkSql文群(wkInt), wkCn, wkSql文)
-            If _sqlTextHelper.gfh(wkSql文) <> 1 Then              '//貸出ＳＱＬならば実行せずに次へ
+            If _sqlTextHelper.AtSQL_SQL文種別(wkSql文) <> 1 Then              '//貸出ＳＱＬならば実行せずに次へ
 
                 wkNo = wkNo + 1
                 ResultListBox.Items.Add("*********   Cnt=" & wkNo & "    Cn=" & wkCn & "  ************************************")
@@ -528,7 +528,7 @@ Public Class SqlMaintenanceForm
                 ResultListBox.Items.Add("-------------------------------------")
                 ResultListBox.Refresh()
                 If SafetyCheckEnabled And SafetyCheckStartIndex <= wkCn Then
-                    wkアフェクト = _sqlTextHelper.gex(wkSql文, wkErr, wk開始, wk終了, 危険, wk危, 危険理由)
+                    wkアフェクト = _sqlTextHelper.AtSQL_SQL文検査(wkSql文, wkErr, wk開始, wk終了, 危険, wk危, 危険理由)
                     If 危険 Or wk危 Then       '危険??????
                         ResultListBox.Items.Add("===========================================================================")
                         ResultListBox.Items.Add("失敗：危険なＳＱＬ文 =" & wkSql文 & wkCnt)
@@ -601,17 +601,17 @@ Public Class SqlMaintenanceForm
 
         out間隔 = 0
         outSql文 = ""
-        wkBuff = _sqlTextHelper.gfo(in行)
-        wkBuff = _sqlTextHelper.gfx(wkBuff)
+        wkBuff = _sqlTextHelper.AtSQL_CommentCutCR(in行)
+        wkBuff = _sqlTextHelper.AtKTrim(wkBuff)
         If wkBuff.IndexOf("$(") <> 0 Then
             out間隔 = 0
             outSql文 = wkBuff
         Else
             wk間隔 = wkBuff.IndexOf(")", 2)
             out間隔 = Val(wkBuff.Substring(2, wk間隔 - 2))
-            outSql文 = _sqlTextHelper.fzw(wkBuff, wk間隔 + 1)
+            outSql文 = _sqlTextHelper.atStrLeftDell(wkBuff, wk間隔 + 1)
         End If
-        outSql文 = _sqlTextHelper.gaj(outSql文, ";").Trim()
+        outSql文 = _sqlTextHelper.atStrLeftIsDell(outSql文, ";").Trim()
 
     End Sub
 #End Region

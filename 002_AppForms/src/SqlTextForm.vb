@@ -1,6 +1,6 @@
 Public Class SqlTextForm
     Dim sqlToken As SqlMacroRunner
-    Dim builder As New SqlBuilder
+    Dim builder As New ClsAtCom
     Dim database As New DbAccess
     Dim fileStore As New FileManager
     Public Sub New()
@@ -108,7 +108,7 @@ Public Class SqlTextForm
     End Sub
 
     Private Sub btnロット取得_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LotFetchButton.Click
-        MsgBox(builder.GetLotNumber())
+        MsgBox(builder.atGetNowYYMMDDHHMMSS())
     End Sub
 
     Private Sub txtBarCode_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles BarCodeBox.KeyUp
@@ -125,8 +125,8 @@ Public Class SqlTextForm
         Dim s As CalendarForm = New CalendarForm
         Dim d As Integer = 0
 
-        If builder.ToDateNumber(DateTextBox.Text) > 1000 Then
-            s.DefaultDate = builder.ToDateNumber(DateTextBox.Text)
+        If builder.at日付文字数値化(DateTextBox.Text) > 1000 Then
+            s.DefaultDate = builder.at日付文字数値化(DateTextBox.Text)
         End If
         s.ShowDialog()
         If s.SelectedDate > 1000 Then
@@ -142,7 +142,7 @@ Public Class SqlTextForm
     End Sub
 
     Private Sub btnトークン取出_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GetTokenButton.Click
-        MsgBox(builder.GetToken(ConnectionStringBox.Text, KeyWordBox.Text, "=", ";"))
+        MsgBox(builder.atGetKeyValue(ConnectionStringBox.Text, KeyWordBox.Text, "=", ";"))
     End Sub
 
     Private Sub btnファイル不正文字表示_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles InvalidCharsButton.Click
@@ -151,10 +151,10 @@ Public Class SqlTextForm
     End Sub
 
     Private Sub btnat単語調査_前加工_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles WordAnalyzeButton.Click
-        MsgBox(builder.PreprocessAtWords(SqlFileNameBox.Text, "'", True))
+        MsgBox(builder.AtSQL_単語調査前加工(SqlFileNameBox.Text, "'", True))
     End Sub
 
     Private Sub Btn文字列置換_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplaceStringButton.Click
-        ReplaceResultBox.Text = builder.ReplaceText(ReplaceSourceBox.Text, ReplaceSearchBox.Text, ReplaceCharBox.Text)
+        ReplaceResultBox.Text = builder.atReplaceLS(ReplaceSourceBox.Text, ReplaceSearchBox.Text, ReplaceCharBox.Text)
     End Sub
 End Class

@@ -35,7 +35,7 @@ Partial Public Class StatusTableAccess
     ''' </summary>
     Public MustInherit Class FieldLimits
         ''' <summary>
-        ''' Each length here matches the length passed to Builder.fyt for that column and the
+        ''' Each length here matches the length passed to Builder.atCutStringSQL for that column and the
         ''' column size in both CREATE TABLE statements. Change all three places together.
         ''' </summary>
         Public Const UsagePurposeLength = 10
@@ -117,7 +117,7 @@ Partial Public Class StatusTableAccess
     ''' </summary>
     Protected _pageNumber As Integer = 1
     Protected _pageSize As Integer = 1
-    Private Builder As New SqlBuilder
+    Private Builder As New ClsAtCom
 
 #End Region
 
@@ -438,8 +438,8 @@ Partial Public Class StatusTableAccess
         sql = "select * from " & TableName & " "
         ' Key values are trimmed before the lookup, while InsertRecord and UpdateRecord write
         ' the SET values as given.
-        sql = sql & " where 使用目的 = '" & Builder.fyt(purpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(purpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(code.Trim, 100, False) & "'"
         result = LoadRecordBySql(sql, record)
         Return result
     End Function
@@ -557,9 +557,9 @@ Partial Public Class StatusTableAccess
             ' Any previous reader is closed first, which also clears CurrentRecord and
             ' LoadedRecord.
             result = CloseReaderSafely()
-            ' The caller's SQL goes through Builder.geo together with TableName, and the
+            ' The caller's SQL goes through Builder.AtSQL_Select文補完 together with TableName, and the
             ' result is kept in LastSql for error messages.
-            LastSql = Builder.geo(sql, TableName)
+            LastSql = Builder.AtSQL_Select文補完(sql, TableName)
             ReadCommand = New OdbcCommand(LastSql, Connection)
             Reader = ReadCommand.ExecuteReader()
         Catch ex As Exception
@@ -659,8 +659,8 @@ Partial Public Class StatusTableAccess
         Try
             ' Only the WHERE part taken from the caller's SQL is used. The count always runs
             ' against TableName, whatever the SELECT and FROM parts say.
-            Builder.gen(sql, selectText, fromText, whereText)
-            countSql = "Select count(*)  from " & TableName & " " & Builder.gep(whereText)
+            Builder.AtSQL_Select文分解(sql, selectText, fromText, whereText)
+            countSql = "Select count(*)  from " & TableName & " " & Builder.AtSQL_Where句作成(whereText)
             WriteCommand.CommandText = countSql
             scalar = WriteCommand.ExecuteScalar()
             ' A count of zero, or a null scalar, gives 0. Any other value is converted with
@@ -690,51 +690,51 @@ Partial Public Class StatusTableAccess
         lastChar = ""
         sql = ""
         If CurrentRecord.UsagePurpose <> LoadedRecord.UsagePurpose Then
-            sql = sql & "使用目的= '" & Builder.fyt(CurrentRecord.UsagePurpose, 10, False) & "',"
+            sql = sql & "使用目的= '" & Builder.atCutStringSQL(CurrentRecord.UsagePurpose, 10, False) & "',"
         End If
         If CurrentRecord.Code <> LoadedRecord.Code Then
-            sql = sql & "pCode= '" & Builder.fyt(CurrentRecord.Code, 100, False) & "',"
+            sql = sql & "pCode= '" & Builder.atCutStringSQL(CurrentRecord.Code, 100, False) & "',"
         End If
         If CurrentRecord.Name <> LoadedRecord.Name Then
-            sql = sql & "名称= '" & Builder.fyt(CurrentRecord.Name, 100, False) & "',"
+            sql = sql & "名称= '" & Builder.atCutStringSQL(CurrentRecord.Name, 100, False) & "',"
         End If
         If CurrentRecord.Description <> LoadedRecord.Description Then
-            sql = sql & "説明= '" & Builder.fyt(CurrentRecord.Description, 250, False) & "',"
+            sql = sql & "説明= '" & Builder.atCutStringSQL(CurrentRecord.Description, 250, False) & "',"
         End If
         If CurrentRecord.DisplayOrder <> LoadedRecord.DisplayOrder Then
-            sql = sql & "表示順= '" & Builder.fyt(CurrentRecord.DisplayOrder, 4, False) & "',"
+            sql = sql & "表示順= '" & Builder.atCutStringSQL(CurrentRecord.DisplayOrder, 4, False) & "',"
         End If
         If CurrentRecord.Option01 <> LoadedRecord.Option01 Then
-            sql = sql & "ST902_Y01= '" & Builder.fyt(CurrentRecord.Option01, 255, False) & "',"
+            sql = sql & "ST902_Y01= '" & Builder.atCutStringSQL(CurrentRecord.Option01, 255, False) & "',"
         End If
         If CurrentRecord.Option02 <> LoadedRecord.Option02 Then
-            sql = sql & "ST902_Y02= '" & Builder.fyt(CurrentRecord.Option02, 255, False) & "',"
+            sql = sql & "ST902_Y02= '" & Builder.atCutStringSQL(CurrentRecord.Option02, 255, False) & "',"
         End If
         If CurrentRecord.Option03 <> LoadedRecord.Option03 Then
-            sql = sql & "ST902_Y03= '" & Builder.fyt(CurrentRecord.Option03, 255, False) & "',"
+            sql = sql & "ST902_Y03= '" & Builder.atCutStringSQL(CurrentRecord.Option03, 255, False) & "',"
         End If
         If CurrentRecord.Option04 <> LoadedRecord.Option04 Then
-            sql = sql & "ST902_Y04= '" & Builder.fyt(CurrentRecord.Option04, 255, False) & "',"
+            sql = sql & "ST902_Y04= '" & Builder.atCutStringSQL(CurrentRecord.Option04, 255, False) & "',"
         End If
         If CurrentRecord.Option05 <> LoadedRecord.Option05 Then
-            sql = sql & "ST902_Y05= '" & Builder.fyt(CurrentRecord.Option05, 255, False) & "',"
+            sql = sql & "ST902_Y05= '" & Builder.atCutStringSQL(CurrentRecord.Option05, 255, False) & "',"
         End If
         If CurrentRecord.Option06 <> LoadedRecord.Option06 Then
-            sql = sql & "ST902_Y06= '" & Builder.fyt(CurrentRecord.Option06, 255, False) & "',"
+            sql = sql & "ST902_Y06= '" & Builder.atCutStringSQL(CurrentRecord.Option06, 255, False) & "',"
         End If
         If CurrentRecord.Option07 <> LoadedRecord.Option07 Then
-            sql = sql & "ST902_Y07= '" & Builder.fyt(CurrentRecord.Option07, 500, False) & "',"
+            sql = sql & "ST902_Y07= '" & Builder.atCutStringSQL(CurrentRecord.Option07, 500, False) & "',"
         End If
         If CurrentRecord.Option08 <> LoadedRecord.Option08 Then
-            sql = sql & "ST902_Y08= '" & Builder.fyt(CurrentRecord.Option08, 255, False) & "',"
+            sql = sql & "ST902_Y08= '" & Builder.atCutStringSQL(CurrentRecord.Option08, 255, False) & "',"
         End If
         If CurrentRecord.Option09 <> LoadedRecord.Option09 Then
-            sql = sql & "ST902_Y09= '" & Builder.fyt(CurrentRecord.Option09, 255, False) & "',"
+            sql = sql & "ST902_Y09= '" & Builder.atCutStringSQL(CurrentRecord.Option09, 255, False) & "',"
         End If
         If CurrentRecord.UpdatedAt <> LoadedRecord.UpdatedAt Then
             ' This fragment has no trailing comma because it is always last. Every earlier
             ' fragment ends with a comma, which is trimmed below.
-            sql = sql & "更新日時= '" & Builder.fyt(CurrentRecord.UpdatedAt, 12, False) & "'"
+            sql = sql & "更新日時= '" & Builder.atCutStringSQL(CurrentRecord.UpdatedAt, 12, False) & "'"
         End If
         sql = sql.Trim
         ' Removes the comma left by the last changed column before the one that 更新日時 would
@@ -751,8 +751,8 @@ Partial Public Class StatusTableAccess
         ' The WHERE clause uses the key from LoadedRecord, not from CurrentRecord. If the user
         ' edited 使用目的 or pCode, the row that was read gets the new key and no other row is
         ' touched.
-        sql = sql & " where 使用目的 = '" & Builder.fyt(LoadedRecord.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(LoadedRecord.Code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(LoadedRecord.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(LoadedRecord.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -791,8 +791,8 @@ Partial Public Class StatusTableAccess
         Dim errMsg As String = ""
         sql = ""
         sql = sql & "Delete from " & TableName & " "
-        sql = sql & " where 使用目的 = '" & Builder.fyt(LoadedRecord.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(LoadedRecord.Code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(LoadedRecord.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(LoadedRecord.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -973,8 +973,8 @@ ErrorHandler:
         Dim sql As String = ""
         Dim count As Integer = 0
         sql = "select count(*) from " & TableName & " "
-        sql = sql & " where 使用目的 = '" & Builder.fyt(purpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(purpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(code.Trim, 100, False) & "'"
         sql = sql & ";"
         Try
             WriteCommand.CommandText = sql
@@ -1017,8 +1017,8 @@ ErrorHandler:
         Dim count As Integer = 0
         sql = ""
         sql = sql & "select count(*)  from " & TableName & " "
-        sql = sql & " where 使用目的 = '" & Builder.fyt(record.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(record.Code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(record.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(record.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         Try
             WriteCommand.CommandText = sql
@@ -1040,8 +1040,8 @@ ErrorHandler:
         Dim count As Integer = 0
         sql = ""
         sql = sql & "select count(*)  from " & TableName & " "
-        sql = sql & " where 使用目的 = '" & Builder.fyt(CurrentRecord.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(CurrentRecord.Code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(CurrentRecord.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(CurrentRecord.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         Try
             WriteCommand.CommandText = sql
@@ -1064,21 +1064,21 @@ ErrorHandler:
         Dim errMsg As String = ""
         sql = ""
         sql = sql & "Insert Into " & TableName & " (使用目的,pCode,名称,説明,表示順,ST902_Y01,ST902_Y02,ST902_Y03,ST902_Y04,ST902_Y05,ST902_Y06,ST902_Y07,ST902_Y08,ST902_Y09,更新日時) Values ("
-        sql = sql & "'" & Builder.fyt(record.UsagePurpose, 10, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Code, 100, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Name, 100, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Description, 250, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.DisplayOrder, 4, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option01, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option02, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option03, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option04, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option05, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option06, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option07, 500, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option08, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.Option09, 255, False) & "',"
-        sql = sql & "'" & Builder.fyt(record.UpdatedAt, 12, False) & "'"
+        sql = sql & "'" & Builder.atCutStringSQL(record.UsagePurpose, 10, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Code, 100, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Name, 100, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Description, 250, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.DisplayOrder, 4, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option01, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option02, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option03, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option04, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option05, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option06, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option07, 500, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option08, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.Option09, 255, False) & "',"
+        sql = sql & "'" & Builder.atCutStringSQL(record.UpdatedAt, 12, False) & "'"
         sql = sql & ");"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -1097,25 +1097,25 @@ ErrorHandler:
         Dim errMsg As String = ""
         sql = ""
         sql = sql & "Update " & TableName & " Set "
-        sql = sql & "使用目的= '" & Builder.fyt(record.UsagePurpose, 10, False) & "',"
-        sql = sql & "pCode= '" & Builder.fyt(record.Code, 100, False) & "',"
-        sql = sql & "名称= '" & Builder.fyt(record.Name, 100, False) & "',"
-        sql = sql & "説明= '" & Builder.fyt(record.Description, 250, False) & "',"
-        sql = sql & "表示順= '" & Builder.fyt(record.DisplayOrder, 4, False) & "',"
-        sql = sql & "ST902_Y01= '" & Builder.fyt(record.Option01, 255, False) & "',"
-        sql = sql & "ST902_Y02= '" & Builder.fyt(record.Option02, 255, False) & "',"
-        sql = sql & "ST902_Y03= '" & Builder.fyt(record.Option03, 255, False) & "',"
-        sql = sql & "ST902_Y04= '" & Builder.fyt(record.Option04, 255, False) & "',"
-        sql = sql & "ST902_Y05= '" & Builder.fyt(record.Option05, 255, False) & "',"
-        sql = sql & "ST902_Y06= '" & Builder.fyt(record.Option06, 255, False) & "',"
-        sql = sql & "ST902_Y07= '" & Builder.fyt(record.Option07, 500, False) & "',"
-        sql = sql & "ST902_Y08= '" & Builder.fyt(record.Option08, 255, False) & "',"
-        sql = sql & "ST902_Y09= '" & Builder.fyt(record.Option09, 255, False) & "',"
-        sql = sql & "更新日時= '" & Builder.fyt(record.UpdatedAt, 12, False) & "'"
+        sql = sql & "使用目的= '" & Builder.atCutStringSQL(record.UsagePurpose, 10, False) & "',"
+        sql = sql & "pCode= '" & Builder.atCutStringSQL(record.Code, 100, False) & "',"
+        sql = sql & "名称= '" & Builder.atCutStringSQL(record.Name, 100, False) & "',"
+        sql = sql & "説明= '" & Builder.atCutStringSQL(record.Description, 250, False) & "',"
+        sql = sql & "表示順= '" & Builder.atCutStringSQL(record.DisplayOrder, 4, False) & "',"
+        sql = sql & "ST902_Y01= '" & Builder.atCutStringSQL(record.Option01, 255, False) & "',"
+        sql = sql & "ST902_Y02= '" & Builder.atCutStringSQL(record.Option02, 255, False) & "',"
+        sql = sql & "ST902_Y03= '" & Builder.atCutStringSQL(record.Option03, 255, False) & "',"
+        sql = sql & "ST902_Y04= '" & Builder.atCutStringSQL(record.Option04, 255, False) & "',"
+        sql = sql & "ST902_Y05= '" & Builder.atCutStringSQL(record.Option05, 255, False) & "',"
+        sql = sql & "ST902_Y06= '" & Builder.atCutStringSQL(record.Option06, 255, False) & "',"
+        sql = sql & "ST902_Y07= '" & Builder.atCutStringSQL(record.Option07, 500, False) & "',"
+        sql = sql & "ST902_Y08= '" & Builder.atCutStringSQL(record.Option08, 255, False) & "',"
+        sql = sql & "ST902_Y09= '" & Builder.atCutStringSQL(record.Option09, 255, False) & "',"
+        sql = sql & "更新日時= '" & Builder.atCutStringSQL(record.UpdatedAt, 12, False) & "'"
         ' Both the WHERE clause and the SET list use the record's own key, so this method
         ' cannot change a key. The key columns are only rewritten with the same values.
-        sql = sql & " where 使用目的 = '" & Builder.fyt(record.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(record.Code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(record.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(record.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -1141,61 +1141,61 @@ ErrorHandler:
         End If
         sql = ""
         If record.UsagePurpose <> baseline.UsagePurpose Then
-            sql = sql & "使用目的= '" & Builder.fyt(record.UsagePurpose, 10, False) & "',"
+            sql = sql & "使用目的= '" & Builder.atCutStringSQL(record.UsagePurpose, 10, False) & "',"
         End If
         If record.Code <> baseline.Code Then
-            sql = sql & "pCode= '" & Builder.fyt(record.Code, 100, False) & "',"
+            sql = sql & "pCode= '" & Builder.atCutStringSQL(record.Code, 100, False) & "',"
         End If
         If record.Name <> baseline.Name Then
-            sql = sql & "名称= '" & Builder.fyt(record.Name, 100, False) & "',"
+            sql = sql & "名称= '" & Builder.atCutStringSQL(record.Name, 100, False) & "',"
         End If
         If record.Description <> baseline.Description Then
-            sql = sql & "説明= '" & Builder.fyt(record.Description, 250, False) & "',"
+            sql = sql & "説明= '" & Builder.atCutStringSQL(record.Description, 250, False) & "',"
         End If
         If record.DisplayOrder <> baseline.DisplayOrder Then
-            sql = sql & "表示順= '" & Builder.fyt(record.DisplayOrder, 4, False) & "',"
+            sql = sql & "表示順= '" & Builder.atCutStringSQL(record.DisplayOrder, 4, False) & "',"
         End If
         If record.Option01 <> baseline.Option01 Then
-            sql = sql & "ST902_Y01= '" & Builder.fyt(record.Option01, 255, False) & "',"
+            sql = sql & "ST902_Y01= '" & Builder.atCutStringSQL(record.Option01, 255, False) & "',"
         End If
         If record.Option02 <> baseline.Option02 Then
-            sql = sql & "ST902_Y02= '" & Builder.fyt(record.Option02, 255, False) & "',"
+            sql = sql & "ST902_Y02= '" & Builder.atCutStringSQL(record.Option02, 255, False) & "',"
         End If
         If record.Option03 <> baseline.Option03 Then
-            sql = sql & "ST902_Y03= '" & Builder.fyt(record.Option03, 255, False) & "',"
+            sql = sql & "ST902_Y03= '" & Builder.atCutStringSQL(record.Option03, 255, False) & "',"
         End If
         If record.Option04 <> baseline.Option04 Then
-            sql = sql & "ST902_Y04= '" & Builder.fyt(record.Option04, 255, False) & "',"
+            sql = sql & "ST902_Y04= '" & Builder.atCutStringSQL(record.Option04, 255, False) & "',"
         End If
         If record.Option05 <> baseline.Option05 Then
-            sql = sql & "ST902_Y05= '" & Builder.fyt(record.Option05, 255, False) & "',"
+            sql = sql & "ST902_Y05= '" & Builder.atCutStringSQL(record.Option05, 255, False) & "',"
         End If
         If record.Option06 <> baseline.Option06 Then
-            sql = sql & "ST902_Y06= '" & Builder.fyt(record.Option06, 255, False) & "',"
+            sql = sql & "ST902_Y06= '" & Builder.atCutStringSQL(record.Option06, 255, False) & "',"
         End If
         If record.Option07 <> baseline.Option07 Then
-            sql = sql & "ST902_Y07= '" & Builder.fyt(record.Option07, 500, False) & "',"
+            sql = sql & "ST902_Y07= '" & Builder.atCutStringSQL(record.Option07, 500, False) & "',"
         End If
         If record.Option08 <> baseline.Option08 Then
-            sql = sql & "ST902_Y08= '" & Builder.fyt(record.Option08, 255, False) & "',"
+            sql = sql & "ST902_Y08= '" & Builder.atCutStringSQL(record.Option08, 255, False) & "',"
         End If
         If record.Option09 <> baseline.Option09 Then
-            sql = sql & "ST902_Y09= '" & Builder.fyt(record.Option09, 255, False) & "',"
+            sql = sql & "ST902_Y09= '" & Builder.atCutStringSQL(record.Option09, 255, False) & "',"
         End If
         If record.UpdatedAt <> baseline.UpdatedAt Then
-            sql = sql & "更新日時= '" & Builder.fyt(record.UpdatedAt, 12, False) & "'"
+            sql = sql & "更新日時= '" & Builder.atCutStringSQL(record.UpdatedAt, 12, False) & "'"
         End If
-        ' The fragments pass through Builder.gai with a comma before the empty check, in place
+        ' The fragments pass through Builder.atStrRightIsDell with a comma before the empty check, in place
         ' of the manual trim used in UpdateChangedColumns.
-        sql = Builder.gai(sql, ",")
+        sql = Builder.atStrRightIsDell(sql, ",")
         If sql = "" Then
             Return 0
         End If
         sql = header & sql
         ' The WHERE clause uses the baseline key, so a changed key in record renames the row
         ' that was loaded. The record's own key is not used to find the row.
-        sql = sql & " where 使用目的 = '" & Builder.fyt(baseline.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(baseline.Code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(baseline.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(baseline.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -1217,23 +1217,23 @@ ErrorHandler:
         Dim errMsg As String = ""
         sql = ""
         sql = sql & "Update " & TableName & " Set "
-        sql = sql & "使用目的= '" & Builder.fyt(CurrentRecord.UsagePurpose, 10, False) & "',"
-        sql = sql & "pCode= '" & Builder.fyt(CurrentRecord.Code, 100, False) & "',"
-        sql = sql & "名称= '" & Builder.fyt(CurrentRecord.Name, 100, False) & "',"
-        sql = sql & "説明= '" & Builder.fyt(CurrentRecord.Description, 250, False) & "',"
-        sql = sql & "表示順= '" & Builder.fyt(CurrentRecord.DisplayOrder, 4, False) & "',"
-        sql = sql & "ST902_Y01= '" & Builder.fyt(CurrentRecord.Option01, 255, False) & "',"
-        sql = sql & "ST902_Y02= '" & Builder.fyt(CurrentRecord.Option02, 255, False) & "',"
-        sql = sql & "ST902_Y03= '" & Builder.fyt(CurrentRecord.Option03, 255, False) & "',"
-        sql = sql & "ST902_Y04= '" & Builder.fyt(CurrentRecord.Option04, 255, False) & "',"
-        sql = sql & "ST902_Y05= '" & Builder.fyt(CurrentRecord.Option05, 255, False) & "',"
-        sql = sql & "ST902_Y06= '" & Builder.fyt(CurrentRecord.Option06, 255, False) & "',"
-        sql = sql & "ST902_Y07= '" & Builder.fyt(CurrentRecord.Option07, 500, False) & "',"
-        sql = sql & "ST902_Y08= '" & Builder.fyt(CurrentRecord.Option08, 255, False) & "',"
-        sql = sql & "ST902_Y09= '" & Builder.fyt(CurrentRecord.Option09, 255, False) & "',"
-        sql = sql & "更新日時= '" & Builder.fyt(CurrentRecord.UpdatedAt, 12, False) & "'"
-        sql = sql & " where 使用目的 = '" & Builder.fyt(CurrentRecord.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(CurrentRecord.Code.Trim, 100, False) & "'"
+        sql = sql & "使用目的= '" & Builder.atCutStringSQL(CurrentRecord.UsagePurpose, 10, False) & "',"
+        sql = sql & "pCode= '" & Builder.atCutStringSQL(CurrentRecord.Code, 100, False) & "',"
+        sql = sql & "名称= '" & Builder.atCutStringSQL(CurrentRecord.Name, 100, False) & "',"
+        sql = sql & "説明= '" & Builder.atCutStringSQL(CurrentRecord.Description, 250, False) & "',"
+        sql = sql & "表示順= '" & Builder.atCutStringSQL(CurrentRecord.DisplayOrder, 4, False) & "',"
+        sql = sql & "ST902_Y01= '" & Builder.atCutStringSQL(CurrentRecord.Option01, 255, False) & "',"
+        sql = sql & "ST902_Y02= '" & Builder.atCutStringSQL(CurrentRecord.Option02, 255, False) & "',"
+        sql = sql & "ST902_Y03= '" & Builder.atCutStringSQL(CurrentRecord.Option03, 255, False) & "',"
+        sql = sql & "ST902_Y04= '" & Builder.atCutStringSQL(CurrentRecord.Option04, 255, False) & "',"
+        sql = sql & "ST902_Y05= '" & Builder.atCutStringSQL(CurrentRecord.Option05, 255, False) & "',"
+        sql = sql & "ST902_Y06= '" & Builder.atCutStringSQL(CurrentRecord.Option06, 255, False) & "',"
+        sql = sql & "ST902_Y07= '" & Builder.atCutStringSQL(CurrentRecord.Option07, 500, False) & "',"
+        sql = sql & "ST902_Y08= '" & Builder.atCutStringSQL(CurrentRecord.Option08, 255, False) & "',"
+        sql = sql & "ST902_Y09= '" & Builder.atCutStringSQL(CurrentRecord.Option09, 255, False) & "',"
+        sql = sql & "更新日時= '" & Builder.atCutStringSQL(CurrentRecord.UpdatedAt, 12, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(CurrentRecord.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(CurrentRecord.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -1283,8 +1283,8 @@ ErrorHandler:
         Dim errMsg As String = ""
         sql = ""
         sql = sql & "Delete from " & TableName & " "
-        sql = sql & " where 使用目的 = '" & Builder.fyt(record.UsagePurpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(record.Code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(record.UsagePurpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(record.Code.Trim, 100, False) & "'"
         sql = sql & ";"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -1305,8 +1305,8 @@ ErrorHandler:
         Dim errMsg As String = ""
         sql = ""
         sql = sql & "Delete from " & TableName & " "
-        sql = sql & " where 使用目的 = '" & Builder.fyt(purpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(purpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(code.Trim, 100, False) & "'"
         sql = sql & ";"
         result = ExecuteNonQuerySql(sql, errMsg)
         If result < 0 Then
@@ -1329,8 +1329,8 @@ ErrorHandler:
         ' The column text is placed into the select list unchanged, so it may be any
         ' expression the database accepts.
         sql = "select " & column & " from " & TableName & " "
-        sql = sql & " where 使用目的 = '" & Builder.fyt(purpose.Trim, 10, False) & "'"
-        sql = sql & "   and pCode = '" & Builder.fyt(code.Trim, 100, False) & "'"
+        sql = sql & " where 使用目的 = '" & Builder.atCutStringSQL(purpose.Trim, 10, False) & "'"
+        sql = sql & "   and pCode = '" & Builder.atCutStringSQL(code.Trim, 100, False) & "'"
         Try
             WriteCommand.CommandText = sql
             scalar = WriteCommand.ExecuteScalar()
@@ -1427,12 +1427,12 @@ ErrorHandler:
     Protected Function ExecuteCreateTable() As String
         Dim result As Integer
         Dim errMsg As String = ""
-        ' Builder.gfa of the write connection's string chooses the dialect: 1 selects the
+        ' Builder.AtSQL_DB区分取得 of the write connection's string chooses the dialect: 1 selects the
         ' Access DDL and 2 selects the SQL Server DDL. Any other value returns a message
         ' without running anything.
-        If Builder.gfa(SecondaryConnection.ConnectionString) = 1 Then
+        If Builder.AtSQL_DB区分取得(SecondaryConnection.ConnectionString) = 1 Then
             result = ExecuteNonQuerySql(BuildAccessCreateTableSql(), errMsg)
-        ElseIf Builder.gfa(SecondaryConnection.ConnectionString) = 2 Then
+        ElseIf Builder.AtSQL_DB区分取得(SecondaryConnection.ConnectionString) = 2 Then
             result = ExecuteNonQuerySql(BuildSqlServerCreateTableSql(), errMsg)
         Else
             ' The result is "" on success. Any other text is a message for the caller.
@@ -1513,9 +1513,9 @@ ErrorHandler:
     End Function
 
     Protected Function OpenConnection(ByRef cn As OdbcConnection, ByVal connStr As String, Optional ByRef errMsg As String = Nothing) As Integer
-        ' The string goes through Builder.gfj before use. Error messages show Builder.gfd of
+        ' The string goes through Builder.AtSQL_接続文字列取出 before use. Error messages show Builder.AtSQL_接続文字列表示整形 of
         ' it, not the string itself.
-        connStr = Builder.gfj(connStr)
+        connStr = Builder.AtSQL_接続文字列取出(connStr)
         If Not IsNothing(errMsg) Then
             errMsg = ""
         End If
@@ -1533,9 +1533,9 @@ ErrorHandler:
                 cn.Dispose()
             End If
             If Not IsNothing(errMsg) Then
-                errMsg = "DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.gfd(connStr) & vbCrLf & ex.Message
+                errMsg = "DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.AtSQL_接続文字列表示整形(connStr) & vbCrLf & ex.Message
             Else
-                MsgBox("DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.gfd(connStr) & vbCrLf & ex.Message, MsgBoxStyle.OkOnly)
+                MsgBox("DBのオープンに失敗しました。on DBOpen" & vbCrLf & Builder.AtSQL_接続文字列表示整形(connStr) & vbCrLf & ex.Message, MsgBoxStyle.OkOnly)
             End If
             result = -1
         End Try

@@ -142,9 +142,9 @@ Public Class TablePrinter
     Private _currentPage As Integer = 0
     Private _headerBrush As Brush = Brushes.Wheat
 
-    Protected _textHelper As New SqlBuilder()
+    Protected _textHelper As New ClsAtCom()
     Protected _gridHelper As New ConfigReader()
-    Protected _settingsStore As New SettingsStore("", "")
+    Protected _settingsStore As New ClsAtRegistry("", "")
 
     ''' <summary>
     ''' Creates and owns the PrintDocument and preview dialog and routes their PrintPage here;
@@ -631,7 +631,7 @@ Public Class TablePrinter
     ''' the document.
     ''' </summary>
     Public Sub PreviewReport(Optional ByVal title As String = "")
-        Dim appName As String = Global.Configuration.AppHost.AppInfo.Info.AssemblyName
+        Dim appName As String = My.Application.Info.AssemblyName
         Dim result As Integer
         Dim previewTop As Integer = 0
         Dim previewLeft As Integer = 0
@@ -649,10 +649,10 @@ Public Class TablePrinter
 
         ' Window position and size come from the Preview section, defaulting to 100, 100, 650
         ' high and 900 wide.
-        previewTop = CInt(_settingsStore.hza(appName, PreviewSection, "Top", 100))
-        previewLeft = CInt(_settingsStore.hza(appName, PreviewSection, "left", 100))
-        previewHeight = CInt(_settingsStore.hza(appName, PreviewSection, "Height", 650))
-        previewWidth = CInt(_settingsStore.hza(appName, PreviewSection, "Width", 900))
+        previewTop = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Top", 100))
+        previewLeft = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "left", 100))
+        previewHeight = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Height", 650))
+        previewWidth = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Width", 900))
 
         mo_MsgPreview.Top = previewTop
         mo_MsgPreview.Left = previewLeft
@@ -665,10 +665,10 @@ Public Class TablePrinter
         previewHeight = mo_MsgPreview.Height
         previewWidth = mo_MsgPreview.Width
 
-        result = CInt(_settingsStore.hza(appName, PreviewSection, "Top", previewTop))
-        result = CInt(_settingsStore.hza(appName, PreviewSection, "left", previewLeft))
-        result = CInt(_settingsStore.hza(appName, PreviewSection, "Height", previewHeight))
-        result = CInt(_settingsStore.hza(appName, PreviewSection, "Width", previewWidth))
+        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Top", previewTop))
+        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "left", previewLeft))
+        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Height", previewHeight))
+        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Width", previewWidth))
     End Sub
 
     Public Function PrintPage(ByVal e As PrintPageEventArgs, Optional ByVal title As String = "") As Integer
@@ -716,19 +716,19 @@ Public Class TablePrinter
     ''' properties since the last save.
     ''' </summary>
     Private Sub LoadPrintSettings()
-        Dim appName As String = Global.Configuration.AppHost.AppInfo.Info.AssemblyName
-        mch_PrntSizeIX = CInt(_settingsStore.hza(appName, PrintSection, "用紙サイズ", 1))
-        mhw_Landscape = CBool(_settingsStore.hza(appName, PrintSection, "用紙方向横", True))
-        _maxCharsPerColumn = CInt(_settingsStore.hza(appName, PrintSection, "最大列文字数", 30))
-        _dataFontSize = CInt(_settingsStore.hza(appName, PrintSection, "FontSizeData", 10))
-        _decimalPlaces = CInt(_settingsStore.hza(appName, PrintSection, "少数桁数", 0))
-        _lineHeight = CInt(_settingsStore.hza(appName, PrintSection, "行高さ", 14))
-        _topGap = CInt(_settingsStore.hza(appName, PrintSection, "上行隙間", 3))
-        _bottomGap = CInt(_settingsStore.hza(appName, PrintSection, "下行隙間", 19))
-        _marginLeft = CInt(_settingsStore.hza(appName, PrintSection, "Margin紙Area左横", 32))
-        _marginRight = CInt(_settingsStore.hza(appName, PrintSection, "Margin紙Area右横", 28))
-        _marginTop = CInt(_settingsStore.hza(appName, PrintSection, "Margin紙Area上縦", 32))
-        _marginBottom = CInt(_settingsStore.hza(appName, PrintSection, "Margin紙Area下縦", 28))
+        Dim appName As String = My.Application.Info.AssemblyName
+        mch_PrntSizeIX = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "用紙サイズ", 1))
+        mhw_Landscape = CBool(_settingsStore.AtRegistryRead(appName, PrintSection, "用紙方向横", True))
+        _maxCharsPerColumn = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "最大列文字数", 30))
+        _dataFontSize = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "FontSizeData", 10))
+        _decimalPlaces = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "少数桁数", 0))
+        _lineHeight = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "行高さ", 14))
+        _topGap = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "上行隙間", 3))
+        _bottomGap = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "下行隙間", 19))
+        _marginLeft = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "Margin紙Area左横", 32))
+        _marginRight = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "Margin紙Area右横", 28))
+        _marginTop = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "Margin紙Area上縦", 32))
+        _marginBottom = CInt(_settingsStore.AtRegistryRead(appName, PrintSection, "Margin紙Area下縦", 28))
     End Sub
 
     ''' <summary>
@@ -736,20 +736,20 @@ Public Class TablePrinter
     ''' print.
     ''' </summary>
     Private Sub SavePrintSettings()
-        Dim appName As String = Global.Configuration.AppHost.AppInfo.Info.AssemblyName
+        Dim appName As String = My.Application.Info.AssemblyName
         Dim result As Integer = 0
-        result = _settingsStore.hyv(appName, PrintSection, "用紙サイズ", mch_PrntSizeIX)
-        result = _settingsStore.hyv(appName, PrintSection, "用紙方向横", mhw_Landscape)
-        result = _settingsStore.hyv(appName, PrintSection, "最大列文字数", _maxCharsPerColumn)
-        result = _settingsStore.hyv(appName, PrintSection, "FontSizeData", _dataFontSize)
-        result = _settingsStore.hyv(appName, PrintSection, "少数桁数", _decimalPlaces)
-        result = _settingsStore.hyv(appName, PrintSection, "行高さ", _lineHeight)
-        result = _settingsStore.hyv(appName, PrintSection, "上行隙間", _topGap)
-        result = _settingsStore.hyv(appName, PrintSection, "下行隙間", _bottomGap)
-        result = _settingsStore.hyv(appName, PrintSection, "Margin紙Area左横", _marginLeft)
-        result = _settingsStore.hyv(appName, PrintSection, "Margin紙Area右横", _marginRight)
-        result = _settingsStore.hyv(appName, PrintSection, "Margin紙Area上縦", _marginTop)
-        result = _settingsStore.hyv(appName, PrintSection, "Margin紙Area下縦", _marginBottom)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "用紙サイズ", mch_PrntSizeIX)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "用紙方向横", mhw_Landscape)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "最大列文字数", _maxCharsPerColumn)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "FontSizeData", _dataFontSize)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "少数桁数", _decimalPlaces)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "行高さ", _lineHeight)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "上行隙間", _topGap)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "下行隙間", _bottomGap)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "Margin紙Area左横", _marginLeft)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "Margin紙Area右横", _marginRight)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "Margin紙Area上縦", _marginTop)
+        result = _settingsStore.AtRegistrySet(appName, PrintSection, "Margin紙Area下縦", _marginBottom)
     End Sub
 
     Private Sub ClearColumns(ByRef columns() As PrintColumn)
@@ -864,25 +864,25 @@ Public Class TablePrinter
                     End If
                     ApplyOrientation()
                 Case "FONTSIZE"
-                    _dataFontSize = _textHelper.fzd(parts(1))
+                    _dataFontSize = _textHelper.atCInt(parts(1))
                 Case "少数桁数"
-                    _decimalPlaces = _textHelper.fzd(parts(1))
+                    _decimalPlaces = _textHelper.atCInt(parts(1))
                 ' This short key is in quarter units, as BuildSettingsText writes it. The
                 ' longer key below takes the internal value unchanged.
                 Case "行高"
-                    _lineHeight = _textHelper.fzd(parts(1)) * 4
+                    _lineHeight = _textHelper.atCInt(parts(1)) * 4
                 Case "行高さ"
-                    _lineHeight = _textHelper.fzd(parts(1))
+                    _lineHeight = _textHelper.atCInt(parts(1))
                 Case "列最大文字数"
-                    _maxCharsPerColumn = _textHelper.fzd(parts(1))
+                    _maxCharsPerColumn = _textHelper.atCInt(parts(1))
                 Case "上"
-                    _marginTop = _textHelper.fzd(parts(1)) * 4
+                    _marginTop = _textHelper.atCInt(parts(1)) * 4
                 Case "下"
-                    _marginBottom = _textHelper.fzd(parts(1)) * 4
+                    _marginBottom = _textHelper.atCInt(parts(1)) * 4
                 Case "左"
-                    _marginLeft = _textHelper.fzd(parts(1)) * 4
+                    _marginLeft = _textHelper.atCInt(parts(1)) * 4
                 Case "右"
-                    _marginRight = _textHelper.fzd(parts(1)) * 4
+                    _marginRight = _textHelper.atCInt(parts(1)) * 4
             End Select
         End If
     End Sub
@@ -929,10 +929,10 @@ Public Class TablePrinter
         ClearColumns(_columns)
         For i As Integer = 0 To titles.Length - 1
             title = titles(i).Trim()
-            title = _textHelper.gan(title, vbCrLf, " ")
-            title = _textHelper.gan(title, vbTab, " ")
+            title = _textHelper.atReplaceLS(title, vbCrLf, " ")
+            title = _textHelper.atReplaceLS(title, vbTab, " ")
             _columns(i).CellText = title
-            _columns(i).TextWidth = _textHelper.fyu(title)
+            _columns(i).TextWidth = _textHelper.atGetLengthSJis(title)
         Next
     End Sub
 
@@ -950,10 +950,10 @@ Public Class TablePrinter
         For i As Integer = 0 To _columns.Length - 1
             If i <= titles.Length - 1 Then
                 title = titles(i).Trim()
-                title = _textHelper.gan(title, vbCrLf, " ")
-                title = _textHelper.gan(title, vbTab, " ")
+                title = _textHelper.atReplaceLS(title, vbCrLf, " ")
+                title = _textHelper.atReplaceLS(title, vbTab, " ")
                 _columns(i).CellText = title
-                _columns(i).TextWidth = _textHelper.fyu(title)
+                _columns(i).TextWidth = _textHelper.atGetLengthSJis(title)
             End If
         Next
     End Sub
@@ -969,7 +969,7 @@ Public Class TablePrinter
             If entries(i).Trim() <> "" Then
                 parts = entries(i).Split("/"c)
                 If parts.Length > 0 Then
-                    index = _textHelper.fzd(parts(0)) - 1
+                    index = _textHelper.atCInt(parts(0)) - 1
                     If index >= 0 And index < _columns.Length - 1 Then
                         ApplyColumnFormat(index, parts)
                     End If
@@ -994,7 +994,7 @@ Public Class TablePrinter
             If entries(i).Trim() <> "" Then
                 parts = entries(i).Split("/"c)
                 If parts.Length > 0 Then
-                    index = _textHelper.fzd(parts(0)) - 1
+                    index = _textHelper.atCInt(parts(0)) - 1
                     If index >= 0 And index <= _columns.Length - 1 Then
                         ApplyColumnFormat(index, parts)
                         If _columns(index).IsTotaled = 1 Then
@@ -1066,7 +1066,7 @@ Public Class TablePrinter
             End Select
         End If
         If parts.Length > 2 Then
-            value = _textHelper.fzd(parts(2))
+            value = _textHelper.atCInt(parts(2))
             ' Only exactly 1 turns totals on; any other value turns them off.
             If value = 1 Then
                 _columns(index).IsTotaled = 1
@@ -1075,7 +1075,7 @@ Public Class TablePrinter
             End If
         End If
         If parts.Length > 3 Then
-            value = _textHelper.fzd(parts(3))
+            value = _textHelper.atCInt(parts(3))
             ' Decimals outside 0 to 8 fall back to 0.
             If value >= 0 And value < 9 Then
                 _columns(index).ColumnDecimals = value
@@ -1109,13 +1109,13 @@ Public Class TablePrinter
             End If
             If values.Length > i Then
                 cell = values(i).Trim()
-                cell = _textHelper.gan(cell, vbCrLf, " ")
-                cell = _textHelper.gan(cell, vbTab, " ")
+                cell = _textHelper.atReplaceLS(cell, vbCrLf, " ")
+                cell = _textHelper.atReplaceLS(cell, vbTab, " ")
                 ' Formatting comes before measuring, so TextWidth reflects the printed form.
                 ' For example, 1234.5 with two decimals is measured as "1,234.50".
                 cell = FormatCell(cell, _columns(i))
                 line &= cell
-                width = _textHelper.fyu(cell)
+                width = _textHelper.atGetLengthSJis(cell)
                 If width > _columns(i).TextWidth Then
                     _columns(i).TextWidth = width
                 End If
@@ -1141,7 +1141,7 @@ Public Class TablePrinter
             Case TypeText
                 Return value
             Case TypeInteger
-                whole = _textHelper.fzd(value)
+                whole = _textHelper.atCInt(value)
                 If column.IsTotaled = 1 Then
                     column.TotalValue = column.TotalValue + whole
                 End If
@@ -1152,7 +1152,7 @@ Public Class TablePrinter
                 If value.Trim() = "" Then
                     Return ""
                 End If
-                number = _textHelper.fzd(value)
+                number = _textHelper.atCInt(value)
                 If column.IsTotaled = 1 Then
                     column.TotalValue = column.TotalValue + number
                 End If
@@ -1170,7 +1170,7 @@ Public Class TablePrinter
                 If value.Trim() = "" Then
                     Return ""
                 End If
-                whole = _textHelper.fzd(value)
+                whole = _textHelper.atCInt(value)
                 ' The value is formatted as an eight-digit number. For example, 12345678
                 ' prints as "1234/56/78".
                 Return String.Format("{0:####/##/##}", whole)
@@ -1202,7 +1202,7 @@ Public Class TablePrinter
                         ' two decimals.
                         text = String.Format("{0:#0}", _columns(i).TotalValue)
                         _columns(i).TotalText = text
-                        width = _textHelper.fyu(text)
+                        width = _textHelper.atGetLengthSJis(text)
                         If width > _columns(i).TextWidth Then
                             _columns(i).TextWidth = width
                         End If
@@ -1217,7 +1217,7 @@ Public Class TablePrinter
                         End If
                         text = String.Format("{0:" & pattern & "}", _columns(i).TotalValue)
                         _columns(i).TotalText = text
-                        width = _textHelper.fyu(text)
+                        width = _textHelper.atGetLengthSJis(text)
                         If width > _columns(i).TextWidth Then
                             _columns(i).TextWidth = width
                         End If
@@ -1244,15 +1244,15 @@ Public Class TablePrinter
         ' Trimming first lets a quote that follows leading spaces still be detected.
         line = line.Trim()
         If mode = 0 Or mode = 1 Or mode = 2 Then
-            count = _textHelper.ggl(line, items, mode, 0, ",")
+            count = _textHelper.atCSV分解(line, items, mode, 0, ",")
         Else
             If line.Length > 0 AndAlso line.Substring(0, 1) = """" Then
-                count = _textHelper.ggl(line, items, 1, 0, ",")
+                count = _textHelper.atCSV分解(line, items, 1, 0, ",")
             Else
-                count = _textHelper.ggl(line, items, 0, 0, ",")
+                count = _textHelper.atCSV分解(line, items, 0, 0, ",")
             End If
             For i As Integer = 0 To items.Length - 1
-                items(i) = _textHelper.ggn(items(i))
+                items(i) = _textHelper.atTrimDC(items(i))
             Next
         End If
         Return items
@@ -1485,7 +1485,7 @@ Public Class TablePrinter
         pageLabel = "Pg." & (rowPage + 1).ToString() & "(" & (columnPage + 1).ToString() & ")/" & totalPages.ToString()
         textWidth = 0
         cellWidth = 0
-        dateText = _textHelper.gdf(_textHelper.gci(), True)
+        dateText = _textHelper.at日付文字列(_textHelper.atGetNowYYYYMMDD(), True)
 
         If title <> "" Then
             _reportTitle = title
@@ -1591,7 +1591,7 @@ Public Class TablePrinter
                         rowLabel = "合計"
                 End Select
             Else
-                rowLabel = _textHelper.fzt("             " & (row + 1).ToString(), _numberDigits)
+                rowLabel = _textHelper.atStrRight("             " & (row + 1).ToString(), _numberDigits)
             End If
 
             e.Graphics.DrawString(rowLabel, _dataFont, Brushes.Black, CSng(_numberLeft), CSng(rowTop + _topGap))
@@ -1599,7 +1599,7 @@ Public Class TablePrinter
 
             ' Relies on each stored row having one cell per column, as StoreRow and
             ' AppendTotalRow build it.
-            cells = _textHelper.ghg(_rows(row), "~!")
+            cells = _textHelper.at項目分解(_rows(row), "~!")
             For col As Integer = firstColumn To lastColumn
                 e.Graphics.DrawString(CStr(FitCell(cells(col), _columns(col).ColumnWidth, _columns(col).Alignment)), _dataFont, Brushes.Black, CSng(_columns(col).LeftEdge), CSng(rowTop + _topGap))
                 If mb_TLTotalAri And lastRow = _rows.Length - 1 And col = lastRow Then
@@ -1650,14 +1650,14 @@ Public Class TablePrinter
         Dim padding As String = ""
         Dim textWidth As Integer
         Dim rest As String = Nothing
-        value = _textHelper.fys(value.Trim(), width, rest)
+        value = _textHelper.atCutString(value.Trim(), width, rest)
         If alignment = AlignRight Then
-            textWidth = _textHelper.fyu(value)
+            textWidth = _textHelper.atGetLengthSJis(value)
             padding = ""
             padding = padding.PadLeft(width - textWidth)
             value = padding & value
         ElseIf alignment = AlignCenter Then
-            textWidth = _textHelper.fyu(value)
+            textWidth = _textHelper.atGetLengthSJis(value)
             padding = ""
             padding = padding.PadLeft(CInt((width - textWidth) / 2))
             value = padding & value
@@ -1884,7 +1884,7 @@ Public Class TablePrinter
     End Function
 
     Private Function OpenOdbc(ByRef connection As OdbcConnection, ByVal connectionString As String, Optional ByRef message As String = Nothing) As Integer
-        connectionString = _textHelper.gfj(connectionString)
+        connectionString = _textHelper.AtSQL_接続文字列取出(connectionString)
         ' A non-Nothing message selects quiet reporting: it is cleared here and later receives
         ' the error text instead of a message box.
         If Not IsNothing(message) Then
@@ -1901,9 +1901,9 @@ Public Class TablePrinter
                 connection.Dispose()
             End If
             If Not IsNothing(message) Then
-                message = "DBのオープンに失敗しました。on ODBCx_Open" & vbCrLf & _textHelper.gfd(connectionString) & vbCrLf & ex.Message
+                message = "DBのオープンに失敗しました。on ODBCx_Open" & vbCrLf & _textHelper.AtSQL_接続文字列表示整形(connectionString) & vbCrLf & ex.Message
             Else
-                MsgBox("DBのオープンに失敗しました。on ODBCx_Open" & vbCrLf & _textHelper.gfd(connectionString) & vbCrLf & ex.Message, MsgBoxStyle.OkOnly)
+                MsgBox("DBのオープンに失敗しました。on ODBCx_Open" & vbCrLf & _textHelper.AtSQL_接続文字列表示整形(connectionString) & vbCrLf & ex.Message, MsgBoxStyle.OkOnly)
             End If
             result = -1
         End Try

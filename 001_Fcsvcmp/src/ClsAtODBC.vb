@@ -1,4 +1,4 @@
-Option Strict Off
+﻿Option Strict Off
 Option Explicit On
 Imports System.Data.Odbc
 Imports System.Runtime.InteropServices
@@ -53,6 +53,25 @@ Public Class ClsAtODBC
         Public DATA_TYPE As Integer
         Public TYPE_NAME As String
         Public COLUMN_SIZE As Integer
+        ''' <summary>Datatype判定(DATA_TYPE): 1 fixed text, 2 variable text, 3 long text, 11 date, 12-14 numbers, 21 bit.</summary>
+        Public TYPE_GROUP As Integer
+        ''' <summary>1 when the column is part of the primary key (SQLPrimaryKeys), else 0.</summary>
+        Public Pkey As Integer
+        ''' <summary>Position of the column in the primary key (KEY_SEQ, from 1); 0 when not a key column.</summary>
+        Public KeyOrder As Integer
+        ''' <summary>Width a code value is zero-padded to on import; 0 = no padding. Set by the caller, not by the catalog.</summary>
+        Public CodeSize As Integer
+    End Structure
+
+    ''' <summary>
+    ''' One entry of a table list as the ODBC catalog (SQLTables) reports it.
+    ''' </summary>
+    Public Structure atODBCSchemaTableType
+        Public TableName As String
+        ''' <summary>TABLE, VIEW, SYSTEM TABLE, … as the driver reports it.</summary>
+        Public TableType As String
+        Public Schema As String
+        Public Catalog As String
     End Structure
 
     ''' <summary>
@@ -224,9 +243,30 @@ Public Class ClsAtODBC
                 pColumnArr(cnt).DATA_TYPE = CInt(row(4))
                 pColumnArr(cnt).TYPE_NAME = row(5).ToString()
                 pColumnArr(cnt).COLUMN_SIZE = If(IsDBNull(row(6)), 0, CInt(row(6)))
+                pColumnArr(cnt).TYPE_GROUP = Datatype判定(pColumnArr(cnt).DATA_TYPE)
                 cnt = cnt + 1
             Next
             ReDim Preserve pColumnArr(cnt - 1)
+
+            ' 主キー（SQLPrimaryKeys: 3=TABLE_NAME, 4=COLUMN_NAME, 5=KEY_SEQ）。キーを返さないドライバーでは全項目が非キー
+            Dim pk As DataTable = Nothing
+            Try
+                pk = _ODBCカタログ取得(pCn.ConnectionString, _
+                                       Function(hStmt) SQLPrimaryKeysW(hStmt, Nothing, 0, Nothing, 0, pTableName, SQL_NTS))
+            Catch exPk As Exception
+                pk = Nothing
+            End Try
+            If pk IsNot Nothing Then
+                For Each row As DataRow In pk.Rows
+                    If String.Compare(row(2).ToString(), pTableName, True) <> 0 Then Continue For
+                    For i As Integer = 0 To cnt - 1
+                        If String.Compare(pColumnArr(i).COLUMN_NAME, row(3).ToString(), True) = 0 Then
+                            pColumnArr(i).Pkey = 1
+                            pColumnArr(i).KeyOrder = If(IsDBNull(row(4)), i + 1, CInt(row(4)))
+                        End If
+                    Next
+                Next
+            End If
 
         Catch ex As Exception
             ReDim pColumnArr(-1)
@@ -304,6 +344,10 @@ Public Class ClsAtODBC
     <DllImport("odbc32.dll", CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
     Private Shared Function SQLTablesW(ByVal StatementHandle As IntPtr, ByVal CatalogName As String, ByVal NameLength1 As Short, ByVal SchemaName As String, ByVal NameLength2 As Short, _
                                        ByVal TableName As String, ByVal NameLength3 As Short, ByVal TableType As String, ByVal NameLength4 As Short) As Short
+    End Function
+    <DllImport("odbc32.dll", CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
+    Private Shared Function SQLPrimaryKeysW(ByVal StatementHandle As IntPtr, ByVal CatalogName As String, ByVal NameLength1 As Short, ByVal SchemaName As String, ByVal NameLength2 As Short, _
+                                            ByVal TableName As String, ByVal NameLength3 As Short) As Short
     End Function
     <DllImport("odbc32.dll", CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
     Private Shared Function SQLNumResultCols(ByVal StatementHandle As IntPtr, ByRef ColumnCount As Short) As Short

@@ -124,6 +124,18 @@ Friend Class FrmAtGuridFilterB
         Return -1
     End Function
 
+    ''' <summary>
+    ''' 表の現在の絞込回数を返します。絞り込んでいない表（管理列なし）は 0。表は変えません。
+    ''' </summary>
+    Public Shared Function 絞込回数取得(ByVal pDGV As DataGridView) As Integer
+        If pDGV Is Nothing OrElse pDGV.ColumnCount = 0 Then Return 0
+        Dim HED_Str As String = Trim(pDGV.Columns(pDGV.ColumnCount - 1).HeaderText)
+        Dim iFnd As Integer = HED_Str.IndexOf(c追加列タイトル)
+        If iFnd < 0 Then Return 0
+        Dim wAtCom As New ClsAtCom
+        Return wAtCom.atCInt(wAtCom.atStrLeftDell(HED_Str, iFnd + c追加列タイトル.Length))
+    End Function
+
     Private Function 絞込管理列チェック(ByRef pDGV As DataGridView) As Integer
         Dim HED_Str As String = Trim(pDGV.Columns(pDGV.ColumnCount - 1).HeaderText)
         Dim iFnd As Integer = HED_Str.IndexOf(c追加列タイトル)

@@ -78,7 +78,7 @@ Module AppGlobals
     Private sqlHelper As New ClsAtCom
     Private cipher As New TextCipher '暗号変換クラス
     Private fileTool As New FileManager
-    Private dbTool As New DbAccess
+    Private dbTool As New ClsAtODBC
     Public UnusedCounterOne As Integer = 0
     Public UnusedCounterTwo As Integer = 0
     Public UnusedCounterThree As Integer = 0
@@ -107,6 +107,7 @@ Module AppGlobals
             acons(i) = ""
         Next i
 
+        ModCSV比較_Main.gAtReg = Registry   '001 の一覧選択・絞り込み画面が画面位置の保存に使う
         objArgs = System.Environment.GetCommandLineArgs 'オプション文字列取得
 
         For I1 = 0 To objArgs.Length - 1
@@ -574,7 +575,7 @@ Module AppGlobals
                 End Try
             End If
 
-            PathSettings.SetConnectionString(7, dbTool.BuildAccessConnectionString(DB222))
+            PathSettings.SetConnectionString(7, dbTool.Access接続文字列作成(DB222))
             rc = MainIni.Write("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
             rc = MainIni.Write("CnStr", "入力画面情報7", "", "")
         End If

@@ -36,7 +36,7 @@ Public Class BarcodeCheckForm
     Dim O1_KakuninKubunShimeiTxt As String = ""
 
     Dim cFREC As New SettingsStore
-    Dim bb As New DbAccess
+    Dim bb As New ClsAtODBC
 #End Region
 
 #Region " Form 開始時 ★1 "
@@ -117,13 +117,14 @@ Public Class BarcodeCheckForm
         Dim strSQL As String = "select DISTINCT LotNo,作業種別,確認区分 from ApBar_001 Where 作業種別 = '" & SqlText(_workType.Trim) & "' " & " and 確認区分='本番' " & " order by LotNo desc;"
 
         AppGlobals.PathSettings.OpenDb(_connectionIndex, 1, False)
-        n = My.Forms.SelectBox.CommandExecuteselectBox(AppGlobals.PathSettings.GetConnection(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
+        Dim SelectBox As New Frm一覧選択ODBC
+        n = SelectBox.表示選択(AppGlobals.PathSettings.GetConnection(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
 
         ' n is above 0 only when a row was picked. Otherwise the text box keeps its value.
         If n > 0 Then
             ProductionLotNoTextBox.Text = CStr(Values(0))
         End If
-        My.Forms.SelectBox.Dispose()
+        SelectBox.Dispose()
 
     End Sub
 #End Region
@@ -137,14 +138,15 @@ Public Class BarcodeCheckForm
         Dim strSQL As String = "select DISTINCT LotNo,作業種別,確認区分 from ApBar_001 Where 作業種別 = '" & SqlText(_workType.Trim) & "' " & " and 確認区分='確認' " & " order by LotNo desc;"
 
         AppGlobals.PathSettings.OpenDb(_connectionIndex, 1, False)
-        n = My.Forms.SelectBox.CommandExecuteselectBox(AppGlobals.PathSettings.GetConnection(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
+        Dim SelectBox As New Frm一覧選択ODBC
+        n = SelectBox.表示選択(AppGlobals.PathSettings.GetConnection(_connectionIndex), strSQL, Values, "", -1, 1, "", 400, 300)
 
 
         AppGlobals.PathSettings.CloseDb(_connectionIndex)
         If n > 0 Then
             ConfirmationLotNoTextBox.Text = CStr(Values(0))
         End If
-        My.Forms.SelectBox.Dispose()
+        SelectBox.Dispose()
 
     End Sub
 #End Region
@@ -196,8 +198,8 @@ Public Class BarcodeCheckForm
         sqlH = "Select count(*) as 件数 from ApBar_001 Where LotNo ='" & SqlText(strLotNo) & "'"
         sqlK = "Select count(*) as 件数 from ApBar_001 Where LotNo ='" & SqlText(strK_LotNo) & "'"
 
-        CountH = CInt(bb.sql実行_sel(cn, sqlH, Nothing))
-        CountK = CInt(bb.sql実行_sel(cn, sqlK, Nothing))
+        CountH = CInt(bb.GetValue(cn, sqlH, Nothing))
+        CountK = CInt(bb.GetValue(cn, sqlK, Nothing))
 
         ' A count mismatch only warns. Matching still runs so the differing rows can be exported.
         If CountH <> CountK Then
@@ -223,8 +225,8 @@ Public Class BarcodeCheckForm
         sqlK = "Select count(*) as 件数 from ApBar_001 Where LotNo ='" & SqlText(strK_LotNo) & "' and CheckFG_確認 <> " & CheckFG_消込.ToString & " "
         ' 件数調査 HONBAN,KAKUNIN
 
-        CountH = CInt(bb.sql実行_sel(cn, sqlH, Nothing))
-        CountK = CInt(bb.sql実行_sel(cn, sqlK, Nothing))
+        CountH = CInt(bb.GetValue(cn, sqlH, Nothing))
+        CountK = CInt(bb.GetValue(cn, sqlK, Nothing))
 
         ' 件数に差がない場合
         If (CountH = 0) And (CountK = 0) Then
@@ -244,9 +246,9 @@ Public Class BarcodeCheckForm
             sql = sql & "   and ( (LotNo ='" & SqlText(strLotNo) & "') or (LotNo ='" & SqlText(strK_LotNo) & "')) "
             sql = sql & "  order by 確認区分, TickCount "
 
-            Path = AppGlobals.PathSettings.GBL_PATH_SYO & "\BarCode読取結果比較_相違データ.xls"
+            Path = AppGlobals.PathSettings.OutFolder & "\BarCode読取結果比較_相違データ.xls"
 
-            n = bb.エクセル出力(cn, sql, Path, Ret, Nothing)
+            n = bb.SQLToXls(cn, sql, Path, Ret, Nothing)
 
 
             If n > 0 Then
@@ -307,26 +309,26 @@ Public Class BarcodeCheckForm
 
         ' The reset must come before the marking, or flags left by an earlier run would count as
         ' matches. It only touches the target lot, so the source lot's flags are untouched.
-        bb.sql実行_upd(cn, SqlUpdate, Nothing)
+        bb.SQLExe(cn, SqlUpdate, Nothing)
 
 
         ' Every source row is read, in scan order.
         sql = "Select * from ApBar_001 Where LotNo ='" & SqlText(LotNoHON.Trim) & "' order by  TickCount"
-        RowCount = NaiyoHON.OpenSelect(sql)
-        NaiyoHON.PrepareRead()
+        RowCount = NaiyoHON._Sequence(sql)
+        NaiyoHON._Init()
 
         Try
 
             ' The loop runs while ReadNext returns 1.
-            Do While NaiyoHON.ReadNext() = 1
+            Do While NaiyoHON._SequenceNext() = 1
 
                 Me.StatusBarLabel.Text = "確認消込処理   消込中。。" & i
                 Me.StatusBarLabel.Refresh()
 
-                BarCode01 = NaiyoHON.CurrentRow.BarCode01
-                BarCode02 = NaiyoHON.CurrentRow.BarCode02
-                BarCode03 = NaiyoHON.CurrentRow.BarCode03
-                BarCode04 = NaiyoHON.CurrentRow.BarCode04
+                BarCode01 = NaiyoHON.GR_Dat.BarCode01
+                BarCode02 = NaiyoHON.GR_Dat.BarCode02
+                BarCode03 = NaiyoHON.GR_Dat.BarCode03
+                BarCode04 = NaiyoHON.GR_Dat.BarCode04
 
                 sql = ""
 
@@ -337,15 +339,15 @@ Public Class BarcodeCheckForm
                 sql = sql & "   and BarCode02='" & SqlText(BarCode02.Trim) & "' "
                 sql = sql & "   and BarCode03='" & SqlText(BarCode03.Trim) & "' "
                 sql = sql & "   and BarCode04='" & SqlText(BarCode04.Trim) & "' "
-                bb.sql実行_upd(cn, sql, Nothing)
+                bb.SQLExe(cn, sql, Nothing)
 
             Loop
-            NaiyoHON.CloseReader()
+            NaiyoHON._SequenceClose()
 
-            RowCount = NaiyoHON.CloseSelect()
+            RowCount = NaiyoHON._Close()
         Catch ex As Exception
-            NaiyoHON.CloseStatement()
-            RowCount = NaiyoHON.CloseSelect()
+            NaiyoHON._Rollback()
+            RowCount = NaiyoHON._Close()
         End Try
 
         Me.StatusBarLabel.Text = "確認消込処理   消込  終了" & i
@@ -364,6 +366,25 @@ Public Class BarcodeCheckForm
     ''' </summary>
     Private Function SqlText(ByVal value As String) As String
         Return Replace(value, "'", "''")
+    End Function
+
+    ''' <summary>
+    ''' The newest LotNo of ApBar_001 for the work type and 確認区分 (本番/確認), the one the ﾛｯﾄ参照
+    ''' list shows first (order by LotNo desc). "" when there is none or the read fails.
+    ''' </summary>
+    Private Function getLotNo(ByVal cn As OdbcConnection, ByVal workType As String, ByVal kakuninKubun As String) As String
+        If cn Is Nothing OrElse cn.State <> ConnectionState.Open Then Return ""
+        Try
+            Using cmd As New OdbcCommand("select max(LotNo) from ApBar_001 where 作業種別 = ? and 確認区分 = ?", cn)
+                cmd.Parameters.AddWithValue("@p0", workType.Trim)
+                cmd.Parameters.AddWithValue("@p1", kakuninKubun.Trim)
+                Dim v As Object = cmd.ExecuteScalar()
+                If v Is Nothing OrElse IsDBNull(v) Then Return ""
+                Return CStr(v).Trim
+            End Using
+        Catch ex As Exception
+            Return ""
+        End Try
     End Function
 
     Private Sub btn戻る_Click(sender As Object, e As EventArgs) Handles BackButton.Click

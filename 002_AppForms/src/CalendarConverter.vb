@@ -1486,16 +1486,23 @@ ErrorHandler:
     '曜日　戻り値=日=1 月=2 火=3 水=4 木=5 金=6 土=7
     Private Function WeekdayOf(ByVal dateKey As Integer) As Integer
 
-        Dim target As Date = Date.Parse(ikx(dateKey))
+        Dim target As Date = Date.Parse(DateKeyText(dateKey))
         ' Sunday = 1 through Saturday = 7, matching the shifts in CheckHoliday and
         ' CheckWeekday.
         Return Weekday(target, FirstDayOfWeek.Sunday)
 
     End Function
 
+    ' 20140531 gives "2014/05/31", the text FromDateKey parses.
+    Private Function DateKeyText(ByVal dateKey As Integer) As String
+
+        Return Format(dateKey, "0000/00/00")
+
+    End Function
+
     Private Function AddDaysToKey(ByVal dateKey As Integer, ByVal dayCount As Integer) As Integer
 
-        Dim target As Date = Date.Parse(ikx(dateKey))
+        Dim target As Date = Date.Parse(DateKeyText(dateKey))
         target = target.AddDays(dayCount)
         Return CInt(Val(target.ToString("yyyyMMdd")))
 

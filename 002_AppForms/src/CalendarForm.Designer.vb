@@ -51,7 +51,7 @@ Partial Class CalendarForm
         Me.NextButton = New System.Windows.Forms.Button()
         Me.SecondMonthLabel = New System.Windows.Forms.Label()
         Me.ThirdMonthLabel = New System.Windows.Forms.Label()
-        Me.CancelButton = New System.Windows.Forms.Button()
+        Me.btnキャンセル = New System.Windows.Forms.Button()
         Me.OkButton = New System.Windows.Forms.Button()
         Me.SelectedDateBox = New System.Windows.Forms.MaskedTextBox()
         CType(Me.FirstMonthGrid, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -252,17 +252,17 @@ Partial Class CalendarForm
         Me.ThirdMonthLabel.Text = "Label1"
         Me.ThirdMonthLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'CancelButton
+        'btnキャンセル
         '
-        Me.CancelButton.CausesValidation = False
-        Me.CancelButton.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.CancelButton.Location = New System.Drawing.Point(352, 180)
-        Me.CancelButton.Name = "btnキャンセル"
-        Me.CancelButton.Size = New System.Drawing.Size(84, 24)
-        Me.CancelButton.TabIndex = 9
-        Me.CancelButton.TabStop = False
-        Me.CancelButton.Text = "キャンセル"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.btnキャンセル.CausesValidation = False
+        Me.btnキャンセル.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnキャンセル.Location = New System.Drawing.Point(352, 180)
+        Me.btnキャンセル.Name = "btnキャンセル"
+        Me.btnキャンセル.Size = New System.Drawing.Size(84, 24)
+        Me.btnキャンセル.TabIndex = 9
+        Me.btnキャンセル.TabStop = False
+        Me.btnキャンセル.Text = "キャンセル"
+        Me.btnキャンセル.UseVisualStyleBackColor = True
         '
         'OkButton
         '
@@ -295,7 +295,7 @@ Partial Class CalendarForm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(441, 207)
         Me.Controls.Add(Me.SelectedDateBox)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.btnキャンセル)
         Me.Controls.Add(Me.OkButton)
         Me.Controls.Add(Me.ThirdMonthLabel)
         Me.Controls.Add(Me.SecondMonthLabel)
@@ -343,7 +343,7 @@ Partial Class CalendarForm
     Friend WithEvents NextButton As System.Windows.Forms.Button
     Friend WithEvents SecondMonthLabel As System.Windows.Forms.Label
     Friend WithEvents ThirdMonthLabel As System.Windows.Forms.Label
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents btnキャンセル As System.Windows.Forms.Button
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend WithEvents SelectedDateBox As System.Windows.Forms.MaskedTextBox
 End Class

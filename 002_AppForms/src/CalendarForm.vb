@@ -175,7 +175,7 @@ Public Class CalendarForm
     End Sub
 
     ' キャンセルボタン
-    Private Sub CancelButton_Click(sender As Object, e As EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(sender As Object, e As EventArgs) Handles btnキャンセル.Click
         ' データは出力しない情報
         SelectedDate = 0
         Me.Hide()

@@ -24,7 +24,7 @@ Public Class ContinuousImportForm
     Public _logSuffix As String = ""
     Private Initファイル名 As String = "InPort"
     Dim Log標準 As New ClsAtCom
-    Dim ODBCx_Read As New DbAccess
+    Dim ODBCx_Read As New ClsAtODBC
     Dim YesNOEncode As New TextCipher
     Dim ODBCx_gyou As New OdbcCsvService
 
@@ -203,20 +203,50 @@ Public Class ContinuousImportForm
 
     Private Sub btnTableList作成_Click(sender As System.Object, e As System.EventArgs) Handles btnTableList作成.Click
 
-        Dim TbResult() As DbAccess.DbItem
+        Dim TbResult() As ClsAtODBC.atODBCSchemaTableType
         Dim WRet As Integer = 0
 
-        TbResult = New DbAccess.DbItem() {}
+        TbResult = New ClsAtODBC.atODBCSchemaTableType() {}
 
-        WRet = ODBCx_Read.ODBC_GetTableName(_odbcConnection, TbResult, "TABLE", Nothing, False)
+        WRet = ODBCx_Read.GetTableList(_odbcConnection, TbResult, "TABLE", Nothing, False)
 
         Dim WStr As String = ""
         For WCou = 0 To TbResult.Length - 1
-            WStr = WStr & TbResult(WCou).属性2 & vbCrLf
+            WStr = WStr & TbResult(WCou).TableName & vbCrLf
         Next
 
         _txtTableName.Text = WStr
         Exit Sub
+
+    End Sub
+
+    ' File List 作成: 読込フォルダにある CSV(.csv) または エクセル(.XLS) ファイルの名前 (拡張子なし) を
+    ' 1 行ずつ一覧に書く。読込はその名前をテーブル名とし、<フォルダ>\<名前>.csv / .XLS を読む。
+    Private Sub btnFileList作成_Click(sender As System.Object, e As System.EventArgs)
+
+        Dim Wフォルダー As String = _txtInFileName.Text.Trim
+        Dim W拡張子 As String = If(RdBCSV.Checked, ".csv", ".xls")
+
+        If Wフォルダー = "" OrElse System.IO.Directory.Exists(Wフォルダー) = False Then
+            MessageBox.Show("読込対象のフォルダが存在しません。" & vbCrLf & vbCrLf & "フォルダ名=" & _txtInFileName.Text, "File List 作成" _
+                 , MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+
+        Dim WFiles As New List(Of String)
+        For Each WFile As String In System.IO.Directory.GetFiles(Wフォルダー)
+            If String.Equals(System.IO.Path.GetExtension(WFile), W拡張子, StringComparison.OrdinalIgnoreCase) Then
+                WFiles.Add(System.IO.Path.GetFileNameWithoutExtension(WFile))
+            End If
+        Next
+        WFiles.Sort(StringComparer.OrdinalIgnoreCase)
+
+        Dim WStr As String = ""
+        For Each WName As String In WFiles
+            WStr = WStr & WName & vbCrLf
+        Next
+
+        _txtTableName.Text = WStr
 
     End Sub
 
@@ -296,10 +326,10 @@ Public Class ContinuousImportForm
                 Select Case 拡張子
                     Case ".XLSX"
                         読込キロク種差Ver = 12
-                        WRet = ODBCx_Read.Getエクセルシート一覧(_txtInFileName.Text, XLSVer, 12, XLSTABLEList)
+                        WRet = ODBCx_Read.GetXlsSheetNames(_txtInFileName.Text, XLSVer, 12, XLSTABLEList)
                     Case Else
                         読込キロク種差Ver = 4
-                        WRet = ODBCx_Read.Getエクセルシート一覧(_txtInFileName.Text, XLSVer, 4, XLSTABLEList)
+                        WRet = ODBCx_Read.GetXlsSheetNames(_txtInFileName.Text, XLSVer, 4, XLSTABLEList)
                 End Select
 
                 If WRet < 1 Then
@@ -330,27 +360,27 @@ Public Class ContinuousImportForm
                         Vバレット_T = Vバレット_T & XLSTABLEList(i2).Trim
                     Next
 
-                    Dim Refワーク As New ExcelSheetPicker
+                    Dim Refワーク As New Frm一覧選択CSVODBC
 
                     Dim 作業汎用名称配列() As Integer = {0}
                     Dim name1() As String = {"S"}
                     Dim name2() As String = {"シート名"}
 
-                    Refワーク.汎用メニュー内容A = Vバレット_T
-                    Refワーク.汎用項目名称A = 作業汎用名称配列
-                    Refワーク.汎用スペースA = name1
-                    Refワーク.汎用項目名称B = name2
-                    Refワーク.汎用アンカー = 0
-                    Refワーク.汎用デフォルト = 0
-                    Refワーク.汎用戻り区分 = 0
-                    Refワーク.ヘッド名称 = "エクセルシート一覧"
-                    Refワーク.Ｘ座標 = 100
-                    Refワーク.Ｙ座標 = 300
+                    Refワーク.CSVdata = Vバレット_T
+                    Refワーク.CSV表示順番 = 作業汎用名称配列
+                    Refワーク.CSVDataTypeList = name1
+                    Refワーク.CSVHeaderList = name2
+                    Refワーク.pCSVHeader = 0
+                    Refワーク.pEscapeType = 0
+                    Refワーク.pRt = 0
+                    Refワーク.me_caption = "エクセルシート一覧"
+                    Refワーク.Me_Width = 100
+                    Refワーク.Me_Height = 300
 
                     Refワーク.ShowDialog()
 
-                    If Refワーク.戻り区分 > 0 Then
-                        W取込シート = Refワーク.汎用戻り内容B(0)
+                    If Refワーク.pRt > 0 Then
+                        W取込シート = Refワーク.AnsArr(0)
 
                         Refワーク.Dispose()
                     Else
@@ -365,7 +395,7 @@ Public Class ContinuousImportForm
 
                 Lbx結果.Items.Add("****   No " & XLStableSU & "  *************************  " & 呼出先Kind)
 
-                WRet = ODBCx_Read.XLS読込(_odbcConnection, 呼出先Kind, CSVファイル名, W取込シート, XLSVer, YesNoHDR_Ver, 読込キロク種差Ver, False, WError, _lblStatusBar)
+                WRet = ODBCx_Read.XlsToDB(_odbcConnection, 呼出先Kind, CSVファイル名, W取込シート, XLSVer, YesNoHDR_Ver, 読込キロク種差Ver, False, WError, _lblStatusBar)
 
                 If WRet < 0 Then
                     Lbx結果.Items.Add("失敗 ! ")
@@ -557,11 +587,11 @@ Public Class ContinuousImportForm
 
     Private Sub VBコード実行(Vコード As String)
 
-        Dim ワークパネル = New SqlViewerForm
-        ワークパネル.VB_Code_mae = Vコード
-        ワークパネル.画面タイトル = "_SQL実行"
-        ワークパネル.画面幅 = 400
-        ワークパネル.画面高さ = 600
+        Dim ワークパネル = New SqlEditorDialog
+        ワークパネル.rtpx内容 = Vコード
+        ワークパネル.ApptitleC1 = "_SQL実行"
+        ワークパネル.ApWidth = 400
+        ワークパネル.ApHeight = 600
         ワークパネル.Show()
 
     End Sub
@@ -598,7 +628,7 @@ Public Class ContinuousImportForm
         Dim 鍵Seed As TextCipher.KeySeed = Nothing
         Dim 鍵Bytes() As Byte = {}
         Dim oDBCommand As System.Data.Odbc.OdbcCommand
-        Dim Read列属性() As DbAccess.ColumnInfo
+        Dim Read列属性() As ClsAtODBC.atODBCSchemaColumnType
         Dim Readstr As String
 
         Angougata = Angougata.Trim
@@ -621,7 +651,7 @@ Public Class ContinuousImportForm
                     strSQL削除 = ""
                     strSQL削除 = strSQL削除 & " Delete from " & テーブル名 & "  ;"
 
-                    iret = ODBCx_Read.ODBCx_行Update(oDBCommand, strSQL削除, WErr)
+                    iret = ODBCx_Read.SQLExe(oDBCommand, strSQL削除, WErr)
 
                     If iret < 0 Then
                         AscTransaction.Rollback()
@@ -637,8 +667,8 @@ Public Class ContinuousImportForm
 
                 oDBCommand.CommandText = "select * from " & テーブル名 & " Where 2=1"
 
-                Read列属性 = New DbAccess.ColumnInfo() {}
-                iret = ODBCx_Read.ODBCx_Read_ColumnS属性_取得(Dbase3, テーブル名, Read列属性, Nothing, False, False)
+                Read列属性 = New ClsAtODBC.atODBCSchemaColumnType() {}
+                iret = ODBCx_Read.GetSchemaColumn(Dbase3, テーブル名, Read列属性, Nothing, False, False)
 
                 インポートテーブル属性 = Read列属性.Length
 
@@ -649,7 +679,7 @@ Public Class ContinuousImportForm
                         strSQL = strSQL & ","
                     End If
 
-                    strSQL = strSQL & Read列属性(i).フィールド名
+                    strSQL = strSQL & Read列属性(i).COLUMN_NAME
                 Next
 
                 strSQL = "(" & strSQL & ")"
@@ -700,9 +730,9 @@ Public Class ContinuousImportForm
                                 If wcou2 > 0 Then
                                     vareable = vareable & ","
                                 End If
-                                If Read列属性(wcou2).項目種類 = 1 Then
-                                    vareable = vareable & "'" & Log標準.atCutStringSQL(item_tence(wcou2), Read列属性(wcou2).項目長, False) & "'"
-                                ElseIf Read列属性(wcou2).SQL型 = 93 Then
+                                If Read列属性(wcou2).TYPE_GROUP = 1 Then
+                                    vareable = vareable & "'" & Log標準.atCutStringSQL(item_tence(wcou2), Read列属性(wcou2).COLUMN_SIZE, False) & "'"
+                                ElseIf Read列属性(wcou2).DATA_TYPE = 93 Then
                                     If CheckDate Then
                                         vareable = vareable & Log標準.AtSQL_日付値(item_tence(wcou2))
                                     Else
@@ -714,7 +744,7 @@ Public Class ContinuousImportForm
                             Next
 
                             strSQL2 = strSQL2 & vareable & ");"
-                            iret = ODBCx_Read.ODBCx_行Update(oDBCommand, strSQL2, Nothing)
+                            iret = ODBCx_Read.SQLExe(oDBCommand, strSQL2, Nothing)
 
                             If iret < 0 Then
                                 AscTransaction.Rollback()

@@ -28,7 +28,7 @@
         Me.DecryptRadio = New System.Windows.Forms.RadioButton()
         Me.EncryptRadio = New System.Windows.Forms.RadioButton()
         Me.FileNameTextBox = New System.Windows.Forms.TextBox()
-        Me.CancelButton = New System.Windows.Forms.Button()
+        Me.btnキャンセル = New System.Windows.Forms.Button()
         Me.PasswordLabel = New System.Windows.Forms.Label()
         Me.PasswordTextBox = New System.Windows.Forms.TextBox()
         Me.StatusBarLabel = New System.Windows.Forms.Label()
@@ -96,14 +96,14 @@
         Me.FileNameTextBox.TabIndex = 2066
         Me.FileNameTextBox.UseWaitCursor = True
         '
-        'CancelButton
+        'btnキャンセル
         '
-        Me.CancelButton.Location = New System.Drawing.Point(432, 156)
-        Me.CancelButton.Name = "btnキャンセル"
-        Me.CancelButton.Size = New System.Drawing.Size(96, 24)
-        Me.CancelButton.TabIndex = 2065
-        Me.CancelButton.Text = "キャンセル"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.btnキャンセル.Location = New System.Drawing.Point(432, 156)
+        Me.btnキャンセル.Name = "btnキャンセル"
+        Me.btnキャンセル.Size = New System.Drawing.Size(96, 24)
+        Me.btnキャンセル.TabIndex = 2065
+        Me.btnキャンセル.Text = "キャンセル"
+        Me.btnキャンセル.UseVisualStyleBackColor = True
         '
         'PasswordLabel
         '
@@ -166,7 +166,7 @@
         Me.Controls.Add(Me.DecryptRadio)
         Me.Controls.Add(Me.EncryptRadio)
         Me.Controls.Add(Me.FileNameTextBox)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.btnキャンセル)
         Me.Controls.Add(Me.PasswordLabel)
         Me.Controls.Add(Me.PasswordTextBox)
         Me.Controls.Add(Me.StatusBarLabel)
@@ -182,7 +182,7 @@
     Friend WithEvents DecryptRadio As System.Windows.Forms.RadioButton
     Friend WithEvents EncryptRadio As System.Windows.Forms.RadioButton
     Friend WithEvents FileNameTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents btnキャンセル As System.Windows.Forms.Button
     Friend WithEvents PasswordLabel As System.Windows.Forms.Label
     Friend WithEvents PasswordTextBox As System.Windows.Forms.TextBox
     Friend WithEvents StatusBarLabel As System.Windows.Forms.Label

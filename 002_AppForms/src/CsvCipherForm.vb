@@ -7,7 +7,7 @@ Public Class CsvCipherForm
     Protected _note As String = ""
     Const c処理名 = "CsvBcode"
     Dim d As New ClsAtCom    '画面座標
-    Dim p暗号化 As New DbAccess
+    Dim p暗号化 As New ClsAtODBC
     Dim c暗号 As New TextCipher
     Dim f As New FileManager
 
@@ -127,7 +127,7 @@ Public Class CsvCipherForm
         Return 1
     End Function
 
-    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnキャンセル.Click
         Me.Close() 'フォームを終了する:
     End Sub
 

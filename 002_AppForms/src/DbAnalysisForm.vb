@@ -43,19 +43,19 @@ Public Class DbAnalysisForm
     ''' This is passed to GetTableList in ShowTableList and read by SurveyAllRowCounts. It stays
     ''' Nothing until a table list has been shown.
     ''' </summary>
-    Private TableItems() As DbAccess.DbItem
+    Private TableItems() As ClsAtODBC.atODBCSchemaTableType
     ''' <summary>
     ''' This starts as an empty array, so the SQL builders produce an empty column list, rather than
     ''' failing, before a table is chosen.
     ''' </summary>
-    Private ColumnInfos() As DbAccess.ColumnInfo = {}
+    Private ColumnInfos() As ClsAtODBC.atODBCSchemaColumnType = {}
     ''' <summary>
     ''' Holds LoadTableData's result: the 1-based number of the statement that loaded, or 0.
     ''' </summary>
     Private LoadedCount As Integer = 0
     Private SqlTool As New ClsAtCom
-    Private DbTool As New DbAccess
-    Private DataTool As New DataHelper
+    Private DbTool As New ClsAtODBC
+    Private DataTool As New ClsAtODBC_Grid
     Private FileTool As New FileManager
     Private CsvTool As New OdbcCsvService
     Private ExcelTool As New ExcelExporter
@@ -149,7 +149,7 @@ Public Class DbAnalysisForm
         Me.StatusBarLabel.Text = "絞り込み開始。行数が多いと時間がかかります。"
         ' Refresh paints the message before the filter call blocks the UI thread.
         Me.StatusBarLabel.Refresh()
-        u = My.Forms.GridFilter.FilterByCell(Me.DataGridView, e, Nothing, "", True, False)
+        u = New FrmAtGuridFilterB().画面表示(Me.DataGridView, e, Nothing, "", True, False)
         ' A negative result clears the status text. Zero or more is shown as the row count.
         If u >= 0 Then
             Me.StatusBarLabel.Text = "絞り込み処理終了  件数=" & CStr(u)
@@ -274,7 +274,7 @@ Public Class DbAnalysisForm
 
         t = pp
 
-        u = Me.DbTool.OpenConnection(oda, t, Nothing)
+        u = Me.DbTool.Open(oda, t, Nothing)
         If u < 1 Then
             Return -1
         End If
@@ -312,7 +312,8 @@ Public Class DbAnalysisForm
         '----------------------------------
         '   2 レコード数取得 ループ
         '-----------------------------------
-        t = Me.DbTool.BuildPagedSelects(qq, s)
+        ' qq is a table name; BuildPagedSelects limits a SELECT statement.
+        t = Me.DbTool.BuildPagedSelects("Select * From " & qq, s)
         ' The first statement that loads (v >= 0) ends the loop. For example, if the first fails
         ' and the second loads, the result is 2. It is 0 when none loads.
         For u = 0 To t.Length - 1
@@ -322,7 +323,7 @@ Public Class DbAnalysisForm
             '---------------------------------------------
             '   3 抽出用dgv にシリアルアクセスでレコード数　取得 。
             '---------------------------------------------
-            v = Me.DataTool.LoadToGrid(pp, t(u), Me.DataGridView, True, Me.StatusBarLabel, Nothing, ImportHelpers.MaxRetryCount, True)
+            v = Me.DataTool.WriteToDGV(pp, t(u), Me.DataGridView, True, Me.StatusBarLabel, Nothing, ImportHelpers.MaxRetryCount, True)
 
             If v >= 0 Then
                 ' AutoResizeColumns measures every row, so it is skipped once the grid holds 1000
@@ -384,9 +385,9 @@ Public Class DbAnalysisForm
         For i = 0 To Me.ColumnInfos.Length - 1
             ' ODBC type -5 is SQL_BIGINT. Only in Select Into mode is it wrapped in CLng and
             ' aliased "tp" + name; BuildSelectIntoPart uses the prefix "r" instead.
-            If Me.ColumnInfos(i).SqlType = -5 And Me.SelectIntoRadio.Checked = True Then
+            If Me.ColumnInfos(i).DATA_TYPE = -5 And Me.SelectIntoRadio.Checked = True Then
                 '<------ 特殊処理。(Access select into で ８byte整数が桁落ちするのでInt にする。)
-                sch1 = sch1 & "    CLng(" & sct1 & Me.ColumnInfos(i).ColumnName & ") as tp" & Me.ColumnInfos(i).ColumnName.Trim
+                sch1 = sch1 & "    CLng(" & sct1 & Me.ColumnInfos(i).COLUMN_NAME & ") as tp" & Me.ColumnInfos(i).COLUMN_NAME.Trim
                 ' The separator is added only between items, so the last column gets no trailing
                 ' comma. The BIGINT warning text rides on that comma, so a BIGINT last column gets
                 ' no warning.
@@ -394,7 +395,7 @@ Public Class DbAnalysisForm
                     sch1 = sch1 & ",  -- 注意：８byte整数は、Accessに対応する型がない為、４byte整数に型変換している。10桁以上の値がある場合、桁溢れエラーの可能性あり、明示的に型変換しなければ、暗黙には、文字型に変換される" & vbCrLf
                 End If
             Else
-                sch1 = sch1 & "    " & sct1 & Me.ColumnInfos(i).ColumnName
+                sch1 = sch1 & "    " & sct1 & Me.ColumnInfos(i).COLUMN_NAME
                 If i < Me.ColumnInfos.Length - 1 Then
                     sch1 = sch1 & "," & vbCrLf
                 End If
@@ -551,13 +552,13 @@ Public Class DbAnalysisForm
         End If
 
         For i = 0 To Me.ColumnInfos.Length - 1
-            If Me.DbTool.GetTypeGroup(Me.ColumnInfos(i).SqlType) = 13 Or Me.DbTool.GetTypeGroup(Me.ColumnInfos(i).SqlType) = 14 Then
-                sch1 = sch1 & "    round(" & sct1 & Me.ColumnInfos(i).ColumnName & ",0) as r" & Me.ColumnInfos(i).ColumnName
+            If Me.DbTool.Datatype判定(Me.ColumnInfos(i).DATA_TYPE) = 13 Or Me.DbTool.Datatype判定(Me.ColumnInfos(i).DATA_TYPE) = 14 Then
+                sch1 = sch1 & "    round(" & sct1 & Me.ColumnInfos(i).COLUMN_NAME & ",0) as r" & Me.ColumnInfos(i).COLUMN_NAME
                 If i < Me.ColumnInfos.Length - 1 Then
                     sch1 = sch1 & ", -- 少数以下の桁を表示しないように補正" & vbCrLf
                 End If
             Else
-                sch1 = sch1 & "    " & sct1 & Me.ColumnInfos(i).ColumnName
+                sch1 = sch1 & "    " & sct1 & Me.ColumnInfos(i).COLUMN_NAME
                 If i < Me.ColumnInfos.Length - 1 Then
                     sch1 = sch1 & "," & vbCrLf
                 End If
@@ -590,16 +591,16 @@ Public Class DbAnalysisForm
 
         For i = 0 To Me.ColumnInfos.Length - 1
             '<------ 特殊処理。(Access select into で ８byte整数が桁落ちするのでInt にする。)
-            If Me.ColumnInfos(i).SqlType = -5 And Me.SelectIntoRadio.Checked = True Then
+            If Me.ColumnInfos(i).DATA_TYPE = -5 And Me.SelectIntoRadio.Checked = True Then
                 ' CLng targets a 4-byte Long, whose maximum is 2147483647. That value has ten
                 ' digits, which is why the warning names 10 digits as the point where overflow can
                 ' start.
-                sch1 = sch1 & "    CLng(" & sct1 & Me.ColumnInfos(i).ColumnName & ") as r" & Me.ColumnInfos(i).ColumnName.Trim
+                sch1 = sch1 & "    CLng(" & sct1 & Me.ColumnInfos(i).COLUMN_NAME & ") as r" & Me.ColumnInfos(i).COLUMN_NAME.Trim
                 If i < Me.ColumnInfos.Length - 1 Then
                     sch1 = sch1 & ",  -- 注意：８byte整数は、Accessに対応する型がない為、４byte整数に型変換している。10桁以上の値がある場合、桁溢れエラーの可能性あり、明示的に型変換しなければ、暗黙には、文字型に変換される" & vbCrLf
                 End If
             Else
-                sch1 = sch1 & "    " & sct1 & Me.ColumnInfos(i).ColumnName
+                sch1 = sch1 & "    " & sct1 & Me.ColumnInfos(i).COLUMN_NAME
                 If i < Me.ColumnInfos.Length - 1 Then
                     sch1 = sch1 & "," & vbCrLf
                 End If
@@ -677,7 +678,7 @@ Public Class DbAnalysisForm
         '--------------------------------------------------
         '   2 エクセルファイル出力
         '--------------------------------------------------
-        r = Me.DataTool.SaveGrid(Me.ColumnGridView, Fnm, Nothing, False, True, True)
+        r = Me.DataTool.DGVToXls(Me.ColumnGridView, Fnm, Nothing, False, True, True)
 
         ' Excel formatting runs, and the file opens, only when SaveGrid reported more than 0.
         If r > 0 Then
@@ -773,7 +774,7 @@ Public Class DbAnalysisForm
         Me.StatusBarLabel.Text = "件数調査中。。。しばらくお待ち下さい。"
         Me.StatusBarLabel.Refresh()
 
-        sic1 = Me.DbTool.GetRecordCount(AppGlobals.PathSettings.GetConnection(j), sch1, Nothing)
+        sic1 = Me.DbTool.GetValue(AppGlobals.PathSettings.GetConnection(j), sch1, Nothing)
         If sic1 >= 0 Then
             Me.TotalCountLabel.Text = "件数= " & CStr(sic1)
             MessageBox.Show("件数=" & CStr(sic1), "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -823,7 +824,7 @@ Public Class DbAnalysisForm
                 Me.StatusBarLabel.Refresh()
 
                 sct1 = "Select count(*) as n件数 from " & Me.TableItems(n).TableName
-                s = Me.DbTool.GetRecordCount(AppGlobals.PathSettings.GetConnection(i), sct1, Nothing)
+                s = Me.DbTool.GetValue(AppGlobals.PathSettings.GetConnection(i), sct1, Nothing)
 
                 ' A table whose count fails is left out of the CSV. The return value is still the
                 ' full TableItems length, not the number of rows written.
@@ -987,7 +988,7 @@ Public Class DbAnalysisForm
                 Me.StatusBarLabel.Refresh()
                 sch = "select  min(" & k & ") as 最少値, Max(" & k & ") as 最大値 from " & Me.TableNameTextBox.Text.Trim
                 ' A result above 0 means row 0 holds min in item 0 and max in item 1.
-                sic1 = Me.DataTool.GetDataTable(AppGlobals.PathSettings.GetConnection(js), sch, dt1)
+                sic1 = Me.DataTool.GetToDT(AppGlobals.PathSettings.GetConnection(js), sch, dt1)
                 If sic1 > 0 Then
                     minValue = dt1.Rows(0).Item(0)
                     maxValue = dt1.Rows(0).Item(1)
@@ -1114,12 +1115,12 @@ Public Class DbAnalysisForm
             Exit Sub
         End If
 
-        My.Forms.SqlRunnerForm.Caption = "任意のＳＱＬ文実行"
-        My.Forms.SqlRunnerForm.Connection = AppGlobals.PathSettings.GetConnection(js)
-        My.Forms.SqlRunnerForm.Settings = AppGlobals.MainIni
-        ' Statements run read-only even for DB numbers 6 and above.
-        My.Forms.SqlRunnerForm.AllowUpdate = False
-        My.Forms.SqlRunnerForm.ShowDialog()
+        My.Forms.SqlMaintenanceForm.TitleText = "任意のＳＱＬ文実行"
+        My.Forms.SqlMaintenanceForm.Connections(0) = AppGlobals.PathSettings.GetConnection(js)
+        ' (SqlMaintenanceForm keeps no ini: My.Forms.SqlRunnerForm.Settings = AppGlobals.MainIni)
+        ' Dangerous statements are refused, even for DB numbers 6 and above.
+        My.Forms.SqlMaintenanceForm.SafetyCheckEnabled = True
+        My.Forms.SqlMaintenanceForm.ShowDialog()
 
     End Sub
 
@@ -1164,12 +1165,12 @@ Public Class DbAnalysisForm
         If i < 0 Then
             Exit Sub
         End If
-        My.Forms.BatchExtractForm.SourceDb = i
+        My.Forms.SelectIntoForm.SourceDbIndex = i
         ' 9 is the work DB number that the templates also target.
-        My.Forms.BatchExtractForm.WorkDb = 9
-        My.Forms.BatchExtractForm.TableName = ""
-        My.Forms.BatchExtractForm.ShowDialog()
-        My.Forms.BatchExtractForm.Dispose()
+        My.Forms.SelectIntoForm.OutputDbNumber = 9
+        My.Forms.SelectIntoForm.TableNameText = ""
+        My.Forms.SelectIntoForm.ShowDialog()
+        My.Forms.SelectIntoForm.Dispose()
     End Sub
     Private Sub ExtractExcelMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExtractExcelMenuItem.Click
         '----------------------------------------------------------------------------------

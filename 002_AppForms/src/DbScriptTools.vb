@@ -7,7 +7,7 @@ Module DbScriptTools
     ''' These three helpers are created once and shared by every function in the module.
     ''' </summary>
     Dim builder As New ClsAtCom
-    Dim db As New DbAccess
+    Dim db As New ClsAtODBC
     Dim fileMgr As New FileManager
 
 
@@ -84,7 +84,7 @@ Module DbScriptTools
 
 
                 ' コマンドの実行
-                execResult = db.hdc(wko_Com, sqlLine, errText)
+                execResult = db.SQLExe(wko_Com, sqlLine, errText)
                 ' Success or failure is taken from errText alone; execResult is only logged.
                 If errText.Trim <> "" Then
                     ' SQL実行失敗の場合
@@ -144,7 +144,7 @@ Module DbScriptTools
     ' データベーステーブル定義情報を基に、値設定用の構造体定義を作成する
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function GenerateVbValueStructure(ByRef columns() As DbAccess.ColumnInfo, ByVal structName As String, Optional ByVal declareWord As String = "Dim") As String
+    Public Function GenerateVbValueStructure(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal structName As String, Optional ByVal declareWord As String = "Dim") As String
 
         ' Builds VB source text for a structure named structName.Trim plus 'Type'. It holds one
         ' field per column and a ValSet sub that assigns every field from a parameter named 'p'
@@ -168,49 +168,49 @@ Module DbScriptTools
         indent2 = "        "
 
         For cnt = 0 To columns.Length - 1
-            Select Case columns(cnt).hps
+            Select Case columns(cnt).DATA_TYPE
                 ' This group and the next write identical text, as do the two integer groups
                 ' below. Splitting or merging these case lists changes nothing in the output.
                 Case -9, -8, 1, 12
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As String" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As String,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As String" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As String,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case -10, -1
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As String" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As String,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As String" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As String,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case -7, -6, 5
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As integer" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As integer,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As integer" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As integer,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case -5, 4
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As integer" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As integer,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As integer" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As integer,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case 2, 3
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As Decimal" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As Decimal,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As Decimal" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As Decimal,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case 7
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As Single" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As Single,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As Single" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As Single,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case 6, 8
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As Double" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As Double,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As Double" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As Double,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case 91, 92, 93
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As Date" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As Date,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As Date" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As Date,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case Else
 
                     ' Any hps value not listed above gets 'Error' as its type word. The field,
                     ' parameter and assignment are still written, so every column yields exactly
                     ' one of each.
-                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).hpr.Trim & " As Error" & vbCrLf
-                    paramList = paramList & " Byval p" & columns(cnt).hpr.Trim & " As Error,"
-                    bw_Like = bw_Like & indent2 & columns(cnt).hpr.Trim & " = p" & columns(cnt).hpr.Trim & vbCrLf
+                    by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As Error" & vbCrLf
+                    paramList = paramList & " Byval p" & columns(cnt).COLUMN_NAME.Trim & " As Error,"
+                    bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
             End Select
         Next
 
@@ -243,7 +243,7 @@ Module DbScriptTools
         Dim openResult As Integer
         ' Assigned first so that Exit Function returns an empty string.
         CreateTableScriptFromConnectionString = ""
-        openResult = db.hcl(ct, connectionString, Nothing)
+        openResult = db.Open(ct, connectionString, Nothing)
         If openResult < 1 Then
             Exit Function
         End If
@@ -264,12 +264,12 @@ Module DbScriptTools
     ''' </summary>
     Public Function CreateTableScriptFromConnection(ByRef connection As OdbcConnection, ByVal sourceTable As String, ByVal targetTable As String, Optional ByVal dropTable As Boolean = False) As String
         ' フィールド情報を取得し、テーブル作成
-        Dim columns() As DbAccess.ColumnInfo = {}
+        Dim columns() As ClsAtODBC.atODBCSchemaColumnType = {}
         Dim sf, rt As String
         sf = ""
 
         rt = 0
-        rt = db.hdf(connection, sourceTable, columns, sf, True, False)
+        rt = db.GetSchemaColumn(connection, sourceTable, columns, sf, True, False)
         If rt <= 0 Then
             MessageBox.Show("テーブル列情報の取得に失敗しました。" & vbCrLf & sf, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return ""
@@ -284,7 +284,7 @@ Module DbScriptTools
     ''' key column: it becomes Not Null and joins the PRIMARY KEY, while every other column is
     ''' written Null. prefix goes before the DROP and CREATE lines only, never before column lines.
     ''' </summary>
-    Public Function CreateAccessTableScript(ByRef columns() As DbAccess.ColumnInfo, ByVal tableName As String, Optional ByVal dropTable As Boolean = False, Optional ByVal prefix As String = "") As String
+    Public Function CreateAccessTableScript(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal tableName As String, Optional ByVal dropTable As Boolean = False, Optional ByVal prefix As String = "") As String
 
         Dim pkCount As Integer
         Dim columnLine As String
@@ -302,16 +302,16 @@ Module DbScriptTools
         ' Every entry in this word list sits between two '$' characters, the first and last
         ' included. The same literal is repeated for the column names below, so a change to one
         ' copy must be made to the other. Each dialect has its own list.
-        escapedTable = db.hed(tableName, "$ADD$ALL$ALPHANUMERIC$ALTER$AND$ANY$APPLICATION$AS$ASC$ASSISTANT$AUTOINCREMENT$AVG$BETWEEN$BINARY$BIT$BOOLEAN$BY$BYTE$CHAR$CHARACTER$COLUMN$COMPACTDATABASE$CONSTRAINT$CONTAINER$COUNT$COUNTER$CREATE$CREATEDATABASE$CREATEFIELD$CREATEGROUP$CREATEINDEX$CREATEOBJECT$CREATEPROPERTY$CREATERELATION$CREATETABLEDEF$CREATEUSER$CREATEWORKSPACE$CURRENCY$CURRENTUSER$DATABASE$DATE$DATETIME$DEL$DESC$DESCRIPTION$DISALLOW$DISTINCT$DISTINCTROW$DOCUMENT$DOUBLE$DROP$ECHO$ELSE$END$EQV$ERROR$EXISTS$EXIT$FALSE$FIELD$FIELDS$FILLCACHE$FLOAT$FLOAT4$FLOAT8$FOREIGN$FORM$FORMS$FROM$FULL$FUNCTION$GENERAL$GETOBJECT$GETOPTION$GOTOPAGE$GROUP$GROUP BY$GUID$HAVING$IDLE$IEEEDOUBLE$IEEESINGLE$IF$IGNORE$IMP$IN$INDEX$INDEX$INDEXES$INNER$INSERT$INSERTTEXT$INT$INTEGER$INTEGER1$INTEGER2$INTEGER4$INTO$IS$JOIN$KEY$LASTMODIFIED$LEFT$LEVEL$LIKE$LOGICAL$LOGICAL1$LONG$LONGBINARY$LONGTEXT$MACRO$MATCH$MAX$MIN$MOD$MEMO$MODULE$MONEY$MOVE$NAME$NEWPASSWORD$NO$NOT$NOTE$NULL$NUMBER$NUMERIC$OBJECT$OFF$OLEOBJECT$ON$OPENRECORDSET$OPTION$OR$ORDER$ORIENTATION$OUTER$OWNERACCESS$PARAMETER$PARAMETERS$PARTIAL$PERCENT$PIVOT$PRIMARY$PROCEDURE$PROPERTY$QUERIES$QUERY$QUIT$REAL$RECALC$RECORDSET$REFERENCES$REFRESH$REFRESHLINK$REGISTERDATABASE$RELATION$REPAINT$REPAIRDATABASE$REPORT$REPORTS$REQUERY$RIGHT$SCREEN$SECTION$SELECT$SET$SETFOCUS$SETOPTION$SHORT$SINGLE$SMALLINT$SOME$SQL$STDEV$STDEVP$STRING$SUM$TABLE$TABLEDEF$TABLEDEFS$TABLEID$TEXT$TIME$TIMESTAMP$TOP$TRANSFORM$TRUE$TYPE$UNION$UNIQUE$UPDATE$USER$VALUE$VALUES$VAR$VARP$VARBINARY$VARCHAR$VERSION$WHERE$WITH$WORKSPACE$XOR$YEAR$YES$YESNO$", "x")
+        escapedTable = db.ReservedWordQuote(tableName, "$ADD$ALL$ALPHANUMERIC$ALTER$AND$ANY$APPLICATION$AS$ASC$ASSISTANT$AUTOINCREMENT$AVG$BETWEEN$BINARY$BIT$BOOLEAN$BY$BYTE$CHAR$CHARACTER$COLUMN$COMPACTDATABASE$CONSTRAINT$CONTAINER$COUNT$COUNTER$CREATE$CREATEDATABASE$CREATEFIELD$CREATEGROUP$CREATEINDEX$CREATEOBJECT$CREATEPROPERTY$CREATERELATION$CREATETABLEDEF$CREATEUSER$CREATEWORKSPACE$CURRENCY$CURRENTUSER$DATABASE$DATE$DATETIME$DEL$DESC$DESCRIPTION$DISALLOW$DISTINCT$DISTINCTROW$DOCUMENT$DOUBLE$DROP$ECHO$ELSE$END$EQV$ERROR$EXISTS$EXIT$FALSE$FIELD$FIELDS$FILLCACHE$FLOAT$FLOAT4$FLOAT8$FOREIGN$FORM$FORMS$FROM$FULL$FUNCTION$GENERAL$GETOBJECT$GETOPTION$GOTOPAGE$GROUP$GROUP BY$GUID$HAVING$IDLE$IEEEDOUBLE$IEEESINGLE$IF$IGNORE$IMP$IN$INDEX$INDEX$INDEXES$INNER$INSERT$INSERTTEXT$INT$INTEGER$INTEGER1$INTEGER2$INTEGER4$INTO$IS$JOIN$KEY$LASTMODIFIED$LEFT$LEVEL$LIKE$LOGICAL$LOGICAL1$LONG$LONGBINARY$LONGTEXT$MACRO$MATCH$MAX$MIN$MOD$MEMO$MODULE$MONEY$MOVE$NAME$NEWPASSWORD$NO$NOT$NOTE$NULL$NUMBER$NUMERIC$OBJECT$OFF$OLEOBJECT$ON$OPENRECORDSET$OPTION$OR$ORDER$ORIENTATION$OUTER$OWNERACCESS$PARAMETER$PARAMETERS$PARTIAL$PERCENT$PIVOT$PRIMARY$PROCEDURE$PROPERTY$QUERIES$QUERY$QUIT$REAL$RECALC$RECORDSET$REFERENCES$REFRESH$REFRESHLINK$REGISTERDATABASE$RELATION$REPAINT$REPAIRDATABASE$REPORT$REPORTS$REQUERY$RIGHT$SCREEN$SECTION$SELECT$SET$SETFOCUS$SETOPTION$SHORT$SINGLE$SMALLINT$SOME$SQL$STDEV$STDEVP$STRING$SUM$TABLE$TABLEDEF$TABLEDEFS$TABLEID$TEXT$TIME$TIMESTAMP$TOP$TRANSFORM$TRUE$TYPE$UNION$UNIQUE$UPDATE$USER$VALUE$VALUES$VAR$VARP$VARBINARY$VARCHAR$VERSION$WHERE$WITH$WORKSPACE$XOR$YEAR$YES$YESNO$", "x")
 
         ' 主キー項目の取得
         pkCount = 0
         ' Key columns are listed in column order using hpr exactly as stored, without Trim or hed.
         ' The column lines below use the trimmed name after hed.
         For cnt = 0 To columns.Length - 1
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 If pkCount > 0 Then pkList = pkList & ","
-                pkList = pkList & columns(cnt).hpr
+                pkList = pkList & columns(cnt).COLUMN_NAME
                 pkCount = pkCount + 1
             End If
         Next
@@ -333,26 +333,26 @@ Module DbScriptTools
         For cnt = 0 To columns.Length - 1
 
             ' フィールド定義情報を、Access　Create文に変換
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 nullClause = " Not Null,"
             Else
                 nullClause = " Null,"
             End If
 
-            escapedColumn = db.hed(columns(cnt).hpr.Trim, "$ADD$ALL$ALPHANUMERIC$ALTER$AND$ANY$APPLICATION$AS$ASC$ASSISTANT$AUTOINCREMENT$AVG$BETWEEN$BINARY$BIT$BOOLEAN$BY$BYTE$CHAR$CHARACTER$COLUMN$COMPACTDATABASE$CONSTRAINT$CONTAINER$COUNT$COUNTER$CREATE$CREATEDATABASE$CREATEFIELD$CREATEGROUP$CREATEINDEX$CREATEOBJECT$CREATEPROPERTY$CREATERELATION$CREATETABLEDEF$CREATEUSER$CREATEWORKSPACE$CURRENCY$CURRENTUSER$DATABASE$DATE$DATETIME$DEL$DESC$DESCRIPTION$DISALLOW$DISTINCT$DISTINCTROW$DOCUMENT$DOUBLE$DROP$ECHO$ELSE$END$EQV$ERROR$EXISTS$EXIT$FALSE$FIELD$FIELDS$FILLCACHE$FLOAT$FLOAT4$FLOAT8$FOREIGN$FORM$FORMS$FROM$FULL$FUNCTION$GENERAL$GETOBJECT$GETOPTION$GOTOPAGE$GROUP$GROUP BY$GUID$HAVING$IDLE$IEEEDOUBLE$IEEESINGLE$IF$IGNORE$IMP$IN$INDEX$INDEX$INDEXES$INNER$INSERT$INSERTTEXT$INT$INTEGER$INTEGER1$INTEGER2$INTEGER4$INTO$IS$JOIN$KEY$LASTMODIFIED$LEFT$LEVEL$LIKE$LOGICAL$LOGICAL1$LONG$LONGBINARY$LONGTEXT$MACRO$MATCH$MAX$MIN$MOD$MEMO$MODULE$MONEY$MOVE$NAME$NEWPASSWORD$NO$NOT$NOTE$NULL$NUMBER$NUMERIC$OBJECT$OFF$OLEOBJECT$ON$OPENRECORDSET$OPTION$OR$ORDER$ORIENTATION$OUTER$OWNERACCESS$PARAMETER$PARAMETERS$PARTIAL$PERCENT$PIVOT$PRIMARY$PROCEDURE$PROPERTY$QUERIES$QUERY$QUIT$REAL$RECALC$RECORDSET$REFERENCES$REFRESH$REFRESHLINK$REGISTERDATABASE$RELATION$REPAINT$REPAIRDATABASE$REPORT$REPORTS$REQUERY$RIGHT$SCREEN$SECTION$SELECT$SET$SETFOCUS$SETOPTION$SHORT$SINGLE$SMALLINT$SOME$SQL$STDEV$STDEVP$STRING$SUM$TABLE$TABLEDEF$TABLEDEFS$TABLEID$TEXT$TIME$TIMESTAMP$TOP$TRANSFORM$TRUE$TYPE$UNION$UNIQUE$UPDATE$USER$VALUE$VALUES$VAR$VARP$VARBINARY$VARCHAR$VERSION$WHERE$WITH$WORKSPACE$XOR$YEAR$YES$YESNO$", "x")
+            escapedColumn = db.ReservedWordQuote(columns(cnt).COLUMN_NAME.Trim, "$ADD$ALL$ALPHANUMERIC$ALTER$AND$ANY$APPLICATION$AS$ASC$ASSISTANT$AUTOINCREMENT$AVG$BETWEEN$BINARY$BIT$BOOLEAN$BY$BYTE$CHAR$CHARACTER$COLUMN$COMPACTDATABASE$CONSTRAINT$CONTAINER$COUNT$COUNTER$CREATE$CREATEDATABASE$CREATEFIELD$CREATEGROUP$CREATEINDEX$CREATEOBJECT$CREATEPROPERTY$CREATERELATION$CREATETABLEDEF$CREATEUSER$CREATEWORKSPACE$CURRENCY$CURRENTUSER$DATABASE$DATE$DATETIME$DEL$DESC$DESCRIPTION$DISALLOW$DISTINCT$DISTINCTROW$DOCUMENT$DOUBLE$DROP$ECHO$ELSE$END$EQV$ERROR$EXISTS$EXIT$FALSE$FIELD$FIELDS$FILLCACHE$FLOAT$FLOAT4$FLOAT8$FOREIGN$FORM$FORMS$FROM$FULL$FUNCTION$GENERAL$GETOBJECT$GETOPTION$GOTOPAGE$GROUP$GROUP BY$GUID$HAVING$IDLE$IEEEDOUBLE$IEEESINGLE$IF$IGNORE$IMP$IN$INDEX$INDEX$INDEXES$INNER$INSERT$INSERTTEXT$INT$INTEGER$INTEGER1$INTEGER2$INTEGER4$INTO$IS$JOIN$KEY$LASTMODIFIED$LEFT$LEVEL$LIKE$LOGICAL$LOGICAL1$LONG$LONGBINARY$LONGTEXT$MACRO$MATCH$MAX$MIN$MOD$MEMO$MODULE$MONEY$MOVE$NAME$NEWPASSWORD$NO$NOT$NOTE$NULL$NUMBER$NUMERIC$OBJECT$OFF$OLEOBJECT$ON$OPENRECORDSET$OPTION$OR$ORDER$ORIENTATION$OUTER$OWNERACCESS$PARAMETER$PARAMETERS$PARTIAL$PERCENT$PIVOT$PRIMARY$PROCEDURE$PROPERTY$QUERIES$QUERY$QUIT$REAL$RECALC$RECORDSET$REFERENCES$REFRESH$REFRESHLINK$REGISTERDATABASE$RELATION$REPAINT$REPAIRDATABASE$REPORT$REPORTS$REQUERY$RIGHT$SCREEN$SECTION$SELECT$SET$SETFOCUS$SETOPTION$SHORT$SINGLE$SMALLINT$SOME$SQL$STDEV$STDEVP$STRING$SUM$TABLE$TABLEDEF$TABLEDEFS$TABLEID$TEXT$TIME$TIMESTAMP$TOP$TRANSFORM$TRUE$TYPE$UNION$UNIQUE$UPDATE$USER$VALUE$VALUES$VAR$VARP$VARBINARY$VARCHAR$VERSION$WHERE$WITH$WORKSPACE$XOR$YEAR$YES$YESNO$", "x")
 
             '  -- 文字列項目
             '  -- 日付項目
             '  -- 数値項目
             '  -- boolean項目
             ' データ型情報種類毎処理分岐
-            Select Case columns(cnt).hps
+            Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
                     ' Example: hpu 255 gives text(255); hpu 256 gives memo.
-                    If columns(cnt).hpu < 256 Then
+                    If columns(cnt).COLUMN_SIZE < 256 Then
                         ' The same gch arguments, 15 for the name and 45 for the line, are used by
                         ' every branch of every dialect below.
-                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text(" & columns(cnt).hpu.ToString & ")"
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " memo"
                     End If
@@ -389,7 +389,7 @@ Module DbScriptTools
                 Case Else
                     ' The raw hpt text becomes the type. The line always ends ' NULL,' even for a
                     ' key column, followed by a SQL comment asking for manual correction.
-                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).TYPE_NAME
 
                     script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
@@ -419,7 +419,7 @@ Module DbScriptTools
     ' データベーステーブル定義情報を基に、テーブル定義文（Create文）を作成する
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function CreateSqlServerTableScript(ByRef columns() As DbAccess.ColumnInfo, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
+    Public Function CreateSqlServerTableScript(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
 
         ' Same layout as Access, differing in type words, the 'dbo.' schema on DROP and CREATE,
         ' and an unnamed PRIMARY KEY. hps -5 alone becomes bigint; 4 and the small-integer group
@@ -435,14 +435,14 @@ Module DbScriptTools
         Dim escapedColumn As String = ""
         pkCount = 0
 
-        escapedTable = db.hed(tableName, "$ALL$ALTER$AND$ANY$AS$ASC$AUTHORIZATION$BACKUP$BEGIN$BETWEEN$BREAK$BROWSE$BULK$BY$CASCADE$CASE$CHECK$CHECKPOINT$CLOSE$CLUSTERED$COALESCE$COLLATE$COLUMN$COMMIT$COMPUTE$CONSTRAINT$CONTAINS$CONTAINSTABLE$CONTINUE$CONVERT$CREATE$CROSS$CURRENT$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DBCC$DEALLOCATE$DECLARE$DEFAULT$DELETE$DENY$DESC$DISK$DISTINCT$DISTRIBUTED$DOUBLE$DROP$DUMP$ELSE$END$ERRLVL$ESCAPE$EXCEPT$EXEC$EXECUTE$EXIT$EXTERNAL$FETCH$FILE$FILLFACTOR$FOR$FOREIGN$FREETEXT$FREETEXTTABLE$FROM$FULL$FUNCTION$GOTO$GRANT$GROUP$HAVING$HOLDLOCK$IDENTITY$IDENTITY_INSERT$IDENTITYCOL$IF$IN$INDEX$INNER$INSERT$INTERSECT$INTO$IS$JOIN$KEY$KILL$LEFT$LIKE$LINENO$LOAD$MERGE$NATIONAL$NOCHECK$NONCLUSTERED$NOT$NULL$NULLIF$OF$OFF$OFFSETS$ON$OPEN$OPENDATASOURCE$OPENQUERY$OPENROWSET$OPENXML$OPTION$OR$ORDER$OUTER$OVER$PERCENT$PIVOT$PLAN$PRIMARY$PRINT$PROC$PROCEDURE$PUBLIC$RAISERROR$READ$READTEXT$RECONFIGURE$REFERENCES$REPLICATION$RESTORE$RESTRICT$RETURN$REVERT$REVOKE$RIGHT$ROLLBACK$ROWCOUNT$ROWGUIDCOL$RULE$SAVE$SCHEMA$SECURITYAUDIT$SELECT$SESSION_USER$SET$SETUSER$SHUTDOWN$SOME$STATISTICS$SYSTEM_USER$TABLE$TABLESAMPLE$TEXTSIZE$THEN$TO$TOP$TRAN$TRANSACTION$TRIGGER$TRUNCATE$TSEQUAL$UNION$UNIQUE$UNPIVOT$UPDATE$UPDATETEXT$USE$USER$VALUES$VARYING$VIEW$WAITFOR$WHEN$WHERE$WHILE$WITH$WRITETEXT$", "x")
+        escapedTable = db.ReservedWordQuote(tableName, "$ALL$ALTER$AND$ANY$AS$ASC$AUTHORIZATION$BACKUP$BEGIN$BETWEEN$BREAK$BROWSE$BULK$BY$CASCADE$CASE$CHECK$CHECKPOINT$CLOSE$CLUSTERED$COALESCE$COLLATE$COLUMN$COMMIT$COMPUTE$CONSTRAINT$CONTAINS$CONTAINSTABLE$CONTINUE$CONVERT$CREATE$CROSS$CURRENT$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DBCC$DEALLOCATE$DECLARE$DEFAULT$DELETE$DENY$DESC$DISK$DISTINCT$DISTRIBUTED$DOUBLE$DROP$DUMP$ELSE$END$ERRLVL$ESCAPE$EXCEPT$EXEC$EXECUTE$EXIT$EXTERNAL$FETCH$FILE$FILLFACTOR$FOR$FOREIGN$FREETEXT$FREETEXTTABLE$FROM$FULL$FUNCTION$GOTO$GRANT$GROUP$HAVING$HOLDLOCK$IDENTITY$IDENTITY_INSERT$IDENTITYCOL$IF$IN$INDEX$INNER$INSERT$INTERSECT$INTO$IS$JOIN$KEY$KILL$LEFT$LIKE$LINENO$LOAD$MERGE$NATIONAL$NOCHECK$NONCLUSTERED$NOT$NULL$NULLIF$OF$OFF$OFFSETS$ON$OPEN$OPENDATASOURCE$OPENQUERY$OPENROWSET$OPENXML$OPTION$OR$ORDER$OUTER$OVER$PERCENT$PIVOT$PLAN$PRIMARY$PRINT$PROC$PROCEDURE$PUBLIC$RAISERROR$READ$READTEXT$RECONFIGURE$REFERENCES$REPLICATION$RESTORE$RESTRICT$RETURN$REVERT$REVOKE$RIGHT$ROLLBACK$ROWCOUNT$ROWGUIDCOL$RULE$SAVE$SCHEMA$SECURITYAUDIT$SELECT$SESSION_USER$SET$SETUSER$SHUTDOWN$SOME$STATISTICS$SYSTEM_USER$TABLE$TABLESAMPLE$TEXTSIZE$THEN$TO$TOP$TRAN$TRANSACTION$TRIGGER$TRUNCATE$TSEQUAL$UNION$UNIQUE$UNPIVOT$UPDATE$UPDATETEXT$USE$USER$VALUES$VARYING$VIEW$WAITFOR$WHEN$WHERE$WHILE$WITH$WRITETEXT$", "x")
 
         ' 主キー項目の取得
         pkCount = 0
         For cnt = 0 To columns.Length - 1
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 If pkCount > 0 Then pkList = pkList & ","
-                pkList = pkList & columns(cnt).hpr
+                pkList = pkList & columns(cnt).COLUMN_NAME
                 pkCount = pkCount + 1
             End If
         Next
@@ -464,24 +464,24 @@ Module DbScriptTools
         For cnt = 0 To columns.Length - 1
 
             ' フィールド定義情報を、SQL Server　Create文に変換
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 nullClause = " Not Null,"
             Else
                 nullClause = " Null,"
             End If
 
-            escapedColumn = db.hed(columns(cnt).hpr.Trim, "$ALL$ALTER$AND$ANY$AS$ASC$AUTHORIZATION$BACKUP$BEGIN$BETWEEN$BREAK$BROWSE$BULK$BY$CASCADE$CASE$CHECK$CHECKPOINT$CLOSE$CLUSTERED$COALESCE$COLLATE$COLUMN$COMMIT$COMPUTE$CONSTRAINT$CONTAINS$CONTAINSTABLE$CONTINUE$CONVERT$CREATE$CROSS$CURRENT$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DBCC$DEALLOCATE$DECLARE$DEFAULT$DELETE$DENY$DESC$DISK$DISTINCT$DISTRIBUTED$DOUBLE$DROP$DUMP$ELSE$END$ERRLVL$ESCAPE$EXCEPT$EXEC$EXECUTE$EXIT$EXTERNAL$FETCH$FILE$FILLFACTOR$FOR$FOREIGN$FREETEXT$FREETEXTTABLE$FROM$FULL$FUNCTION$GOTO$GRANT$GROUP$HAVING$HOLDLOCK$IDENTITY$IDENTITY_INSERT$IDENTITYCOL$IF$IN$INDEX$INNER$INSERT$INTERSECT$INTO$IS$JOIN$KEY$KILL$LEFT$LIKE$LINENO$LOAD$MERGE$NATIONAL$NOCHECK$NONCLUSTERED$NOT$NULL$NULLIF$OF$OFF$OFFSETS$ON$OPEN$OPENDATASOURCE$OPENQUERY$OPENROWSET$OPENXML$OPTION$OR$ORDER$OUTER$OVER$PERCENT$PIVOT$PLAN$PRIMARY$PRINT$PROC$PROCEDURE$PUBLIC$RAISERROR$READ$READTEXT$RECONFIGURE$REFERENCES$REPLICATION$RESTORE$RESTRICT$RETURN$REVERT$REVOKE$RIGHT$ROLLBACK$ROWCOUNT$ROWGUIDCOL$RULE$SAVE$SCHEMA$SECURITYAUDIT$SELECT$SESSION_USER$SET$SETUSER$SHUTDOWN$SOME$STATISTICS$SYSTEM_USER$TABLE$TABLESAMPLE$TEXTSIZE$THEN$TO$TOP$TRAN$TRANSACTION$TRIGGER$TRUNCATE$TSEQUAL$UNION$UNIQUE$UNPIVOT$UPDATE$UPDATETEXT$USE$USER$VALUES$VARYING$VIEW$WAITFOR$WHEN$WHERE$WHILE$WITH$WRITETEXT$", "x")
+            escapedColumn = db.ReservedWordQuote(columns(cnt).COLUMN_NAME.Trim, "$ALL$ALTER$AND$ANY$AS$ASC$AUTHORIZATION$BACKUP$BEGIN$BETWEEN$BREAK$BROWSE$BULK$BY$CASCADE$CASE$CHECK$CHECKPOINT$CLOSE$CLUSTERED$COALESCE$COLLATE$COLUMN$COMMIT$COMPUTE$CONSTRAINT$CONTAINS$CONTAINSTABLE$CONTINUE$CONVERT$CREATE$CROSS$CURRENT$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DBCC$DEALLOCATE$DECLARE$DEFAULT$DELETE$DENY$DESC$DISK$DISTINCT$DISTRIBUTED$DOUBLE$DROP$DUMP$ELSE$END$ERRLVL$ESCAPE$EXCEPT$EXEC$EXECUTE$EXIT$EXTERNAL$FETCH$FILE$FILLFACTOR$FOR$FOREIGN$FREETEXT$FREETEXTTABLE$FROM$FULL$FUNCTION$GOTO$GRANT$GROUP$HAVING$HOLDLOCK$IDENTITY$IDENTITY_INSERT$IDENTITYCOL$IF$IN$INDEX$INNER$INSERT$INTERSECT$INTO$IS$JOIN$KEY$KILL$LEFT$LIKE$LINENO$LOAD$MERGE$NATIONAL$NOCHECK$NONCLUSTERED$NOT$NULL$NULLIF$OF$OFF$OFFSETS$ON$OPEN$OPENDATASOURCE$OPENQUERY$OPENROWSET$OPENXML$OPTION$OR$ORDER$OUTER$OVER$PERCENT$PIVOT$PLAN$PRIMARY$PRINT$PROC$PROCEDURE$PUBLIC$RAISERROR$READ$READTEXT$RECONFIGURE$REFERENCES$REPLICATION$RESTORE$RESTRICT$RETURN$REVERT$REVOKE$RIGHT$ROLLBACK$ROWCOUNT$ROWGUIDCOL$RULE$SAVE$SCHEMA$SECURITYAUDIT$SELECT$SESSION_USER$SET$SETUSER$SHUTDOWN$SOME$STATISTICS$SYSTEM_USER$TABLE$TABLESAMPLE$TEXTSIZE$THEN$TO$TOP$TRAN$TRANSACTION$TRIGGER$TRUNCATE$TSEQUAL$UNION$UNIQUE$UNPIVOT$UPDATE$UPDATETEXT$USE$USER$VALUES$VARYING$VIEW$WAITFOR$WHEN$WHERE$WHILE$WITH$WRITETEXT$", "x")
 
             '  -- 文字列項目
             '  -- 日付項目
             '  -- 数値項目
             '  -- boolean項目
             ' データ型情報種類毎処理分岐
-            Select Case columns(cnt).hps
+            Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
                     ' Example: hpu 4999 gives varchar(4999); hpu 5000 gives text.
-                    If columns(cnt).hpu < 5000 Then
-                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).hpu.ToString & ")"
+                    If columns(cnt).COLUMN_SIZE < 5000 Then
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
                     End If
@@ -520,7 +520,7 @@ Module DbScriptTools
                     script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).TYPE_NAME
                     script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
@@ -542,7 +542,7 @@ Module DbScriptTools
     ' データベーステーブル定義情報を基に、テーブル定義文（Create文）を作成する
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function CreateMySqlTableScript(ByRef columns() As DbAccess.ColumnInfo, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
+    Public Function CreateMySqlTableScript(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
 
         ' Same layout again. Short strings become fixed-length char(n), not varchar. The closing
         ' line sets InnoDB and utf8, with a cp932 variant written as a comment.
@@ -557,14 +557,14 @@ Module DbScriptTools
         Dim escapedColumn As String = ""
         pkCount = 0
 
-        escapedTable = db.hed(tableName, "$ACCESSIBLE$ADD$ALL$ALTER$ANALYZE$AND$AS$ASC$ASENSITIVE$BEFORE$BETWEEN$BIGINT$BINARY$BLOB$BOTH$BY$CALL$CASCADE$CASE$CHANGE$CHAR$CHARACTER$CHECK$COLLATE$COLUMN$CONDITION$CONSTRAINT$CONTINUE$CONVERT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DATABASES$DAY_HOUR$DAY_MICROSECOND$DAY_MINUTE$DAY_SECOND$DEC$DECIMAL$DECLARE$DEFAULT$DELAYED$DELETE$DESC$DESCRIBE$DETERMINISTIC$DISTINCT$DISTINCTROW$DIV$DOUBLE$DROP$DUAL$EACH$ELSE$ELSEIF$ENCLOSED$ESCAPED$EXISTS$EXIT$EXPLAIN$FALSE$FETCH$FLOAT$FLOAT4$FLOAT8$FOR$FORCE$FOREIGN$FROM$FULLTEXT$GRANT$GROUP$HAVING$HIGH_PRIORITY$HOUR_MICROSECOND$HOUR_MINUTE$HOUR_SECOND$IF$IGNORE$IN$INDEX$INFILE$INNER$INOUT$INSENSITIVE$INSERT$INT$INT1$INT2$INT3$INT4$INT8$INTEGER$INTERVAL$INTO$IS$ITERATE$JOIN$KEY$KEYS$KILL$LEADING$LEAVE$LEFT$LIKE$LIMIT$LINEAR$LINES$LOAD$LOCALTIME$LOCALTIMESTAMP$LOCK$LONG$LONGBLOB$LONGTEXT$LOOP$LOW_PRIORITY$MASTER_SSL_VERIFY_SERVER_CERT$MATCH$MEDIUMBLOB$MEDIUMINT$MEDIUMTEXT$MIDDLEINT$MINUTE_MICROSECOND$MINUTE_SECOND$MOD$MODIFIES$NATURAL$NOT$NO_WRITE_TO_BINLOG$NULL$NUMERIC$ON$OPTIMIZE$OPTION$OPTIONALLY$OR$ORDER$OUT$OUTER$OUTFILE$PRECISION$PRIMARY$PROCEDURE$PURGE$RANGE$READ$READS$READ_ONLY$READ_WRITE$REAL$REFERENCES$REGEXP$RELEASE$RENAME$REPEAT$REPLACE$REQUIRE$RESTRICT$RETURN$REVOKE$RIGHT$RLIKE$SCHEMA$SCHEMAS$SECOND_MICROSECOND$SELECT$SENSITIVE$SEPARATOR$SET$SHOW$SMALLINT$SPATIAL$SPECIFIC$SQL$SQLEXCEPTION$SQLSTATE$SQLWARNING$SQL_BIG_RESULT$SQL_CALC_FOUND_ROWS$SQL_SMALL_RESULT$SSL$STARTING$STRAIGHT_JOIN$TABLE$TERMINATED$THEN$TINYBLOB$TINYINT$TINYTEXT$TO$TRAILING$TRIGGER$TRUE$UNDO$UNION$UNIQUE$UNLOCK$UNSIGNED$UPDATE$USAGE$USE$USING$UTC_DATE$UTC_TIME$UTC_TIMESTAMP$VALUES$VARBINARY$VARCHAR$VARCHARACTER$VARYING$WHEN$WHERE$WHILE$WITH$WRITE$XOR$YEAR_MONTH$ZEROFILL$", "x")
+        escapedTable = db.ReservedWordQuote(tableName, "$ACCESSIBLE$ADD$ALL$ALTER$ANALYZE$AND$AS$ASC$ASENSITIVE$BEFORE$BETWEEN$BIGINT$BINARY$BLOB$BOTH$BY$CALL$CASCADE$CASE$CHANGE$CHAR$CHARACTER$CHECK$COLLATE$COLUMN$CONDITION$CONSTRAINT$CONTINUE$CONVERT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DATABASES$DAY_HOUR$DAY_MICROSECOND$DAY_MINUTE$DAY_SECOND$DEC$DECIMAL$DECLARE$DEFAULT$DELAYED$DELETE$DESC$DESCRIBE$DETERMINISTIC$DISTINCT$DISTINCTROW$DIV$DOUBLE$DROP$DUAL$EACH$ELSE$ELSEIF$ENCLOSED$ESCAPED$EXISTS$EXIT$EXPLAIN$FALSE$FETCH$FLOAT$FLOAT4$FLOAT8$FOR$FORCE$FOREIGN$FROM$FULLTEXT$GRANT$GROUP$HAVING$HIGH_PRIORITY$HOUR_MICROSECOND$HOUR_MINUTE$HOUR_SECOND$IF$IGNORE$IN$INDEX$INFILE$INNER$INOUT$INSENSITIVE$INSERT$INT$INT1$INT2$INT3$INT4$INT8$INTEGER$INTERVAL$INTO$IS$ITERATE$JOIN$KEY$KEYS$KILL$LEADING$LEAVE$LEFT$LIKE$LIMIT$LINEAR$LINES$LOAD$LOCALTIME$LOCALTIMESTAMP$LOCK$LONG$LONGBLOB$LONGTEXT$LOOP$LOW_PRIORITY$MASTER_SSL_VERIFY_SERVER_CERT$MATCH$MEDIUMBLOB$MEDIUMINT$MEDIUMTEXT$MIDDLEINT$MINUTE_MICROSECOND$MINUTE_SECOND$MOD$MODIFIES$NATURAL$NOT$NO_WRITE_TO_BINLOG$NULL$NUMERIC$ON$OPTIMIZE$OPTION$OPTIONALLY$OR$ORDER$OUT$OUTER$OUTFILE$PRECISION$PRIMARY$PROCEDURE$PURGE$RANGE$READ$READS$READ_ONLY$READ_WRITE$REAL$REFERENCES$REGEXP$RELEASE$RENAME$REPEAT$REPLACE$REQUIRE$RESTRICT$RETURN$REVOKE$RIGHT$RLIKE$SCHEMA$SCHEMAS$SECOND_MICROSECOND$SELECT$SENSITIVE$SEPARATOR$SET$SHOW$SMALLINT$SPATIAL$SPECIFIC$SQL$SQLEXCEPTION$SQLSTATE$SQLWARNING$SQL_BIG_RESULT$SQL_CALC_FOUND_ROWS$SQL_SMALL_RESULT$SSL$STARTING$STRAIGHT_JOIN$TABLE$TERMINATED$THEN$TINYBLOB$TINYINT$TINYTEXT$TO$TRAILING$TRIGGER$TRUE$UNDO$UNION$UNIQUE$UNLOCK$UNSIGNED$UPDATE$USAGE$USE$USING$UTC_DATE$UTC_TIME$UTC_TIMESTAMP$VALUES$VARBINARY$VARCHAR$VARCHARACTER$VARYING$WHEN$WHERE$WHILE$WITH$WRITE$XOR$YEAR_MONTH$ZEROFILL$", "x")
 
         ' 主キー項目の取得
         pkCount = 0
         For cnt = 0 To columns.Length - 1
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 If pkCount > 0 Then pkList = pkList & ","
-                pkList = pkList & columns(cnt).hpr
+                pkList = pkList & columns(cnt).COLUMN_NAME
                 pkCount = pkCount + 1
             End If
         Next
@@ -584,24 +584,24 @@ Module DbScriptTools
         For cnt = 0 To columns.Length - 1
 
             ' フィールド定義情報を、MySQL　Create文に変換
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 nullClause = " Not Null,"
             Else
                 nullClause = " Null,"
             End If
 
-            escapedColumn = db.hed(columns(cnt).hpr.Trim, "$ACCESSIBLE$ADD$ALL$ALTER$ANALYZE$AND$AS$ASC$ASENSITIVE$BEFORE$BETWEEN$BIGINT$BINARY$BLOB$BOTH$BY$CALL$CASCADE$CASE$CHANGE$CHAR$CHARACTER$CHECK$COLLATE$COLUMN$CONDITION$CONSTRAINT$CONTINUE$CONVERT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DATABASES$DAY_HOUR$DAY_MICROSECOND$DAY_MINUTE$DAY_SECOND$DEC$DECIMAL$DECLARE$DEFAULT$DELAYED$DELETE$DESC$DESCRIBE$DETERMINISTIC$DISTINCT$DISTINCTROW$DIV$DOUBLE$DROP$DUAL$EACH$ELSE$ELSEIF$ENCLOSED$ESCAPED$EXISTS$EXIT$EXPLAIN$FALSE$FETCH$FLOAT$FLOAT4$FLOAT8$FOR$FORCE$FOREIGN$FROM$FULLTEXT$GRANT$GROUP$HAVING$HIGH_PRIORITY$HOUR_MICROSECOND$HOUR_MINUTE$HOUR_SECOND$IF$IGNORE$IN$INDEX$INFILE$INNER$INOUT$INSENSITIVE$INSERT$INT$INT1$INT2$INT3$INT4$INT8$INTEGER$INTERVAL$INTO$IS$ITERATE$JOIN$KEY$KEYS$KILL$LEADING$LEAVE$LEFT$LIKE$LIMIT$LINEAR$LINES$LOAD$LOCALTIME$LOCALTIMESTAMP$LOCK$LONG$LONGBLOB$LONGTEXT$LOOP$LOW_PRIORITY$MASTER_SSL_VERIFY_SERVER_CERT$MATCH$MEDIUMBLOB$MEDIUMINT$MEDIUMTEXT$MIDDLEINT$MINUTE_MICROSECOND$MINUTE_SECOND$MOD$MODIFIES$NATURAL$NOT$NO_WRITE_TO_BINLOG$NULL$NUMERIC$ON$OPTIMIZE$OPTION$OPTIONALLY$OR$ORDER$OUT$OUTER$OUTFILE$PRECISION$PRIMARY$PROCEDURE$PURGE$RANGE$READ$READS$READ_ONLY$READ_WRITE$REAL$REFERENCES$REGEXP$RELEASE$RENAME$REPEAT$REPLACE$REQUIRE$RESTRICT$RETURN$REVOKE$RIGHT$RLIKE$SCHEMA$SCHEMAS$SECOND_MICROSECOND$SELECT$SENSITIVE$SEPARATOR$SET$SHOW$SMALLINT$SPATIAL$SPECIFIC$SQL$SQLEXCEPTION$SQLSTATE$SQLWARNING$SQL_BIG_RESULT$SQL_CALC_FOUND_ROWS$SQL_SMALL_RESULT$SSL$STARTING$STRAIGHT_JOIN$TABLE$TERMINATED$THEN$TINYBLOB$TINYINT$TINYTEXT$TO$TRAILING$TRIGGER$TRUE$UNDO$UNION$UNIQUE$UNLOCK$UNSIGNED$UPDATE$USAGE$USE$USING$UTC_DATE$UTC_TIME$UTC_TIMESTAMP$VALUES$VARBINARY$VARCHAR$VARCHARACTER$VARYING$WHEN$WHERE$WHILE$WITH$WRITE$XOR$YEAR_MONTH$ZEROFILL$", "x")
+            escapedColumn = db.ReservedWordQuote(columns(cnt).COLUMN_NAME.Trim, "$ACCESSIBLE$ADD$ALL$ALTER$ANALYZE$AND$AS$ASC$ASENSITIVE$BEFORE$BETWEEN$BIGINT$BINARY$BLOB$BOTH$BY$CALL$CASCADE$CASE$CHANGE$CHAR$CHARACTER$CHECK$COLLATE$COLUMN$CONDITION$CONSTRAINT$CONTINUE$CONVERT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DATABASE$DATABASES$DAY_HOUR$DAY_MICROSECOND$DAY_MINUTE$DAY_SECOND$DEC$DECIMAL$DECLARE$DEFAULT$DELAYED$DELETE$DESC$DESCRIBE$DETERMINISTIC$DISTINCT$DISTINCTROW$DIV$DOUBLE$DROP$DUAL$EACH$ELSE$ELSEIF$ENCLOSED$ESCAPED$EXISTS$EXIT$EXPLAIN$FALSE$FETCH$FLOAT$FLOAT4$FLOAT8$FOR$FORCE$FOREIGN$FROM$FULLTEXT$GRANT$GROUP$HAVING$HIGH_PRIORITY$HOUR_MICROSECOND$HOUR_MINUTE$HOUR_SECOND$IF$IGNORE$IN$INDEX$INFILE$INNER$INOUT$INSENSITIVE$INSERT$INT$INT1$INT2$INT3$INT4$INT8$INTEGER$INTERVAL$INTO$IS$ITERATE$JOIN$KEY$KEYS$KILL$LEADING$LEAVE$LEFT$LIKE$LIMIT$LINEAR$LINES$LOAD$LOCALTIME$LOCALTIMESTAMP$LOCK$LONG$LONGBLOB$LONGTEXT$LOOP$LOW_PRIORITY$MASTER_SSL_VERIFY_SERVER_CERT$MATCH$MEDIUMBLOB$MEDIUMINT$MEDIUMTEXT$MIDDLEINT$MINUTE_MICROSECOND$MINUTE_SECOND$MOD$MODIFIES$NATURAL$NOT$NO_WRITE_TO_BINLOG$NULL$NUMERIC$ON$OPTIMIZE$OPTION$OPTIONALLY$OR$ORDER$OUT$OUTER$OUTFILE$PRECISION$PRIMARY$PROCEDURE$PURGE$RANGE$READ$READS$READ_ONLY$READ_WRITE$REAL$REFERENCES$REGEXP$RELEASE$RENAME$REPEAT$REPLACE$REQUIRE$RESTRICT$RETURN$REVOKE$RIGHT$RLIKE$SCHEMA$SCHEMAS$SECOND_MICROSECOND$SELECT$SENSITIVE$SEPARATOR$SET$SHOW$SMALLINT$SPATIAL$SPECIFIC$SQL$SQLEXCEPTION$SQLSTATE$SQLWARNING$SQL_BIG_RESULT$SQL_CALC_FOUND_ROWS$SQL_SMALL_RESULT$SSL$STARTING$STRAIGHT_JOIN$TABLE$TERMINATED$THEN$TINYBLOB$TINYINT$TINYTEXT$TO$TRAILING$TRIGGER$TRUE$UNDO$UNION$UNIQUE$UNLOCK$UNSIGNED$UPDATE$USAGE$USE$USING$UTC_DATE$UTC_TIME$UTC_TIMESTAMP$VALUES$VARBINARY$VARCHAR$VARCHARACTER$VARYING$WHEN$WHERE$WHILE$WITH$WRITE$XOR$YEAR_MONTH$ZEROFILL$", "x")
 
             '  -- 文字列項目
             '  -- 日付項目
             '  -- 数値項目
             '  -- boolean項目
             ' データ型情報種類毎処理分岐
-            Select Case columns(cnt).hps
+            Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
                     ' Example: hpu 255 gives char(255); hpu 256 gives text.
-                    If columns(cnt).hpu < 256 Then
-                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " char(" & columns(cnt).hpu.ToString & ")"
+                    If columns(cnt).COLUMN_SIZE < 256 Then
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " char(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
                     End If
@@ -640,7 +640,7 @@ Module DbScriptTools
                     script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).TYPE_NAME
                     script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
@@ -667,7 +667,7 @@ Module DbScriptTools
     ' データベーステーブル定義情報を基に、テーブル定義文（Create文）を作成する
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function CreateOracleTableScript(ByRef columns() As DbAccess.ColumnInfo, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
+    Public Function CreateOracleTableScript(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
 
         ' Same layout; short strings become char(n) below 256. Commented CHECK and UNIQUE
         ' templates follow the columns, and commented PCTFREE and STORAGE templates follow the
@@ -683,14 +683,14 @@ Module DbScriptTools
         Dim escapedColumn As String = ""
         pkCount = 0
 
-        escapedTable = db.hed(tableName, "$ACCESS$ACCOUNT$ACTIVATE$ADD$ADMIN$ADVISE$AFTER$ALL$ALL_ROWS$ALLOCATE$ALTER$ANALYZE$AND$ANY$ARCHIVE$ARCHIVELOG$ARRAY$AS$ASC$AT$AUDIT$AUTHENTICATED$AUTHORIZATION$AUTOEXTEND$AUTOMATIC$BACKUP$BECOME$BEFORE$BEGIN$BETWEEN$BFILE$BITMAP$BLOB$BLOCK$BODY$BY$CACHE$CACHE_INSTANCES$CANCEL$CASCADE$CAST$CFILE$CHAINED$CHANGE$CHAR$CHAR_CS$CHARACTER$CHECK$CHECKPOINT$CHOOSE$CHUNK$CLEAR$CLOB$CLONE$CLOSE$CLOSE_CACHED_OPEN_CURSORS$CLUSTER$COALESCE$COLUMN$COLUMNS$COMMENT$COMMIT$COMMITTED$COMPATIBILITY$COMPILE$COMPLETE$COMPOSITE_LIMIT$COMPRESS$COMPUTE$CONNECT$CONNECT_TIME$CONSTRAINT$CONSTRAINTS$CONTENTS$CONTINUE$CONTROLFILE$CONVERT$COST$CPU_PER_CALL$CPU_PER_SESSION$CREATE$CURRENT$CURRENT_SCHEMA$CURREN_USER$CURSOR$CYCLE$DANGLING$DATABASE$DATAFILE$DATAFILES$DATAOBJNO$DATE$DBA$DBHIGH$DBLOW$DBMAC$DEALLOCATE$DEBUG$DEC$DECIMAL$DECLARE$DEFAULT$DEFERRABLE$DEFERRED$DEGREE$DELETE$DEREF$DESC$DIRECTORY$DISABLE$DISCONNECT$DISMOUNT$DISTINCT$DISTRIBUTED$DML$DOUBLE$DROP$DUMP$EACH$ELSE$ENABLE$END$ENFORCE$ENTRY$ESCAPE$EXCEPT$EXCEPTIONS$EXCHANGE$EXCLUDING$EXCLUSIVE$EXECUTE$EXISTS$EXPIRE$EXPLAIN$EXTENT$EXTENTS$EXTERNALLY$FAILED_LOGIN_ATTEMPTS$FALSE$FAST$FILE$FIRST_ROWS$FLAGGER$FLOAT$FLOB$FLUSH$FOR$FORCE$FOREIGN$FREELIST$FREELISTS$FROM$FULL$FUNCTION$GLOBAL$GLOBALLY$GLOBAL_NAME$GRANT$GROUP$GROUPS$HASH$HASHKEYS$HAVING$HEADER$HEAP$IDENTIFIED$IDGENERATORS$IDLE_TIME$IF$IMMEDIATE$IN$INCLUDING$INCREMENT$INDEX$INDEXED$INDEXES$INDICATOR$IND_PARTITION$INITIAL$INITIALLY$INITRANS$INSERT$INSTANCE$INSTANCES$INSTEAD$INT$INTEGER$INTERMEDIATE$INTERSECT$INTO$IS$ISOLATION$ISOLATION_LEVEL$KEEP$KEY$KILL$LABEL$LAYER$LESS$LEVEL$LIBRARY$LIKE$LIMIT$LINK$LIST$LOB$LOCAL$LOCK$LOCKED$LOG$LOGFILE$LOGGING$LOGICAL_READS_PER_CALL$LOGICAL_READS_PER_SESSION$LONG$MANAGE$MASTER$MAX$MAXARCHLOGS$MAXDATAFILES$MAXEXTENTS$MAXINSTANCES$MAXLOGFILES$MAXLOGHISTORY$MAXLOGMEMBERS$MAXSIZE$MAXTRANS$MAXVALUE$MIN$MEMBER$MINIMUM$MINEXTENTS$MINUS$MINVALUE$MLSLABEL$MLS_LABEL_FORMAT$MODE$MODIFY$MOUNT$MOVE$MTS_DISPATCHERS$MULTISET$NATIONAL$NCHAR$NCHAR_CS$NCLOB$NEEDED$NESTED$NETWORK$NEW$NEXT$NOARCHIVELOG$NOAUDIT$NOCACHE$NOCOMPRESS$NOCYCLE$NOFORCE$NOLOGGING$NOMAXVALUE$NOMINVALUE$NONE$NOORDER$NOOVERRIDE$NOPARALLEL$NOPARALLEL$NOREVERSE$NORMAL$NOSORT$NOT$NOTHING$NOWAIT$NULL$NUMBER$NUMERIC$NVARCHAR2$OBJECT$OBJNO$OBJNO_REUSE$OF$OFF$OFFLINE$OID$OIDINDEX$OLD$ON$ONLINE$ONLY$OPCODE$OPEN$OPTIMAL$OPTIMIZER_GOAL$OPTION$OR$ORDER$ORGANIZATION$OSLABEL$OVERFLOW$OWN$PACKAGE$PARALLEL$PARTITION$PASSWORD$PASSWORD_GRACE_TIME$PASSWORD_LIFE_TIME$PASSWORD_LOCK_TIME$PASSWORD_REUSE_MAX$PASSWORD_REUSE_TIME$PASSWORD_VERIFY_FUNCTION$PCTFREE$PCTINCREASE$PCTTHRESHOLD$PCTUSED$PCTVERSION$PERCENT$PERMANENT$PLAN$PLSQL_DEBUG$POST_TRANSACTION$PRECISION$PRESERVE$PRIMARY$PRIOR$PRIVATE$PRIVATE_SGA$PRIVILEGE$PRIVILEGES$PROCEDURE$PROFILE$PUBLIC$PURGE$QUEUE$QUOTA$RANGE$RAW$RBA$READ$READUP$REAL$REBUILD$RECOVER$RECOVERABLE$RECOVERY$REF$REFERENCES$REFERENCING$REFRESH$RENAME$REPLACE$RESET$RESETLOGS$RESIZE$RESOURCE$RESTRICTED$RETURN$RETURNING$REUSE$REVERSE$REVOKE$ROLE$ROLES$ROLLBACK$ROW$ROWID$ROWNUM$ROWS$RULE$SAMPLE$SAVEPOINT$SB4$SCAN_INSTANCES$SCHEMA$SCN$SCOPE$SD_ALL$SD_INHIBIT$SD_SHOW$SEGMENT$SEG_BLOCK$SEG_FILE$SELECT$SEQUENCE$SERIALIZABLE$SESSION$SESSION_CACHED_CURSORS$SESSIONS_PER_USER$SET$SHARE$SHARED$SHARED_POOL$SHRINK$SIZE$SKIP$SKIP_UNUSABLE_INDEXES$SMALLINT$SNAPSHOT$SOME$SORT$SPECIFICATION$SPLIT$SQL_TRACE$STANDBY$START$STATEMENT_ID$STATISTICS$STOP$STORAGE$STORE$STRUCTURE$SUCCESSFUL$SWITCH$SYS_OP_ENFORCE_NOT_NULL$SYS_OP_NTCIMG$SYNONYM$SYSDATE$SYSDBA$SYSOPER$SYSTEM$TABLE$TABLES$TABLESPACE$TABLESPACE_NO$TABNO$TEMPORARY$THAN$THE$THEN$THREAD$TIMESTAMP$TIME$TO$TOPLEVEL$TRACE$TRACING$TRANSACTION$TRANSITIONAL$TRIGGER$TRIGGERS$TRUE$TRUNCATE$TX$TYPE$UB2$UBA$UID$UNARCHIVED$UNDO$UNION$UNIQUE$UNLIMITED$UNLOCK$UNRECOVERABLE$UNTIL$UNUSABLE$UNUSED$UPDATABLE$UPDATE$USAGE$USE$USER$USING$VALIDATE$VALIDATION$VALUE$VALUES$VARCHAR$VARCHAR2$VARYING$VIEW$WHEN$WHENEVER$WHERE$WITH$WITHOUT$WORK$WRITE$WRITEDOWN$WRITEUP$XID$YEAR$ZONE$", "x")
+        escapedTable = db.ReservedWordQuote(tableName, "$ACCESS$ACCOUNT$ACTIVATE$ADD$ADMIN$ADVISE$AFTER$ALL$ALL_ROWS$ALLOCATE$ALTER$ANALYZE$AND$ANY$ARCHIVE$ARCHIVELOG$ARRAY$AS$ASC$AT$AUDIT$AUTHENTICATED$AUTHORIZATION$AUTOEXTEND$AUTOMATIC$BACKUP$BECOME$BEFORE$BEGIN$BETWEEN$BFILE$BITMAP$BLOB$BLOCK$BODY$BY$CACHE$CACHE_INSTANCES$CANCEL$CASCADE$CAST$CFILE$CHAINED$CHANGE$CHAR$CHAR_CS$CHARACTER$CHECK$CHECKPOINT$CHOOSE$CHUNK$CLEAR$CLOB$CLONE$CLOSE$CLOSE_CACHED_OPEN_CURSORS$CLUSTER$COALESCE$COLUMN$COLUMNS$COMMENT$COMMIT$COMMITTED$COMPATIBILITY$COMPILE$COMPLETE$COMPOSITE_LIMIT$COMPRESS$COMPUTE$CONNECT$CONNECT_TIME$CONSTRAINT$CONSTRAINTS$CONTENTS$CONTINUE$CONTROLFILE$CONVERT$COST$CPU_PER_CALL$CPU_PER_SESSION$CREATE$CURRENT$CURRENT_SCHEMA$CURREN_USER$CURSOR$CYCLE$DANGLING$DATABASE$DATAFILE$DATAFILES$DATAOBJNO$DATE$DBA$DBHIGH$DBLOW$DBMAC$DEALLOCATE$DEBUG$DEC$DECIMAL$DECLARE$DEFAULT$DEFERRABLE$DEFERRED$DEGREE$DELETE$DEREF$DESC$DIRECTORY$DISABLE$DISCONNECT$DISMOUNT$DISTINCT$DISTRIBUTED$DML$DOUBLE$DROP$DUMP$EACH$ELSE$ENABLE$END$ENFORCE$ENTRY$ESCAPE$EXCEPT$EXCEPTIONS$EXCHANGE$EXCLUDING$EXCLUSIVE$EXECUTE$EXISTS$EXPIRE$EXPLAIN$EXTENT$EXTENTS$EXTERNALLY$FAILED_LOGIN_ATTEMPTS$FALSE$FAST$FILE$FIRST_ROWS$FLAGGER$FLOAT$FLOB$FLUSH$FOR$FORCE$FOREIGN$FREELIST$FREELISTS$FROM$FULL$FUNCTION$GLOBAL$GLOBALLY$GLOBAL_NAME$GRANT$GROUP$GROUPS$HASH$HASHKEYS$HAVING$HEADER$HEAP$IDENTIFIED$IDGENERATORS$IDLE_TIME$IF$IMMEDIATE$IN$INCLUDING$INCREMENT$INDEX$INDEXED$INDEXES$INDICATOR$IND_PARTITION$INITIAL$INITIALLY$INITRANS$INSERT$INSTANCE$INSTANCES$INSTEAD$INT$INTEGER$INTERMEDIATE$INTERSECT$INTO$IS$ISOLATION$ISOLATION_LEVEL$KEEP$KEY$KILL$LABEL$LAYER$LESS$LEVEL$LIBRARY$LIKE$LIMIT$LINK$LIST$LOB$LOCAL$LOCK$LOCKED$LOG$LOGFILE$LOGGING$LOGICAL_READS_PER_CALL$LOGICAL_READS_PER_SESSION$LONG$MANAGE$MASTER$MAX$MAXARCHLOGS$MAXDATAFILES$MAXEXTENTS$MAXINSTANCES$MAXLOGFILES$MAXLOGHISTORY$MAXLOGMEMBERS$MAXSIZE$MAXTRANS$MAXVALUE$MIN$MEMBER$MINIMUM$MINEXTENTS$MINUS$MINVALUE$MLSLABEL$MLS_LABEL_FORMAT$MODE$MODIFY$MOUNT$MOVE$MTS_DISPATCHERS$MULTISET$NATIONAL$NCHAR$NCHAR_CS$NCLOB$NEEDED$NESTED$NETWORK$NEW$NEXT$NOARCHIVELOG$NOAUDIT$NOCACHE$NOCOMPRESS$NOCYCLE$NOFORCE$NOLOGGING$NOMAXVALUE$NOMINVALUE$NONE$NOORDER$NOOVERRIDE$NOPARALLEL$NOPARALLEL$NOREVERSE$NORMAL$NOSORT$NOT$NOTHING$NOWAIT$NULL$NUMBER$NUMERIC$NVARCHAR2$OBJECT$OBJNO$OBJNO_REUSE$OF$OFF$OFFLINE$OID$OIDINDEX$OLD$ON$ONLINE$ONLY$OPCODE$OPEN$OPTIMAL$OPTIMIZER_GOAL$OPTION$OR$ORDER$ORGANIZATION$OSLABEL$OVERFLOW$OWN$PACKAGE$PARALLEL$PARTITION$PASSWORD$PASSWORD_GRACE_TIME$PASSWORD_LIFE_TIME$PASSWORD_LOCK_TIME$PASSWORD_REUSE_MAX$PASSWORD_REUSE_TIME$PASSWORD_VERIFY_FUNCTION$PCTFREE$PCTINCREASE$PCTTHRESHOLD$PCTUSED$PCTVERSION$PERCENT$PERMANENT$PLAN$PLSQL_DEBUG$POST_TRANSACTION$PRECISION$PRESERVE$PRIMARY$PRIOR$PRIVATE$PRIVATE_SGA$PRIVILEGE$PRIVILEGES$PROCEDURE$PROFILE$PUBLIC$PURGE$QUEUE$QUOTA$RANGE$RAW$RBA$READ$READUP$REAL$REBUILD$RECOVER$RECOVERABLE$RECOVERY$REF$REFERENCES$REFERENCING$REFRESH$RENAME$REPLACE$RESET$RESETLOGS$RESIZE$RESOURCE$RESTRICTED$RETURN$RETURNING$REUSE$REVERSE$REVOKE$ROLE$ROLES$ROLLBACK$ROW$ROWID$ROWNUM$ROWS$RULE$SAMPLE$SAVEPOINT$SB4$SCAN_INSTANCES$SCHEMA$SCN$SCOPE$SD_ALL$SD_INHIBIT$SD_SHOW$SEGMENT$SEG_BLOCK$SEG_FILE$SELECT$SEQUENCE$SERIALIZABLE$SESSION$SESSION_CACHED_CURSORS$SESSIONS_PER_USER$SET$SHARE$SHARED$SHARED_POOL$SHRINK$SIZE$SKIP$SKIP_UNUSABLE_INDEXES$SMALLINT$SNAPSHOT$SOME$SORT$SPECIFICATION$SPLIT$SQL_TRACE$STANDBY$START$STATEMENT_ID$STATISTICS$STOP$STORAGE$STORE$STRUCTURE$SUCCESSFUL$SWITCH$SYS_OP_ENFORCE_NOT_NULL$SYS_OP_NTCIMG$SYNONYM$SYSDATE$SYSDBA$SYSOPER$SYSTEM$TABLE$TABLES$TABLESPACE$TABLESPACE_NO$TABNO$TEMPORARY$THAN$THE$THEN$THREAD$TIMESTAMP$TIME$TO$TOPLEVEL$TRACE$TRACING$TRANSACTION$TRANSITIONAL$TRIGGER$TRIGGERS$TRUE$TRUNCATE$TX$TYPE$UB2$UBA$UID$UNARCHIVED$UNDO$UNION$UNIQUE$UNLIMITED$UNLOCK$UNRECOVERABLE$UNTIL$UNUSABLE$UNUSED$UPDATABLE$UPDATE$USAGE$USE$USER$USING$VALIDATE$VALIDATION$VALUE$VALUES$VARCHAR$VARCHAR2$VARYING$VIEW$WHEN$WHENEVER$WHERE$WITH$WITHOUT$WORK$WRITE$WRITEDOWN$WRITEUP$XID$YEAR$ZONE$", "x")
 
         ' 主キー項目の取得
         pkCount = 0
         For cnt = 0 To columns.Length - 1
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 If pkCount > 0 Then pkList = pkList & ","
-                pkList = pkList & columns(cnt).hpr
+                pkList = pkList & columns(cnt).COLUMN_NAME
                 pkCount = pkCount + 1
             End If
         Next
@@ -710,22 +710,22 @@ Module DbScriptTools
         For cnt = 0 To columns.Length - 1
 
             ' フィールド定義情報を、Oracle　Create文に変換
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 nullClause = " Not Null,"
             Else
                 nullClause = " Null,"
             End If
 
-            escapedColumn = db.hed(columns(cnt).hpr.Trim, "$ACCESS$ACCOUNT$ACTIVATE$ADD$ADMIN$ADVISE$AFTER$ALL$ALL_ROWS$ALLOCATE$ALTER$ANALYZE$AND$ANY$ARCHIVE$ARCHIVELOG$ARRAY$AS$ASC$AT$AUDIT$AUTHENTICATED$AUTHORIZATION$AUTOEXTEND$AUTOMATIC$BACKUP$BECOME$BEFORE$BEGIN$BETWEEN$BFILE$BITMAP$BLOB$BLOCK$BODY$BY$CACHE$CACHE_INSTANCES$CANCEL$CASCADE$CAST$CFILE$CHAINED$CHANGE$CHAR$CHAR_CS$CHARACTER$CHECK$CHECKPOINT$CHOOSE$CHUNK$CLEAR$CLOB$CLONE$CLOSE$CLOSE_CACHED_OPEN_CURSORS$CLUSTER$COALESCE$COLUMN$COLUMNS$COMMENT$COMMIT$COMMITTED$COMPATIBILITY$COMPILE$COMPLETE$COMPOSITE_LIMIT$COMPRESS$COMPUTE$CONNECT$CONNECT_TIME$CONSTRAINT$CONSTRAINTS$CONTENTS$CONTINUE$CONTROLFILE$CONVERT$COST$CPU_PER_CALL$CPU_PER_SESSION$CREATE$CURRENT$CURRENT_SCHEMA$CURREN_USER$CURSOR$CYCLE$DANGLING$DATABASE$DATAFILE$DATAFILES$DATAOBJNO$DATE$DBA$DBHIGH$DBLOW$DBMAC$DEALLOCATE$DEBUG$DEC$DECIMAL$DECLARE$DEFAULT$DEFERRABLE$DEFERRED$DEGREE$DELETE$DEREF$DESC$DIRECTORY$DISABLE$DISCONNECT$DISMOUNT$DISTINCT$DISTRIBUTED$DML$DOUBLE$DROP$DUMP$EACH$ELSE$ENABLE$END$ENFORCE$ENTRY$ESCAPE$EXCEPT$EXCEPTIONS$EXCHANGE$EXCLUDING$EXCLUSIVE$EXECUTE$EXISTS$EXPIRE$EXPLAIN$EXTENT$EXTENTS$EXTERNALLY$FAILED_LOGIN_ATTEMPTS$FALSE$FAST$FILE$FIRST_ROWS$FLAGGER$FLOAT$FLOB$FLUSH$FOR$FORCE$FOREIGN$FREELIST$FREELISTS$FROM$FULL$FUNCTION$GLOBAL$GLOBALLY$GLOBAL_NAME$GRANT$GROUP$GROUPS$HASH$HASHKEYS$HAVING$HEADER$HEAP$IDENTIFIED$IDGENERATORS$IDLE_TIME$IF$IMMEDIATE$IN$INCLUDING$INCREMENT$INDEX$INDEXED$INDEXES$INDICATOR$IND_PARTITION$INITIAL$INITIALLY$INITRANS$INSERT$INSTANCE$INSTANCES$INSTEAD$INT$INTEGER$INTERMEDIATE$INTERSECT$INTO$IS$ISOLATION$ISOLATION_LEVEL$KEEP$KEY$KILL$LABEL$LAYER$LESS$LEVEL$LIBRARY$LIKE$LIMIT$LINK$LIST$LOB$LOCAL$LOCK$LOCKED$LOG$LOGFILE$LOGGING$LOGICAL_READS_PER_CALL$LOGICAL_READS_PER_SESSION$LONG$MANAGE$MASTER$MAX$MAXARCHLOGS$MAXDATAFILES$MAXEXTENTS$MAXINSTANCES$MAXLOGFILES$MAXLOGHISTORY$MAXLOGMEMBERS$MAXSIZE$MAXTRANS$MAXVALUE$MIN$MEMBER$MINIMUM$MINEXTENTS$MINUS$MINVALUE$MLSLABEL$MLS_LABEL_FORMAT$MODE$MODIFY$MOUNT$MOVE$MTS_DISPATCHERS$MULTISET$NATIONAL$NCHAR$NCHAR_CS$NCLOB$NEEDED$NESTED$NETWORK$NEW$NEXT$NOARCHIVELOG$NOAUDIT$NOCACHE$NOCOMPRESS$NOCYCLE$NOFORCE$NOLOGGING$NOMAXVALUE$NOMINVALUE$NONE$NOORDER$NOOVERRIDE$NOPARALLEL$NOPARALLEL$NOREVERSE$NORMAL$NOSORT$NOT$NOTHING$NOWAIT$NULL$NUMBER$NUMERIC$NVARCHAR2$OBJECT$OBJNO$OBJNO_REUSE$OF$OFF$OFFLINE$OID$OIDINDEX$OLD$ON$ONLINE$ONLY$OPCODE$OPEN$OPTIMAL$OPTIMIZER_GOAL$OPTION$OR$ORDER$ORGANIZATION$OSLABEL$OVERFLOW$OWN$PACKAGE$PARALLEL$PARTITION$PASSWORD$PASSWORD_GRACE_TIME$PASSWORD_LIFE_TIME$PASSWORD_LOCK_TIME$PASSWORD_REUSE_MAX$PASSWORD_REUSE_TIME$PASSWORD_VERIFY_FUNCTION$PCTFREE$PCTINCREASE$PCTTHRESHOLD$PCTUSED$PCTVERSION$PERCENT$PERMANENT$PLAN$PLSQL_DEBUG$POST_TRANSACTION$PRECISION$PRESERVE$PRIMARY$PRIOR$PRIVATE$PRIVATE_SGA$PRIVILEGE$PRIVILEGES$PROCEDURE$PROFILE$PUBLIC$PURGE$QUEUE$QUOTA$RANGE$RAW$RBA$READ$READUP$REAL$REBUILD$RECOVER$RECOVERABLE$RECOVERY$REF$REFERENCES$REFERENCING$REFRESH$RENAME$REPLACE$RESET$RESETLOGS$RESIZE$RESOURCE$RESTRICTED$RETURN$RETURNING$REUSE$REVERSE$REVOKE$ROLE$ROLES$ROLLBACK$ROW$ROWID$ROWNUM$ROWS$RULE$SAMPLE$SAVEPOINT$SB4$SCAN_INSTANCES$SCHEMA$SCN$SCOPE$SD_ALL$SD_INHIBIT$SD_SHOW$SEGMENT$SEG_BLOCK$SEG_FILE$SELECT$SEQUENCE$SERIALIZABLE$SESSION$SESSION_CACHED_CURSORS$SESSIONS_PER_USER$SET$SHARE$SHARED$SHARED_POOL$SHRINK$SIZE$SKIP$SKIP_UNUSABLE_INDEXES$SMALLINT$SNAPSHOT$SOME$SORT$SPECIFICATION$SPLIT$SQL_TRACE$STANDBY$START$STATEMENT_ID$STATISTICS$STOP$STORAGE$STORE$STRUCTURE$SUCCESSFUL$SWITCH$SYS_OP_ENFORCE_NOT_NULL$SYS_OP_NTCIMG$SYNONYM$SYSDATE$SYSDBA$SYSOPER$SYSTEM$TABLE$TABLES$TABLESPACE$TABLESPACE_NO$TABNO$TEMPORARY$THAN$THE$THEN$THREAD$TIMESTAMP$TIME$TO$TOPLEVEL$TRACE$TRACING$TRANSACTION$TRANSITIONAL$TRIGGER$TRIGGERS$TRUE$TRUNCATE$TX$TYPE$UB2$UBA$UID$UNARCHIVED$UNDO$UNION$UNIQUE$UNLIMITED$UNLOCK$UNRECOVERABLE$UNTIL$UNUSABLE$UNUSED$UPDATABLE$UPDATE$USAGE$USE$USER$USING$VALIDATE$VALIDATION$VALUE$VALUES$VARCHAR$VARCHAR2$VARYING$VIEW$WHEN$WHENEVER$WHERE$WITH$WITHOUT$WORK$WRITE$WRITEDOWN$WRITEUP$XID$YEAR$ZONE$", "x")
+            escapedColumn = db.ReservedWordQuote(columns(cnt).COLUMN_NAME.Trim, "$ACCESS$ACCOUNT$ACTIVATE$ADD$ADMIN$ADVISE$AFTER$ALL$ALL_ROWS$ALLOCATE$ALTER$ANALYZE$AND$ANY$ARCHIVE$ARCHIVELOG$ARRAY$AS$ASC$AT$AUDIT$AUTHENTICATED$AUTHORIZATION$AUTOEXTEND$AUTOMATIC$BACKUP$BECOME$BEFORE$BEGIN$BETWEEN$BFILE$BITMAP$BLOB$BLOCK$BODY$BY$CACHE$CACHE_INSTANCES$CANCEL$CASCADE$CAST$CFILE$CHAINED$CHANGE$CHAR$CHAR_CS$CHARACTER$CHECK$CHECKPOINT$CHOOSE$CHUNK$CLEAR$CLOB$CLONE$CLOSE$CLOSE_CACHED_OPEN_CURSORS$CLUSTER$COALESCE$COLUMN$COLUMNS$COMMENT$COMMIT$COMMITTED$COMPATIBILITY$COMPILE$COMPLETE$COMPOSITE_LIMIT$COMPRESS$COMPUTE$CONNECT$CONNECT_TIME$CONSTRAINT$CONSTRAINTS$CONTENTS$CONTINUE$CONTROLFILE$CONVERT$COST$CPU_PER_CALL$CPU_PER_SESSION$CREATE$CURRENT$CURRENT_SCHEMA$CURREN_USER$CURSOR$CYCLE$DANGLING$DATABASE$DATAFILE$DATAFILES$DATAOBJNO$DATE$DBA$DBHIGH$DBLOW$DBMAC$DEALLOCATE$DEBUG$DEC$DECIMAL$DECLARE$DEFAULT$DEFERRABLE$DEFERRED$DEGREE$DELETE$DEREF$DESC$DIRECTORY$DISABLE$DISCONNECT$DISMOUNT$DISTINCT$DISTRIBUTED$DML$DOUBLE$DROP$DUMP$EACH$ELSE$ENABLE$END$ENFORCE$ENTRY$ESCAPE$EXCEPT$EXCEPTIONS$EXCHANGE$EXCLUDING$EXCLUSIVE$EXECUTE$EXISTS$EXPIRE$EXPLAIN$EXTENT$EXTENTS$EXTERNALLY$FAILED_LOGIN_ATTEMPTS$FALSE$FAST$FILE$FIRST_ROWS$FLAGGER$FLOAT$FLOB$FLUSH$FOR$FORCE$FOREIGN$FREELIST$FREELISTS$FROM$FULL$FUNCTION$GLOBAL$GLOBALLY$GLOBAL_NAME$GRANT$GROUP$GROUPS$HASH$HASHKEYS$HAVING$HEADER$HEAP$IDENTIFIED$IDGENERATORS$IDLE_TIME$IF$IMMEDIATE$IN$INCLUDING$INCREMENT$INDEX$INDEXED$INDEXES$INDICATOR$IND_PARTITION$INITIAL$INITIALLY$INITRANS$INSERT$INSTANCE$INSTANCES$INSTEAD$INT$INTEGER$INTERMEDIATE$INTERSECT$INTO$IS$ISOLATION$ISOLATION_LEVEL$KEEP$KEY$KILL$LABEL$LAYER$LESS$LEVEL$LIBRARY$LIKE$LIMIT$LINK$LIST$LOB$LOCAL$LOCK$LOCKED$LOG$LOGFILE$LOGGING$LOGICAL_READS_PER_CALL$LOGICAL_READS_PER_SESSION$LONG$MANAGE$MASTER$MAX$MAXARCHLOGS$MAXDATAFILES$MAXEXTENTS$MAXINSTANCES$MAXLOGFILES$MAXLOGHISTORY$MAXLOGMEMBERS$MAXSIZE$MAXTRANS$MAXVALUE$MIN$MEMBER$MINIMUM$MINEXTENTS$MINUS$MINVALUE$MLSLABEL$MLS_LABEL_FORMAT$MODE$MODIFY$MOUNT$MOVE$MTS_DISPATCHERS$MULTISET$NATIONAL$NCHAR$NCHAR_CS$NCLOB$NEEDED$NESTED$NETWORK$NEW$NEXT$NOARCHIVELOG$NOAUDIT$NOCACHE$NOCOMPRESS$NOCYCLE$NOFORCE$NOLOGGING$NOMAXVALUE$NOMINVALUE$NONE$NOORDER$NOOVERRIDE$NOPARALLEL$NOPARALLEL$NOREVERSE$NORMAL$NOSORT$NOT$NOTHING$NOWAIT$NULL$NUMBER$NUMERIC$NVARCHAR2$OBJECT$OBJNO$OBJNO_REUSE$OF$OFF$OFFLINE$OID$OIDINDEX$OLD$ON$ONLINE$ONLY$OPCODE$OPEN$OPTIMAL$OPTIMIZER_GOAL$OPTION$OR$ORDER$ORGANIZATION$OSLABEL$OVERFLOW$OWN$PACKAGE$PARALLEL$PARTITION$PASSWORD$PASSWORD_GRACE_TIME$PASSWORD_LIFE_TIME$PASSWORD_LOCK_TIME$PASSWORD_REUSE_MAX$PASSWORD_REUSE_TIME$PASSWORD_VERIFY_FUNCTION$PCTFREE$PCTINCREASE$PCTTHRESHOLD$PCTUSED$PCTVERSION$PERCENT$PERMANENT$PLAN$PLSQL_DEBUG$POST_TRANSACTION$PRECISION$PRESERVE$PRIMARY$PRIOR$PRIVATE$PRIVATE_SGA$PRIVILEGE$PRIVILEGES$PROCEDURE$PROFILE$PUBLIC$PURGE$QUEUE$QUOTA$RANGE$RAW$RBA$READ$READUP$REAL$REBUILD$RECOVER$RECOVERABLE$RECOVERY$REF$REFERENCES$REFERENCING$REFRESH$RENAME$REPLACE$RESET$RESETLOGS$RESIZE$RESOURCE$RESTRICTED$RETURN$RETURNING$REUSE$REVERSE$REVOKE$ROLE$ROLES$ROLLBACK$ROW$ROWID$ROWNUM$ROWS$RULE$SAMPLE$SAVEPOINT$SB4$SCAN_INSTANCES$SCHEMA$SCN$SCOPE$SD_ALL$SD_INHIBIT$SD_SHOW$SEGMENT$SEG_BLOCK$SEG_FILE$SELECT$SEQUENCE$SERIALIZABLE$SESSION$SESSION_CACHED_CURSORS$SESSIONS_PER_USER$SET$SHARE$SHARED$SHARED_POOL$SHRINK$SIZE$SKIP$SKIP_UNUSABLE_INDEXES$SMALLINT$SNAPSHOT$SOME$SORT$SPECIFICATION$SPLIT$SQL_TRACE$STANDBY$START$STATEMENT_ID$STATISTICS$STOP$STORAGE$STORE$STRUCTURE$SUCCESSFUL$SWITCH$SYS_OP_ENFORCE_NOT_NULL$SYS_OP_NTCIMG$SYNONYM$SYSDATE$SYSDBA$SYSOPER$SYSTEM$TABLE$TABLES$TABLESPACE$TABLESPACE_NO$TABNO$TEMPORARY$THAN$THE$THEN$THREAD$TIMESTAMP$TIME$TO$TOPLEVEL$TRACE$TRACING$TRANSACTION$TRANSITIONAL$TRIGGER$TRIGGERS$TRUE$TRUNCATE$TX$TYPE$UB2$UBA$UID$UNARCHIVED$UNDO$UNION$UNIQUE$UNLIMITED$UNLOCK$UNRECOVERABLE$UNTIL$UNUSABLE$UNUSED$UPDATABLE$UPDATE$USAGE$USE$USER$USING$VALIDATE$VALIDATION$VALUE$VALUES$VARCHAR$VARCHAR2$VARYING$VIEW$WHEN$WHENEVER$WHERE$WITH$WITHOUT$WORK$WRITE$WRITEDOWN$WRITEUP$XID$YEAR$ZONE$", "x")
             '  -- 文字列項目
             '  -- 日付項目
             '  -- 数値項目
             '  -- boolean項目
             ' データ型情報種類毎処理分岐
-            Select Case columns(cnt).hps
+            Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
-                    If columns(cnt).hpu < 256 Then
-                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " char(" & columns(cnt).hpu.ToString & ")"
+                    If columns(cnt).COLUMN_SIZE < 256 Then
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " char(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
 
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
@@ -766,7 +766,7 @@ Module DbScriptTools
                     script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).TYPE_NAME
                     script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
@@ -798,7 +798,7 @@ Module DbScriptTools
     ' データベーステーブル定義情報を基に、テーブル定義文（Create文）を作成する
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function CreatePostgreSqlTableScript(ByRef columns() As DbAccess.ColumnInfo, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
+    Public Function CreatePostgreSqlTableScript(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
 
         ' Same layout. Strings below 4096 become varchar(n), longer ones text; the 91 to 93 group
         ' becomes timestamp. The key constraint is named from the trimmed escaped table name
@@ -814,14 +814,14 @@ Module DbScriptTools
         Dim escapedColumn As String = ""
         pkCount = 0
 
-        escapedTable = db.hed(tableName, "$ABORT$ANALYZE$BINARY$CLUSTER$CONSTRAINT$COPY$DO$EXPLAIN$EXTEND$LISTEN$LOAD$LOCK$MOVE$NEW$NONE$NOTIFY$RESET$SETOF$SHOW$UNLISTEN$UNTIL$VACUUM$VERBOSE$CASE$COALESCE$CROSS$CURRENT$ELSE$END$FALSE$FOREIGN$GLOBAL$GROUP$LOCAL$NULLIF$ORDER$POSITION$PRECISION$TABLE$THEN$TRANSACTION$TRUE$WHEN$ADD$ALL$ALTER$AND$ANY$AS$ASC$BEGIN$BETWEEN$BOTH$BY$CASCADE$CAST$CHAR$CHARACTER$CHECK$CLOSE$COLLATE$COLUMN$COMMIT$CONSTRAINT$CREATE$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DECIMAL$DECLARE$DEFAULT$DELETE$DESC$DISTINCT$DROP$EXECUTE$EXISTS$EXTRACT$FETCH$FLOAT$FOR$FROM$FULL$GRANT$HAVING$IN$INNER$INSERT$INTERVAL$INTO$IS$JOIN$LEADING$LEFT$LIKE$LOCAL$NAMES$NATIONAL$NATURAL$NCHAR$NO$NOT$NULL$NUMERIC$ON$OR$OUTER$PARTIAL$PRIMARY$PRIVILEGES$PROCEDURE$PUBLIC$REFERENCES$REVOKE$RIGHT$ROLLBACK$SELECT$SET$SUBSTRING$TO$TRAILING$TRIM$UNION$UNIQUE$UPDATE$USER$USING$VALUES$VARCHAR$VARYING$VIEW$WHERE$WITH$WORK$", "x")
+        escapedTable = db.ReservedWordQuote(tableName, "$ABORT$ANALYZE$BINARY$CLUSTER$CONSTRAINT$COPY$DO$EXPLAIN$EXTEND$LISTEN$LOAD$LOCK$MOVE$NEW$NONE$NOTIFY$RESET$SETOF$SHOW$UNLISTEN$UNTIL$VACUUM$VERBOSE$CASE$COALESCE$CROSS$CURRENT$ELSE$END$FALSE$FOREIGN$GLOBAL$GROUP$LOCAL$NULLIF$ORDER$POSITION$PRECISION$TABLE$THEN$TRANSACTION$TRUE$WHEN$ADD$ALL$ALTER$AND$ANY$AS$ASC$BEGIN$BETWEEN$BOTH$BY$CASCADE$CAST$CHAR$CHARACTER$CHECK$CLOSE$COLLATE$COLUMN$COMMIT$CONSTRAINT$CREATE$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DECIMAL$DECLARE$DEFAULT$DELETE$DESC$DISTINCT$DROP$EXECUTE$EXISTS$EXTRACT$FETCH$FLOAT$FOR$FROM$FULL$GRANT$HAVING$IN$INNER$INSERT$INTERVAL$INTO$IS$JOIN$LEADING$LEFT$LIKE$LOCAL$NAMES$NATIONAL$NATURAL$NCHAR$NO$NOT$NULL$NUMERIC$ON$OR$OUTER$PARTIAL$PRIMARY$PRIVILEGES$PROCEDURE$PUBLIC$REFERENCES$REVOKE$RIGHT$ROLLBACK$SELECT$SET$SUBSTRING$TO$TRAILING$TRIM$UNION$UNIQUE$UPDATE$USER$USING$VALUES$VARCHAR$VARYING$VIEW$WHERE$WITH$WORK$", "x")
 
         ' 主キー項目の取得
         pkCount = 0
         For cnt = 0 To columns.Length - 1
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 If pkCount > 0 Then pkList = pkList & ","
-                pkList = pkList & columns(cnt).hpr
+                pkList = pkList & columns(cnt).COLUMN_NAME
                 pkCount = pkCount + 1
             End If
         Next
@@ -841,24 +841,24 @@ Module DbScriptTools
         For cnt = 0 To columns.Length - 1
 
             ' フィールド定義情報を、PostgreSQL　Create文に変換
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 nullClause = " Not Null,"
             Else
                 nullClause = " Null,"
             End If
 
-            escapedColumn = db.hed(columns(cnt).hpr.Trim, "$ABORT$ANALYZE$BINARY$CLUSTER$CONSTRAINT$COPY$DO$EXPLAIN$EXTEND$LISTEN$LOAD$LOCK$MOVE$NEW$NONE$NOTIFY$RESET$SETOF$SHOW$UNLISTEN$UNTIL$VACUUM$VERBOSE$CASE$COALESCE$CROSS$CURRENT$ELSE$END$FALSE$FOREIGN$GLOBAL$GROUP$LOCAL$NULLIF$ORDER$POSITION$PRECISION$TABLE$THEN$TRANSACTION$TRUE$WHEN$ADD$ALL$ALTER$AND$ANY$AS$ASC$BEGIN$BETWEEN$BOTH$BY$CASCADE$CAST$CHAR$CHARACTER$CHECK$CLOSE$COLLATE$COLUMN$COMMIT$CONSTRAINT$CREATE$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DECIMAL$DECLARE$DEFAULT$DELETE$DESC$DISTINCT$DROP$EXECUTE$EXISTS$EXTRACT$FETCH$FLOAT$FOR$FROM$FULL$GRANT$HAVING$IN$INNER$INSERT$INTERVAL$INTO$IS$JOIN$LEADING$LEFT$LIKE$LOCAL$NAMES$NATIONAL$NATURAL$NCHAR$NO$NOT$NULL$NUMERIC$ON$OR$OUTER$PARTIAL$PRIMARY$PRIVILEGES$PROCEDURE$PUBLIC$REFERENCES$REVOKE$RIGHT$ROLLBACK$SELECT$SET$SUBSTRING$TO$TRAILING$TRIM$UNION$UNIQUE$UPDATE$USER$USING$VALUES$VARCHAR$VARYING$VIEW$WHERE$WITH$WORK$", "x")
+            escapedColumn = db.ReservedWordQuote(columns(cnt).COLUMN_NAME.Trim, "$ABORT$ANALYZE$BINARY$CLUSTER$CONSTRAINT$COPY$DO$EXPLAIN$EXTEND$LISTEN$LOAD$LOCK$MOVE$NEW$NONE$NOTIFY$RESET$SETOF$SHOW$UNLISTEN$UNTIL$VACUUM$VERBOSE$CASE$COALESCE$CROSS$CURRENT$ELSE$END$FALSE$FOREIGN$GLOBAL$GROUP$LOCAL$NULLIF$ORDER$POSITION$PRECISION$TABLE$THEN$TRANSACTION$TRUE$WHEN$ADD$ALL$ALTER$AND$ANY$AS$ASC$BEGIN$BETWEEN$BOTH$BY$CASCADE$CAST$CHAR$CHARACTER$CHECK$CLOSE$COLLATE$COLUMN$COMMIT$CONSTRAINT$CREATE$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$CURRENT_USER$CURSOR$DECIMAL$DECLARE$DEFAULT$DELETE$DESC$DISTINCT$DROP$EXECUTE$EXISTS$EXTRACT$FETCH$FLOAT$FOR$FROM$FULL$GRANT$HAVING$IN$INNER$INSERT$INTERVAL$INTO$IS$JOIN$LEADING$LEFT$LIKE$LOCAL$NAMES$NATIONAL$NATURAL$NCHAR$NO$NOT$NULL$NUMERIC$ON$OR$OUTER$PARTIAL$PRIMARY$PRIVILEGES$PROCEDURE$PUBLIC$REFERENCES$REVOKE$RIGHT$ROLLBACK$SELECT$SET$SUBSTRING$TO$TRAILING$TRIM$UNION$UNIQUE$UPDATE$USER$USING$VALUES$VARCHAR$VARYING$VIEW$WHERE$WITH$WORK$", "x")
 
             '  -- 文字列項目
             '  -- 日付項目
             '  -- 数値項目
             '  -- boolean項目
             ' データ型情報種類毎処理分岐
-            Select Case columns(cnt).hps
+            Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
                     ' Example: hpu 4095 gives varchar(4095); hpu 4096 gives text.
-                    If columns(cnt).hpu < 4096 Then
-                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).hpu.ToString & ")"
+                    If columns(cnt).COLUMN_SIZE < 4096 Then
+                        columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text"
                     End If
@@ -897,7 +897,7 @@ Module DbScriptTools
                     script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).TYPE_NAME
                     script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
@@ -921,7 +921,7 @@ Module DbScriptTools
     ' SQLite
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function CreateSqliteTableScript(ByRef columns() As DbAccess.ColumnInfo, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
+    Public Function CreateSqliteTableScript(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
 
         ' Same layout. Every string group becomes TEXT whatever its length, and all integer groups
         ' become INTEGER. Non-key columns get only ' ,' with no Null word; key columns still get
@@ -937,14 +937,14 @@ Module DbScriptTools
         Dim escapedColumn As String = ""
         pkCount = 0
 
-        escapedTable = db.hed(tableName, "$_ROWID_$ABORT$ADD$AFTER$ALL$ALTER$ANALYZE$AND$AS$ASC$ATTACH$AUTOINCREMENT$BEFORE$BEGIN$BETWEEN$BY$CASCADE$CASE$CAST$CHECK$COLLATE$COLUMN$COMMIT$CONFLICT$CONSTRAINT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$DATABASE$DEFAULT$DEFERRABLE$DEFERRED$DELETE$DESC$DETACH$DISTINCT$DROP$EACH$ELSE$END$ESCAPE$EXCEPT$EXCLUSIVE$EXISTS$EXPLAIN$FAIL$FOR$FOREIGN$FROM$FULL$GLOB$GROUP$HAVING$IF$IGNORE$IMMEDIATE$IN$INDEX$INDEXED$INITIALLY$INNER$INSERT$INSTEAD$INTERSECT$INTO$IS$ISNULL$JOIN$KEY$LEFT$LIKE$LIMIT$MAIN$MATCH$NATURAL$NOT$NOTNULL$NULL$OF$OFFSET$OID$ON$OR$ORDER$OUTER$PLAN$PRAGMA$PRIMARY$QUERY$RAISE$REFERENCES$REGEXP$REINDEX$RELEASE$RENAME$REPLACE$RESTRICT$RIGHT$ROLLBACK$ROW$ROWID$SAVEPOINT$SELECT$SET$SQLITE_MASTER$SQLITE_SEQUENCE$SQLITE_TEMP_MASTER$TABLE$TEMP$TEMPORARY$THEN$TO$TRANSACTION$TRIGGER$UNION$UNIQUE$UPDATE$USING$VACUUM$VALUES$VIEW$VIRTUAL$WHEN$WHERE$", "x")
+        escapedTable = db.ReservedWordQuote(tableName, "$_ROWID_$ABORT$ADD$AFTER$ALL$ALTER$ANALYZE$AND$AS$ASC$ATTACH$AUTOINCREMENT$BEFORE$BEGIN$BETWEEN$BY$CASCADE$CASE$CAST$CHECK$COLLATE$COLUMN$COMMIT$CONFLICT$CONSTRAINT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$DATABASE$DEFAULT$DEFERRABLE$DEFERRED$DELETE$DESC$DETACH$DISTINCT$DROP$EACH$ELSE$END$ESCAPE$EXCEPT$EXCLUSIVE$EXISTS$EXPLAIN$FAIL$FOR$FOREIGN$FROM$FULL$GLOB$GROUP$HAVING$IF$IGNORE$IMMEDIATE$IN$INDEX$INDEXED$INITIALLY$INNER$INSERT$INSTEAD$INTERSECT$INTO$IS$ISNULL$JOIN$KEY$LEFT$LIKE$LIMIT$MAIN$MATCH$NATURAL$NOT$NOTNULL$NULL$OF$OFFSET$OID$ON$OR$ORDER$OUTER$PLAN$PRAGMA$PRIMARY$QUERY$RAISE$REFERENCES$REGEXP$REINDEX$RELEASE$RENAME$REPLACE$RESTRICT$RIGHT$ROLLBACK$ROW$ROWID$SAVEPOINT$SELECT$SET$SQLITE_MASTER$SQLITE_SEQUENCE$SQLITE_TEMP_MASTER$TABLE$TEMP$TEMPORARY$THEN$TO$TRANSACTION$TRIGGER$UNION$UNIQUE$UPDATE$USING$VACUUM$VALUES$VIEW$VIRTUAL$WHEN$WHERE$", "x")
 
         ' 主キー項目の取得
         pkCount = 0
         For cnt = 0 To columns.Length - 1
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 If pkCount > 0 Then pkList = pkList & ","
-                pkList = pkList & columns(cnt).hpr
+                pkList = pkList & columns(cnt).COLUMN_NAME
                 pkCount = pkCount + 1
             End If
         Next
@@ -964,23 +964,23 @@ Module DbScriptTools
         For cnt = 0 To columns.Length - 1
 
             ' フィールド定義情報を、SQLite　Create文に変換
-            If columns(cnt).hpx = 1 Then
+            If columns(cnt).Pkey = 1 Then
                 nullClause = " Not Null,"
             Else
                 ' A SQLite column needs no null clause, so only the comma is written.
                 nullClause = " ,"
             End If
-            escapedColumn = db.hed(columns(cnt).hpr.Trim, "$_ROWID_$ABORT$ADD$AFTER$ALL$ALTER$ANALYZE$AND$AS$ASC$ATTACH$AUTOINCREMENT$BEFORE$BEGIN$BETWEEN$BY$CASCADE$CASE$CAST$CHECK$COLLATE$COLUMN$COMMIT$CONFLICT$CONSTRAINT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$DATABASE$DEFAULT$DEFERRABLE$DEFERRED$DELETE$DESC$DETACH$DISTINCT$DROP$EACH$ELSE$END$ESCAPE$EXCEPT$EXCLUSIVE$EXISTS$EXPLAIN$FAIL$FOR$FOREIGN$FROM$FULL$GLOB$GROUP$HAVING$IF$IGNORE$IMMEDIATE$IN$INDEX$INDEXED$INITIALLY$INNER$INSERT$INSTEAD$INTERSECT$INTO$IS$ISNULL$JOIN$KEY$LEFT$LIKE$LIMIT$MAIN$MATCH$NATURAL$NOT$NOTNULL$NULL$OF$OFFSET$OID$ON$OR$ORDER$OUTER$PLAN$PRAGMA$PRIMARY$QUERY$RAISE$REFERENCES$REGEXP$REINDEX$RELEASE$RENAME$REPLACE$RESTRICT$RIGHT$ROLLBACK$ROW$ROWID$SAVEPOINT$SELECT$SET$SQLITE_MASTER$SQLITE_SEQUENCE$SQLITE_TEMP_MASTER$TABLE$TEMP$TEMPORARY$THEN$TO$TRANSACTION$TRIGGER$UNION$UNIQUE$UPDATE$USING$VACUUM$VALUES$VIEW$VIRTUAL$WHEN$WHERE$", "x")
+            escapedColumn = db.ReservedWordQuote(columns(cnt).COLUMN_NAME.Trim, "$_ROWID_$ABORT$ADD$AFTER$ALL$ALTER$ANALYZE$AND$AS$ASC$ATTACH$AUTOINCREMENT$BEFORE$BEGIN$BETWEEN$BY$CASCADE$CASE$CAST$CHECK$COLLATE$COLUMN$COMMIT$CONFLICT$CONSTRAINT$CREATE$CROSS$CURRENT_DATE$CURRENT_TIME$CURRENT_TIMESTAMP$DATABASE$DEFAULT$DEFERRABLE$DEFERRED$DELETE$DESC$DETACH$DISTINCT$DROP$EACH$ELSE$END$ESCAPE$EXCEPT$EXCLUSIVE$EXISTS$EXPLAIN$FAIL$FOR$FOREIGN$FROM$FULL$GLOB$GROUP$HAVING$IF$IGNORE$IMMEDIATE$IN$INDEX$INDEXED$INITIALLY$INNER$INSERT$INSTEAD$INTERSECT$INTO$IS$ISNULL$JOIN$KEY$LEFT$LIKE$LIMIT$MAIN$MATCH$NATURAL$NOT$NOTNULL$NULL$OF$OFFSET$OID$ON$OR$ORDER$OUTER$PLAN$PRAGMA$PRIMARY$QUERY$RAISE$REFERENCES$REGEXP$REINDEX$RELEASE$RENAME$REPLACE$RESTRICT$RIGHT$ROLLBACK$ROW$ROWID$SAVEPOINT$SELECT$SET$SQLITE_MASTER$SQLITE_SEQUENCE$SQLITE_TEMP_MASTER$TABLE$TEMP$TEMPORARY$THEN$TO$TRANSACTION$TRIGGER$UNION$UNIQUE$UPDATE$USING$VACUUM$VALUES$VIEW$VIRTUAL$WHEN$WHERE$", "x")
 
             '  -- 文字列項目
             '  -- 日付項目
             '  -- 数値項目
             '  -- boolean項目
             ' データ型情報種類毎処理分岐
-            Select Case columns(cnt).hps
+            Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
                     ' Both branches write TEXT, so the 4096 test has no effect on the output.
-                    If columns(cnt).hpu < 4096 Then
+                    If columns(cnt).COLUMN_SIZE < 4096 Then
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " TEXT"
                     Else
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " TEXT"
@@ -1020,7 +1020,7 @@ Module DbScriptTools
                     script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).hpt
+                    columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).TYPE_NAME
                     script = script & builder.atPadright(columnLine, 45) & " NULL,   --注意：データ型判定エラー手作業修正必要" & vbCrLf
             End Select
         Next
@@ -1043,7 +1043,7 @@ Module DbScriptTools
     ' ■ テーブルデータの転送（接続文字列指定）
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function CopyTableRowsFromConnectionStrings(ByRef sourceConnectionString As String, ByRef targetConnectionString As String, ByVal selectSql As String, ByVal tableName As String, Optional ByVal columns() As DbAccess.ColumnInfo = Nothing, _
+    Public Function CopyTableRowsFromConnectionStrings(ByRef sourceConnectionString As String, ByRef targetConnectionString As String, ByVal selectSql As String, ByVal tableName As String, Optional ByVal columns() As ClsAtODBC.atODBCSchemaColumnType = Nothing, _
                                         Optional ByVal updateExisting As Boolean = False, Optional ByRef statusLabel As Label = Nothing, Optional ByRef message As Object = Nothing, _
                                                                                                      Optional ByVal zeroPad As Integer = 9) As Integer
         ' Opens source and target from their connection strings, copies with CopyTableRows and
@@ -1056,12 +1056,12 @@ Module DbScriptTools
         Dim rt As Integer
 
         mo_Su = New OdbcConnection
-        rt = db.hcl(mo_Ku, sourceConnectionString, Nothing)
+        rt = db.Open(mo_Ku, sourceConnectionString, Nothing)
         If rt < 1 Then
             Return (-1)
         End If
 
-        rt = db.hcl(mo_Su, targetConnectionString, Nothing)
+        rt = db.Open(mo_Su, targetConnectionString, Nothing)
         If rt < 1 Then
             Return (-1)
         End If
@@ -1084,7 +1084,7 @@ Module DbScriptTools
     ' -------------------------------------------------------------------------------------------------------------------
     '
     Public Function CopyTableRows(ByRef sourceConn As OdbcConnection, ByRef targetConn As OdbcConnection, ByVal selectSql As String, ByVal tableName As String, _
-                                        Optional ByVal columns() As DbAccess.ColumnInfo = Nothing, Optional ByVal updateExisting As Boolean = False, _
+                                        Optional ByVal columns() As ClsAtODBC.atODBCSchemaColumnType = Nothing, Optional ByVal updateExisting As Boolean = False, _
                                         Optional ByRef statusLabel As Label = Nothing, _
                                         Optional ByRef message As Object = Nothing, _
                                         Optional ByVal zeroPad As Integer = 9) As Integer
@@ -1125,7 +1125,7 @@ Module DbScriptTools
         ' Metadata is read from the target table only when the caller passes none. Here only a
         ' negative hdf result counts as failure.
         If columns Is Nothing Then
-            rt = db.hdf(targetConn, tableName, columns, Nothing, True, False)
+            rt = db.GetSchemaColumn(targetConn, tableName, columns, Nothing, True, False)
             If rt < 0 Then
                 rt_MESSAGE = ""
                 rt_MESSAGE = rt_MESSAGE & "Err on ODBCx_TableAdd" & vbCrLf
@@ -1147,14 +1147,14 @@ Module DbScriptTools
         ' check, and updateExisting never applies.
         pkCount = 0
         For CntCom = 0 To columns.Length - 1
-            If columns(CntCom).hpx = 1 Then
+            If columns(CntCom).Pkey = 1 Then
                 pkCount = pkCount + 1
             End If
         Next
 
         ' hcv picks the mark used around group 2 values in the literal text: '#' when it returns
         ' True, otherwise a single quote.
-        If db.hcv(targetConn, tableName) = True Then
+        If db.IsSelectable(targetConn, tableName) = True Then
             mg_Han = "#"
         Else
             mg_Han = "'"
@@ -1242,15 +1242,15 @@ Module DbScriptTools
 
                         ' hqb is used as a Boolean here, so any non-zero value turns padding on
                         ' for a column where hdh returns 1. And evaluates both operands.
-                        If (db.hdh(columns(CntCom).hps) = 1 And columns(CntCom).hqb) Then
+                        If (db.Datatype判定(columns(CntCom).DATA_TYPE) = 1 And columns(CntCom).CodeSize) Then
                             padValue = CStr(data(CntCom))
                             padValue = padValue.Trim
                             ' Only values no longer than hqb are padded. A run of zeros goes in
                             ' front and fzt is given hqb. Example: '123' with hqb 5 reaches fzt as
                             ' the zeros followed by '123', together with 5. A 6-character value
                             ' with hqb 5 is kept as read.
-                            If padValue.Length <= columns(CntCom).hqb Then
-                                data(CntCom) = builder.atStrRight("0000000000000000000000000000000000" & padValue.Trim, columns(CntCom).hqb)
+                            If padValue.Length <= columns(CntCom).CodeSize Then
+                                data(CntCom) = builder.atStrRight("0000000000000000000000000000000000" & padValue.Trim, columns(CntCom).CodeSize)
                             End If
                         End If
 
@@ -1362,7 +1362,7 @@ Module DbScriptTools
     ' ■ 一件分の Insert文を生成
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function BuildInsertStatement(ByRef mp_Flist() As DbAccess.ColumnInfo, ByRef mp_data() As Object, _
+    Public Function BuildInsertStatement(ByRef mp_Flist() As ClsAtODBC.atODBCSchemaColumnType, ByRef mp_data() As Object, _
                                             ByVal mp_Table_Name As String, _
                                             Optional ByVal mp_MarkZen As String = "'", _
                                             Optional ByVal mp_MarkHan As String = "#", _
@@ -1385,7 +1385,7 @@ Module DbScriptTools
             For CntCom = 0 To mp_Flist.Length - 1
                 If CntCom > 0 Then wk_SQL = wk_SQL & ","
 
-                Select Case db.hdh(mp_Flist(CntCom).hps)
+                Select Case db.Datatype判定(mp_Flist(CntCom).DATA_TYPE)
                     Case 0
                         ' A DBNull becomes an empty string here, leaving nothing between its
                         ' commas.
@@ -1395,7 +1395,7 @@ Module DbScriptTools
 
                         ' This chain is the one ExecuteInsertRow binds, so the text shown on
                         ' failure carries the value that was sent.
-                        wk_SQL = wk_SQL & mp_MarkZen & builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False), zeroPad), False) & mp_MarkZen
+                        wk_SQL = wk_SQL & mp_MarkZen & builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).COLUMN_SIZE, False), zeroPad), False) & mp_MarkZen
 
                     Case 2
                         wk_SQL = wk_SQL & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
@@ -1422,7 +1422,7 @@ Module DbScriptTools
     ' ■ 一件分の Update文を生成
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function BuildUpdateStatement(ByRef mp_Flist() As DbAccess.ColumnInfo, ByRef mp_data() As Object, _
+    Public Function BuildUpdateStatement(ByRef mp_Flist() As ClsAtODBC.atODBCSchemaColumnType, ByRef mp_data() As Object, _
                                             ByVal mp_Table_Name As String, _
                                             Optional ByVal mp_MarkZen As String = "'", _
                                             Optional ByVal mp_MarkHan As String = "#") As String
@@ -1443,29 +1443,29 @@ Module DbScriptTools
 
         For CntCom = 0 To mp_Flist.Length - 1
             If CntCom > 0 Then wf_SQL_data = wf_SQL_data & ","
-            Select Case db.hdh(mp_Flist(CntCom).hps)
+            Select Case db.Datatype判定(mp_Flist(CntCom).DATA_TYPE)
                 Case 0
-                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_data(CntCom).ToString
+                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_data(CntCom).ToString
                 Case 1
-                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_MarkZen & builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False) & mp_MarkZen
+                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_MarkZen & builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).COLUMN_SIZE, False) & mp_MarkZen
                 Case 2
-                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
+                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
                 Case Else
-                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=" & mp_data(CntCom).ToString
+                    wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_data(CntCom).ToString
             End Select
 
-            If mp_Flist(CntCom).hpx = 1 Then
+            If mp_Flist(CntCom).Pkey = 1 Then
                 If rd_PkNum > 0 Then wf_SQL_PK = wf_SQL_PK & " and "
 
-                Select Case db.hdh(mp_Flist(CntCom).hps)
+                Select Case db.Datatype判定(mp_Flist(CntCom).DATA_TYPE)
                     Case 0
-                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_data(CntCom).ToString
+                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_data(CntCom).ToString
                     Case 1
-                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_MarkZen & builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).hpu, False) & mp_MarkZen
+                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_MarkZen & builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).COLUMN_SIZE, False) & mp_MarkZen
                     Case 2
-                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
+                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_MarkHan & mp_data(CntCom).ToString.Trim & mp_MarkHan
                     Case Else
-                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).hpr & "=" & mp_data(CntCom).ToString
+                        wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_data(CntCom).ToString
                 End Select
                 rd_PkNum = rd_PkNum + 1
             End If
@@ -1490,7 +1490,7 @@ Module DbScriptTools
     '
     ' -------------------------------------------------------------------------------------------------------------------
     Public Function RowExists(ByRef ca As OdbcConnection, _
-                                        ByRef mp_Flist() As DbAccess.ColumnInfo, _
+                                        ByRef mp_Flist() As ClsAtODBC.atODBCSchemaColumnType, _
                                         ByRef mp_data() As Object, _
                                         ByVal mp_TableName As String, _
                                         Optional ByVal mp_MarkZen As String = "'", _
@@ -1514,10 +1514,10 @@ Module DbScriptTools
         wf_SQL = wf_SQL & "select count(*) from " & mp_TableName & "  "
 
         For CntCom = 0 To mp_Flist.Length - 1
-            If mp_Flist(CntCom).hpx = 1 Then
+            If mp_Flist(CntCom).Pkey = 1 Then
                 If rd_PkNum > 0 Then wf_SQL_data = wf_SQL_data & " and "
 
-                wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).hpr & "=?"
+                wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).COLUMN_NAME & "=?"
                 ' Values use RowParameterValue, the same conversion ExecuteUpdateRow binds.
                 keyValues.Add(RowParameterValue(mp_Flist(CntCom), mp_data(CntCom)))
                 rd_PkNum = rd_PkNum + 1
@@ -1581,9 +1581,9 @@ Module DbScriptTools
     ''' there raises an exception. Other groups pass through unchanged, except that Nothing becomes
     ''' DBNull.
     ''' </summary>
-    Private Function RowParameterValue(ByVal column As DbAccess.ColumnInfo, ByVal value As Object) As Object
-        If db.hdh(column.hps) = 1 Then
-            Return builder.atCutStringSQL(value.ToString.Trim, column.hpu, False)
+    Private Function RowParameterValue(ByVal column As ClsAtODBC.atODBCSchemaColumnType, ByVal value As Object) As Object
+        If db.Datatype判定(column.DATA_TYPE) = 1 Then
+            Return builder.atCutStringSQL(value.ToString.Trim, column.COLUMN_SIZE, False)
         End If
         If value Is Nothing Then Return DBNull.Value
         Return value
@@ -1595,7 +1595,7 @@ Module DbScriptTools
     ''' groups go through RowParameterValue. Returns rows affected, or -1 with errorText set.
     ''' errorText is cleared on entry because the caller judges failure from it.
     ''' </summary>
-    Private Function ExecuteInsertRow(ByRef connection As OdbcConnection, ByRef columns() As DbAccess.ColumnInfo, ByRef data() As Object, _
+    Private Function ExecuteInsertRow(ByRef connection As OdbcConnection, ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByRef data() As Object, _
                                       ByVal tableName As String, ByVal zeroPad As Integer, ByRef errorText As String) As Integer
         Dim marks As String = ""
         errorText = ""
@@ -1604,8 +1604,8 @@ Module DbScriptTools
                 For CntCom = 0 To columns.Length - 1
                     If CntCom > 0 Then marks = marks & ","
                     marks = marks & "?"
-                    If db.hdh(columns(CntCom).hps) = 1 Then
-                        command.Parameters.AddWithValue("?", builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(data(CntCom).ToString.Trim, columns(CntCom).hpu, False), zeroPad), False))
+                    If db.Datatype判定(columns(CntCom).DATA_TYPE) = 1 Then
+                        command.Parameters.AddWithValue("?", builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(data(CntCom).ToString.Trim, columns(CntCom).COLUMN_SIZE, False), zeroPad), False))
                     Else
                         command.Parameters.AddWithValue("?", RowParameterValue(columns(CntCom), data(CntCom)))
                     End If
@@ -1627,7 +1627,7 @@ Module DbScriptTools
     ''' also repeated in the WHERE list. With no hpx = 1 column the WHERE text would be empty;
     ''' CopyTableRows only reaches this when pkCount is above zero and the key already exists.
     ''' </summary>
-    Private Function ExecuteUpdateRow(ByRef connection As OdbcConnection, ByRef columns() As DbAccess.ColumnInfo, ByRef data() As Object, _
+    Private Function ExecuteUpdateRow(ByRef connection As OdbcConnection, ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByRef data() As Object, _
                                       ByVal tableName As String, ByRef errorText As String) As Integer
         Dim setText As String = ""
         Dim keyText As String = ""
@@ -1638,11 +1638,11 @@ Module DbScriptTools
                 For CntCom = 0 To columns.Length - 1
                     Dim columnValue As Object = RowParameterValue(columns(CntCom), data(CntCom))
                     If setText <> "" Then setText = setText & ","
-                    setText = setText & columns(CntCom).hpr & "=?"
+                    setText = setText & columns(CntCom).COLUMN_NAME & "=?"
                     command.Parameters.AddWithValue("?", columnValue)
-                    If columns(CntCom).hpx = 1 Then
+                    If columns(CntCom).Pkey = 1 Then
                         If keyText <> "" Then keyText = keyText & " and "
-                        keyText = keyText & columns(CntCom).hpr & "=?"
+                        keyText = keyText & columns(CntCom).COLUMN_NAME & "=?"
                         keyValues.Add(columnValue)
                     End If
                 Next
@@ -1670,14 +1670,14 @@ Module DbScriptTools
     ''' CompareRowValues dispose it.
     ''' </summary>
     Private Function CreateKeyCommand(ByRef connection As OdbcConnection, ByVal sqlHead As String, _
-                                      ByRef columns() As DbAccess.ColumnInfo, ByRef reader As OdbcDataReader) As OdbcCommand
+                                      ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByRef reader As OdbcDataReader) As OdbcCommand
         Dim command As New OdbcCommand()
         Dim whereText As String = ""
         For col = 0 To columns.Length - 1
-            If columns(col).hpx = 1 Then
+            If columns(col).Pkey = 1 Then
                 If whereText <> "" Then whereText = whereText & " and  "
-                whereText = whereText & columns(col).hpr & "=?"
-                Select Case db.hdh(columns(col).hps)
+                whereText = whereText & columns(col).COLUMN_NAME & "=?"
+                Select Case db.Datatype判定(columns(col).DATA_TYPE)
                     Case 0, 2
                         command.Parameters.AddWithValue("?", reader(col))
                     Case Else
@@ -1748,7 +1748,7 @@ Module DbScriptTools
         ret = 0
         rt = 0
 
-        rt = db.hcl(newConn, newConnectionString, Nothing)
+        rt = db.Open(newConn, newConnectionString, Nothing)
         If rt < 0 Then
             Return rt
         End If
@@ -1758,7 +1758,7 @@ Module DbScriptTools
         If replaceAll Then
             oldConn = Nothing
         Else
-            rt = db.hcl(oldConn, oldConnectionString, Nothing)
+            rt = db.Open(oldConn, oldConnectionString, Nothing)
             If rt < 0 Then
                 Return rt
             End If
@@ -1767,8 +1767,8 @@ Module DbScriptTools
         ret = SyncTableData(newConn, oldConn, tableList, outputFile, deleteFile, isAccess, replaceAll, includeColumnNames, statusLabel, newConnectionString, oldConnectionString)
 
         ' データベース接続のクローズ
-        rt = db.hcm(newConn, Nothing)
-        rt = db.hcm(oldConn, Nothing)
+        rt = db.Close(newConn, Nothing)
+        rt = db.Close(oldConn, Nothing)
         Return ret
 
     End Function
@@ -1922,12 +1922,12 @@ Module DbScriptTools
         Dim newConn As New OdbcConnection
         Dim oldConn As New OdbcConnection
 
-        rt = db.hcl(newConn, newConnectionString, Nothing)
+        rt = db.Open(newConn, newConnectionString, Nothing)
         If rt < 1 Then
             Return (-1)
         End If
 
-        rt = db.hcl(oldConn, oldConnectionString, Nothing)
+        rt = db.Open(oldConn, oldConnectionString, Nothing)
         If rt < 1 Then
             Return (-1)
         End If
@@ -1966,7 +1966,7 @@ Module DbScriptTools
         Dim checkSql As String
         Dim readCount, ret, rt As Integer
         Dim selectSql As String
-        Dim columns() As DbAccess.ColumnInfo = {}
+        Dim columns() As ClsAtODBC.atODBCSchemaColumnType = {}
         selectSql = ""
         Dim excludeSpec As String
         Dim excludeColumns() As Integer
@@ -1996,7 +1996,7 @@ Module DbScriptTools
 
         Application.DoEvents()
         Try
-            rt = db.hdf(newConn, tableName, columns, Nothing, True, False)
+            rt = db.GetSchemaColumn(newConn, tableName, columns, Nothing, True, False)
             If rt < 1 Then
                 MessageBox.Show("テーブルの定義情報の取得に失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "テーブル名=" & tableName, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return (-1)
@@ -2069,7 +2069,7 @@ Module DbScriptTools
         Dim rt As Integer
         Dim mo_Sc As New OdbcConnection
 
-        rt = db.hcl(mo_Sc, connectionString, Nothing)
+        rt = db.Open(mo_Sc, connectionString, Nothing)
         If rt < 1 Then
             Return (-1)
         End If
@@ -2101,7 +2101,7 @@ Module DbScriptTools
         Dim mo_Data As OdbcDataReader = Nothing
         Dim readCount, ret, rt As Integer
         Dim selectSql As String
-        Dim columns() As DbAccess.ColumnInfo = {}
+        Dim columns() As ClsAtODBC.atODBCSchemaColumnType = {}
         selectSql = ""
         Dim orderBy As String = ""
         Dim total As Integer = 0
@@ -2111,7 +2111,7 @@ Module DbScriptTools
 
         Application.DoEvents()
         Try
-            rt = db.hdf(connection, tableName, columns, Nothing, True, False)
+            rt = db.GetSchemaColumn(connection, tableName, columns, Nothing, True, False)
             If rt < 1 Then
                 MessageBox.Show("テーブルの定義情報の取得に失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "テーブル名=" & tableName, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return (-1)
@@ -2175,12 +2175,12 @@ Module DbScriptTools
         Dim newConn As New OdbcConnection
         Dim oldConn As New OdbcConnection
 
-        rt = db.hcl(newConn, newConnectionString, Nothing)
+        rt = db.Open(newConn, newConnectionString, Nothing)
         If rt < 1 Then
             Return (-1)
         End If
 
-        rt = db.hcl(oldConn, oldConnectionString, Nothing)
+        rt = db.Open(oldConn, oldConnectionString, Nothing)
         If rt < 1 Then
             Return (-1)
         End If
@@ -2219,7 +2219,7 @@ Module DbScriptTools
         Dim countSql As String
         Dim readCount, ret, rt As Integer
         Dim selectSql As String
-        Dim columns() As DbAccess.ColumnInfo = {}
+        Dim columns() As ClsAtODBC.atODBCSchemaColumnType = {}
         selectSql = ""
         Dim orderBy As String = ""
         Dim deleteSql As String
@@ -2232,7 +2232,7 @@ Module DbScriptTools
 
         Application.DoEvents()
         Try
-            rt = db.hdf(newConn, tableName, columns, Nothing, True, False)
+            rt = db.GetSchemaColumn(newConn, tableName, columns, Nothing, True, False)
             If rt < 1 Then
                 MessageBox.Show("テーブルの定義情報の取得に失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "テーブル名=" & tableName, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return (-1)
@@ -2385,7 +2385,7 @@ Module DbScriptTools
     ' -------------------------------------------------------------------------------------------------------------------
     '
     Public Function BuildCountQuery(ByVal tableName As String, _
-                                    ByRef columns() As DbAccess.ColumnInfo, _
+                                    ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, _
                                     ByRef reader As OdbcDataReader, _
                                     Optional ByVal isAccess As Boolean = False) As String
 
@@ -2402,7 +2402,7 @@ Module DbScriptTools
     ' -------------------------------------------------------------------------------------------------------------------
     '
     Public Function BuildDeleteStatement(ByVal tableName As String, _
-                                         ByRef columns() As DbAccess.ColumnInfo, _
+                                         ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, _
                                          ByRef reader As OdbcDataReader, _
                                          Optional ByVal isAccess As Boolean = False) As String
 
@@ -2419,7 +2419,7 @@ Module DbScriptTools
     ' -------------------------------------------------------------------------------------------------------------------
     '
     Public Function BuildInsertValues(ByVal tableName As String, _
-                                      ByRef columns() As DbAccess.ColumnInfo, _
+                                      ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, _
                                       ByRef reader As OdbcDataReader, _
                                       Optional ByVal isAccess As Boolean = False, _
                                       Optional ByRef includeColumnNames As Boolean = True) As String
@@ -2438,9 +2438,9 @@ Module DbScriptTools
                 valueList = valueList & ","
                 nameList = nameList & ","
             End If
-            nameList = nameList & columns(col).hpr
+            nameList = nameList & columns(col).COLUMN_NAME
 
-            Select Case db.hdh(columns(col).hps)
+            Select Case db.Datatype判定(columns(col).DATA_TYPE)
                 Case 0
                     valueList = valueList & reader(col).ToString
                 Case 1
@@ -2470,7 +2470,7 @@ Module DbScriptTools
     ' 主キーによる Where句
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function BuildWhereClause(ByRef columns() As DbAccess.ColumnInfo, _
+    Public Function BuildWhereClause(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, _
                                      ByRef reader As OdbcDataReader, _
                                      Optional ByVal isAccess As Boolean = False) As String
 
@@ -2482,22 +2482,22 @@ Module DbScriptTools
         pkCount = 0
 
         For col = 0 To columns.Length - 1
-            If columns(col).hpx = 1 Then
+            If columns(col).Pkey = 1 Then
                 If pkCount > 0 Then whereText = whereText & " and  "
 
-                Select Case db.hdh(columns(col).hps)
+                Select Case db.Datatype判定(columns(col).DATA_TYPE)
                     Case 0
-                        whereText = whereText & columns(col).hpr & "=" & reader(col).ToString
+                        whereText = whereText & columns(col).COLUMN_NAME & "=" & reader(col).ToString
                     Case 1
-                        whereText = whereText & columns(col).hpr & "='" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
+                        whereText = whereText & columns(col).COLUMN_NAME & "='" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
                     Case 2
                         If Not isAccess Then
-                            whereText = whereText & columns(col).hpr & "='" & builder.atEscape変換SQL(reader(col).ToString.Trim, False) & "'"
+                            whereText = whereText & columns(col).COLUMN_NAME & "='" & builder.atEscape変換SQL(reader(col).ToString.Trim, False) & "'"
                         Else
-                            whereText = whereText & columns(col).hpr & "=#" & reader(col).ToString.Trim & "#"
+                            whereText = whereText & columns(col).COLUMN_NAME & "=#" & reader(col).ToString.Trim & "#"
                         End If
                     Case Else
-                        whereText = whereText & columns(col).hpr & "='" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
+                        whereText = whereText & columns(col).COLUMN_NAME & "='" & builder.atEscape変換標準(reader(col).ToString.Trim) & "'"
                 End Select
                 pkCount = pkCount + 1
             End If
@@ -2511,7 +2511,7 @@ Module DbScriptTools
     ' 主キー列の並び（Order by 用）
     ' -------------------------------------------------------------------------------------------------------------------
     '
-    Public Function BuildOrderByList(ByRef columns() As DbAccess.ColumnInfo) As String
+    Public Function BuildOrderByList(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType) As String
 
         ' Starts with a space and joins trimmed key names with commas, in column order. Example:
         ' keys ID and SEQ give ' ID,SEQ'. With no key column the result is a single space.
@@ -2522,9 +2522,9 @@ Module DbScriptTools
         pkCount = 0
 
         For col = 0 To columns.Length - 1
-            If columns(col).hpx = 1 Then
+            If columns(col).Pkey = 1 Then
                 If pkCount > 0 Then orderList = orderList & ","
-                orderList = orderList & columns(col).hpr.Trim
+                orderList = orderList & columns(col).COLUMN_NAME.Trim
                 pkCount = pkCount + 1
             End If
         Next

@@ -35,7 +35,7 @@ Partial Public Class ExcelExporter
 
     Private mFileManager As New FileManager
 
-    Private mDbAccess As New DbAccess
+    Private mDbAccess As New ClsAtODBC
 
     Private mProcessId As Integer = -1
 
@@ -94,12 +94,12 @@ Partial Public Class ExcelExporter
 
         ' Any result below 1 from hcl ends here with -1; hcm runs only after hcl succeeded,
         ' whatever the export returned.
-        result = mDbAccess.hcl(conn, iConnString, Nothing)
+        result = mDbAccess.Open(conn, iConnString, Nothing)
         If result < 1 Then
             Return -1
         End If
         result = ExportQueryToExcel(conn, iSql, iXlsFile, iCaption, iSubCaption, iTitle, iAuthor, iDate, iLabel, iShowExcel, iFontSize, iFontBold, iFontColumn, iReserved)
-        mDbAccess.hcm(conn, Nothing)
+        mDbAccess.Close(conn, Nothing)
         Return result
     End Function
 
@@ -115,7 +115,7 @@ Partial Public Class ExcelExporter
         If isRotated = False Then Return -1
 
         Dim errorText As String = ""
-        result = mDbAccess.hdw(iConn, iSql, iXlsFile, errorText, Nothing)
+        result = mDbAccess.SQLToXls(iConn, iSql, iXlsFile, errorText, Nothing)
         If result < 0 Then
             MessageBox.Show("エクセル出力失敗 On AtODBC_DBXls罫線表示" & vbCrLf & vbCrLf & "SQL=" & iSql & vbCrLf & "XlsFile=" & iXlsFile & vbCrLf & "Err=" & errorText, "メッセージ", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
@@ -228,7 +228,7 @@ Partial Public Class ExcelExporter
             ' and column, so the data is expected to start at A1.
             rowCount = sheet.UsedRange.Rows.Count
             colCount = sheet.UsedRange.Columns.Count
-            columnRange = hjx(1, colCount)
+            columnRange = ColumnsAddress(1, colCount)
             sheet.Columns(columnRange).AutoFit()
 
             If titleRows > 0 Then
@@ -399,6 +399,13 @@ Partial Public Class ExcelExporter
         Return colText1 & rowText1 & ":" & colText2 & rowText2
     End Function
 
+
+    ''' <summary>
+    ''' Whole columns from fromCol to toCol as Excel writes them: 1 and 24 give "A:X".
+    ''' </summary>
+    Private Function ColumnsAddress(ByVal fromCol As Integer, ByVal toCol As Integer) As String
+        Return ColumnLetters(fromCol) & ":" & ColumnLetters(toCol)
+    End Function
 
     Private Function ColumnLetters(ByVal iCol As Integer) As String
         Dim lowText As String, highText As String

@@ -1,10 +1,10 @@
 Module ExcelImportScripts
 
-    Private columns() As DbAccess.ColumnInfo = New DbAccess.ColumnInfo() {}
+    Private columns() As ClsAtODBC.atODBCSchemaColumnType = New ClsAtODBC.atODBCSchemaColumnType() {}
     Private sqlBuilder As New ClsAtCom
-    Private dbAccess As New DbAccess
-    Private dataHelper As New DataHelper
-    Private configReader As New ConfigReader
+    Private dbAccess As New ClsAtODBC
+    Private dataHelper As New ClsAtODBC_Grid
+    Private configReader As New ClsAtDGVCSVCom
 
     Private Function ShowSqlResults(ByRef connection As System.Data.Odbc.OdbcConnection _
                             , ByVal sqlText As String _
@@ -21,10 +21,10 @@ Module ExcelImportScripts
         If count < 1 Then count = 10
 
         ' The parts are tried in order. An empty array skips the loop and the function returns 0.
-        statements = dbAccess.hcy(sqlText, count)
+        statements = dbAccess.BuildPagedSelects(sqlText, count)
 
         For index As Integer = 0 To statements.Length - 1
-            result = dataHelper.heo(connection, statements(index), grid, True, Nothing, Nothing, pageSize, True) '*** DataGridView まで遷移
+            result = dataHelper.WriteToDGV(connection, statements(index), grid, True, Nothing, Nothing, pageSize, True) '*** DataGridView まで遷移
 
             ' A negative result counts as a failed part and the loop moves on. Only the first part
             ' with a result of zero or more is shown.

@@ -22,7 +22,7 @@ Partial Class ExportForm
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.CancelButton = New System.Windows.Forms.Button()
+        Me.btnキャンセル = New System.Windows.Forms.Button()
         Me.StatusLabel = New System.Windows.Forms.Label()
         Me.SqlTextBox = New System.Windows.Forms.TextBox()
         Me.OutputFileTextBox = New System.Windows.Forms.TextBox()
@@ -59,14 +59,14 @@ Partial Class ExportForm
         Me.XlsGroupBox.SuspendLayout()
         Me.SuspendLayout()
         '
-        'CancelButton
+        'btnキャンセル
         '
-        Me.CancelButton.Location = New System.Drawing.Point(372, 488)
-        Me.CancelButton.Name = "btnキャンセル"
-        Me.CancelButton.Size = New System.Drawing.Size(200, 24)
-        Me.CancelButton.TabIndex = 2051
-        Me.CancelButton.Text = "キャンセル"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.btnキャンセル.Location = New System.Drawing.Point(372, 488)
+        Me.btnキャンセル.Name = "btnキャンセル"
+        Me.btnキャンセル.Size = New System.Drawing.Size(200, 24)
+        Me.btnキャンセル.TabIndex = 2051
+        Me.btnキャンセル.Text = "キャンセル"
+        Me.btnキャンセル.UseVisualStyleBackColor = True
         '
         'StatusLabel
         '
@@ -427,7 +427,7 @@ Partial Class ExportForm
         Me.Controls.Add(Me.CsvRadioButton)
         Me.Controls.Add(Me.OutputFileTextBox)
         Me.Controls.Add(Me.SqlTextBox)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.btnキャンセル)
         Me.Controls.Add(Me.StatusLabel)
         Me.Name = "Frm連続ExportODBC"
         Me.Text = "連続Export"
@@ -438,7 +438,7 @@ Partial Class ExportForm
         Me.PerformLayout()
 
     End Sub
-    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents btnキャンセル As System.Windows.Forms.Button
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
     Friend WithEvents SqlTextBox As System.Windows.Forms.TextBox
     Friend WithEvents OutputFileTextBox As System.Windows.Forms.TextBox

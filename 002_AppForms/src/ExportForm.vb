@@ -21,7 +21,7 @@ Public Class ExportForm
     Const _commonKey As String = "CsvXls連続Export"
 
     Private _sqlBuilder As New ClsAtCom
-    Private _dbAccess As New DbAccess
+    Private _dbAccess As New ClsAtODBC
     Private _fileManager As New FileManager
     Private _csvService As New OdbcCsvService
     '
@@ -90,7 +90,7 @@ Public Class ExportForm
 
     End Sub
     ''************************************************************************************************************************
-    Private Sub btnキャンセル_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub btnキャンセル_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnキャンセル.Click
         Me.Close()
     End Sub
     ''******************************************************************************************************************************
@@ -504,7 +504,7 @@ Public Class ExportForm
     End Sub
     Private Sub funDebugSQL(ByVal argsql As String)
 
-        Dim wfrm As New SqlViewerForm
+        Dim wfrm As New SqlEditorDialog
         wfrm.rtpx内容 = argsql
         wfrm.ApptitleC1 = "_SQL実行"
         wfrm.ApWidth = 400
@@ -566,7 +566,7 @@ Public Class ExportForm
                 Me.ResultListBox.Items.Add("****   No " & cntAll & "  *************************  " & OutRec(0) & "     " & strSQL)
                 ' Same result rule as the CSV path: a negative value means failure, and anything
                 ' else is the row count.
-                NumError = _dbAccess.funExcelOutNHT(_odbcConnection, strSQL, strOUTFILENAME, strOUTSTR, StatusLabel)
+                NumError = _dbAccess.SQLToXls(_odbcConnection, strSQL, strOUTFILENAME, strOUTSTR, StatusLabel)
                 If NumError < 0 Then
                     '失敗 ! 
                     Me.ResultListBox.Items.Add("失敗 ! ")
@@ -597,7 +597,7 @@ Public Class ExportForm
     End Function
     Private Sub btnTableList作成_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TableListButton.Click
         'Table List 作成
-        Dim wkAf() As DbAccess.DbItem
+        Dim wkAf() As ClsAtODBC.atODBCSchemaTableType
         Dim intRet As Integer = 0
         Dim i As Integer
         Dim wkStr As String
@@ -607,13 +607,13 @@ Public Class ExportForm
         ReDim wkAf(-1)
 
         '
-        intRet = _dbAccess.funGetTbls(_odbcConnection, wkAf, "", Nothing, False)
+        intRet = _dbAccess.GetTableList(_odbcConnection, wkAf, "", Nothing, False)
         '
         wkStr = ""
 
         '
         For i = 0 To wkAf.Length - 1
-            wkStr = wkStr & wkAf(i).strHNTBLNAME & vbCrLf
+            wkStr = wkStr & wkAf(i).TableName & vbCrLf
         Next
 
         ' This replaces the list with one table name per line. The export loop treats each of

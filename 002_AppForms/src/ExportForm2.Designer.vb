@@ -22,7 +22,7 @@ Partial Class ExportForm2
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.CancelButton = New System.Windows.Forms.Button()
+        Me.btnキャンセル = New System.Windows.Forms.Button()
         Me.StatusLabel = New System.Windows.Forms.Label()
         Me.SqlTextBox = New System.Windows.Forms.TextBox()
         Me.OutFileTextBox = New System.Windows.Forms.TextBox()
@@ -69,14 +69,14 @@ Partial Class ExportForm2
         Me.XlsGroup.SuspendLayout()
         Me.SuspendLayout()
         '
-        'CancelButton
+        'btnキャンセル
         '
-        Me.CancelButton.Location = New System.Drawing.Point(452, 356)
-        Me.CancelButton.Name = "btnキャンセル"
-        Me.CancelButton.Size = New System.Drawing.Size(96, 24)
-        Me.CancelButton.TabIndex = 2051
-        Me.CancelButton.Text = "キャンセル"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.btnキャンセル.Location = New System.Drawing.Point(452, 356)
+        Me.btnキャンセル.Name = "btnキャンセル"
+        Me.btnキャンセル.Size = New System.Drawing.Size(96, 24)
+        Me.btnキャンセル.TabIndex = 2051
+        Me.btnキャンセル.Text = "キャンセル"
+        Me.btnキャンセル.UseVisualStyleBackColor = True
         '
         'StatusLabel
         '
@@ -553,7 +553,7 @@ Partial Class ExportForm2
         Me.Controls.Add(Me.CsvRadio)
         Me.Controls.Add(Me.OutFileTextBox)
         Me.Controls.Add(Me.SqlTextBox)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.btnキャンセル)
         Me.Controls.Add(Me.StatusLabel)
         Me.Name = "FrmExportODBC"
         Me.Text = "Export"
@@ -564,7 +564,7 @@ Partial Class ExportForm2
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents btnキャンセル As System.Windows.Forms.Button
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
     Friend WithEvents SqlTextBox As System.Windows.Forms.TextBox
     Friend WithEvents OutFileTextBox As System.Windows.Forms.TextBox

@@ -19,7 +19,7 @@ Public Class ExportForm2
     ''' <summary>ファイル処理クラス</summary>
     Private Chk As New FileManager
     ''' <summary>DB用クラス</summary>
-    Private Odb As New DbAccess
+    Private Odb As New ClsAtODBC
     ''' <summary>出力クラス</summary>
     Private Dlt As New OdbcCsvService
 
@@ -149,7 +149,7 @@ Public Class ExportForm2
 
     '''=========================================================================
     ''' <summary>終了ボタン ハンドラ</summary>
-    Private Sub CancelButton_Click(sender As System.Object, e As System.EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(sender As System.Object, e As System.EventArgs) Handles btnキャンセル.Click
         Me.Close()
     End Sub
 
@@ -790,7 +790,7 @@ Public Class ExportForm2
         Dim CsvOneFG As Integer = 0
         Dim CsvErrtext As String = ""
 
-        CsvOneFG = Odb.ExportXls(_connection, _connectionString, OutFileName, CsvErrtext, StatusLabel)
+        CsvOneFG = Odb.SQLToXls(_connection, _connectionString, OutFileName, CsvErrtext, StatusLabel)
         If CsvOneFG < 0 Then
             MsgBox(CsvErrtext)
             Return CsvOneFG
@@ -831,7 +831,7 @@ Public Class ExportForm2
         End If
 
 
-        CsvOneFG = Odb.ExportInsertText(_connection, _connectionString, OutFileName, "1", SqlLineFG, CsvErrtext, StatusLabel, Encode)
+        CsvOneFG = Odb.SQLToInsertText(_connection, _connectionString, OutFileName, "1", SqlLineFG, CsvErrtext, StatusLabel, Encode)
 
         If CsvOneFG < 0 Then
             MsgBox(CsvErrtext)

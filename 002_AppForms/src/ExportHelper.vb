@@ -6,7 +6,7 @@ Imports System.IO
 Module ExportHelper
 
     Private clsHt As ClsAtCom = New ClsAtCom
-    Private clsSq As DbAccess = New DbAccess
+    Private clsSq As ClsAtODBC = New ClsAtODBC
     Private clsFl As FileManager = New FileManager
     Private clsXL As ExcelExporter = New ExcelExporter
 
@@ -19,16 +19,16 @@ Module ExportHelper
     ''' <param name="rud"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function FillGrid(ByRef rs As String, rb As String, ByRef dtg As System.Windows.Forms.DataGridView, ByRef rud() As DbAccess.ColumnInfo) As Integer
+    Public Function FillGrid(ByRef rs As String, rb As String, ByRef dtg As System.Windows.Forms.DataGridView, ByRef rud() As ClsAtODBC.atODBCSchemaColumnType) As Integer
 
         Dim ris As String = ""
         Dim rsck As String = ""
 
 
-        rud = New DbAccess.ColumnInfo() {}
+        rud = New ClsAtODBC.atODBCSchemaColumnType() {}
         Dim ri As Integer
         ' On failure, the grid is left as it was, because Rows.Clear runs only after this check.
-        ri = clsSq.hdf(rs, rb, rud, ris, True, False)
+        ri = clsSq.GetSchemaColumn(rs, rb, rud, ris, True, False)
         If ri <= 0 Then
             MessageBox.Show("テーブル列情報の取得に失敗しました。" & vbCrLf & _
                             ris, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -40,15 +40,15 @@ Module ExportHelper
         For ii = 0 To rud.Length - 1
             ' hpx = 1 marks a key column, the same flag BuildKeyColumnList uses for the primary
             ' key.
-            If rud(ii).hpx = 1 Then
+            If rud(ii).Pkey = 1 Then
                 rsck = "○"
             Else
                 rsck = ""
             End If
             ' The grid needs at least six columns in this order.
-            dtg.Rows.Add(New Object() {rud(ii).hpr, rud(ii).hps, rud(ii).hpt, _
-                                       clsSq.hdi(rud(ii).hps), rsck, _
-                                       rud(ii).hpu})
+            dtg.Rows.Add(New Object() {rud(ii).COLUMN_NAME, rud(ii).DATA_TYPE, rud(ii).TYPE_NAME, _
+                                       clsSq.DatatypeName(rud(ii).DATA_TYPE), rsck, _
+                                       rud(ii).COLUMN_SIZE})
         Next
         dtg.Columns(0).Width = 140
         dtg.AlternatingRowsDefaultCellStyle.BackColor = Color.AliceBlue
@@ -71,7 +71,7 @@ Module ExportHelper
         ' Any existing file of the same name goes through ArchiveFileSilently before the export
         ' writes it.
         clsFl.ArchiveFileSilently(ris, 10)
-        ri2 = clsSq.hdw(clsSql.GetConnection(ri), rs2, ris, ro, rsende)
+        ri2 = clsSq.SQLToXls(clsSql.GetConnection(ri), rs2, ris, ro, rsende)
         If ri2 < 0 Then
             rsende.Text = "エクセル出力失敗 " & ro
             MessageBox.Show("Error On OutXlsAll" & vbCrLf & ro & vbCrLf & "", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -98,7 +98,7 @@ Module ExportHelper
         ris = clsSql.OutFolder & "\" & rs1 & csXLS
         ro = ""
         clsFl.ArchiveFileSilently(ris, 10)
-        ri2 = clsSq.hdq(clsSql.GetConnection(ri), rs2, ris, ro, rsende)
+        ri2 = clsSq.SQLToCsv(clsSql.GetConnection(ri), rs2, ris, ro, rsende)
         If ri2 < 0 Then
             rsende.Text = "CSV出力失敗 " & ro
             MessageBox.Show("Error On OutCSVAll" & vbCrLf & ro & vbCrLf & "", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -117,7 +117,7 @@ Module ExportHelper
     End Function
 
     Public Function CopyTableToNew(ByRef clsSql As SqlMacroRunner, ByVal ri As Integer, rs1 As String, ByRef ro As Object, ByRef rsende As Label, Optional rbase As String = "9") As Integer
-        Dim rud() As DbAccess.ColumnInfo = New DbAccess.ColumnInfo() {}
+        Dim rud() As ClsAtODBC.atODBCSchemaColumnType = New ClsAtODBC.atODBCSchemaColumnType() {}
         Dim rsCol As String = ""
         Dim bcar(0) As SqlMacroRunner.SystemVariable
         Dim ri2 As Integer = 0
@@ -125,13 +125,13 @@ Module ExportHelper
         bcar(0).Value = ""
         ' Column info is read from the source connection ri before copying. SELECT INTO does not
         ' carry the primary key, so these flags are needed to restore it.
-        ri2 = clsSq.hdf(clsSql.GetConnectionString(CInt(Val(ri))), rs1, rud, ro, True, False)
+        ri2 = clsSq.GetSchemaColumn(clsSql.GetConnectionString(CInt(Val(ri))), rs1, rud, ro, True, False)
         clsHt.atStatusBar(rs1 & " テーブル削除中。", rsende)
         rsCol = " DROP Table " & rs1
         ' Errors are ignored, so a target table that does not exist yet does not stop the copy.
         Try
             Dim rsTmp As Object = ""
-            ri2 = clsSq.hdc(clsSql.GetConnection(CInt(Val(rbase))), rsCol, rsTmp)
+            ri2 = clsSq.SQLExe(clsSql.GetConnection(CInt(Val(rbase))), rsCol, rsTmp)
         Catch ex As Exception
 
         End Try
@@ -158,7 +158,7 @@ Module ExportHelper
         Return ri2
     End Function
 
-    Private Function SetPrimaryKey(ByRef clsSql As SqlMacroRunner, ByRef rud As DbAccess.ColumnInfo(), ByVal rs1 As String, Optional rbase As String = "9") As Integer
+    Private Function SetPrimaryKey(ByRef clsSql As SqlMacroRunner, ByRef rud As ClsAtODBC.atODBCSchemaColumnType(), ByVal rs1 As String, Optional rbase As String = "9") As Integer
         Dim rs As String = ""
         Dim ro As Object = ""
         Dim ri As Integer = 0
@@ -179,21 +179,21 @@ Module ExportHelper
                                              " PRIMARY KEY (" & rs & "  )"
 
         Try
-            ri = clsSq.hdc(clsSql.GetConnection(CInt(Val(rbase))), rsSql, ro)
+            ri = clsSq.SQLExe(clsSql.GetConnection(CInt(Val(rbase))), rsSql, ro)
         Catch ex As Exception
 
         End Try
         Return ri
     End Function
-    Private Function BuildKeyColumnList(ByRef rud As DbAccess.ColumnInfo(), ByRef rs As String) As Integer
+    Private Function BuildKeyColumnList(ByRef rud As ClsAtODBC.atODBCSchemaColumnType(), ByRef rs As String) As Integer
         Dim ri2 As Integer = 0
 
         rs = ""
         For ii = 0 To rud.Length - 1
-            If rud(ii).hpx = 1 Then
+            If rud(ii).Pkey = 1 Then
                 ' Key columns are comma-separated in column order.
                 If ri2 > 0 Then rs = rs & ","
-                rs = rs & rud(ii).hpr
+                rs = rs & rud(ii).COLUMN_NAME
                 ri2 = ri2 + 1
             End If
         Next

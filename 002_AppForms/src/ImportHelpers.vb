@@ -32,7 +32,7 @@ Friend Module ImportHelpers
     Public ErrorCodeNone As Integer = -9
 
     Private builder As New ClsAtCom()
-    Private accessor As New DbAccess()
+    Private accessor As New ClsAtODBC()
 
     ''' <summary>
     ''' 抽出パラメータの初期化
@@ -149,7 +149,7 @@ Friend Module ImportHelpers
         Dim str分離mdb_passwd As String
 
         '接続が Access でないとき
-        If accessor.hcx(AppGlobals.PathSettings.GetConnectionString(idx介在Combo番号)) <> 1 Then
+        If accessor.GetDbKind(AppGlobals.PathSettings.GetConnectionString(idx介在Combo番号)) <> 1 Then
             MessageBox.Show("指定されたDBは、Access でありません。" & vbCrLf & vbCrLf & "又は、DSN 接続をされています。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return 0
         End If
@@ -160,7 +160,7 @@ Friend Module ImportHelpers
         AppGlobals.PathSettings.CloseDb(idx介在Combo番号)
 
         If idx介在Combo番号 = 8 Then
-            Call accessor.hcm(AppGlobals.DbConnection, Nothing)
+            Call accessor.Close(AppGlobals.DbConnection, Nothing)
             AppGlobals.CurrentSession = Nothing
         End If
         '--------------------------------------------------
@@ -172,13 +172,13 @@ Friend Module ImportHelpers
             表示項目Txt.Refresh()
         End If
 
-        最適化結果 = AccessDatabaseHelper.imk(str分離mdb_connect, str分離mdb_passwd, 3, Nothing)
+        最適化結果 = AccessDbTools.CompactDatabaseFile(str分離mdb_connect, str分離mdb_passwd, 3, Nothing)
         '接続オープン
         rc = AppGlobals.PathSettings.OpenDb(idx介在Combo番号, 1, False)
 
         '最適化の為にAccess アクセスがブロックされるので open する-------------------------------------------------------------------
         If idx介在Combo番号 = 8 Then
-            rc = accessor.hcl(AppGlobals.DbConnection, AppGlobals.PathSettings.GetConnectionString(8), Nothing)
+            rc = accessor.Open(AppGlobals.DbConnection, AppGlobals.PathSettings.GetConnectionString(8), Nothing)
             AppGlobals.CurrentSession = New PagedLookupCache(AppGlobals.DbConnection)
         End If
         If Not 表示項目Txt Is Nothing Then
@@ -198,7 +198,18 @@ Friend Module ImportHelpers
 
     End Function
 
-    Public Function SaveCodeSize(ByVal シート番号 As Integer, ByVal EXCEL名 As String, ByRef ITEMs() As DbAccess.ColumnInfo) As Integer
+    ''' <summary>
+    ''' DB番号コンボの文字列（"0"～"7", "M", "W"）をDB番号にする。M は Master(8)、W は Work(9)、
+    ''' それ以外は先頭の数字（数字が無ければ 0）。
+    ''' </summary>
+    Public Function ParseDbNumber(ByVal dbNoText As String) As Integer
+        Dim str番号 As String = dbNoText.Trim.ToUpper
+        If str番号 = "M" Then str番号 = SqlMacroRunner.MasterDbNo.ToString
+        If str番号 = "W" Then str番号 = SqlMacroRunner.WorkDbNo.ToString
+        Return builder.atCInt(str番号)
+    End Function
+
+    Public Function SaveCodeSize(ByVal シート番号 As Integer, ByVal EXCEL名 As String, ByRef ITEMs() As ClsAtODBC.atODBCSchemaColumnType) As Integer
         Dim イベント名 As String
         Dim 値 As String
         Dim isc As Integer
@@ -206,14 +217,14 @@ Friend Module ImportHelpers
 
         値 = ""
         For isc = 0 To ITEMs.Length - 1
-            値 += ITEMs(isc).hqb.ToString + ";"
+            値 += ITEMs(isc).CodeSize.ToString + ";"
         Next
 
         Return AppGlobals.MainIni.Write(CodeSizeSettingKey, イベント名, 値, "")
 
     End Function
 
-    Public Function LoadCodeSize(ByVal シート番号 As Integer, ByVal EXCEL名 As String, ByRef ITEMs() As DbAccess.ColumnInfo) As Integer
+    Public Function LoadCodeSize(ByVal シート番号 As Integer, ByVal EXCEL名 As String, ByRef ITEMs() As ClsAtODBC.atODBCSchemaColumnType) As Integer
         Dim 値 As String
         Dim イベント名 As String
         Dim isc As Integer
@@ -230,7 +241,7 @@ Friend Module ImportHelpers
         sp = Split(値, ";")
         For isc = 0 To ITEMs.Length - 1
             If isc <= sp.Length - 1 Then
-                ITEMs(isc).hqb = builder.atCInt(sp(isc))
+                ITEMs(isc).CodeSize = builder.atCInt(sp(isc))
             End If
         Next
 

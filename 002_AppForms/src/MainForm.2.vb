@@ -38,13 +38,35 @@ Partial Public Class MainForm
     ''' </summary>
     Private _slots(6) As SheetStep
 
+    ''' <summary>
+    ''' One work slot of the Excel-import panel, kept in [ex02Ex02_作業環境] of Fsql_iniApp.xml.
+    ''' </summary>
+    Private Structure SheetStep
+        Public WorkName As String       ' 作業番号名
+        Public DbNo As String           ' DB番号
+        Public TableName As String
+        Public CreateFlag As String     ' CreateFG: "1" = 読込前にテーブルクリア
+        Public CreateTableSql As String
+        Public PostReadSql As String    ' 読込後SQL
+        Public SqlSpareA As String
+        Public SqlSpareB As String
+        Public SqlSpareC As String
+        Public ButtonSpareA As String
+        Public ButtonSpareB As String
+        Public ButtonSpareC As String
+        Public Where01 As String
+        Public Where02 As String
+        Public Where03 As String
+        Public ExcelFileName As String
+        Public SheetName As String
+    End Structure
+
 #End Region
 
 #Region "対応するテーブル・コレクション"
     Private _slotCount As Integer = 0
     Private _settingsStore As New SettingsStore
-    Private _dbConnector As New DbConnector
-    Private _logger As New ExcelGridWriter
+    Private _dbConnector As New ClsAtODBC
     Private _fileSelector As New FileManager
 #End Region
 

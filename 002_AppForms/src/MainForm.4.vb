@@ -29,19 +29,19 @@ Partial Public Class MainForm
             GetItemComboBox(i).Visible = True
             GetItemNoteBox(i).Visible = True
             '
-            GetItemLabel(i).Text = AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).Caption
+            GetItemLabel(i).Text = AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).Title
             GetItemTextBox(i).Mask = AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).Mask
-            GetItemTextBox(i).Text = AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).Value
+            GetItemTextBox(i).Text = AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).DefaultValue
             ' The combo box is shown only when the definition has combo items, overriding the
             ' Visible set above.
-            If AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).ComboItems.Trim() <> "" Then
+            If AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).SelectSql.Trim() <> "" Then
                 GetItemComboBox(i).Visible = True
             Else
                 GetItemComboBox(i).Visible = False
             End If
-            GetItemNoteBox(i).Text = AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).Note
-            ' A non-blank RequiredMark prefixes the caption with "* ".
-            If AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).RequiredMark.Trim() <> "" Then
+            GetItemNoteBox(i).Text = AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).ItemDescription
+            ' A non-blank EmptyInvalid prefixes the caption with "* ".
+            If AppGlobals.PathSettings.InputDefinitions(pt_IdxTop + i).EmptyInvalid.Trim() <> "" Then
                 GetItemLabel(i).Text = "* " + GetItemLabel(i).Text
             End If
         Next
@@ -61,28 +61,28 @@ Partial Public Class MainForm
         ' Stops at seven rows or at the end of the definitions, whichever comes first. With 10
         ' definitions and _pageOffset 7, only definitions 7 to 9 are written.
         While (_pageOffset + i < AppGlobals.PathSettings.InputDefinitions.Length) And (i < 7)
-            AppGlobals.PathSettings.InputDefinitions(_pageOffset + i).Value = GetItemTextBox(i).Text
+            AppGlobals.PathSettings.InputDefinitions(_pageOffset + i).DefaultValue = GetItemTextBox(i).Text
             i += 1
         End While
     End Sub
 
-    Private Sub OnReloadClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReloadButton.Click
-        RefreshSqlView()
+    Private Sub OnReloadClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArchiveMenuItem.Click
+        RefreshFileList()
     End Sub
 
-    Private Sub OnHomepageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HomepageButton.Click
+    Private Sub OnHomepageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeventeenthMenuItem.Click
         System.Diagnostics.Process.Start(AppGlobals.PathSettings.LoadedSqlPath)
     End Sub
-    Private Sub OnBrowseSqlClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseSqlButton.Click
+    Private Sub OnBrowseSqlClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitMenuItem.Click
         Dim str_Filename As String
         '
         str_Filename = _fileSelector.SelectFileDialog(AppGlobals.PathSettings.SqlTemplateFolder, "ファイル(*.sql;*.txt)|*.sql;*.txt|すべてのファイル(*.*)|*.*", _
                               "雛型ＳＱＬ文参照", True)
         '
-        RefreshSqlView()
+        RefreshFileList()
         '
     End Sub
-    Private Sub OnBrowseCsvFolderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseCsvFolderButton.Click, BrowseCsvFolderButton2.Click
+    Private Sub OnBrowseCsvFolderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SixthMenuItem.Click, SeventhMenuItem.Click
         Dim str_Filename As String
         '
         str_Filename = _fileSelector.SelectFileDialog(AppGlobals.PathSettings.OutFolder, "ファイル(*.csv;*.XLS)|*.csv;*.XLS|すべてのファイル(*.*)|*.*", _
@@ -90,7 +90,7 @@ Partial Public Class MainForm
         '
     End Sub
 
-    Private Sub OnOpenHistoryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenHistoryButton.Click
+    Private Sub OnOpenHistoryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourthMenuItem.Click
         Dim obj As DbAnalysisForm
         obj = New DbAnalysisForm
         obj.Owner = Me
@@ -99,7 +99,7 @@ Partial Public Class MainForm
         '
     End Sub
 
-    Private Sub OnOpenSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BulkExtractMenuItem.Click
         Dim obj As SelectIntoForm
 
         ' The main form is hidden while the dialog is modal and shown again after it returns. The
@@ -114,12 +114,12 @@ Partial Public Class MainForm
         obj.Dispose()
     End Sub
     '
-    Private Sub OnOpenFolderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFolderButton.Click
+    Private Sub OnOpenFolderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirdMenuItem.Click
         Dim cFile_name As String
         cFile_name = AppGlobals.PathSettings.SqlTemplateFolder + "\" + Me.SelectorCombo.Text.Trim()
         System.Diagnostics.Process.Start(cFile_name)
     End Sub
-    Private Sub OnOpenOutputFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenOutputFileButton.Click
+    Private Sub OnOpenOutputFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighteenthMenuItem.Click
         Dim cXlsPath As String
         cXlsPath = AppGlobals.PathSettings.OutFile
         ' A missing output file is skipped without a message.
@@ -128,7 +128,7 @@ Partial Public Class MainForm
         End If
     End Sub
     '
-    Private Sub OnOpenAgentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenAgentButton.Click
+    Private Sub OnOpenAgentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SixteenthMenuItem.Click
         '
         Me.Hide()
         Dim obj As AgentForm
@@ -139,7 +139,7 @@ Partial Public Class MainForm
         '
     End Sub
     '
-    Private Sub OnOpenDataMaintenanceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataMaintenanceButton.Click
+    Private Sub OnOpenDataMaintenanceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NineteenthMenuItem.Click
         '
         Me.Hide()
         Dim obj01 As SqlMaintenanceForm
@@ -163,7 +163,7 @@ Partial Public Class MainForm
     '
     '■[menu] [ 新規ユーザー追加 ]
     '
-    Private Sub OnOpenRecordViewerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecordViewerButton.Click
+    Private Sub OnOpenRecordViewerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FifteenthMenuItem.Click
         '
         Dim obj1 As MasterEditForm
         Dim iDB番号0 As Integer = 8
@@ -177,18 +177,18 @@ Partial Public Class MainForm
     '
     '■[menu] [ Advanced  ]
     '
-    Private Sub OnOpenAdminClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdminButton.Click
+    Private Sub OnOpenAdminClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckMenuItem.Click
         Dim frm As SettingsForm
         Dim s_Passwd_Input As String
         s_Passwd_Input = ""
         '
         If AppGlobals.EnvironmentText.Trim() <> "" Then
-            Dim obj52 As PasswordForm = New PasswordForm
+            Dim obj52 As Frm_パスワード = New Frm_パスワード
             obj52.ShowDialog()
-            ' A ResultCode of zero or less means the dialog was left without a password.
-            If obj52.ResultCode <= 0 Then Return
+            ' A pRt of zero or less means the dialog was left without a password.
+            If obj52.pRt <= 0 Then Return
 
-            s_Passwd_Input = obj52.EnteredPassword.Trim().ToUpper()
+            s_Passwd_Input = obj52.pPWD.Trim().ToUpper()
             If s_Passwd_Input <> AppGlobals.EnvironmentText.Trim().ToUpper() Then
                 MessageBox.Show("パスワードが違います！", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
@@ -201,11 +201,11 @@ Partial Public Class MainForm
         '
     End Sub
 
-    Private Sub OnRunCheckClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunCheckButton.Click
+    Private Sub OnRunCheckClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstMenuItem.Click
         _importContext.RunOptionsDialog()
     End Sub
 
-    Private Sub OnOpenManualUseonlyClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenManualUseonlyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickGuideMenuItem.Click
         Dim s_opn_file_path As String = ""
         Try
             '
@@ -227,7 +227,7 @@ Partial Public Class MainForm
 
         End Try
     End Sub
-    Private Sub OnOpenManualFreeClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenManualFreeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickGuideFreeMenuItem.Click
         Dim s_opn_file_path As String = ""
 
         Try
@@ -243,7 +243,7 @@ Partial Public Class MainForm
         End Try
     End Sub
     '
-    Private Sub OnOpenManualClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManualButton.Click
+    Private Sub OnOpenManualClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentySecondMenuItem.Click
         Dim s_opn_file_path As String = ""
 
         '
@@ -259,7 +259,7 @@ Partial Public Class MainForm
 
         End Try
     End Sub
-    Private Sub OnOpenConnectDbGuideClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenConnectDbGuideClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DbConnectGuideMenuItem.Click
 
         Dim s_opn_file_path As String = ""
         Try
@@ -278,7 +278,7 @@ Partial Public Class MainForm
     '
     '■[menu] [ キー登録 ]
     '
-    Private Sub OnRegisterKeyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegisterKeyButton.Click
+    Private Sub OnRegisterKeyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirteenthMenuItem.Click
         Dim flg As Boolean
         flg = Mod_Releasekey3.Releasekey3_解除キー登録画面表示("解除キーを登録して下さい。", "")
         ' After a successful registration the trim mode becomes 3, so later runs trim inputs at
@@ -288,7 +288,7 @@ Partial Public Class MainForm
             AppGlobals.InputTrimMode = 3
         End If
     End Sub
-    Private Sub OnExportAndOpenClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportAndOpenButton.Click
+    Private Sub OnExportAndOpenClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolsMenuItem.Click
         Dim sData As String
         Dim s_Path As String
 
@@ -306,7 +306,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnOpenPathClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenPathButton.Click
+    Private Sub OnOpenPathClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportMenuItem.Click
         Dim s_file_path As String
         s_file_path = AppGlobals.PathSettings.ExeLogPath
         Try
@@ -315,45 +315,45 @@ Partial Public Class MainForm
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub OnOpenIndexHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenIndexHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HomePageMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("index_fsql", Nothing)
     End Sub
-    Private Sub OnOpenQaHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenQaHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QaMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("qa", Nothing)
     End Sub
 
-    Private Sub OnOpenHistoryHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenHistoryHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HistoryMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("history", Nothing)
     End Sub
 
-    Private Sub OnOpenManualUseonlyHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenManualUseonlyHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UseOnlyManualMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("Fsql_Manual_Useonly", Nothing)
     End Sub
 
-    Private Sub OnOpenManualFreeHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenManualFreeHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FreeManualMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("Fsql_Manual_Free", Nothing)
     End Sub
 
-    Private Sub OnOpenManualHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenManualHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebManualMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("Fsql_Manual", Nothing)
     End Sub
 
-    Private Sub OnOpenConnectDbHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenConnectDbHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebConnectDbMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("Fsql_ConnectDB", Nothing)
     End Sub
 
-    Private Sub OnOpenSampleHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenSampleHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SampleMainMenuItem.Click
         Call AppGlobals.HelpWindow.ShowHelp("sample_main", Nothing)
     End Sub
-    Private Sub OnShowPage1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowPage1Button.Click
+    Private Sub OnShowPage1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourthButton.Click, ExportMenuItem.Click
         Call ShowPanel(1, True)
     End Sub
 
-    Private Sub OnNavigateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NavigateButton.Click
+    Private Sub OnNavigateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirdButton.Click, ImportMenuItem.Click
         Dim iRet, iRet2 As Integer
         ' A filter result of 0 runs the xls export (page 2). Any other result is handled by
         ' ApplyGridFilterResult.
-        iRet = My.Forms.ActiveGridFilter.ApplyFilter(ResultGrid)
+        iRet = FrmAtGuridFilterB.絞込回数取得(ResultGrid)
         iRet2 = 0
         If iRet = 0 Then
             iRet2 = ShowPanel(2, True)
@@ -362,7 +362,7 @@ Partial Public Class MainForm
         End If
     End Sub
     '
-    Private Sub OnShowPage4Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowPage4Button.Click
+    Private Sub OnShowPage4Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstButton2.Click, FourteenthMenuItem.Click
         Call ShowPanel(4, True)
     End Sub
 
@@ -405,11 +405,11 @@ Partial Public Class MainForm
         If AppGlobals.PathSettings.InputDefinitions IsNot Nothing Then
             For i = 0 To AppGlobals.PathSettings.InputDefinitions.Length - 1
                 ' EighthEntryBox serves only as a scratch masked box that applies each
-                ' definition's mask. With ValueFormat "V", literals are dropped from the read
+                ' definition's mask. With QuoteMethod "V", literals are dropped from the read
                 ' text: mask "000-0000" with 1234567 yields "1234567" rather than "123-4567".
                 EighthEntryBox.Mask = AppGlobals.PathSettings.InputDefinitions(i).Mask
-                EighthEntryBox.Text = AppGlobals.PathSettings.InputDefinitions(i).Value
-                If AppGlobals.PathSettings.InputDefinitions(i).ValueFormat.ToUpper() = "V" Then
+                EighthEntryBox.Text = AppGlobals.PathSettings.InputDefinitions(i).DefaultValue
+                If AppGlobals.PathSettings.InputDefinitions(i).QuoteMethod.ToUpper() = "V" Then
                     EighthEntryBox.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
                 Else
                     EighthEntryBox.TextMaskFormat = MaskFormat.IncludeLiterals
@@ -428,19 +428,19 @@ Partial Public Class MainForm
                 End Select
                 ' Type "S" is quote-escaped, "N" is converted by ToSqlNumber, and any other type
                 ' is passed through as typed.
-                Select Case AppGlobals.PathSettings.InputDefinitions(i).DataType
+                Select Case AppGlobals.PathSettings.InputDefinitions(i).ModeCode
                     Case "S"
-                        AppGlobals.PathSettings.InputDefinitions(i).SqlValue = EscapeSqlString(EighthEntryBox.Text, False)
+                        AppGlobals.PathSettings.InputDefinitions(i).InputData = EscapeSqlString(EighthEntryBox.Text, False)
                     Case "N"
-                        AppGlobals.PathSettings.InputDefinitions(i).SqlValue = _settingsStore.ToSqlNumber(EighthEntryBox.Text)
+                        AppGlobals.PathSettings.InputDefinitions(i).InputData = _settingsStore.ToSqlNumber(EighthEntryBox.Text)
                     Case Else
-                        AppGlobals.PathSettings.InputDefinitions(i).SqlValue = EighthEntryBox.Text
+                        AppGlobals.PathSettings.InputDefinitions(i).InputData = EighthEntryBox.Text
                 End Select
             Next
             ' Every converted value is saved to the session under FileBaseName and its caption.
             ' The return codes are overwritten by the execution result below.
             For j = 0 To AppGlobals.PathSettings.InputDefinitions.Length - 1
-                iRet = AppGlobals.CurrentSession.SaveValue(AppGlobals.PathSettings.FileBaseName, AppGlobals.PathSettings.InputDefinitions(j).Caption, AppGlobals.PathSettings.InputDefinitions(j).SqlValue, "", 0)
+                iRet = AppGlobals.CurrentSession.Find(AppGlobals.PathSettings.FileBaseName, AppGlobals.PathSettings.InputDefinitions(j).Title, AppGlobals.PathSettings.InputDefinitions(j).InputData, "", 0)
             Next
         End If
         ' Controls stay disabled during execution. Both outcome branches fall through to
@@ -534,39 +534,39 @@ Partial Public Class MainForm
         frm.Dispose()
     End Sub
 
-    Private Sub OnEditDb0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb0Button.Click
+    Private Sub OnEditDb0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
         EditDbTable(0, True)
     End Sub
-    Private Sub OnEditDb1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb1Button.Click
+    Private Sub OnEditDb1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateMenuItem.Click
         EditDbTable(1, True)
     End Sub
-    Private Sub OnEditDb2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb2Button.Click
+    Private Sub OnEditDb2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogMenuItem.Click
         EditDbTable(2, True)
     End Sub
-    Private Sub OnEditDb3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb3Button.Click
+    Private Sub OnEditDb3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageMenuItem.Click
         EditDbTable(3, True)
     End Sub
-    Private Sub OnEditDb4Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb4Button.Click
+    Private Sub OnEditDb4Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThemeMenuItem.Click
         EditDbTable(4, True)
     End Sub
-    Private Sub OnEditDb5Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb5Button.Click
+    Private Sub OnEditDb5Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontMenuItem.Click
         EditDbTable(5, True)
     End Sub
-    Private Sub OnEditDb6Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb6Button.Click
+    Private Sub OnEditDb6Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomMenuItem.Click
         ' Databases 6 to 9 open the editor with the file and edit menus shown; 0 to 5 hide them.
         EditDbTable(6, False)
     End Sub
-    Private Sub OnEditDb7Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb7Button.Click
+    Private Sub OnEditDb7Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilterMenuItem.Click
         EditDbTable(7, False)
     End Sub
-    Private Sub OnEditDb8Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb8Button.Click
+    Private Sub OnEditDb8Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SortMenuItem.Click
         EditDbTable(8, False)
     End Sub
-    Private Sub OnEditDb9Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditDb9Button.Click
+    Private Sub OnEditDb9Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupMenuItem.Click
         EditDbTable(9, False)
     End Sub
 
-    Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
+    Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EleventhMenuItem.Click, SecondButton.Click
         ' Switching to mode 0 first saves the environment settings if mode 1 was active, then the
         ' definitions are reloaded.
         SetMode(0)
@@ -618,7 +618,7 @@ Partial Public Class MainForm
         RefreshLayout()
     End Sub
 
-    Private Sub OnModeOneClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeOneButton.Click
+    Private Sub OnModeOneClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighthMenuItem.Click
         SetMode(1)
     End Sub
 
@@ -763,7 +763,7 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Private Sub OnResetTableClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnResetTableClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TableInitButton.Click
         Dim iRet As Integer
         Dim sErr As String = ""
         Dim sTable As String = ""
@@ -777,11 +777,11 @@ Partial Public Class MainForm
         If _barCodeWriter Is Nothing Then
             _barCodeWriter = New BarCodeWriter(AppGlobals.PathSettings.GetConnection(_connectionNo))
         End If
-        sTable = _barCodeWriter.TableName
+        sTable = _barCodeWriter._tabName
         ' The result of DropTable is overwritten by CreateTable's, so only a create failure is
         ' reported.
-        sErr = _barCodeWriter.DropTable()
-        sErr = _barCodeWriter.CreateTable()
+        sErr = _barCodeWriter.DrpDatabase()
+        sErr = _barCodeWriter.ExtDatabase()
         If sErr.Trim() <> "" Then
             MessageBox.Show("バーコード読込テーブルの作成に失敗しました。" + vbCrLf + vbCrLf + "テーブル名=" + sTable + vbCrLf + "Error     =" + sErr, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             If _barCodeWriter IsNot Nothing Then
@@ -839,7 +839,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub OnClearBarcodesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearBarcodesButton.Click
+    Private Sub OnClearBarcodesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FifthButton2.Click
         ' Unlike ClearBarcodeInputs, this leaves the boxes visible so scanning can continue.
         _colIndex = 1
         For i As Integer = 1 To 4
@@ -853,7 +853,7 @@ Partial Public Class MainForm
     ''' This is wired to KeyUp, so the record is saved when the Enter key is released, not when it
     ''' is pressed.
     ''' </summary>
-    Private Sub OnBarcodeKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles FirstTextBox.KeyUp, BarcodeTextBox2.KeyUp, BarcodeTextBox3.KeyUp, BarcodeTextBox4.KeyUp
+    Private Sub OnBarcodeKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles FirstTextBox.KeyUp, SeventhTextBox.KeyUp, SixthTextBox.KeyUp, FifthTextBox.KeyUp
         Dim iRet As Integer = 0
         If e.KeyCode = Keys.Return Then
             Dim iNo As Integer
@@ -876,5 +876,346 @@ Partial Public Class MainForm
             End If
         End If
     End Sub
+
+    '----------------------------------------------------------------------------------
+    '   入力行（0～6）: タイトル / 入力 / 参照ボタン / 項目説明
+    '----------------------------------------------------------------------------------
+    Private Function GetItemLabel(ByVal index As Integer) As Label
+        Return DirectCast(Me.Controls("lblタイトル" + index.ToString()), Label)
+    End Function
+
+    Private Function GetItemTextBox(ByVal index As Integer) As MaskedTextBox
+        Return DirectCast(Me.Controls("msk入力項目" + index.ToString()), MaskedTextBox)
+    End Function
+
+    Private Function GetItemComboBox(ByVal index As Integer) As Button
+        Return DirectCast(Me.Controls("btn参照" + index.ToString()), Button)
+    End Function
+
+    Private Function GetItemNoteBox(ByVal index As Integer) As TextBox
+        Return DirectCast(Me.Controls("txt項目説明" + index.ToString()), TextBox)
+    End Function
+
+    '----------------------------------------------------------------------------------
+    '   画面の初期表示: 雛型一覧、印刷用 TablePrinter、入力履歴（DB 8 の ST901）
+    '----------------------------------------------------------------------------------
+    Private Sub OnMainFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim odbc As New ClsAtODBC()
+        _importContext = New TablePrinter(PrintDocument, PrintPreviewDialog)
+        AppGlobals.PathSettings.ExecutionState = _importContext
+        If AppGlobals.PathSettings.GetConnectionString(8).Trim() <> "" Then
+            If odbc.Open(AppGlobals.DbConnection, AppGlobals.PathSettings.GetConnectionString(8), Nothing) > 0 Then
+                AppGlobals.CurrentSession = New PagedLookupCache(AppGlobals.DbConnection)
+            End If
+        End If
+        ' The barcode panel's settings of the current work type, so leaving the panel saves them back
+        ' rather than empty boxes.
+        LoadSettings(_environmentCode)
+        SetMode(0)
+        RefreshFileList()
+        If AppGlobals.ExeSqlTextFile.Trim() <> "" AndAlso SelectorCombo.Items.Contains(AppGlobals.ExeSqlTextFile.Trim()) Then
+            SelectorCombo.Text = AppGlobals.ExeSqlTextFile.Trim()
+            ReloadDefinitions(False)
+        Else
+            LoadRows(0)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The print jobs' TablePrinter is built on the form's PrintDocument, which leaves drawing the
+    ''' pages to the form: each page is handed to it.
+    ''' </summary>
+    Private Sub OnPrintDocumentPrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument.PrintPage
+        _importContext.PrintPage(e, "")
+    End Sub
+
+    ''' <summary>
+    ''' Lists the *.sql and *.txt templates of the template folder in SelectorCombo, keeping the
+    ''' selected name when it is still there.
+    ''' </summary>
+    Public Sub RefreshFileList()
+        Dim sCurrent As String = SelectorCombo.Text
+        SelectorCombo.Items.Clear()
+        ' The folder is joined with "\"; Directory.* needs the platform's separator.
+        Dim sFolder As String = AppGlobals.PathSettings.SqlTemplateFolder.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
+        If System.IO.Directory.Exists(sFolder) Then
+            Dim files As New List(Of String)
+            For Each sPath As String In System.IO.Directory.GetFiles(sFolder)
+                Select Case System.IO.Path.GetExtension(sPath).ToLower()
+                    Case ".sql", ".txt"
+                        files.Add(System.IO.Path.GetFileName(sPath))
+                End Select
+            Next
+            files.Sort(StringComparer.Ordinal)
+            SelectorCombo.Items.AddRange(files.ToArray())
+        End If
+        SelectorCombo.Text = sCurrent
+    End Sub
+
+    ''' <summary>
+    ''' Loads the template chosen in SelectorCombo: its statements, its --# input rows (first page)
+    ''' and its --$ description. With showMessages, a missing choice or a parse error is reported.
+    ''' </summary>
+    Private Sub ReloadDefinitions(ByVal showMessages As Boolean)
+        Dim sName As String = SelectorCombo.Text.Trim()
+        ' Back to the first page before the new template replaces the definitions (the scroll
+        ' handler saves the rows shown into the definitions still loaded).
+        ScrollBar.Value = 0
+        _pageOffset = 0
+        If sName = "" Then
+            If showMessages Then
+                MessageBox.Show("SQL文ファイルを選択して下さい。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
+            LoadRows(0)
+            Return
+        End If
+        If AppGlobals.PathSettings.LoadSqlFile(AppGlobals.PathSettings.SqlTemplateFolder + "\" + sName) < 0 Then
+            LoadRows(0)
+            Return
+        End If
+        AppGlobals.PathSettings.ParseSqlStatements()
+        Dim iErr As Integer = AppGlobals.PathSettings.ParseInputMacros()
+        If iErr > 0 And showMessages Then
+            MessageBox.Show("入力定義に誤りがあります。" + vbCrLf + vbCrLf + AppGlobals.PathSettings.BuildInputDump(True), "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+        AppGlobals.ExeSqlTextFile = sName
+        NoteBox.Text = AppGlobals.PathSettings.DescriptionText
+        NoteBox.Visible = True
+        ResultGrid.Visible = False
+        Dim iCount As Integer = 0
+        If AppGlobals.PathSettings.InputDefinitions IsNot Nothing Then iCount = AppGlobals.PathSettings.InputDefinitions.Length
+        ScrollBar.Minimum = 0
+        ScrollBar.LargeChange = 7
+        ScrollBar.Maximum = Math.Max(iCount - 1, 0)
+        LoadRows(0)
+    End Sub
+
+    ''' <summary>
+    ''' The scroll bar pages the input rows: the typed values are kept before the next page shows.
+    ''' </summary>
+    Private Sub OnScrollRows(ByVal sender As Object, ByVal e As System.EventArgs) Handles ScrollBar.ValueChanged
+        SaveRows()
+        _pageOffset = ScrollBar.Value
+        LoadRows(_pageOffset)
+    End Sub
+
+    ''' <summary>
+    ''' Template-screen menus show only on the template screen. The simple menu (and the free
+    ''' edition, which forces it) hides the tools; DB 1-5 show only in the full edition and DB 6/7
+    ''' only with a valid key, as the connections themselves are limited.
+    ''' </summary>
+    Private Sub SetMenuVisible(ByVal visible As Boolean)
+        For Each item As ToolStripItem In New ToolStripItem() {OpenMenuItem, ExportMenuItem, FourteenthMenuItem, ImportMenuItem, SettingsMenuItem, _
+                TwentiethMenuItem, TwentyFirstMenuItem, SaveMenuItem, SecondMenuItem, BackupMenuItem, TwelfthMenuItem, RestoreMenuItem}
+            item.Visible = visible
+        Next
+        Dim full As Boolean = Not AppGlobals.SimpleMenu
+        For Each item As ToolStripItem In New ToolStripItem() {FourthMenuItem, BulkExtractMenuItem, SixteenthMenuItem, FifteenthMenuItem, _
+                NineteenthMenuItem, ToolsMenuItem}
+            item.Visible = full
+        Next
+        For Each item As ToolStripItem In New ToolStripItem() {UpdateMenuItem, LogMenuItem, LanguageMenuItem, ThemeMenuItem, FontMenuItem}
+            item.Visible = Not ImportHelpers.EnableFlag
+        Next
+        ZoomMenuItem.Visible = AppGlobals.IsKeyValid
+        FilterMenuItem.Visible = AppGlobals.IsKeyValid
+    End Sub
+
+    ''' <summary>
+    ''' Locks the menus, the template choice, the input rows and the run buttons while a template
+    ''' runs.
+    ''' </summary>
+    Private Sub SetControlsEnabled(ByVal enabled As Boolean)
+        MainMenu.Enabled = enabled
+        SelectorCombo.Enabled = enabled
+        For Each ctl As Control In New Control() {FirstButton, SecondButton, ThirdButton, FourthButton, TwelfthButton, ThirteenthButton, FirstButton2, ScrollBar}
+            ctl.Enabled = enabled
+        Next
+        For i As Integer = 0 To 6
+            GetItemTextBox(i).Enabled = enabled
+            GetItemComboBox(i).Enabled = enabled
+        Next
+        Me.Cursor = If(enabled, Cursors.Default, Cursors.WaitCursor)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Places the result area (grid and description share it) between the last input row and the
+    ''' buttons, and the item notes up to the scroll bar. The panel of the current mode covers the
+    ''' template area, from the template choice down to the buttons; in mode 0 the rows show again.
+    ''' </summary>
+    Private Sub RefreshLayout()
+        Dim iTop As Integer = HeaderLabel.Bottom + 4
+        Dim iBottom As Integer = Math.Min(Math.Min(FourthButton.Top, FirstButton2.Top), TwelfthButton.Top) - 4
+        Dim area As New Rectangle(0, iTop, Me.ClientSize.Width, Math.Max(iBottom - iTop, 40))
+        ResultGrid.Bounds = area
+        NoteBox.Bounds = area
+        For i As Integer = 0 To 6
+            GetItemNoteBox(i).Width = Math.Max(ScrollBar.Left - GetItemNoteBox(i).Left - 2, 40)
+        Next
+        For Each tab As TabControl In New TabControl() {MainTabControl, SecondTabControl, ThirdTabControl, FourthTabControl, FifthTabControl}
+            If tab.Visible Then
+                tab.Bounds = New Rectangle(0, SelectorCombo.Top, Me.ClientSize.Width, Math.Max(iBottom - SelectorCombo.Top, 100))
+                tab.BringToFront()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Extension panels 03-05 are labelled 未使用: like panel 1, running on them does nothing.
+    ''' </summary>
+    Private Function HandlePageThree(ByRef pageNo As Integer) As Integer
+        Return 1
+    End Function
+
+    Private Function HandlePageFour(ByRef pageNo As Integer) As Integer
+        Return 1
+    End Function
+
+    Private Function HandlePageFive(ByRef pageNo As Integer) As Integer
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' The grid has been narrowed on screen (the filter count is above 0): the Excel output takes
+    ''' the rows shown, not a new run of the template. Out\<template>.xls is written and opened.
+    ''' Returns the rows written, or -1.
+    ''' </summary>
+    Private Function ApplyGridFilterResult() As Integer
+        Dim sOutFile As String = AppGlobals.PathSettings.OutFolder + "\" + AppGlobals.PathSettings.FileBaseName + ".xls"
+        Dim gridTool As New ClsAtODBC_Grid
+        Dim iRet As Integer = gridTool.DGVToXls(ResultGrid, sOutFile, SeventhLabel, True, True, True)
+        If iRet >= 0 Then
+            AppGlobals.PathSettings.OutFile = sOutFile
+            Try
+                System.Diagnostics.Process.Start(sOutFile)
+            Catch ex As Exception
+            End Try
+        End If
+        Return iRet
+    End Function
+
+    ''' <summary>
+    ''' The message shown beside the slot: whether the table is cleared before the Excel is read.
+    ''' </summary>
+    Private Function GetCreateFlagText(ByVal createFlag As String) As String
+        If createFlag.Trim() = "1" Then
+            Return "読込前にテーブルクリア"
+        End If
+        Return ""
+    End Function
+
+    '----------------------------------------------------------------------------------
+    '   ボタン・メニュー
+    '----------------------------------------------------------------------------------
+    Private Sub OnLoadSqlClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirteenthButton.Click, OpenMenuItem.Click
+        ReloadDefinitions(True)
+    End Sub
+
+    Private Sub OnShownGridToExcelClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentiethMenuItem.Click
+        Call ApplyGridFilterResult()
+    End Sub
+
+    ''' <summary>
+    ''' 「表示印刷」: the rows shown in the grid go to the print preview of the print jobs' TablePrinter.
+    ''' </summary>
+    Private Sub OnPrintShownGridClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwelfthButton.Click, TwentyFirstMenuItem.Click
+        _importContext.ResetData("", "")
+        _importContext.LoadData(ResultGrid)
+        _importContext.PreviewReport(AppGlobals.PathSettings.FileBaseName)
+    End Sub
+
+    Private Sub OnPrintScreenClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
+        Dim screenPrinter As New ClsAtCom
+        screenPrinter.AtFormHardCopy(Me)
+        SeventhLabel.Text = "画面印刷が終了しました。"
+    End Sub
+
+    Private Sub OnFitColumnsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondMenuItem.Click
+        ResultGrid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+    End Sub
+
+    ''' <summary>
+    ''' 画面切替: the description (--$ lines) or the template text as read show in the description box;
+    ''' データ表示 brings the grid back.
+    ''' </summary>
+    Private Sub OnShowDescriptionClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackupMenuItem.Click, TwelfthMenuItem.Click
+        If sender Is TwelfthMenuItem Then
+            NoteBox.Text = AppGlobals.PathSettings.OriginalLoadText
+        Else
+            NoteBox.Text = AppGlobals.PathSettings.DescriptionText
+        End If
+        ResultGrid.Visible = False
+        NoteBox.Visible = True
+        NoteBox.BringToFront()
+    End Sub
+
+    Private Sub OnShowDataClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RestoreMenuItem.Click
+        NoteBox.Visible = False
+        ResultGrid.Visible = True
+        ResultGrid.BringToFront()
+    End Sub
+
+    Private Sub OnCsvOutputClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsMenuItem.Click
+        Call ShowPanel(3, True)
+    End Sub
+
+    Private Sub OnExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstButton.Click, PrintMenuItem.Click
+        Me.Close()
+    End Sub
+
+    Private Sub OnCompareCsvClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FifthMenuItem.Click
+        With New CompareForm
+            .mSheetKey = False
+            .mFM_Folder = ""
+            .mFM_TableName = ""
+            .mFM_KeyWord = ""
+            .mFM_DefTable = ""
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub OnCsvUnescapeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CsvUnescapeMenuItem.Click
+        Using frm As New CsvEscapeForm
+            frm.ShowDialog()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 「参」 of an input row: a --# macro with list column C/DATE opens the calendar, otherwise its
+    ''' list SQL is shown on its DB and the chosen row's value column (and description column) is
+    ''' taken.
+    ''' </summary>
+    Private Sub OnLookupClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EleventhButton.Click, TenthButton.Click, NinthButton.Click, EighthButton.Click, SeventhButton.Click, SixthButton.Click, FifthButton.Click
+        Dim sName As String = DirectCast(sender, Button).Name
+        Dim iRow As Integer = CInt(sName.Substring("btn参照".Length))
+        Dim defs() As SqlMacroRunner.InputDefinition = AppGlobals.PathSettings.InputDefinitions
+        If defs Is Nothing OrElse _pageOffset + iRow > defs.Length - 1 Then Return
+        Dim def As SqlMacroRunner.InputDefinition = defs(_pageOffset + iRow)
+        If def.ListDbNo = SqlMacroRunner.CalendarListDbNo Then
+            Dim cal As New CalendarForm
+            Dim sDigits As String = New String(GetItemTextBox(iRow).Text.Where(Function(c) Char.IsDigit(c)).ToArray())
+            If sDigits.Length = 8 Then cal.DefaultDate = CInt(sDigits)
+            cal.ShowDialog()
+            If cal.SelectedDate > 1000 Then
+                GetItemTextBox(iRow).Text = cal.SelectedDate.ToString()
+            End If
+            cal.Dispose()
+            Return
+        End If
+        If def.SelectSql Is Nothing OrElse def.SelectSql.Trim() = "" Then Return
+        Dim Prm() As Object
+        ReDim Prm(-1)
+        AppGlobals.PathSettings.OpenDb(def.ListDbNo, 1, False)
+        Dim picker As New Frm一覧選択ODBC
+        Dim Ret As Integer = picker.表示選択(AppGlobals.PathSettings.GetConnection(def.ListDbNo), def.SelectSql, Prm, "", -1, 1, def.Title, 400, 300)
+        AppGlobals.PathSettings.CloseDb(def.ListDbNo)
+        picker.Dispose()
+        If Ret > 0 AndAlso Prm IsNot Nothing Then
+            If def.ColumnNo >= 0 And def.ColumnNo < Prm.Length Then GetItemTextBox(iRow).Text = CStr(Prm(def.ColumnNo))
+            If def.DescriptionColumnNo >= 0 And def.DescriptionColumnNo < Prm.Length Then GetItemNoteBox(iRow).Text = CStr(Prm(def.DescriptionColumnNo))
+        End If
+    End Sub
+
 
 End Class

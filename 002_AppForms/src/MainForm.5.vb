@@ -11,7 +11,7 @@ Partial Public Class MainForm
     '   BarCode データをテーブルに登録
     '----------------------------------------------------------------------------------
     Private Function SaveBarCodeRecord() As Integer
-        ' Returns InsertRecord's code, or ExecuteReadSql's code when post-read SQL is set.
+        ' Returns Insert's code, or ExecuteReadSql's code when post-read SQL is set.
         Dim Cd As Integer = 0
         Dim pcName As String
         pcName = _settingsStore.NormalizeText(System.Windows.Forms.SystemInformation.ComputerName)
@@ -19,13 +19,13 @@ Partial Public Class MainForm
         SeventhLabel.Text = " " + "BarCode 記録開始"
         SeventhLabel.Refresh()
 
-        ' The count goes up before the insert, whatever InsertRecord returns.
+        ' The count goes up before the insert, whatever Insert returns.
         _importedCount = _importedCount + 1
         SecondLabel2.Text = "件数= " + _importedCount.ToString
         SecondLabel2.Refresh()
 
         '   記録準備
-        _barCodeWriter.ClearRecord(_currentRecord)
+        _barCodeWriter.ClearData(_currentRecord)
         '   ＳＱＬ文（テーブル記録）生成
         _queryCount = System.Environment.TickCount And &H7FFFFFFF  '' VBにおける現在の連続実行ティック数を取得
         Dim i As Integer
@@ -39,33 +39,33 @@ Partial Public Class MainForm
         ' TickCount). It is also passed to post-read SQL as $(TickCount), so both must see the
         ' same value.
         _currentRecord.TickCount = _queryCount
-        _currentRecord.WorkType = _environmentCode
-        _currentRecord.WorkName = _environmentName
-        _currentRecord.ComputerName = pcName
+        _currentRecord.作業種別 = _environmentCode
+        _currentRecord.確認区分 = _environmentName
+        _currentRecord.CNAME = pcName
         _currentRecord.BarCode01 = _barCodes(0)
         _currentRecord.BarCode02 = _barCodes(1)
         _currentRecord.BarCode03 = _barCodes(2)
         _currentRecord.BarCode04 = _barCodes(3)
         _currentRecord.BarCode05 = ""
-        _currentRecord.Number01 = _barcodeIndex
-        _currentRecord.Number02 = _pageIndex
-        _currentRecord.Number03 = _rowIndex
-        _currentRecord.Number04 = _batchSize
-        _currentRecord.Number05 = _maxDepth
-        _currentRecord.Spare01 = ""
-        _currentRecord.Spare02 = ""
-        _currentRecord.Spare03 = ""
-        _currentRecord.Spare04 = ""
-        _currentRecord.Spare05 = ""
-        _currentRecord.Spare06 = ""
-        _currentRecord.Spare07 = ""
-        _currentRecord.Spare08 = ""
-        _currentRecord.Spare09 = ""
-        _currentRecord.Spare10 = ""
-        _currentRecord.Spare11 = ""
+        _currentRecord.CheckFG_01 = _barcodeIndex
+        _currentRecord.CheckFG_02 = _pageIndex
+        _currentRecord.CheckFG_03 = _rowIndex
+        _currentRecord.CheckFG_04 = _batchSize
+        _currentRecord.CheckFG_確認 = _maxDepth
+        _currentRecord.相手方情報 = ""
+        _currentRecord.ApBar_001_Y01 = ""
+        _currentRecord.ApBar_001_Y02 = ""
+        _currentRecord.ApBar_001_Y03 = ""
+        _currentRecord.ApBar_001_Y04 = ""
+        _currentRecord.ApBar_001_Y05 = ""
+        _currentRecord.ApBar_001_Y06 = ""
+        _currentRecord.ApBar_001_Y07 = ""
+        _currentRecord.ApBar_001_Y08 = ""
+        _currentRecord.ApBar_001_Y09 = ""
+        _currentRecord.ApBar_001_Y10 = ""
 
         '' テーブル記録
-        Cd = _barCodeWriter.InsertRecord(_currentRecord)
+        Cd = _barCodeWriter.Insert(_currentRecord)
 
         '   バーコード読込後に実行するＳＱＬ処理があれば実行する
         If FourthTextBox.Text.Trim <> "" Then
@@ -92,7 +92,7 @@ Partial Public Class MainForm
     '   機能説明  :   
     '   備考      :   
     '----------------------------------------------------------------------------------
-    Private Sub LoadWorkLots(ByVal sender As Object, ByVal e As System.EventArgs) Handles LotListButton.Click
+    Private Sub LoadWorkLots(ByVal sender As Object, ByVal e As System.EventArgs) Handles FourthButton2.Click
         ' Quotes in the environment code are doubled so it stays one SQL string literal. Lots are
         ' listed with the newest LotNo first.
         Dim Sql As String
@@ -109,14 +109,15 @@ Partial Public Class MainForm
         '   ロット一覧表示
         Dim Ret As Integer
         AppGlobals.PathSettings.OpenDb(Me._connectionNo, 1, False)
-        Ret = My.Forms.SelectForm.ShowSelect(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Prm, "", -1, 1, "", 400, 300)
+        Dim SelectForm As New Frm一覧選択ODBC
+        Ret = SelectForm.表示選択(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Prm, "", -1, 1, "", 400, 300)
         AppGlobals.PathSettings.CloseDb(Me._connectionNo)
         If Ret > 0 Then
             SecondTextBox.Text = Prm(0)
         End If
 
         ' The shared select form is disposed after every use, whatever the dialog returned.
-        My.Forms.SelectForm.Dispose()
+        SelectForm.Dispose()
 
     End Sub
 
@@ -126,7 +127,7 @@ Partial Public Class MainForm
     '   機能説明  :   
     '   備考      :   
     '----------------------------------------------------------------------------------
-    Private Sub OpenLotSearchDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles LotCheckButton.Click
+    Private Sub OpenLotSearchDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles TenthButton2.Click
         Dim Sql As String
         Dim LotNo As String
 
@@ -164,7 +165,7 @@ Partial Public Class MainForm
                 Sql = "Delete from ApBar_001 " +
                       "Where LotNo= '" + LotNo.Trim().Replace("'", "''") + "'"
                 AppGlobals.PathSettings.OpenDb(Me._connectionNo, 1, False)
-                _dbConnector.ExecuteSql(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Nothing)
+                _dbConnector.SQLExe(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Nothing)
 
                 SecondRadioButton.Checked = True
                 Return
@@ -175,7 +176,7 @@ Partial Public Class MainForm
                 Sql = "Delete from ApBar_001 " +
                       "Where LotNo= '" + LotNo.Trim().Replace("'", "''") + "'"
                 AppGlobals.PathSettings.OpenDb(Me._connectionNo, 1, False)
-                _dbConnector.ExecuteSql(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Nothing)
+                _dbConnector.SQLExe(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, Nothing)
 
                 FirstRadioButton.Checked = True
                 Return
@@ -194,7 +195,7 @@ Partial Public Class MainForm
     '   機能説明  :   
     '   備考      :   
     '----------------------------------------------------------------------------------
-    Private Sub PrintProofList(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProofListButton.Click
+    Private Sub PrintProofList(ByVal sender As Object, ByVal e As System.EventArgs) Handles ThirdButton2.Click
         Dim Sql() As String
         Dim key As String
         Dim Mode As Integer
@@ -290,7 +291,7 @@ Partial Public Class MainForm
     '   機能説明  :   
     '   備考      :   
     '----------------------------------------------------------------------------------
-    Private Sub DeleteLot(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteLotButton.Click
+    Private Sub DeleteLot(ByVal sender As Object, ByVal e As System.EventArgs) Handles NinthButton2.Click
         Dim key As String
         Dim ms As Integer
         Dim Sql As String
@@ -312,7 +313,7 @@ Partial Public Class MainForm
 
         AppGlobals.PathSettings.OpenDb(Me._connectionNo, 1, False)
         ' Success is judged by ZMsg staying empty, not by Cd.
-        Cd = _dbConnector.ExecuteSql(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, ZMsg)
+        Cd = _dbConnector.SQLExe(AppGlobals.PathSettings.GetConnection(Me._connectionNo), Sql, ZMsg)
 
         ''     終了
         If ZMsg.Trim = "" Then
@@ -338,7 +339,7 @@ Partial Public Class MainForm
     '   機能説明  :   DM00、数量、予備）
     '   備考      :   
     '----------------------------------------------------------------------------------
-    Private Sub RunPostReadSql(ByVal sender As Object, ByVal e As System.EventArgs) Handles PostReadButton.Click
+    Private Sub RunPostReadSql(ByVal sender As Object, ByVal e As System.EventArgs) Handles EighthButton2.Click
         Dim Cd As Integer
 
         ' Nothing is saved or run without post-read SQL. The beep at the end sounds either way.
@@ -349,12 +350,12 @@ Partial Public Class MainForm
 
 
             '   項目別処理指示
-            Cd = AppGlobals.CurrentSession.WriteValue("ex01", "ex01_001" + _environmentCode.Trim, EleventhTextBox.Text.Trim, "", 0)
+            Cd = AppGlobals.CurrentSession.Find("ex01", "ex01_001" + _environmentCode.Trim, EleventhTextBox.Text.Trim, "", 0)
             ' The values are saved per environment code before running, so LoadExtraCondition can
             ' restore them later. ex01_001 pairs with EleventhTextBox, 002 with Tenth and 003 with
             ' Ninth, the same pairing as the $(ex01_00n) parameters in ExecuteReadSql.
-            Cd = AppGlobals.CurrentSession.WriteValue("ex01", "ex01_002" + _environmentCode.Trim, TenthTextBox.Text.Trim, "", 0)
-            Cd = AppGlobals.CurrentSession.WriteValue("ex01", "ex01_003" + _environmentCode.Trim, NinthTextBox.Text.Trim, "", 0)
+            Cd = AppGlobals.CurrentSession.Find("ex01", "ex01_002" + _environmentCode.Trim, TenthTextBox.Text.Trim, "", 0)
+            Cd = AppGlobals.CurrentSession.Find("ex01", "ex01_003" + _environmentCode.Trim, NinthTextBox.Text.Trim, "", 0)
 
             ''     データ取得
             Cd = ExecuteReadSql(EighthTextBox.Text)
@@ -441,7 +442,7 @@ Partial Public Class MainForm
         ' entries, with the read parameters at 3 to 11.
         ReDim Preserve Prm(rdt + 8)
         ' $(TickCount) and $(BarCode01-04) carry the values left by the most recent
-        ' SaveBarCodeRecord call. When this runs from PostReadButton, they describe the last saved
+        ' SaveBarCodeRecord call. When this runs from EighthButton2, they describe the last saved
         ' scan.
         Prm(rdt + 0).Name = "$(LotNo)"
         Prm(rdt + 0).Value = _importStamp
@@ -492,7 +493,7 @@ Partial Public Class MainForm
     '   機能      ：抽出条件ファイル内容参照ボタンクリック（マウス）
     '   備考      ：
     '----------------------------------------------------------------------------------
-    Private Sub BrowseSqlFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReadSqlBrowseButton.Click, PostReadSqlBrowseButton.Click
+    Private Sub BrowseSqlFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles SixthButton2.Click, SeventhButton2.Click
         Dim btn As Button
         Dim ofdFile As OpenFileDialog
         Dim ofdDir As OpenFileDialog
@@ -592,7 +593,7 @@ Partial Public Class MainForm
         ' code "A1" gives "ex01_002A1", the key RunPostReadSql writes. Only items 1 to 9 keep the
         ' three-digit form.
         ParameterName = "ex01_00" + ItemNo.ToString + _environmentCode.Trim
-        MyValue = AppGlobals.CurrentSession.ReadValue("ex01", ParameterName, False, False)
+        MyValue = AppGlobals.CurrentSession.Lookup("ex01", ParameterName, False, False)
         ' An empty stored value leaves the box as typed.
         If MyValue.Trim <> "" Then
             Select Case ItemNo
@@ -607,7 +608,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub InitializeWorkScreen(ByVal sender As Object, ByVal e As System.EventArgs) Handles WorkSetupButton.Click
+    Private Sub InitializeWorkScreen(ByVal sender As Object, ByVal e As System.EventArgs) Handles NinthMenuItem.Click
 
         '   テーブル名設定
         SetMode(2)
@@ -624,19 +625,19 @@ Partial Public Class MainForm
         _slotCount = 0
 
         '   初期表示
-        SlotNoCombo.Text = CStr(_currentSlotNo)
+        JobNumberCombo.Text = CStr(_currentSlotNo)
         ' _currentSlotNo must be 1 to 7. Non-numeric ini text gives Val = 0, and the index -1 then
         ' fails.
-        SlotNameBox.Text = _slots(_currentSlotNo - 1).WorkName
-        CreateFlagBox.Text = GetCreateFlagText(_slots(_currentSlotNo - 1).CreateFlag)
-        ExcelFileTextBox.Text = _slots(_currentSlotNo - 1).ExcelFileName
-        SheetNameTextBox.Text = _slots(_currentSlotNo - 1).SheetName
-        Where1Label.Text = _slots(_currentSlotNo - 1).Where01
-        Where2Label.Text = _slots(_currentSlotNo - 1).Where02
-        Where3Label.Text = _slots(_currentSlotNo - 1).Where03
-        Where1TextBox.Text = ""
-        Where2TextBox.Text = ""
-        Where3TextBox.Text = ""
+        JobNameBox.Text = _slots(_currentSlotNo - 1).WorkName
+        CreateFlagMessageLabel.Text = GetCreateFlagText(_slots(_currentSlotNo - 1).CreateFlag)
+        ExcelFileNameBox.Text = _slots(_currentSlotNo - 1).ExcelFileName
+        SheetNameBox.Text = _slots(_currentSlotNo - 1).SheetName
+        Where01Label.Text = _slots(_currentSlotNo - 1).Where01
+        Where02Label.Text = _slots(_currentSlotNo - 1).Where02
+        Where03Label.Text = _slots(_currentSlotNo - 1).Where03
+        Where01Box.Text = ""
+        Where02Box.Text = ""
+        Where03Box.Text = ""
 
     End Sub
     '----------------------------------------------------------------------------------
@@ -658,20 +659,20 @@ Partial Public Class MainForm
     '----------------------------------------------------------------------------------
     Private Sub ClearSlotDisplay()
 
-        SlotNoCombo.Text = ""
-        SlotNameBox.Text = ""
-        CreateFlagBox.Text = ""
+        JobNumberCombo.Text = ""
+        JobNameBox.Text = ""
+        CreateFlagMessageLabel.Text = ""
         ' ImportExcelFile compares the file box against this exact placeholder text to detect that
         ' no file was chosen, so the two strings must stay identical.
-        ExcelFileTextBox.Text = "ここに、エクセルをドラッグドロップして下さい。"
-        SheetNameTextBox.Text = ""
-        Where1Label.Text = ""
-        Where2Label.Text = ""
-        Where3Label.Text = ""
-        Where1TextBox.Text = ""
-        Where2TextBox.Text = ""
-        Where3TextBox.Text = ""
-        FillSlotCombo(SlotNoCombo)
+        ExcelFileNameBox.Text = "ここに、エクセルをドラッグドロップして下さい。"
+        SheetNameBox.Text = ""
+        Where01Label.Text = ""
+        Where02Label.Text = ""
+        Where03Label.Text = ""
+        Where01Box.Text = ""
+        Where02Box.Text = ""
+        Where03Box.Text = ""
+        FillSlotCombo(JobNumberCombo)
     End Sub
 
     '----------------------------------------------------------------------------------
@@ -680,23 +681,23 @@ Partial Public Class MainForm
     '----------------------------------------------------------------------------------
     Private Sub ClearSettingsDisplay()
 
-        SettingsSlotCombo.Text = ""
-        SettingsNameBox.Text = ""
-        SettingsDbNoBox.Text = ""
-        SettingsTableBox.Text = ""
-        SettingsCreateCheck.Checked = True
-        SettingsCreateSqlBox.Text = ""
-        SettingsPostReadSqlBox.Text = ""
-        SettingsSqlSpareABox.Text = ""
-        SettingsSqlSpareBBox.Text = ""
-        SettingsSqlSpareCBox.Text = ""
-        SettingsButtonSpareABox.Text = ""
-        SettingsButtonSpareBBox.Text = ""
-        SettingsButtonSpareCBox.Text = ""
-        SettingsWhere1Box.Text = ""
-        SettingsWhere2Box.Text = ""
-        SettingsWhere3Box.Text = ""
-        FillSlotCombo(SettingsSlotCombo)
+        EnvJobNumberCombo.Text = ""
+        EnvJobNameBox.Text = ""
+        EnvDbNumberCombo.Text = ""
+        EnvTableNameBox.Text = ""
+        EnvCreateFlagCheck.Checked = True
+        EnvCreateTableBox.Text = ""
+        EnvAfterReadSqlBox.Text = ""
+        EnvSqlReserveABox.Text = ""
+        EnvSqlReserveBBox.Text = ""
+        EnvSqlReserveCBox.Text = ""
+        EnvButtonReserveABox.Text = ""
+        EnvButtonReserveBBox.Text = ""
+        EnvButtonReserveCBox.Text = ""
+        EnvWhereLabel01Box.Text = ""
+        EnvWhereLabel02Box.Text = ""
+        EnvWhereLabel03Box.Text = ""
+        FillSlotCombo(EnvJobNumberCombo)
         ' This also blanks the in-memory slots, so callers must reload them before reading _slots.
         ResetAllSlots()
     End Sub
@@ -848,40 +849,40 @@ Partial Public Class MainForm
     '   機能      :   対象作業変更処理
     '     
     '----------------------------------------------------------------------------------
-    Private Sub SlotSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SlotSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles JobNumberCombo.SelectedIndexChanged
         ' An empty or non-numeric combo text gives 0 here, and _slots(-1) fails on the next line.
-        _currentSlotNo = CInt(Val(SlotNoCombo.Text))
-        SlotNameBox.Text = _slots(_currentSlotNo - 1).WorkName
-        CreateFlagBox.Text = GetCreateFlagText(_slots(_currentSlotNo - 1).CreateFlag)
-        ExcelFileTextBox.Text = _slots(_currentSlotNo - 1).ExcelFileName
-        SheetNameTextBox.Text = _slots(_currentSlotNo - 1).SheetName
-        Where1Label.Text = _slots(_currentSlotNo - 1).Where01
-        Where2Label.Text = _slots(_currentSlotNo - 1).Where02
-        Where3Label.Text = _slots(_currentSlotNo - 1).Where03
-        Where1TextBox.Text = ""
-        Where2TextBox.Text = ""
-        Where3TextBox.Text = ""
+        _currentSlotNo = CInt(Val(JobNumberCombo.Text))
+        JobNameBox.Text = _slots(_currentSlotNo - 1).WorkName
+        CreateFlagMessageLabel.Text = GetCreateFlagText(_slots(_currentSlotNo - 1).CreateFlag)
+        ExcelFileNameBox.Text = _slots(_currentSlotNo - 1).ExcelFileName
+        SheetNameBox.Text = _slots(_currentSlotNo - 1).SheetName
+        Where01Label.Text = _slots(_currentSlotNo - 1).Where01
+        Where02Label.Text = _slots(_currentSlotNo - 1).Where02
+        Where03Label.Text = _slots(_currentSlotNo - 1).Where03
+        Where01Box.Text = ""
+        Where02Box.Text = ""
+        Where03Box.Text = ""
         ' An empty ButtonSpareA falls back to the default caption.
         If _slots(_currentSlotNo - 1).ButtonSpareA.Trim = "" Then
-            SpareAButton.Text = "．読込後処理  予備A"
+            AfterReadReserveAButton.Text = "．読込後処理  予備A"
         Else
-            SpareAButton.Text = _slots(_currentSlotNo - 1).ButtonSpareA.Trim
+            AfterReadReserveAButton.Text = _slots(_currentSlotNo - 1).ButtonSpareA.Trim
         End If
         ' A condition box is shown only when its label has text.
-        If Where1Label.Text.Trim = "" Then
-            Where1TextBox.Visible = False
+        If Where01Label.Text.Trim = "" Then
+            Where01Box.Visible = False
         Else
-            Where1TextBox.Visible = True
+            Where01Box.Visible = True
         End If
-        If Where2Label.Text.Trim = "" Then
-            Where2TextBox.Visible = False
+        If Where02Label.Text.Trim = "" Then
+            Where02Box.Visible = False
         Else
-            Where2TextBox.Visible = True
+            Where02Box.Visible = True
         End If
-        If Where3Label.Text.Trim = "" Then
-            Where3TextBox.Visible = False
+        If Where03Label.Text.Trim = "" Then
+            Where03Box.Visible = False
         Else
-            Where3TextBox.Visible = True
+            Where03Box.Visible = True
         End If
     End Sub
 
@@ -890,7 +891,7 @@ Partial Public Class MainForm
     '   機能      :   対象ファイル指定（ドラッグ終了）
     '     
     '----------------------------------------------------------------------------------
-    Private Sub DropFileOnTextBox(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub DropFileOnTextBox(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ExcelFileNameBox.DragDrop
         Dim tbox As System.Windows.Forms.TextBox
         Dim sf As String
         Dim cd As Integer
@@ -908,7 +909,7 @@ Partial Public Class MainForm
     '   機能      :   対象ファイル指定（ドラッグ中）
     '     
     '----------------------------------------------------------------------------------
-    Private Sub AllowExcelDragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub AllowExcelDragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ExcelFileNameBox.DragEnter
 
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
 
@@ -922,18 +923,18 @@ Partial Public Class MainForm
     '   機能      :   対象ファイル参照
     '     
     '----------------------------------------------------------------------------------
-    Private Sub BrowseExcelFile(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BrowseExcelFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExcelFileLookupButton.Click
         Dim w_files As String
         Dim Kdir As String = ""
 
 
         '' 初期パス作成
-        If ExcelFileTextBox.Text.Trim = "" Then
+        If ExcelFileNameBox.Text.Trim = "" Then
             Kdir = "c:\"
 
         Else
             ' For a bare name such as the placeholder, GetDirectoryName returns an empty string.
-            Kdir = System.IO.Path.GetDirectoryName(Me.ExcelFileTextBox.Text)
+            Kdir = System.IO.Path.GetDirectoryName(Me.ExcelFileNameBox.Text)
 
         End If
 
@@ -945,7 +946,7 @@ Partial Public Class MainForm
 
         End If
         '' XLS選択設定
-        ExcelFileTextBox.Text = w_files
+        ExcelFileNameBox.Text = w_files
     End Sub
 
 
@@ -953,7 +954,7 @@ Partial Public Class MainForm
     '   機能      :     エクセルシート選択（マウス）
     '     
     '----------------------------------------------------------------------------------
-    Private Sub ImportExcelOnClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ImportExcelOnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SheetLookupButton.Click
 
         Dim W_Cd As Integer
 
@@ -966,7 +967,7 @@ Partial Public Class MainForm
     '   機能      :   エクセルシート選択（キーにエンドキーを押す）
     '     
     '----------------------------------------------------------------------------------
-    Private Sub ImportExcelOnKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ImportExcelOnKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SheetNameBox.KeyDown
         Dim W_Cd As Integer
 
         '' XLSシートSELECT処理
@@ -979,7 +980,7 @@ Partial Public Class MainForm
     '   機能      :   エクセルシート選択（ダブルクリック）
     '     
     '----------------------------------------------------------------------------------
-    Private Sub ImportExcelOnMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ImportExcelOnMouse(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SheetNameBox.MouseDoubleClick
         Dim W_Cd As Integer
 
         '' XLSシートSELECT処理
@@ -992,19 +993,19 @@ Partial Public Class MainForm
     '     
     '----------------------------------------------------------------------------------
     Private Function ImportExcelFile() As Integer
-        Dim dlg As ExcelImportDialog
+        Dim dlg As TableSelectDialog
         Dim Cd As Integer = 0
         Dim connStr As String
         Dim conn As OdbcConnection
 
-        dlg = New ExcelImportDialog
+        dlg = New TableSelectDialog
 
 
         '' 前提チェック
         conn = Nothing
 
         ' An empty name and the drop placeholder are both rejected before any connection is made.
-        If ExcelFileTextBox.Text.Trim = "" Then
+        If ExcelFileNameBox.Text.Trim = "" Then
             System.Windows.Forms.MessageBox.Show("エクセルファイル名を指定して下さい。", _
                                                 "", _
                                                 System.Windows.Forms.MessageBoxButtons.OK, _
@@ -1014,7 +1015,7 @@ Partial Public Class MainForm
         End If
 
         '' データソース文字列作成
-        If ExcelFileTextBox.Text.Trim = "ここに、エクセルをドラッグドロップして下さい。" Then
+        If ExcelFileNameBox.Text.Trim = "ここに、エクセルをドラッグドロップして下さい。" Then
             System.Windows.Forms.MessageBox.Show("読み込むエクセルファイルを指定して下さい。", _
                                                 "", _
                                                 System.Windows.Forms.MessageBoxButtons.OK, _
@@ -1023,13 +1024,13 @@ Partial Public Class MainForm
 
         End If
 
-        Dim Dts() As DbConnector.TableInfo = {}
-        connStr = _dbConnector.GetExcelConnectionString(ExcelFileTextBox.Text.Trim)
+        Dim Dts() As ClsAtODBC.atODBCSchemaTableType = {}
+        connStr = _dbConnector.Excel接続文字列作成(ExcelFileNameBox.Text.Trim)
         '' 接続を閉じる
-        _dbConnector.CloseConnection(conn, Nothing)
+        _dbConnector.Close(conn, Nothing)
 
         '' 接続
-        If _dbConnector.OpenConnection(conn, connStr, Nothing) < 1 Then
+        If _dbConnector.Open(conn, connStr, Nothing) < 1 Then
 
             Return -1
         End If
@@ -1040,29 +1041,29 @@ Partial Public Class MainForm
         '' フォーム表示設定
         dlg.ListText = _dbConnector.JoinTableNames(Dts, 2, ",", True)
         dlg.SelectMode = 1
-        dlg.FormHeight = 350
-        dlg.FormWidth = 500
+        dlg.DialogHeight = 350
+        dlg.DialogWidth = 500
         dlg.ShowDialog()
 
         ' 戻値があれば、戻り値をEditに戻す
-        If dlg.ResultCode = 1 Or dlg.ResultCode = 2 Then
-            SheetNameTextBox.Text = dlg.SelectedItems(0)
+        If dlg.Result = 1 Or dlg.Result = 2 Then
+            SheetNameBox.Text = dlg.SelectedValues(0)
 
             '' シート名の末尾に$を付加
-            If _settingsStore.RightText(SheetNameTextBox.Text, 1) <> "$" Then
-                SheetNameTextBox.Text += "$"
+            If _settingsStore.RightText(SheetNameBox.Text, 1) <> "$" Then
+                SheetNameBox.Text += "$"
 
             End If
 
             '' 接続を閉じる
-            _dbConnector.CloseConnection(conn, Nothing)
+            _dbConnector.Close(conn, Nothing)
 
             Return 2
 
         End If
 
         '' 接続を閉じる
-        _dbConnector.CloseConnection(conn, Nothing)
+        _dbConnector.Close(conn, Nothing)
 
         '' 選択画面を破棄
         dlg.Dispose()

@@ -43,7 +43,7 @@ Public Class MainForm2
     Dim CnStr要素 As String() = New String() {}
     Dim mOdbcCn As System.Data.Odbc.OdbcConnection = Nothing
     Dim openCnString As String = "" 'データベースオープン用文字列
-    Dim mFM_MODBC_ArrData As DbAccess.DbItem()
+    Dim mFM_MODBC_ArrData As ClsAtODBC.atODBCSchemaTableType()
 
     Dim CsvXlsExpFName As String ' Csv Xls Export用ファイル名
     Dim CsvImpFileName As String
@@ -53,9 +53,9 @@ Public Class MainForm2
     Private FM_CopyBuff() As Object = {} ' 行コピー時の待避データ
     Dim mODBC_SQL_SelectFG As Boolean = True ' SQL の 　　.Select 部　実行用
     Dim mbg As ClsAtCom = New ClsAtCom
-    Dim mbn As DbAccess = New DbAccess
-    Dim mbo As DataHelper = New DataHelper
-    Protected _gridHelper As ConfigReader = New ConfigReader
+    Dim mbn As ClsAtODBC = New ClsAtODBC
+    Dim mbo As ClsAtODBC_Grid = New ClsAtODBC_Grid
+    Protected _gridHelper As ClsAtDGVCSVCom = New ClsAtDGVCSVCom
     Private mbp As New FileManager
 
     Private Sub FrmDGV_ViewerODBC_Load(sender As Object, e As System.EventArgs) Handles Me.Load
@@ -254,7 +254,7 @@ Public Class MainForm2
         lblStatusBar.Text = "データ読み込み中。。。" : Me.lblStatusBar.Refresh()
 
         If mOdbcCn.State = ConnectionState.Closed Then
-            RtCd = mbn.mODBC_DBopen(mOdbcCn, openCnString, Nothing)
+            RtCd = mbn.Open(mOdbcCn, openCnString, Nothing)
             If RtCd < 1 Then
                 Return -1
             End If
@@ -263,9 +263,9 @@ Public Class MainForm2
 
         Me.dgv_main.Visible = False
         Me.dgv_main.Columns.Clear()
-        RtCd = mbo.mODBC_PrintOut_PutAdo(mOdbcCn, mbg.atCmb_項目追加(Me.CmbSQL), Me.dgv_main, True, Nothing, Nothing, _rowFetchLimit, True)
+        RtCd = mbo.WriteToDGV(mOdbcCn, mbg.atCmb_項目追加(Me.CmbSQL), Me.dgv_main, True, Nothing, Nothing, _rowFetchLimit, True)
 
-        _gridHelper.jVariantCmp(Me.dgv_main)
+        _gridHelper.DGCSV_DGV_値比較ソート設定(Me.dgv_main)
 
         Me.dgv_main.Visible = True
 
@@ -295,12 +295,12 @@ Public Class MainForm2
     '編集
     Private Sub btn編集_Click(sender As System.Object, e As System.EventArgs) Handles Btn編集.Click
         With New SqlEditorDialog
-            .mTitleName = "SQLEditor"
-            .mText = Me.CmbSQL.Text
+            .SettingsKey = "SQLEditor"
+            .rtpx内容 = Me.CmbSQL.Text
             .ShowDialog()
 
             If .mCloseFG <> 0 Then
-                Me.CmbSQL.Text = .mText
+                Me.CmbSQL.Text = .rtpx内容
             End If
 
             If .mCloseFG = 9 Then
@@ -320,7 +320,7 @@ Public Class MainForm2
     Private Sub dgv_main_CellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgv_main.CellMouseDown
         Dim RtCd As Integer
 
-        RtCd = My.Forms.GridFilter.ot_CsvDGV_Hit_CompaDisp(Me.dgv_main, e, Me.txt絞込履歴.Text, "0 01", False, False)
+        RtCd = New FrmAtGuridFilterB().画面表示(Me.dgv_main, e, Me.txt絞込履歴.Text, "0 01", False, False)
 
         If RtCd >= 0 Then
             lblStatusBar.Text = "絞り込み処理終了  件数=" & RtCd
@@ -369,19 +369,19 @@ Public Class MainForm2
             openCnString = ""
         End If
 
-        RtCd = mbn.mODBC_DBopen(mOdbcCn, ConStr, Nothing)
+        RtCd = mbn.Open(mOdbcCn, ConStr, Nothing)
         If RtCd < 1 Then
             Return -1
         End If
-        mODBC_SQL_SelectFG = mbn.mODBC_SQLtext_SelectCheck(ConStr)
+        mODBC_SQL_SelectFG = mbn.IsBracketQuote(ConStr)
 
         openCnString = ConStr
 
         CnString = mbg.atArrAdd(CnString, ConStr, 30, True)
         CnStr要素 = mbg.atArrAdd(CnStr要素, FromID, 30, True)
 
-        mFM_MODBC_ArrData = New DbAccess.DbItem() {}
-        RtCd = mbn.mRead_ODBC_DBfrom(mOdbcCn, mFM_MODBC_ArrData, "", Nothing, False)
+        mFM_MODBC_ArrData = New ClsAtODBC.atODBCSchemaTableType() {}
+        RtCd = mbn.GetTableList(mOdbcCn, mFM_MODBC_ArrData, "", Nothing, False)
 
         Me.dgv_main.Columns.Clear()
         Me_formLoadADO()
@@ -448,19 +448,19 @@ Public Class MainForm2
 
     Private Sub ToolStripMenuTableList_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuTableList.Click
         Dim OrderStr As String
-        Dim TableDlg As ExcelImportDialog
+        Dim TableDlg As TableSelectDialog
         Dim TableName As String = ""
 
         OrderStr = ""
-        TableDlg = New ExcelImportDialog
-        TableDlg.mListText = mbn.mODBC_TableList_Text(mFM_MODBC_ArrData, 2, ",", False)
-        TableDlg.mSelectMode = 1
-        TableDlg.mWidth = 350
-        TableDlg.mHeight = 500
+        TableDlg = New TableSelectDialog
+        TableDlg.ListText = mbn.JoinTableNames(mFM_MODBC_ArrData, 2, ",", False)
+        TableDlg.SelectMode = 1
+        TableDlg.DialogWidth = 350
+        TableDlg.DialogHeight = 500
         TableDlg.ShowDialog()
 
-        If TableDlg.mRetFG = 1 Then
-            Dim PKey As String = ot_2Cobs_PrimaryKeyGet(TableDlg.mRetValues(0).trim)
+        If TableDlg.Result = 1 Then
+            Dim PKey As String = ot_2Cobs_PrimaryKeyGet(TableDlg.SelectedValues(0).trim)
             If PKey.Trim <> "" Then
                 If AppGlobals.StartIndex = 1 Then
                     OrderStr = " order by " & PKey
@@ -472,24 +472,24 @@ Public Class MainForm2
             End If
 
             If mODBC_SQL_SelectFG Then
-                If mbn.mODBC_GetDbKind(mOdbcCn) = 8 Then
-                    TableName = TableDlg.mRetValues(0).trim
+                If mbn.GetDbKind(mOdbcCn) = 8 Then
+                    TableName = TableDlg.SelectedValues(0).trim
                     TableName = mbg.atStrRightIsDell(TableName, "$")
                     Me.CmbSQL.Text = "select * from [" & TableName & "$]"
                 Else
-                    Me.CmbSQL.Text = "select * from [" & TableDlg.mRetValues(0) & "]" & OrderStr
+                    Me.CmbSQL.Text = "select * from [" & TableDlg.SelectedValues(0) & "]" & OrderStr
                 End If
             Else
-                Me.CmbSQL.Text = "select * from " & TableDlg.mRetValues(0) & " " & OrderStr
+                Me.CmbSQL.Text = "select * from " & TableDlg.SelectedValues(0) & " " & OrderStr
             End If
 
-            Me.CmbSQL.Text = mbn.mODBC_SqlAddPKey(mOdbcCn, Me.CmbSQL.Text, AppGlobals.UnusedCounterTwo, AppGlobals.UnusedCounterThree)
+            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.UnusedCounterTwo, AppGlobals.UnusedCounterThree)
             Dim RtCd As Integer = mODBCget()
             If RtCd < 0 Then
                 System.Windows.Forms.MessageBox.Show("データベースの読みに失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "ＳＱＬ=" & Me.CmbSQL.Text, "ＤＢ読込", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             End If
-        ElseIf TableDlg.mRetFG = 2 Then
-            Dim PKey As String = ot_2Cobs_PrimaryKeyGet(TableDlg.mRetValues(0).trim)
+        ElseIf TableDlg.Result = 2 Then
+            Dim PKey As String = ot_2Cobs_PrimaryKeyGet(TableDlg.SelectedValues(0).trim)
             If PKey.Trim <> "" Then
                 If AppGlobals.StartIndex = 1 Then
                     OrderStr = " order by " & PKey
@@ -501,28 +501,28 @@ Public Class MainForm2
             End If
 
             If mODBC_SQL_SelectFG Then
-                Me.CmbSQL.Text = "select * from [" & TableDlg.mRetValues(0) & "]" & OrderStr
+                Me.CmbSQL.Text = "select * from [" & TableDlg.SelectedValues(0) & "]" & OrderStr
             Else
-                Me.CmbSQL.Text = "select * from " & TableDlg.mRetValues(0) & " " & OrderStr
+                Me.CmbSQL.Text = "select * from " & TableDlg.SelectedValues(0) & " " & OrderStr
             End If
             Me.dgv_main.Columns.Clear()
-            Me.CmbSQL.Text = mbn.mODBC_SqlAddPKey(mOdbcCn, Me.CmbSQL.Text, AppGlobals.UnusedCounterTwo, AppGlobals.UnusedCounterThree)
+            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.UnusedCounterTwo, AppGlobals.UnusedCounterThree)
         End If
         TableDlg.Dispose()
     End Sub
 
     Private Sub ToolStripMenuフィールド一覧_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuフィールド一覧.Click
         Dim RtCd As Integer
-        Dim FM_FldLis As DbAccess.ColumnInfo() = New DbAccess.ColumnInfo() {}
+        Dim FM_FldLis As ClsAtODBC.atODBCSchemaColumnType() = New ClsAtODBC.atODBCSchemaColumnType() {}
         Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
-        Dim ListFrm As SqlViewerForm
+        Dim ListFrm As SqlEditorDialog
         Dim ListText As String
 
-        RtCd = mbn.mRead_ODBC_DB_OneFrom(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
+        RtCd = mbn.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
         If RtCd > 0 Then
-            ListText = mbn.mODBC_ColumnList_Text(FM_FldLis, 1, vbTab, 0, False)
-            ListFrm = New SqlViewerForm
-            ListFrm.mShowText(ListText, "", 400, 300)
+            ListText = mbn.JoinColumnNames(FM_FldLis, 1, vbTab, 0, False)
+            ListFrm = New SqlEditorDialog
+            ListFrm.ShowText(ListText, "", 400, 300)
         End If
     End Sub
 
@@ -584,14 +584,14 @@ Public Class MainForm2
         Dim TypeStr As String
 
         For ItemC = 0 To dgv_main.ColumnCount - 1
-            kouho = _gridHelper.mXls_C2nt(Me.dgv_main, ItemC, 100)
-            TypeStr = _gridHelper.mXls_C2T(kouho)
+            kouho = _gridHelper.DGCSV_DGV_列データ型推定取得(Me.dgv_main)(ItemC)
+            TypeStr = _gridHelper.DGCSV_データ型名称(kouho)
             databuff = databuff & (ItemC + 1) & " " & kouho & "：" & mbg.atPadright(TypeStr, 8) & dgv_main.Columns.Item(ItemC).HeaderText & vbCrLf
         Next
 
-        With New SqlViewerForm
-            .mMsgPut = databuff
-            .mTitleName = "_TestDATATypeList"
+        With New SqlEditorDialog
+            .rtpx内容 = databuff
+            .ApptitleC1 = "_TestDATATypeList"
             .Show()
         End With
     End Sub
@@ -681,7 +681,7 @@ Public Class MainForm2
         If ret <> vbYes Then
             Exit Sub
         End If
-        RtCd = mbo.mODBC_ADDO_sql_Exec(mOdbcCn, SqlString, Me.dgv_main, FM_TableName, _
+        RtCd = mbo.DGVToDB(mOdbcCn, SqlString, Me.dgv_main, FM_TableName, _
                                           Me.lblStatusBar)
         If RtCd >= 0 Then
             Me.lblStatusBar.Text = "追加成功"
@@ -703,7 +703,7 @@ Public Class MainForm2
             Exit Sub
         End If
         Dim RtCd As Integer
-        RtCd = mbn.mODBC_ADDO_sql_Delete(mOdbcCn, FM_TableName, Nothing)
+        RtCd = mbn.SQLExe(mOdbcCn, FM_TableName, Nothing)
         If RtCd < 0 Then
             Me.lblStatusBar.Text = "削除失敗"
             MessageBox.Show("削除に失敗しました。", _
@@ -718,9 +718,9 @@ Public Class MainForm2
 
 
     Private Sub ToolStripMenuSQL文実行_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuSQL文実行.Click
-        With New SqlExecuteDialog
-            .mODBCcn = mOdbcCn
-            .mIniFile = AppGlobals.MainIni
+        With New SqlMaintenanceForm
+            .Connections(0) = mOdbcCn
+            ' (SqlMaintenanceForm keeps no ini: .mIniFile = AppGlobals.MainIni)
             .ShowDialog()
         End With
     End Sub
@@ -728,7 +728,7 @@ Public Class MainForm2
     Private Sub ToolStripMenuフィールド定義_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuフィールド定義.Click
         Dim RtCd As Integer
         Dim RetArr As Object()
-        Dim FM_FldLis As DbAccess.ColumnInfo() = New DbAccess.ColumnInfo() {}
+        Dim FM_FldLis As ClsAtODBC.atODBCSchemaColumnType() = New ClsAtODBC.atODBCSchemaColumnType() {}
         Dim ListText As String
         Dim PKeyMark As String
         Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
@@ -737,7 +737,7 @@ Public Class MainForm2
         ListText = ""
         RetArr = New Object() {}
         PKeyMark = ""
-        RtCd = mbn.mRead_ODBC_DB_OneFrom(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
+        RtCd = mbn.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
         ListText = "列名,DATA_TYPE,TYPE_NAME,型判定,Pkey,サイズ" & vbCrLf
         For ColIdx = 0 To FM_FldLis.Length - 1
             If FM_FldLis(ColIdx).Pkey = 1 Then
@@ -745,10 +745,10 @@ Public Class MainForm2
             Else
                 PKeyMark = ""
             End If
-            ListText = ListText & FM_FldLis(ColIdx).ColName & "," & FM_FldLis(ColIdx).DATA_TYPE & "," & FM_FldLis(ColIdx).TYPE_NAME & "," & _
-                mbn.mODBC_ConsoleTypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
+            ListText = ListText & FM_FldLis(ColIdx).COLUMN_NAME & "," & FM_FldLis(ColIdx).DATA_TYPE & "," & FM_FldLis(ColIdx).TYPE_NAME & "," & _
+                mbn.DatatypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
         Next
-        RtCd = My.Forms.CsvTableForm.ShowCsv(ListText, RetArr, "", 0, 600, 500)
+        RtCd = New Frm一覧選択CSVODBC().表示選択(ListText, RetArr, "", 0, 600, 500)
     End Sub
 
     Private Sub ToolStripMenuCSV比較_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuCSV比較.Click
@@ -772,7 +772,7 @@ Public Class MainForm2
     Private Sub ToolStripMenu定義ファイル出力_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu定義ファイル出力.Click
         Dim RtCd As Integer
         Dim RetArr As Object()
-        Dim FM_FldLis As DbAccess.ColumnInfo() = New DbAccess.ColumnInfo() {}
+        Dim FM_FldLis As ClsAtODBC.atODBCSchemaColumnType() = New ClsAtODBC.atODBCSchemaColumnType() {}
         Dim ListText As String
         Dim PKeyMark As String
         Dim FM_Dic As String
@@ -783,7 +783,7 @@ Public Class MainForm2
         RetArr = New Object() {}
         PKeyMark = ""
         FM_Dic = CsvImportDefFolder & "\DB定義_" & SQL_String & ".csv"
-        RtCd = mbn.mRead_ODBC_DB_OneFrom(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
+        RtCd = mbn.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
         ListText = "列名,DATA_TYPE,TYPE_NAME,型判定,Pkey,サイズ" & vbCrLf
         For ColIdx = 0 To FM_FldLis.Length - 1
             If FM_FldLis(ColIdx).Pkey = 1 Then
@@ -791,8 +791,8 @@ Public Class MainForm2
             Else
                 PKeyMark = ""
             End If
-            ListText = ListText & FM_FldLis(ColIdx).ColName & "," & FM_FldLis(ColIdx).DATA_TYPE & "," & FM_FldLis(ColIdx).TYPE_NAME & "," & _
-                mbn.mODBC_ConsoleTypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
+            ListText = ListText & FM_FldLis(ColIdx).COLUMN_NAME & "," & FM_FldLis(ColIdx).DATA_TYPE & "," & FM_FldLis(ColIdx).TYPE_NAME & "," & _
+                mbn.DatatypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
         Next
         mbp.ArchiveFile(FM_Dic, 3)
         mbp.WriteLog(FM_Dic, ListText, True, False, "shift_jis")
@@ -805,7 +805,7 @@ Public Class MainForm2
         Dim Ret2 As Boolean
 
         If Ret.Trim <> "" Then
-            Ret2 = mbn.mODBC_Reserve_CheckDisp(Ret)
+            Ret2 = mbn.ReservedWordCheck(Ret)
             If Ret2 = False Then
                 MessageBox.Show("予約語ではありません。" & vbCrLf & vbCrLf & "調査単語=" & Ret, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
@@ -816,18 +816,18 @@ Public Class MainForm2
         Dim Find_RetCod As Boolean
         Dim CmpFGerr As Boolean
         Dim RetCod As Integer
-        Dim aFM_FldLis As DbAccess.ColumnInfo() = New DbAccess.ColumnInfo() {}
+        Dim aFM_FldLis As ClsAtODBC.atODBCSchemaColumnType() = New ClsAtODBC.atODBCSchemaColumnType() {}
         Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim IdxC As Integer
 
         Find_RetCod = False
         CmpFGerr = False
-        RetCod = mbn.mRead_ODBC_DB_OneFrom(mOdbcCn, SQL_String, aFM_FldLis, Nothing, True, False)
+        RetCod = mbn.GetSchemaColumn(mOdbcCn, SQL_String, aFM_FldLis, Nothing, True, False)
 
         If RetCod > 0 Then
             For IdxC = 0 To aFM_FldLis.Length - 1
 
-                Find_RetCod = mbn.mODBC_Reserve_CheckDisp(aFM_FldLis(IdxC).ColName)
+                Find_RetCod = mbn.ReservedWordCheck(aFM_FldLis(IdxC).COLUMN_NAME)
                 If Find_RetCod = True Then
                     CmpFGerr = True
                 End If
@@ -863,7 +863,7 @@ Public Class MainForm2
     End Sub
 
 
-    Private Function General_RowCount_Get(ByRef aFM_ARRY_TablesDef() As DbAccess.DbItem, _
+    Private Function General_RowCount_Get(ByRef aFM_ARRY_TablesDef() As ClsAtODBC.atODBCSchemaTableType, _
                                  Optional ByRef CMD_PrgBar_Label As System.Windows.Forms.Label = Nothing) As String
         Dim RtCnt As Object
         Dim LInCntF As String
@@ -876,18 +876,18 @@ Public Class MainForm2
         RtCnt = 0
 
         For rIdx = 0 To aFM_ARRY_TablesDef.Length - 1
-            If aFM_ARRY_TablesDef(rIdx).mTableFGstring.ToUpper = "TABLE" Then
+            If aFM_ARRY_TablesDef(rIdx).TableType.ToUpper = "TABLE" Then
 
-                FM_SqlString = "select count(*) as rCnt from " & aFM_ARRY_TablesDef(rIdx).mTableOrView
+                FM_SqlString = "select count(*) as rCnt from " & aFM_ARRY_TablesDef(rIdx).TableName
 
                 '''' --------------------------------------------
                 If CMD_PrgBar_Label IsNot Nothing Then
-                    CMD_PrgBar_Label.Text = "件数調査中。。" & aFM_ARRY_TablesDef(rIdx).mTableOrView
+                    CMD_PrgBar_Label.Text = "件数調査中。。" & aFM_ARRY_TablesDef(rIdx).TableName
                     CMD_PrgBar_Label.Refresh()
                 End If
                 '-----------------------------------------------------------------------------------
-                RtCnt = mbn.mODBC_SelectRecCount(mOdbcCn, FM_SqlString, Nothing)
-                LInCntF &= aFM_ARRY_TablesDef(rIdx).mTableOrView & "," & RtCnt & vbCrLf
+                RtCnt = mbn.GetValue(mOdbcCn, FM_SqlString, Nothing)
+                LInCntF &= aFM_ARRY_TablesDef(rIdx).TableName & "," & RtCnt & vbCrLf
 
             End If
         Next
@@ -949,30 +949,30 @@ Public Class MainForm2
     End Sub
 
     Private Function General_TableViewDef_Disp(ByRef ODBCcn As System.Data.Odbc.OdbcConnection, _
-                         ByRef aFM_ARRY_TablesDef() As DbAccess.DbItem, _
+                         ByRef aFM_ARRY_TablesDef() As ClsAtODBC.atODBCSchemaTableType, _
                          Optional ByRef CMD_PrgBar_Label As System.Windows.Forms.Label = Nothing) As Integer
         Dim LInCntF As String
-        Dim aFM_序数型 As DbAccess.ColumnInfo()
+        Dim aFM_序数型 As ClsAtODBC.atODBCSchemaColumnType()
         Dim FM_PKey As String
         Dim FM_Dic As String = CsvImportDefFolder & "\DB定義一覧.txt"
         Dim rIdx As Integer
         Dim FMcnt2 As Integer
         Dim RimIdx As Integer
 
-        aFM_序数型 = New DbAccess.ColumnInfo() {}
+        aFM_序数型 = New ClsAtODBC.atODBCSchemaColumnType() {}
         LInCntF = ""
         FM_PKey = ""
 
         For rIdx = 0 To aFM_ARRY_TablesDef.Length - 1
-            If aFM_ARRY_TablesDef(rIdx).mTableFGstring.ToUpper = "TABLE" Then
+            If aFM_ARRY_TablesDef(rIdx).TableType.ToUpper = "TABLE" Then
 
                 '''' --------------------------------------------
                 If CMD_PrgBar_Label IsNot Nothing Then
-                    CMD_PrgBar_Label.Text = "DB定義調査中。。" & aFM_ARRY_TablesDef(rIdx).mTableOrView
+                    CMD_PrgBar_Label.Text = "DB定義調査中。。" & aFM_ARRY_TablesDef(rIdx).TableName
                     CMD_PrgBar_Label.Refresh()
                 End If
                 '-----------------------------------------------------------------------------------
-                FMcnt2 = mbn.mRead_ODBC_DB_OneFrom(mOdbcCn, aFM_ARRY_TablesDef(rIdx).mTableOrView, aFM_序数型, Nothing, True, False)
+                FMcnt2 = mbn.GetSchemaColumn(mOdbcCn, aFM_ARRY_TablesDef(rIdx).TableName, aFM_序数型, Nothing, True, False)
 
                 For RimIdx = 0 To aFM_序数型.Length - 1
                     If aFM_序数型(RimIdx).Pkey = 1 Then
@@ -980,10 +980,10 @@ Public Class MainForm2
                     Else
                         FM_PKey = ""
                     End If
-                    LInCntF = LInCntF & aFM_ARRY_TablesDef(rIdx).mTableOrView & "," & aFM_ARRY_TablesDef(rIdx).mTableOrView & "," & _
-                        aFM_ARRY_TablesDef(rIdx).mTableOrView & "," & aFM_ARRY_TablesDef(rIdx).mTableOrView & ","
-                    LInCntF = LInCntF & aFM_序数型(RimIdx).ColName & "," & aFM_序数型(RimIdx).DATA_TYPE & "," & aFM_序数型(RimIdx).TYPE_NAME & ","
-                    LInCntF = LInCntF & mbn.mODBC_ConsoleTypeName(aFM_序数型(RimIdx).DATA_TYPE) & "," & FM_PKey & "," & aFM_序数型(RimIdx).COLUMN_SIZE & vbCrLf
+                    LInCntF = LInCntF & aFM_ARRY_TablesDef(rIdx).TableName & "," & aFM_ARRY_TablesDef(rIdx).TableName & "," & _
+                        aFM_ARRY_TablesDef(rIdx).TableName & "," & aFM_ARRY_TablesDef(rIdx).TableName & ","
+                    LInCntF = LInCntF & aFM_序数型(RimIdx).COLUMN_NAME & "," & aFM_序数型(RimIdx).DATA_TYPE & "," & aFM_序数型(RimIdx).TYPE_NAME & ","
+                    LInCntF = LInCntF & mbn.DatatypeName(aFM_序数型(RimIdx).DATA_TYPE) & "," & FM_PKey & "," & aFM_序数型(RimIdx).COLUMN_SIZE & vbCrLf
                 Next
             End If
         Next
@@ -1009,7 +1009,7 @@ Public Class MainForm2
         Dim Kyaku_Primary_Key() As String = Nothing
         Dim ItemC As Integer
 
-        Kyaku_Primary_Key = mbn.mODBC_GetPrimaryKey(mOdbcCn, Kyaku_Sql, Cntx)
+        Kyaku_Primary_Key = mbn.GetPrimaryKey(mOdbcCn, Kyaku_Sql, Cntx)
 
         If Kyaku_Primary_Key Is Nothing Then
             MessageBox.Show("Error on  _GetPrimaryKey" & vbCrLf & vbCrLf & Cntx, "", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -10,9 +10,9 @@ Module MasterDataHelper
 
     Public Placeholder As String = ""
     Private m_SqlBuilder As New ClsAtCom
-    Private m_DbAccess As New DbAccess
-    Private m_DataHelper As New DataHelper
-    Private m_ConfigReader As New ConfigReader
+    Private m_DbAccess As New ClsAtODBC
+    Private m_DataHelper As New ClsAtODBC_Grid
+    Private m_ConfigReader As New ClsAtDGVCSVCom
 
     ''' <summary>
     ''' Shows codes for one usage purpose with name, description and ST902_Y01. Rows whose display
@@ -26,7 +26,7 @@ Module MasterDataHelper
 
         SqlText = ""
         SqlText = SqlText & "select pCode as コード, 名称, 説明,ST902_Y01  "
-        SqlText = SqlText & "  from " & My.Forms.SQLTB.MasterTable & " "
+        SqlText = SqlText & "  from " & My.Forms.MasterEditForm.MasterTableName & " "
         ' The purpose is trimmed and its single quotes are doubled, so it stays one string literal
         ' inside the SQL.
         SqlText = SqlText & " where 使用目的= '" & siyouMokuteki.Trim.Replace("'", "''") & "' "
@@ -52,7 +52,7 @@ Module MasterDataHelper
 
         SqlText = ""
         SqlText = SqlText & "select pCode as コード, 名称, 説明 "
-        SqlText = SqlText & "  from " & My.Forms.SQLTB.MasterTable & " "
+        SqlText = SqlText & "  from " & My.Forms.MasterEditForm.MasterTableName & " "
         SqlText = SqlText & " where 使用目的= '" & siyouMokuteki.Trim.Replace("'", "''") & "' "
         If IsVisibleX = False Then
             SqlText = SqlText & "   and 表示順 <> 'X' "
@@ -66,7 +66,7 @@ Module MasterDataHelper
     End Function
 
     ''' <summary>
-    ''' Runs the given SQL in MasterSelectForm. Returns 1 when the form reports a selection (sbErr
+    ''' Runs the given SQL in Frm一覧選択ODBC. Returns 1 when the form reports a selection (pRt
     ''' &gt; 0) and -1 otherwise. The optional outputs are written only when the selection carries
     ''' that many values; otherwise they keep the caller's values.
     ''' </summary>
@@ -88,42 +88,41 @@ Module MasterDataHelper
         para1 = ""
 
         'フォーム生成
-        Dim frm As New MasterSelectForm
-        frm.formTitle = "汎用マスタ  一覧選択"
-        frm.oppcn = cn
-        ' The SQL text is handed over through the siyouMokuteki property.
-        frm.siyouMokuteki = mJSQLText
-        frm.grdHeader = 1
+        Dim frm As New Frm一覧選択ODBC
+        frm.me_caption = "汎用マスタ  一覧選択"
+        frm.wkCn = cn
+        frm.SQL = mJSQLText
+        ' (no counterpart in Frm一覧選択ODBC: frm.grdHeader = 1)
 
-        frm.dMAXWIDTH = 500
-        frm.dMAXHEIGHT = 700
+        frm.Me_Width = 500
+        frm.Me_Height = 700
 
         '画面表示
         frm.ShowDialog()
 
         'コード選択された場合
-        If frm.sbErr > 0 Then
+        If frm.pRt > 0 Then
 
             '選択結果をセット
-            cdata = CType(frm.sklist(0), String)
-            para1 = CType(frm.sklist(1), String)
+            cdata = CType(frm.AnsArr(0), String)
+            para1 = CType(frm.AnsArr(1), String)
 
             ' Indexes 0 and 1 are read unconditionally, so a selection must carry at least two
             ' values.
-            If frm.sklist.Length > 2 Then
-                dFields = CType(frm.sklist(2), String)
+            If frm.AnsArr.Length > 2 Then
+                dFields = CType(frm.AnsArr(2), String)
             End If
 
-            If frm.sklist.Length > 3 Then
-                dValues = CType(frm.sklist(3), String)
+            If frm.AnsArr.Length > 3 Then
+                dValues = CType(frm.AnsArr(3), String)
             End If
 
-            If frm.sklist.Length > 4 Then
-                kubun = CType(frm.sklist(4), String)
+            If frm.AnsArr.Length > 4 Then
+                kubun = CType(frm.AnsArr(4), String)
             End If
 
-            If frm.sklist.Length > 5 Then
-                para2 = CType(frm.sklist(5), String)
+            If frm.AnsArr.Length > 5 Then
+                para2 = CType(frm.AnsArr(5), String)
             End If
 
 
@@ -213,7 +212,7 @@ Module MasterDataHelper
         Dim SqlText As String = ""
 
         SqlText = ""
-        SqlText = SqlText & "select count(*) as r件数 from " & My.Forms.SQLTB.MasterTable & " "
+        SqlText = SqlText & "select count(*) as r件数 from " & My.Forms.MasterEditForm.MasterTableName & " "
         ' ODBC parameters are positional, so the order of the AddWithValue calls must match the
         ' order of the ? marks. The names are not used for matching.
         SqlText = SqlText & " where 使用目的= ? "

@@ -35,7 +35,7 @@ Partial Class MasterEditForm
         Me.AppendBlankRowMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.PlaceholderMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.CodeCheckMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.CancelButton = New System.Windows.Forms.Button
+        Me.btnキャンセル = New System.Windows.Forms.Button
         Me.MainGrid = New System.Windows.Forms.DataGridView
         Me.DataTypeCheckMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.TableLabel = New System.Windows.Forms.Label
@@ -136,15 +136,15 @@ Partial Class MasterEditForm
         Me.CodeCheckMenuItem.Size = New System.Drawing.Size(139, 22)
         Me.CodeCheckMenuItem.Text = "ToolStripMenuItem1"
         '
-        'CancelButton
+        'btnキャンセル
         '
-        Me.CancelButton.CausesValidation = False
-        Me.CancelButton.Location = New System.Drawing.Point(796, 440)
-        Me.CancelButton.Name = "btnキャンセル"
-        Me.CancelButton.Size = New System.Drawing.Size(84, 24)
-        Me.CancelButton.TabIndex = 2049
-        Me.CancelButton.Text = "キャンセル"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.btnキャンセル.CausesValidation = False
+        Me.btnキャンセル.Location = New System.Drawing.Point(796, 440)
+        Me.btnキャンセル.Name = "btnキャンセル"
+        Me.btnキャンセル.Size = New System.Drawing.Size(84, 24)
+        Me.btnキャンセル.TabIndex = 2049
+        Me.btnキャンセル.Text = "キャンセル"
+        Me.btnキャンセル.UseVisualStyleBackColor = True
         '
         'MainGrid
         '
@@ -226,7 +226,7 @@ Partial Class MasterEditForm
         Me.Controls.Add(Me.TableLabel)
         Me.Controls.Add(Me.UsagePurposeTextBox)
         Me.Controls.Add(Me.MainGrid)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.btnキャンセル)
         Me.Controls.Add(Me.StatusLabel)
         Me.Controls.Add(Me.MainMenu)
         Me.MainMenuStrip = Me.MainMenu
@@ -241,7 +241,7 @@ Partial Class MasterEditForm
     End Sub
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
     Friend WithEvents MainMenu As System.Windows.Forms.MenuStrip
-    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents btnキャンセル As System.Windows.Forms.Button
     Friend WithEvents MainGrid As System.Windows.Forms.DataGridView
     Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -24,7 +24,7 @@ Partial Public Class MasterEditForm
     Private Const 定数_汎用マスタ_テーブル = "_汎用微小マスタ"
 
 #Region "変数"
-    Private m_Items() As DbAccess.DbItem
+    Private m_Items() As ClsAtODBC.atODBCSchemaTableType
 
     Private gBuff() As Object = {}
     Private Const C0_行NO = 0
@@ -54,20 +54,20 @@ Partial Public Class MasterEditForm
     Private idx文字種 As Integer = -1
     Private mTagString As String = ""
 
-    Private sp() As ConfigReader.GridColumnInfo = {}
+    Private sp() As ClsAtDGVCSVCom.DGCSV_列設定Type = {}
 
     Private m_Table_Base As String = ""
 
     Dim gts As New ClsAtCom
-    Dim gCk As New ConfigReader
-    Dim gDb As New DbAccess
-    Dim EdDb As New DataHelper
+    Dim gCk As New ClsAtDGVCSVCom
+    Dim gDb As New ClsAtODBC
+    Dim EdDb As New ClsAtODBC_Grid
 
 #End Region
 
     Public Sub New()
         InitializeComponent()
-        AddHandler CancelButton.Click, AddressOf CancelButton_Click
+        AddHandler btnキャンセル.Click, AddressOf CancelButton_Click
     End Sub
 
     Private Sub Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -143,6 +143,11 @@ Partial Public Class MasterEditForm
         データ編集()
     End Sub
 
+    ' キャンセル: 閉じる (未保存なら Form_Closing が確認する)
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Close()
+    End Sub
+
 #Region "画面リサイズ"
     '---------------------------------------------------------------------------
     'フォームサイズを変更する
@@ -180,10 +185,10 @@ Partial Public Class MasterEditForm
         LoadButton.Left = StatusLabel.Width + 62 + 2
         LoadButton.Width = 60
         LoadButton.Height = 23
-        CancelButton.Top = s1.Height - h0 - 2
-        CancelButton.Left = StatusLabel.Width + 62 + 62 + 2
-        CancelButton.Width = 60
-        CancelButton.Height = 23
+        btnキャンセル.Top = s1.Height - h0 - 2
+        btnキャンセル.Left = StatusLabel.Width + 62 + 62 + 2
+        btnキャンセル.Width = 60
+        btnキャンセル.Height = 23
 
         UsagePurposeLabel.Width = s1.Width - 4 - UsagePurposeLabel.Left
 
@@ -281,9 +286,9 @@ Partial Public Class MasterEditForm
 
         MainGrid.Columns.Clear()
 
-        Dim recordMax As Integer = EdDb.LoadGrid(DbConnection, fix_sql, MainGrid, True, Nothing, Nothing, PageSize, True)
+        Dim recordMax As Integer = EdDb.WriteToDGV(DbConnection, fix_sql, MainGrid, True, Nothing, Nothing, PageSize, True)
 
-        gCk.InitializeGrid(MainGrid)
+        gCk.DGCSV_DGV_グリッドの初期設定(MainGrid)
 
         ' Both branches look up the settings row under SYSTEM_CODE. The system list itself uses
         ' the key (ST999, ST999).
@@ -407,10 +412,10 @@ Partial Public Class MasterEditForm
         If UI.Option07.Trim() <> "" Then
             ' sp is emptied first, so column specs from a previous purpose never carry over.
             ' Placeholders are replaced before the spec is parsed.
-            GR = gCk.ItemAppend(sp, MasterDataHelper.ApplyReplacements(UI.Option07.Trim(), MasterDataHelper.Placeholder))
+            GR = gCk.DGCSV_列設定追加(sp, MasterDataHelper.ApplyReplacements(UI.Option07.Trim(), MasterDataHelper.Placeholder))
         End If
 
-        gCk.ApplyColumns(MainGrid, sp)
+        gCk.DGCSV_DGV_列設定適用(MainGrid, sp)
 
         ' Column 0 carries the purpose code, which is filled in at save, so it is always hidden.
         MainGrid.Columns(C0_行NO).Visible = False
@@ -442,10 +447,10 @@ Partial Public Class MasterEditForm
 #Region "データグリッド"
 
     Private Sub dgv_main_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles MainGrid.CellMouseDown
-        Dim filter As GridFilter = My.Forms.Filter
+        Dim filter As FrmAtGuridFilterB = New FrmAtGuridFilterB
         Dim ret As Integer
 
-        ret = filter.ApplyFilter(MainGrid, e, Nothing, "0 01", False, False)
+        ret = filter.画面表示(MainGrid, e, Nothing, "0 01", False, False)
         If ret >= 0 Then
             StatusLabel.Text = "絞り込み処理終了  件数=" & ret
         Else
@@ -690,7 +695,7 @@ Partial Public Class MasterEditForm
         Next
 
         'とじコードチェック
-        r = gCk.CheckColumns(MainGrid, mTagString)
+        r = gCk.DGCSV_DGV_列設定チェック(MainGrid, mTagString)
         If r < 1 Then
             Return -1
         End If
@@ -699,7 +704,7 @@ Partial Public Class MasterEditForm
         QR = MessageBox.Show("保存しますか？", "更新", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
         If QR = Windows.Forms.DialogResult.Yes Then
             '-------------------------------------------------------------------------
-            r = EdDb.SaveGrid(DbConnection, strBackUpTableName, MainGrid, fix_sql_d, StatusLabel)
+            r = EdDb.DGVToDB(DbConnection, strBackUpTableName, MainGrid, fix_sql_d, StatusLabel)
             If r >= 0 Then
                 StatusLabel.Text = "追加成功"
                 MainGrid.Columns.Clear()
@@ -735,7 +740,7 @@ Partial Public Class MasterEditForm
 
         QR = MessageBox.Show("実行しますか？", "更新", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
         If QR = Windows.Forms.DialogResult.Yes Then
-            r = gDb.ItemAppend(DbConnection, fix_sql_d, Nothing)
+            r = gDb.SQLExe(DbConnection, fix_sql_d, Nothing)
             If r < 0 Then
                 StatusLabel.Text = "削除失敗"
                 MessageBox.Show("削除に失敗しました。", "削除", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -772,35 +777,35 @@ Partial Public Class MasterEditForm
 
     Private Function リムーブ選択() As Integer
 
-        Dim OpDialog As MasterSelectForm
+        Dim OpDialog As Frm一覧選択ODBC
 
         Dim KEY_CODE As String = ""
         Dim KEY_NAME As String = ""
 
         Dim idx As Integer = 0
 
-        OpDialog = New MasterSelectForm
+        OpDialog = New Frm一覧選択ODBC
 
         Dim selectName As String
         ' The purpose list is made of the rows stored under SYSTEM_CODE.
         selectName = "select pCode as コード, 名称, 説明 from " + MasterTableName + " where 使用目的= '" & SYSTEM_CODE.Trim() + "' order by 使用目的,pCode"
 
-        OpDialog.m_fText1 = "汎用マスタ  一覧選択"
-        OpDialog.m_CN = DbConnection
-        OpDialog.m_fText2 = selectName
-        OpDialog.m_fIdx_CODE = 1
+        OpDialog.me_caption = "汎用マスタ  一覧選択"
+        OpDialog.wkCn = DbConnection
+        OpDialog.SQL = selectName
+        ' (no counterpart in Frm一覧選択ODBC: OpDialog.m_fIdx_CODE = 1)
 
-        OpDialog.m_Width = 500
-        OpDialog.m_Height = 300
+        OpDialog.Me_Width = 500
+        OpDialog.Me_Height = 300
 
         OpDialog.ShowDialog()
 
-        If OpDialog.m_FR > 0 Then
+        If OpDialog.pRt > 0 Then
             ' CurrentCode changes before the read, so it stays on the new purpose even if the read
             ' returns -1.
-            CurrentCode = OpDialog.m_KeyItems(0)
-            Me.UsagePurposeTextBox.Text = OpDialog.m_KeyItems(0)
-            Me.UsagePurposeLabel.Text = OpDialog.m_KeyItems(1)
+            CurrentCode = OpDialog.AnsArr(0)
+            Me.UsagePurposeTextBox.Text = OpDialog.AnsArr(0)
+            Me.UsagePurposeLabel.Text = OpDialog.AnsArr(1)
 
             OpDialog.Dispose()
 
@@ -827,7 +832,7 @@ Partial Public Class MasterEditForm
         buf_sql += " Values (  '" & SYSTEM_CODE.Trim + "','" & SYSTEM_CODE.Trim + "','システム管理テーブル','汎用テーブル管理用','','','','','','','','','','')  ;"
 
         Try
-            r = gDb.ItemAppend(DbConnection, buf_sql, buf)
+            r = gDb.SQLExe(DbConnection, buf_sql, buf)
         Catch ex As Exception
 
         End Try

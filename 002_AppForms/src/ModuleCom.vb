@@ -338,13 +338,13 @@ Module AccessDatabaseHelper
 
     Public Function CreateMdb(ByVal path As String, ByVal password As String) As Integer
         Dim result As Integer
-        Dim engine As a.IDaoEngine
+        Dim engine As DaoInterop.AdoxCatalog
         Dim connectionString As String = BuildConnectionString(path, password)
 
         Try
             Dim classId As Guid = New Guid("00000602-0000-0010-8000-00AA006D2EA4")
-            engine = CType(CreateInstance(GetTypeFromCLSID(classId)), a.IDaoEngine)
-            engine.jof(connectionString)
+            engine = CType(CreateInstance(GetTypeFromCLSID(classId)), DaoInterop.AdoxCatalog)
+            engine.Create(connectionString)
             result = 1
         Catch ex As Exception
             MsgBox("MDBの作成に失敗しました。 on atMDB作成" & vbCrLf & ex.Message)

@@ -55,7 +55,7 @@ Partial Public Class OdbcConnectionForm
 
     '-------------------------------------
     Private Cl As New ClsAtCom
-    Private P_Q_D As New DbAccess
+    Private P_Q_D As New ClsAtODBC
     '-------------------------------------
 
 
@@ -333,7 +333,7 @@ Partial Public Class OdbcConnectionForm
     Private Sub DSN_SQL()
         ' The preview uses trimmed values, while EncodedSettings below keeps the raw box text. The
         ' label is the exception because it is rewritten first.
-        Dim st_CnStr As String = P_Q_D.hcn(DsnNameBox.Text.Trim, DsnUserIdBox.Text.Trim, DsnPasswordBox.Text.Trim)
+        Dim st_CnStr As String = P_Q_D.DSN接続文字列作成(DsnNameBox.Text.Trim, DsnUserIdBox.Text.Trim, DsnPasswordBox.Text.Trim)
         ' Without a DSN name the label, the preview and EncodedSettings are all cleared, so
         ' Register then returns ResultDsn with EncodedSettings empty.
         If DsnNameBox.Text.Trim <> "" Then
@@ -379,7 +379,7 @@ Partial Public Class OdbcConnectionForm
     End Sub
 
     Private Sub SQL確認()
-        Dim st_CnStr As String = P_Q_D.hcq(Cl.atCmb_項目追加(SqlServerProviderComboBox), SqlServerDatabaseNameBox.Text.Trim, SqlServerServerNameBox.Text.Trim, SqlServerUserIdBox.Text.Trim, SqlServerPasswordBox.Text.Trim, SqlServerTcpCheckBox.Checked)
+        Dim st_CnStr As String = P_Q_D.SQLServer接続文字列作成(Cl.atCmb_項目追加(SqlServerProviderComboBox), SqlServerDatabaseNameBox.Text.Trim, SqlServerServerNameBox.Text.Trim, SqlServerUserIdBox.Text.Trim, SqlServerPasswordBox.Text.Trim, SqlServerTcpCheckBox.Checked)
         If SqlServerDatabaseNameBox.Text.Trim <> "" Then
 
             SqlServerLabelBox.Text = Cl.AtSQL_接続ラベル調整(SqlServerLabelBox.Text.Trim)
@@ -465,6 +465,43 @@ Partial Public Class OdbcConnectionForm
         Call DRIVE_DSN_Match()
     End Sub
 
+    ''' <summary>
+    ''' Rebuilds the Access preview and EncodedSettings from the Access tab, like DSN_SQL and
+    ''' SQL確認: "1^|label^|driver^|file^|password", the order the load code reads back. The driver
+    ''' text is the combo's ("Driver={Microsoft Access Driver (*.mdb)};"), then DBQ= and PWD=.
+    ''' Without a file name the preview and EncodedSettings are cleared.
+    ''' </summary>
+    Private Sub DRIVE_DSN_Match()
+        ' No driver chosen (file typed, not dropped): the one the drop would pick for the extension.
+        If AccessProviderComboBox.Text.Trim = "" AndAlso AccessFileNameBox.Text.Trim <> "" Then
+            If System.IO.Path.GetExtension(AccessFileNameBox.Text.Trim).ToUpper = ".ACCDB" Then
+                AccessProviderComboBox.Text = "Driver={Microsoft Access Driver (*.mdb, *.accdb)};"
+            Else
+                AccessProviderComboBox.Text = "Driver={Microsoft Access Driver (*.mdb)};"
+            End If
+        End If
+        Dim st_Drv As String = AccessProviderComboBox.Text.Trim
+        If st_Drv <> "" AndAlso Not st_Drv.EndsWith(";") Then st_Drv &= ";"
+        Dim st_CnStr As String = st_Drv & "DBQ=" & AccessFileNameBox.Text.Trim & ";"
+        If AccessPasswordBox.Text.Trim <> "" Then
+            st_CnStr &= "PWD=" & AccessPasswordBox.Text.Trim & ";"
+        End If
+
+        If AccessFileNameBox.Text.Trim <> "" Then
+
+            AccessLabelBox.Text = Cl.AtSQL_接続ラベル調整(AccessLabelBox.Text.Trim)
+            ConnectionStringBox.Text = AccessLabelBox.Text.Trim & "::" & st_CnStr
+
+            EncodedSettings = CStr(1) & "^|" & AccessLabelBox.Text & "^|" & AccessProviderComboBox.Text _
+                     & "^|" & AccessFileNameBox.Text & "^|" & AccessPasswordBox.Text
+        Else
+            AccessLabelBox.Text = ""
+            ConnectionStringBox.Text = ""
+            EncodedSettings = ""
+        End If
+
+    End Sub
+
     'Aceess
     Private Sub txt接続文字列_Access_CreateButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AccessRegisterButton.Click
         Call DRIVE_DSN_Match()
@@ -489,7 +526,7 @@ Partial Public Class OdbcConnectionForm
     End Sub
 
     Private Sub MySQL確認()
-        Dim st_CnStr As String = P_Q_D.hcs(MySqlServerNameBox.Text.Trim, MySqlDatabaseNameBox.Text.Trim, MySqlUserIdBox.Text.Trim, MySqlPasswordBox.Text.Trim, _
+        Dim st_CnStr As String = P_Q_D.MySQL接続文字列作成(MySqlServerNameBox.Text.Trim, MySqlDatabaseNameBox.Text.Trim, MySqlUserIdBox.Text.Trim, MySqlPasswordBox.Text.Trim, _
                                            Cl.atCmb_項目追加(MySqlDriverComboBox), MySqlOptionBox.Text.Trim, MySqlPortBox.Text.Trim, MySqlCharacterSetComboBox.Text.Trim)
         If MySqlDatabaseNameBox.Text.Trim <> "" Then
 
@@ -572,13 +609,13 @@ Partial Public Class OdbcConnectionForm
 
             Select Case st_ext
                 Case ".XLSX"
-                    strFileValue = P_Q_D.hco(OtherFileLabel.Text.Trim)
+                    strFileValue = P_Q_D.Excel接続文字列作成(OtherFileLabel.Text.Trim)
                 Case ".XLS"
-                    strFileValue = P_Q_D.hco(OtherFileLabel.Text.Trim)
+                    strFileValue = P_Q_D.Excel接続文字列作成(OtherFileLabel.Text.Trim)
                 Case ".CSV"
-                    strFileValue = P_Q_D.hcr(OtherFileLabel.Text.Trim)
+                    strFileValue = P_Q_D.Text接続文字列作成(OtherFileLabel.Text.Trim)
                 Case ".TXT"
-                    strFileValue = P_Q_D.hcr(OtherFileLabel.Text.Trim)
+                    strFileValue = P_Q_D.Text接続文字列作成(OtherFileLabel.Text.Trim)
                 Case Else
                     strFileValue = OtherConnectionStringBox.Text.Trim
             End Select
@@ -634,7 +671,7 @@ Partial Public Class OdbcConnectionForm
         Dim st_CnStr As String = Cl.AtSQL_接続文字列取出(str)
         con = New OdbcConnection
         rtn = 0
-        rtn = P_Q_D.hcl(con, st_CnStr, Nothing)
+        rtn = P_Q_D.Open(con, st_CnStr, Nothing)
         ' A positive return from hcl means success. Zero or negative is reported together with the
         ' string that was tried.
         If rtn > 0 Then

@@ -14,7 +14,7 @@ Public Class OdbcCsvService
     Private m_useNullLiterals As Boolean = False
     Private builder As New ClsAtCom
     Private files As New FileManager
-    Private db As New DbAccess
+    Private db As New ClsAtODBC
     Private cipher As New TextCipher
 
 #Region "Settings"
@@ -104,7 +104,7 @@ Public Class OdbcCsvService
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
         ret = 0
-        ret = db.OpenConnection(connection, connectionString, Nothing)
+        ret = db.Open(connection, connectionString, Nothing)
         If ret < 1 Then
             Return -1
         End If
@@ -346,7 +346,7 @@ Public Class OdbcCsvService
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
         ret = 0
-        ret = db.OpenConnection(connection, connectionString, Nothing)
+        ret = db.Open(connection, connectionString, Nothing)
         If ret < 1 Then
             Return -1
         End If
@@ -371,7 +371,7 @@ Public Class OdbcCsvService
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
         ret = 0
-        ret = db.OpenConnection(connection, connectionString, Nothing)
+        ret = db.Open(connection, connectionString, Nothing)
         If ret < 1 Then
             Return -1
         End If
@@ -417,7 +417,7 @@ Public Class OdbcCsvService
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
         ret = 0
-        ret = db.OpenConnection(connection, connectionString, Nothing)
+        ret = db.Open(connection, connectionString, Nothing)
         If ret < 1 Then
             Return -1
         End If
@@ -441,7 +441,7 @@ Public Class OdbcCsvService
         Dim lineNo As Integer = 0
         Dim insertSql As String
         Dim col As Integer = 0
-        Dim columns() As DbAccess.ColumnInfo
+        Dim columns() As ClsAtODBC.atODBCSchemaColumnType
         Dim seed As TextCipher.KeySeed
         Dim ret As Integer = 0
         Dim deleteSql As String = ""
@@ -468,7 +468,7 @@ Public Class OdbcCsvService
         Dim line As String
         Dim rowValues() As String
         Dim typeName As String
-        ret = db.GetColumns(connection, tableName, columns, Nothing, True, False)
+        ret = db.GetSchemaColumn(connection, tableName, columns, Nothing, True, False)
         key = key.Trim
         transaction = connection.BeginTransaction()
         If key <> "" Then
@@ -487,7 +487,7 @@ Public Class OdbcCsvService
                 If deleteFirst = True Then
                     deleteSql = ""
                     deleteSql = deleteSql & " Delete from " & tableName & "  ;"
-                    ret = db.ExecuteSql(cmd, deleteSql, errText)
+                    ret = db.SQLExe(cmd, deleteSql, errText)
                     If ret < 0 Then
                         transaction.Rollback()
                         If cmd Is Nothing = False Then
@@ -570,9 +570,9 @@ Public Class OdbcCsvService
                                 typeName = typeNames(col)
                                 If typeName = "STRING" OrElse typeName = "CHAR" Then
                                     If normalize = True Then
-                                        values = values & "'" & builder.atCutStringSQL(builder.AtKTrimR(rowValues(col)), columns(col).Size, False) & "'"
+                                        values = values & "'" & builder.atCutStringSQL(builder.AtKTrimR(rowValues(col)), columns(col).COLUMN_SIZE, False) & "'"
                                     Else
-                                        values = values & "'" & builder.atCutStringSQL(rowValues(col), columns(col).Size, False) & "'"
+                                        values = values & "'" & builder.atCutStringSQL(rowValues(col), columns(col).COLUMN_SIZE, False) & "'"
                                     End If
                                 ElseIf typeName = "DECIMAL" OrElse typeName = "CURRENCY" OrElse typeName = "DOUBLE" OrElse typeName = "SINGLE" Then
                                     If rowValues(col).Trim = "" Then
@@ -611,7 +611,7 @@ Public Class OdbcCsvService
                                 End If
                             Next
                             insertSql = insertSql & values & ");"
-                            ret = db.ExecuteSql(cmd, insertSql, Nothing)
+                            ret = db.SQLExe(cmd, insertSql, Nothing)
 
                         End If
                     End If
@@ -695,7 +695,7 @@ Public Class OdbcCsvService
         Dim lineIndex As Integer = 0
         Dim insertSql As String
         Dim col As Integer = 0
-        Dim columns() As DbAccess.ColumnInfo
+        Dim columns() As ClsAtODBC.atODBCSchemaColumnType
         Dim seed As TextCipher.KeySeed
         Dim ret As Integer = 0
         Dim deleteSql As String = ""
@@ -722,7 +722,7 @@ Public Class OdbcCsvService
         Dim cmd As System.Data.Odbc.OdbcCommand
         Dim dataReader As System.Data.Odbc.OdbcDataReader
         Dim line As String
-        ret = db.GetColumns(connection, tableName, columns, Nothing, True, False)
+        ret = db.GetSchemaColumn(connection, tableName, columns, Nothing, True, False)
         key = key.Trim
         transaction = connection.BeginTransaction()
         If key <> "" Then
@@ -740,7 +740,7 @@ Public Class OdbcCsvService
             If deleteFirst = True Then
                 deleteSql = ""
                 deleteSql = deleteSql & " Delete from " & tableName & "  ;"
-                ret = db.ExecuteSql(cmd, deleteSql, errText)
+                ret = db.SQLExe(cmd, deleteSql, errText)
                 If ret < 0 Then
                     transaction.Rollback()
                     If cmd Is Nothing = False Then
@@ -760,7 +760,7 @@ Public Class OdbcCsvService
             columnList = ""
             For lineIndex = 0 To fieldCount - 1
                 If lineIndex > 0 Then columnList += ","
-                columnList += columns(lineIndex).ColumnName
+                columnList += columns(lineIndex).COLUMN_NAME
             Next
             columnList = "(" & columnList & ")"
 
@@ -812,26 +812,26 @@ Public Class OdbcCsvService
                                 valueList += ","
                                 setList += ","
                             End If
-                            If columns(col).TypeKind = 1 Or columns(col).TypeKind = 2 Then
-                                valueList = valueList & "'" & builder.atCutStringSQL(fields(col), columns(col).Size, False) & "'"
-                                setList = setList & columns(col).ColumnName & "='" & builder.atCutStringSQL(fields(col), columns(col).Size, False) & "'"
+                            If columns(col).TYPE_GROUP = 1 Or columns(col).TYPE_GROUP = 2 Then
+                                valueList = valueList & "'" & builder.atCutStringSQL(fields(col), columns(col).COLUMN_SIZE, False) & "'"
+                                setList = setList & columns(col).COLUMN_NAME & "='" & builder.atCutStringSQL(fields(col), columns(col).COLUMN_SIZE, False) & "'"
                                 If columns(col).KeyOrder > 0 Then
-                                    whereList = whereList & " " & columns(col).ColumnName & "='" & builder.atCutStringSQL(fields(col), columns(col).Size, False) & "' and"
+                                    whereList = whereList & " " & columns(col).COLUMN_NAME & "='" & builder.atCutStringSQL(fields(col), columns(col).COLUMN_SIZE, False) & "' and"
                                 End If
                             Else
                                 valueList = valueList & fields(col)
-                                setList = setList & columns(col).ColumnName & "=" & fields(col)
+                                setList = setList & columns(col).COLUMN_NAME & "=" & fields(col)
                                 If columns(col).KeyOrder > 0 Then
-                                    whereList = whereList & " " & columns(col).ColumnName & "=" & fields(col) & " and"
+                                    whereList = whereList & " " & columns(col).COLUMN_NAME & "=" & fields(col) & " and"
                                 End If
                             End If
                         Next
                         insertSql = insertSql & valueList & ");"
                         whereList = builder.atStrRightIsDell(whereList.Trim, "and")
                         updateSql = updateSql & setList & " Where " & whereList
-                        ret = db.ExecuteSql(cmd, insertSql, errText)
+                        ret = db.SQLExe(cmd, insertSql, errText)
                         If ret <= -9 Then
-                            ret = db.ExecuteSql(cmd, updateSql, errText)
+                            ret = db.SQLExe(cmd, updateSql, errText)
                             If ret <= -9 Then
                                 transaction.Rollback()
                                 MsgBox("ＣＳＶレコードの更新に失敗しました。。 on ODBCx_ReadFmCSVSync" & _

@@ -51,7 +51,7 @@ Partial Class OdbcImportForm
         Me.BrowseButton = New System.Windows.Forms.Button()
         Me.TargetLabel = New System.Windows.Forms.Label()
         Me.TxtInFileName = New System.Windows.Forms.TextBox()
-        Me.CancelButton = New System.Windows.Forms.Button()
+        Me.btnキャンセル = New System.Windows.Forms.Button()
         Me.XlsGroupBox = New System.Windows.Forms.GroupBox()
         Me.XlsVerLabel = New System.Windows.Forms.Label()
         Me.CmbXlsVersion = New System.Windows.Forms.ComboBox()
@@ -364,14 +364,14 @@ Partial Class OdbcImportForm
         Me.TxtInFileName.TabIndex = 2071
         Me.TxtInFileName.UseWaitCursor = True
         '
-        'CancelButton
+        'btnキャンセル
         '
-        Me.CancelButton.Location = New System.Drawing.Point(420, 492)
-        Me.CancelButton.Name = "btnキャンセル"
-        Me.CancelButton.Size = New System.Drawing.Size(108, 24)
-        Me.CancelButton.TabIndex = 2070
-        Me.CancelButton.Text = "キャンセル"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.btnキャンセル.Location = New System.Drawing.Point(420, 492)
+        Me.btnキャンセル.Name = "btnキャンセル"
+        Me.btnキャンセル.Size = New System.Drawing.Size(108, 24)
+        Me.btnキャンセル.TabIndex = 2070
+        Me.btnキャンセル.Text = "キャンセル"
+        Me.btnキャンセル.UseVisualStyleBackColor = True
         '
         'XlsGroupBox
         '
@@ -447,7 +447,7 @@ Partial Class OdbcImportForm
         Me.Controls.Add(Me.BrowseButton)
         Me.Controls.Add(Me.TargetLabel)
         Me.Controls.Add(Me.TxtInFileName)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.btnキャンセル)
         Me.Controls.Add(Me.TitleRowCheck)
         Me.Controls.Add(Me.CsvGroupBox)
         Me.Controls.Add(Me.InputFormatLabel)
@@ -496,7 +496,7 @@ Partial Class OdbcImportForm
     Friend WithEvents BrowseButton As System.Windows.Forms.Button
     Friend WithEvents TargetLabel As System.Windows.Forms.Label
     Friend WithEvents TxtInFileName As System.Windows.Forms.TextBox
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents btnキャンセル As System.Windows.Forms.Button
     Friend WithEvents XlsGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents XlsVerLabel As System.Windows.Forms.Label
     Friend WithEvents CmbXlsVersion As System.Windows.Forms.ComboBox

@@ -26,17 +26,17 @@ Public Class OdbcImportForm
     Public _suffix As String = ""
 
     Dim ControlName As String = "InPort"
-    Dim cmdBinds() As DbAccess.ColumnInfo = {}
+    Dim cmdBinds() As ClsAtODBC.atODBCSchemaColumnType = {}
     Dim [cStr] As ClsAtCom = New ClsAtCom
-    Dim cDb As DbAccess = New DbAccess
-    Protected _gridHelper As GridHelper = New GridHelper
+    Dim cDb As ClsAtODBC = New ClsAtODBC
+    Protected _gridHelper As ClsAtDGVCSVCom = New ClsAtDGVCSVCom
 
     Private cData As TextCipher = New TextCipher
     Private cCsv As OdbcCsvService = New OdbcCsvService
 
     Public Sub New()
         InitializeComponent()
-        AddHandler CancelButton.Click, AddressOf CancelButton_Click
+        AddHandler btnキャンセル.Click, AddressOf CancelButton_Click
     End Sub
 
     '============================================================================================================
@@ -117,6 +117,14 @@ Public Class OdbcImportForm
         Me.Dispose()
     End Sub
 
+    '============================================================================================================
+    '処理名 キャンセル
+    '機能   画面を閉じる (確認と設定の保存は FormClosing)
+    '============================================================================================================
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Close()
+    End Sub
+
 
     '=============================================================================
     '機能：テーブル構成を取得しdgvに表示する
@@ -136,7 +144,7 @@ Public Class OdbcImportForm
             Return -1
         End If
 
-        Set_Conn = cDb.Get_TableFIelds(_connection, strTableName, cmdBinds, Nothing, True, False)
+        Set_Conn = cDb.GetSchemaColumn(_connection, strTableName, cmdBinds, Nothing, True, False)
         If Set_Conn < 0 Then Return -1
 
         strFldInfo = "ﾃﾞﾌｫﾙﾄ値,前ゼロ,フィールド名,サイズ,データ型" & vbCrLf
@@ -144,10 +152,10 @@ Public Class OdbcImportForm
         For i = 0 To cmdBinds.Length - 1
             ' Each row starts with two empty cells, for the default value and leading zero
             ' columns, followed by the field name, size and type from cmdBinds.
-            strFldInfo &= ",," & cmdBinds(i).FldName & "," & cmdBinds(i).FldSize & "," & cmdBinds(i).FldType & vbCrLf
+            strFldInfo &= ",," & cmdBinds(i).COLUMN_NAME & "," & cmdBinds(i).COLUMN_SIZE & "," & cmdBinds(i).DATA_TYPE & vbCrLf
         Next
 
-        Set_Conn = _gridHelper.AddcolWidth(Dgv, strFldInfo, 1, Nothing)
+        Set_Conn = _gridHelper.DGCSV_ToDGV_FmCSVString(Dgv, Nothing, Nothing, Nothing, strFldInfo, 0, 1, 0, Nothing, 9)
 
         cn = New DataGridViewCheckBoxColumn
         cn.HeaderText = "空列"
@@ -287,7 +295,7 @@ Public Class OdbcImportForm
             Exit Sub
         End If
         ' Success is judged by strErrMsg being empty, not by the returned code.
-        i = cDb.Exec_Qery(_connection, strSql, strErrMsg)           ' 戻り　０＝正常終了　−１＝エラー
+        i = cDb.SQLExe(_connection, strSql, strErrMsg)           ' 戻り　０＝正常終了　−１＝エラー
         If strErrMsg.Trim() = "" Then
             MsgBox("成功 ! ")
         Else
@@ -334,7 +342,7 @@ Public Class OdbcImportForm
         Dim colTypes() As String
         Dim colTitles() As String
         Dim colWidths() As Integer
-        Dim picker As ExcelSheetPicker
+        Dim picker As Frm一覧選択CSVODBC
         Dim strSheets As String
         Dim i As Integer
         ' The version box is not a DropDownList, so typed text is possible. Anything other than
@@ -359,10 +367,10 @@ Public Class OdbcImportForm
         strExt = UCase(System.IO.Path.GetExtension(TxtInFileName.Text))
         If strExt = ".XLSX" Then
             xlsType = 12
-            rc = cDb.Get_SheetNames(TxtInFileName.Text, xlsVer, 12, sheetNames)
+            rc = cDb.GetXlsSheetNames(TxtInFileName.Text, xlsVer, 12, sheetNames)
         Else
             xlsType = 4
-            rc = cDb.Get_SheetNames(TxtInFileName.Text, xlsVer, 4, sheetNames)
+            rc = cDb.GetXlsSheetNames(TxtInFileName.Text, xlsVer, 4, sheetNames)
         End If
         ' rc is treated as the number of sheets found. Below 1 means no sheet or a read failure.
         If rc < 1 Then
@@ -386,24 +394,24 @@ Public Class OdbcImportForm
                 End If
                 strSheets &= sheetNames(i).Trim()
             Next
-            picker = New ExcelSheetPicker
+            picker = New Frm一覧選択CSVODBC
             colWidths = New Integer() {0}
             colTypes = New String() {"S"}
             colTitles = New String() {"シート名"}
-            picker.ListData = strSheets
-            picker.ColumnWidths = colWidths
-            picker.ColumnTypes = colTypes
-            picker.ColumnHeaders = colTitles
-            picker.KeyColumn = 0
-            picker.SortColumn = 0
-            picker.StartIndex = 0
-            picker.Caption = "エクセルシート一覧"
-            picker.ListWidth = 100
-            picker.ListHeight = 300
+            picker.CSVdata = strSheets
+            picker.CSV表示順番 = colWidths
+            picker.CSVDataTypeList = colTypes
+            picker.CSVHeaderList = colTitles
+            picker.pCSVHeader = 0
+            picker.pEscapeType = 0
+            picker.pRt = 0
+            picker.me_caption = "エクセルシート一覧"
+            picker.Me_Width = 100
+            picker.Me_Height = 300
             picker.ShowDialog()
             ' The picker is disposed on both branches.
-            If picker.SelectedCount > 0 Then
-                sheetName = CStr(picker.SelectedValues(0))
+            If picker.pRt > 0 Then
+                sheetName = CStr(picker.AnsArr(0))
                 picker.Dispose()
             Else
                 picker.Dispose()
@@ -412,7 +420,7 @@ Public Class OdbcImportForm
         End If
 
         sheetName = [cStr].atStrRightIsAdd(sheetName, "$")
-        rc = cDb.Xls_Insert(_connection, TxtTableName.Text.Trim(), TxtInFileName.Text, sheetName, xlsVer, isTitle, xlsType, False, ErrMsg, LblStatusBar)
+        rc = cDb.XlsToDB(_connection, TxtTableName.Text.Trim(), TxtInFileName.Text, sheetName, xlsVer, isTitle, xlsType, False, ErrMsg, LblStatusBar)
         If rc < 0 Then
             MsgBox(ErrMsg)
         Else

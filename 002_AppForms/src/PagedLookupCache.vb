@@ -16,7 +16,7 @@ Partial Public Class PagedLookupCache
     Private mSaveJoken3 As Integer = 500
 
     Private gDmDM As ClsAtCom = New ClsAtCom()
-    Private gCL As DbAccess = New DbAccess()
+    Private gCL As ClsAtODBC = New ClsAtODBC()
     ''' <summary>
     ''' Only affects sSetKubunKeta calls with a count below 1, through CheckPage. CheckAllPageSizes
     ''' always passes explicit counts.
@@ -484,7 +484,7 @@ Partial Public Class PagedLookupCache
                         , Optional ByVal isItemOnly As Boolean = False _
                         ) As Integer
         Dim sqlCnt As Integer = 0
-        Dim rs As MasterSelectForm = New MasterSelectForm()
+        Dim rs As Frm一覧選択ODBC = New Frm一覧選択ODBC()
         Dim sqlVal() As Object = New Object() {}
         Dim sqlstr As String = ""
         sGetInpText = 0
@@ -501,9 +501,9 @@ Partial Public Class PagedLookupCache
         If (Not isItemOnly) Then
             ' mSaveJoken2 and mSaveJoken3 are passed through as they stand. They keep whatever the
             ' last four-argument Lookup set.
-            sqlCnt = rs.fam(WriteConnection, sqlstr, sqlVal, "", -1, 1, "", mSaveJoken2, mSaveJoken3)
+            sqlCnt = rs.表示選択(WriteConnection, sqlstr, sqlVal, "", -1, 1, "", mSaveJoken2, mSaveJoken3)
         Else
-            sqlCnt = rs.fan(WriteConnection, sqlstr, sqlVal, 1, 1, "", mSaveJoken2, mSaveJoken3)
+            sqlCnt = rs.表示選択含む検索(WriteConnection, sqlstr, sqlVal, 1, 1, "", mSaveJoken2, mSaveJoken3)
         End If
         If (sqlCnt < 1) Then
             rs.Dispose()
@@ -523,7 +523,7 @@ Partial Public Class PagedLookupCache
                         , Optional ByVal isItemOnly As Boolean = False _
                         ) As Integer
         Dim sqlCnt As Integer = 0
-        Dim rs As MasterSelectForm = New MasterSelectForm()
+        Dim rs As Frm一覧選択ODBC = New Frm一覧選択ODBC()
         Dim sqlVal() As Object = New Object() {}
         Dim sqlstr As String = ""
         sGetInpText = 0
@@ -535,9 +535,9 @@ Partial Public Class PagedLookupCache
         sqlstr = sqlstr & " where 使用目的 ='" & vShiyou.Replace("'", "''") & "' "
         sqlstr = sqlstr & " order by 使用日時 desc "
         If (Not isItemOnly) Then
-            sqlCnt = rs.fam(WriteConnection, sqlstr, sqlVal, "", -1, 1, "", mSaveJoken2, mSaveJoken3)
+            sqlCnt = rs.表示選択(WriteConnection, sqlstr, sqlVal, "", -1, 1, "", mSaveJoken2, mSaveJoken3)
         Else
-            sqlCnt = rs.fan(WriteConnection, sqlstr, sqlVal, 1, 1, "", mSaveJoken2, mSaveJoken3)
+            sqlCnt = rs.表示選択含む検索(WriteConnection, sqlstr, sqlVal, 1, 1, "", mSaveJoken2, mSaveJoken3)
         End If
         If (sqlCnt < 1) Then
             rs.Dispose()
@@ -642,6 +642,21 @@ Partial Public Class PagedLookupCache
             sSetKubunKeta = -1
         End Try
         Return sSetKubunKeta
+    End Function
+#End Region
+
+#Region "区分の件数（保存する件数）"
+    ''' <summary>
+    ''' The keep count sSetKubunKeta applies to one 区分: the 区分 value itself, or PageSize for 区分 0
+    ''' (the CheckAllPageSizes rule). With vInitRead the category is taken as not yet set, so PageSize
+    ''' is returned.
+    ''' </summary>
+    Private Function sGetKubunCountKeta( _
+                        Optional ByVal vKubun As Integer = 0 _
+                        , Optional ByVal vInitRead As Boolean = False _
+                        ) As Integer
+        If vInitRead OrElse vKubun < 1 Then Return mSaveJoken1
+        Return vKubun
     End Function
 #End Region
 

@@ -29,7 +29,7 @@ Partial Class PrintSettingsForm
         Me.OrientationLabel = New System.Windows.Forms.Label
         Me.PaperSizeLabel = New System.Windows.Forms.Label
         Me.MaxColumnSizeLabel = New System.Windows.Forms.Label
-        Me.CancelButton = New System.Windows.Forms.Button
+        Me.btnキャンセル = New System.Windows.Forms.Button
         Me.OkButton = New System.Windows.Forms.Button
         Me.FontSizeLabel = New System.Windows.Forms.Label
         Me.FontSizeTextBox = New System.Windows.Forms.TextBox
@@ -136,15 +136,15 @@ Partial Class PrintSettingsForm
         Me.MaxColumnSizeLabel.TabIndex = 2070
         Me.MaxColumnSizeLabel.Text = "列最大サイズ"
         '
-        'CancelButton
+        'btnキャンセル
         '
-        Me.CancelButton.Location = New System.Drawing.Point(228, 248)
-        Me.CancelButton.Name = "btnキャンセル"
-        Me.CancelButton.Size = New System.Drawing.Size(68, 24)
-        Me.CancelButton.TabIndex = 2071
-        Me.CancelButton.TabStop = False
-        Me.CancelButton.Text = "キャンセル"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.btnキャンセル.Location = New System.Drawing.Point(228, 248)
+        Me.btnキャンセル.Name = "btnキャンセル"
+        Me.btnキャンセル.Size = New System.Drawing.Size(68, 24)
+        Me.btnキャンセル.TabIndex = 2071
+        Me.btnキャンセル.TabStop = False
+        Me.btnキャンセル.Text = "キャンセル"
+        Me.btnキャンセル.UseVisualStyleBackColor = True
         '
         'OkButton
         '
@@ -483,7 +483,7 @@ Partial Class PrintSettingsForm
         Me.Controls.Add(Me.FontSizeLabel)
         Me.Controls.Add(Me.FontSizeTextBox)
         Me.Controls.Add(Me.OkButton)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.btnキャンセル)
         Me.Controls.Add(Me.MaxColumnSizeLabel)
         Me.Controls.Add(Me.PaperSizeLabel)
         Me.Controls.Add(Me.OrientationLabel)
@@ -503,7 +503,7 @@ Partial Class PrintSettingsForm
     Friend WithEvents OrientationLabel As System.Windows.Forms.Label
     Friend WithEvents PaperSizeLabel As System.Windows.Forms.Label
     Friend WithEvents MaxColumnSizeLabel As System.Windows.Forms.Label
-    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents btnキャンセル As System.Windows.Forms.Button
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend WithEvents FontSizeLabel As System.Windows.Forms.Label
     Friend WithEvents FontSizeTextBox As System.Windows.Forms.TextBox

@@ -101,7 +101,7 @@ Friend Class PrintSettingsForm
     End Sub
 
 
-    Private Sub btnキャンセル_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub btnキャンセル_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnキャンセル.Click
 
         ResultCode = 0
 

@@ -6,8 +6,8 @@ Partial Public Class SelectIntoForm
 #Region "コンストラクタ"
 
     Private sqlHelper As New ClsAtCom
-    Private db As New DbAccess
-    Private gridHelper As New DataHelper
+    Private db As New ClsAtODBC
+    Private gridHelper As New ClsAtODBC_Grid
     Private fileMgr As New FileManager
     Private excel As New ExcelExporter
 
@@ -41,8 +41,8 @@ Partial Public Class SelectIntoForm
     ''' Shared by every action and overwritten by each GetTableList call. Nothing may rely on it
     ''' holding a previous action's list.
     ''' </summary>
-    Private tableList() As DbAccess.DbItem          'テーブルリスト
-    Private columnList() As DbAccess.ColumnInfo          'テーブル定義
+    Private tableList() As ClsAtODBC.atODBCSchemaTableType          'テーブルリスト
+    Private columnList() As ClsAtODBC.atODBCSchemaColumnType          'テーブル定義
     ''' <summary>
     ''' Each bulk action assigns its own fixed log name here before writing, so this always names
     ''' the log of the latest bulk run.
@@ -174,13 +174,13 @@ Partial Public Class SelectIntoForm
 
         With My.Forms.TableSelectDialog
             .ListText = db.JoinTableNames(tableList, 2, ",", False)
-            .TgtPath = AppGlobals.PathSettings.OutFolder & "\_TableList.txt"
-            .SearchTyp = 1
-            .WndPosX = 350
-            .WndPosY = 500
+            .ListFile = AppGlobals.PathSettings.OutFolder & "\_TableList.txt"
+            .SelectMode = 1
+            .DialogWidth = 350
+            .DialogHeight = 500
             .ShowDialog()
-            If .ResultFlg = 1 Or .ResultFlg = 2 Then
-                Me.TableNameTextBox.Text = CStr(.ResultBuf(0))
+            If .Result = 1 Or .Result = 2 Then
+                Me.TableNameTextBox.Text = CStr(.SelectedValues(0))
                 Me.Text = "基礎情報表示   " & Me.TableNameTextBox.Text
                 '基礎情報表示
                 ret = ExportHelper.FillGrid(AppGlobals.PathSettings.GetConnectionString(inpDB), Me.TableNameTextBox.Text, Me.TableGrid, columnList)
@@ -268,7 +268,7 @@ Partial Public Class SelectIntoForm
 
                 ' The row count is only written to the log. tblname receives the text shown after
                 ' "Error=" if the copy fails.
-                cnt = db.CountRows(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, tblname)
+                cnt = db.GetRecordCount(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, tblname)
 
                 If Me.DataCountCheckBox.Checked = False Then
                     ret = ExportHelper.CopyTableToNew(AppGlobals.PathSettings, inpDB, tableList(i).TableName, tblname, Me.StatusLabel, outDB.ToString())
@@ -454,7 +454,7 @@ Partial Public Class SelectIntoForm
 
             ' A positive result means the grid was written. Only then is the workbook
             ' post-processed and the line logged.
-            ret = gridHelper.ExportGridToExcel(Me.TableGrid, defname, Nothing, False, True, True)
+            ret = gridHelper.DGVToXls(Me.TableGrid, defname, Nothing, False, True, True)
             If ret > 0 Then
                 Dim str As String = System.IO.Path.GetFileNameWithoutExtension(defname) 'フルパス名から、ファイル名を抽出
                 Dim RefNo As Integer
@@ -546,7 +546,7 @@ Partial Public Class SelectIntoForm
 
         fileMgr.ArchiveFile(defname, 3)
 
-        ret = gridHelper.ExportGridToExcel(Me.TableGrid, defname, Nothing, False, True, True)
+        ret = gridHelper.DGVToXls(Me.TableGrid, defname, Nothing, False, True, True)
         If ret > 0 Then
             Dim str As String = System.IO.Path.GetFileNameWithoutExtension(defname) 'フルパス名から、ファイル名を抽出
             Dim RefNo As Integer
@@ -630,7 +630,7 @@ Partial Public Class SelectIntoForm
 
                 ' Counting first lets an oversized table be skipped before ArchiveFile or the
                 ' export touches its file, so an older export of it is left in place.
-                cntTbl = db.CountRows(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, tblname)
+                cntTbl = db.GetRecordCount(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, tblname)
                 If cntTbl < 0 Then
                     Call Process.Start(logFileName)
                     MessageBox.Show("Error  " & TblFolderName _
@@ -650,7 +650,7 @@ Partial Public Class SelectIntoForm
                     fileMgr.ArchiveFile(ExcelFileName, 3)
 
                     ' A positive return is the row count, written into the log line.
-                    ret = db.ExportToExcel(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, ExcelFileName, tblname, Me.StatusLabel)
+                    ret = db.SQLToXls(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, ExcelFileName, tblname, Me.StatusLabel)
                     If ret > 0 Then
                         LogCnt = LogCnt + 1
                         Dim str As String = System.IO.Path.GetFileNameWithoutExtension(ExcelFileName) 'フルパス名から、ファイル名を抽出
@@ -761,7 +761,7 @@ Partial Public Class SelectIntoForm
 
         selectStr = "select * from " & strTableName
 
-        cntTbl = db.CountRows(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, tblname)
+        cntTbl = db.GetRecordCount(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, tblname)
         If cntTbl < 0 Then
             MessageBox.Show("Error  " _
                          & vbCrLf & tblname _
@@ -788,7 +788,7 @@ Partial Public Class SelectIntoForm
 
         fileMgr.ArchiveFile(ExcelFileName, 3)
 
-        ret = db.ExportToExcel(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, ExcelFileName, tblname, Me.StatusLabel)
+        ret = db.SQLToXls(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, ExcelFileName, tblname, Me.StatusLabel)
         If ret > 0 Then
             Dim str As String = System.IO.Path.GetFileNameWithoutExtension(ExcelFileName) 'フルパス名から、ファイル名を抽出
             RefNo = excel.WriteExcelFile(ExcelFileName, str, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
@@ -856,7 +856,7 @@ Partial Public Class SelectIntoForm
                 fileMgr.ArchiveFile(CsvFileName, 3)
                 ' A positive return is the row count logged; 0 is logged with dashes and not
                 ' counted.
-                ret = db.ExportToCsv(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, CsvFileName, tblname, Me.StatusLabel)
+                ret = db.SQLToCsv(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, CsvFileName, tblname, Me.StatusLabel)
                 If ret > 0 Then
                     LogCnt = LogCnt + 1
                     fileMgr.WriteLog(logFileName, sqlHelper.atPadleft(LogCnt.ToString, 3, " ") & ":" _
@@ -957,7 +957,7 @@ Partial Public Class SelectIntoForm
 
         fileMgr.ArchiveFile(CsvFileName, 3)
 
-        ret = db.ExportToCsv(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, CsvFileName, tblname, Me.StatusLabel)
+        ret = db.SQLToCsv(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, CsvFileName, tblname, Me.StatusLabel)
         If ret > 0 Then
             ' Files under 100,000 rows are opened directly; larger ones only report the file name.
             ' For example, 99,999 rows opens the file, while 100,000 shows the box.
@@ -1060,6 +1060,21 @@ Partial Public Class SelectIntoForm
     End Sub
 
     ''' <summary>
+    ''' The CSV抽出 button (bound in New). Same as CsvOutputMenu.
+    ''' </summary>
+    Private Sub CsvOutputButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim ret As Integer
+
+        ret = 0
+        If Me.AllTablesRadio.Checked = True Then
+            ret = BulkCsvExport()
+        Else
+            ret = SingleCsvExport()
+        End If
+
+    End Sub
+
+    ''' <summary>
     ''' This menu and ReadTableListMenu both run DataCount.
     ''' </summary>
     Private Sub TableListMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TableListMenu.Click
@@ -1099,7 +1114,7 @@ Partial Public Class SelectIntoForm
     ''' </summary>
     Private Function DataCount() As Integer
         Dim OutPutFileName As String
-        Dim TblList() As DbAccess.DbItem
+        Dim TblList() As ClsAtODBC.atODBCSchemaTableType
 
         OutPutFileName = AppGlobals.PathSettings.DbDefinitionFolder & "\_テーブル一覧.xls"
         ' A zero-length array rather than Nothing; TableListOutput fills it by reference.
@@ -1129,7 +1144,7 @@ Partial Public Class SelectIntoForm
     ''' Lists every entry, views included, with its row count into listGrid, then exports the grid.
     ''' It returns the number of entries, or -1 if the list or the workbook fails.
     ''' </summary>
-    Private Function TableListOutput(ByRef inpDBcn As OdbcConnection, ByRef TblList() As DbAccess.DbItem, ByRef listGrid As DataGridView, ByVal OutFileName As String, ByRef Lbl As Label) As Integer
+    Private Function TableListOutput(ByRef inpDBcn As OdbcConnection, ByRef TblList() As ClsAtODBC.atODBCSchemaTableType, ByRef listGrid As DataGridView, ByVal OutFileName As String, ByRef Lbl As Label) As Integer
 
         Dim ret As Integer = 0
 
@@ -1150,7 +1165,7 @@ Partial Public Class SelectIntoForm
             rtn = 0
             Try
                 QueryStr = "select * from " & TblList(i).TableName
-                rtn = db.CountRows(inpDBcn, QueryStr, blk)
+                rtn = db.GetRecordCount(inpDBcn, QueryStr, blk)
             Catch ex As Exception
             End Try
 
@@ -1162,7 +1177,7 @@ Partial Public Class SelectIntoForm
         ' The previous list workbook goes through ArchiveFile before it is rewritten.
         fileMgr.ArchiveFile(OutFileName, 3)
 
-        ret = gridHelper.ExportGridToExcel(listGrid, OutFileName, Nothing, False, True, True)
+        ret = gridHelper.DGVToXls(listGrid, OutFileName, Nothing, False, True, True)
         If ret > 0 Then
 
             sqlHelper.atStatusBar("  罫線作成中。", Lbl)

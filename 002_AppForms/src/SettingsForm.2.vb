@@ -47,29 +47,29 @@ Partial Public Class SettingsForm
         builder.at曜日パターン展開(pattern, Me.OptionCheckBox7.Checked, Me.OptionCheckBox6.Checked, Me.OptionCheckBox5.Checked, Me.OptionCheckBox4.Checked, Me.OptionCheckBox3.Checked, Me.OptionCheckBox2.Checked, Me.OptionCheckBox1.Checked, Me.ProfileDefaultCheckBox.Checked)
         Me.ModeComboBox3.Text = "M"
         ' Label indexes 0 to 9 map in order from NameLabel to ThemeLabel.
-        Me.NameLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(0))
-        Me.TimeoutLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(1))
-        Me.UserLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(2))
-        Me.HostLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(3))
-        Me.AuthorLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(4))
-        Me.ModifiedLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(5))
-        Me.OwnerLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(6))
-        Me.SizeLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(7))
-        Me.ColorLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(8))
-        Me.ThemeLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetLabelText(9))
+        Me.NameLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(0))
+        Me.TimeoutLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(1))
+        Me.UserLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(2))
+        Me.HostLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(3))
+        Me.AuthorLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(4))
+        Me.ModifiedLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(5))
+        Me.OwnerLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(6))
+        Me.SizeLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(7))
+        Me.ColorLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(8))
+        Me.ThemeLabel.Text = _screenPrinter.AtSQL_接続文字列表示整形(AppGlobals.PathSettings.GetConnectionString(9))
         UpdateCaptionColors()
         ' Item indexes run the other way from the labels. Index 0 fills ItemTextBox10 and index 9
         ' fills ItemTextBox1, so renumbering either side breaks the pairing.
-        Me.ItemTextBox10.Text = AppGlobals.PathSettings.GetItemText(0).Trim
-        Me.ItemTextBox9.Text = AppGlobals.PathSettings.GetItemText(1).Trim
-        Me.ItemTextBox8.Text = AppGlobals.PathSettings.GetItemText(2).Trim
-        Me.ItemTextBox7.Text = AppGlobals.PathSettings.GetItemText(3).Trim
-        Me.ItemTextBox6.Text = AppGlobals.PathSettings.GetItemText(4).Trim
-        Me.ItemTextBox5.Text = AppGlobals.PathSettings.GetItemText(5).Trim
-        Me.ItemTextBox4.Text = AppGlobals.PathSettings.GetItemText(6).Trim
-        Me.ItemTextBox3.Text = AppGlobals.PathSettings.GetItemText(7).Trim
-        Me.ItemTextBox2.Text = AppGlobals.PathSettings.GetItemText(8).Trim
-        Me.ItemTextBox1.Text = AppGlobals.PathSettings.GetItemText(9).Trim
+        Me.ItemTextBox10.Text = AppGlobals.PathSettings.GetEnvironmentValue(0).Trim
+        Me.ItemTextBox9.Text = AppGlobals.PathSettings.GetEnvironmentValue(1).Trim
+        Me.ItemTextBox8.Text = AppGlobals.PathSettings.GetEnvironmentValue(2).Trim
+        Me.ItemTextBox7.Text = AppGlobals.PathSettings.GetEnvironmentValue(3).Trim
+        Me.ItemTextBox6.Text = AppGlobals.PathSettings.GetEnvironmentValue(4).Trim
+        Me.ItemTextBox5.Text = AppGlobals.PathSettings.GetEnvironmentValue(5).Trim
+        Me.ItemTextBox4.Text = AppGlobals.PathSettings.GetEnvironmentValue(6).Trim
+        Me.ItemTextBox3.Text = AppGlobals.PathSettings.GetEnvironmentValue(7).Trim
+        Me.ItemTextBox2.Text = AppGlobals.PathSettings.GetEnvironmentValue(8).Trim
+        Me.ItemTextBox1.Text = AppGlobals.PathSettings.GetEnvironmentValue(9).Trim
         Dim ver As System.Version = My.Application.Info.Version
         ' The time shown is the executable file's last-write time, so it follows the file on disk
         ' rather than anything stored in the assembly.
@@ -81,17 +81,17 @@ Partial Public Class SettingsForm
         Me.PluginAuthorTextBox.Text = ver.Major & ". " & ver.Minor & ". " & ver.Build & ". " & ver.Revision
         Me.PluginVersionTextBox.Text = buildTime.ToString
         Me.PluginNameTextBox.Text = System.Windows.Forms.Application.StartupPath
-        Me.DropTargetTextBox.Text = AppGlobals.PathSettings.DataFolder
-        Me.DropTargetTextBox2.Text = AppGlobals.HelpWindow.ManualPath
-        Me.ProxyHostTextBox.Text = AppGlobals.PathSettings.HostName
+        Me.DropTargetTextBox.Text = AppGlobals.PathSettings.ComWorkFolder
+        Me.DropTargetTextBox2.Text = AppGlobals.HelpWindow.HelpFolder
+        Me.ProxyHostTextBox.Text = AppGlobals.PathSettings.SqlTemplateFolder
         Me.ItemTextBox12.Text = AppGlobals.PathSettings.OutFolder
-        Me.ProxyPortTextBox.Text = AppGlobals.PathSettings.DatabaseName
-        Me.ValueTextBox8.Text = AppGlobals.PathSettings.DataFolder
-        Me.ItemTextBox11.Text = AppGlobals.PathSettings.WorkFolder
+        Me.ProxyPortTextBox.Text = AppGlobals.PathSettings.BaseWorkFolder
+        Me.ValueTextBox8.Text = AppGlobals.PathSettings.ComWorkFolder
+        Me.ItemTextBox11.Text = AppGlobals.PathSettings.LogFolder
         Me.ProxyUserTextBox.Text = AppGlobals.MainIni.IniFileFullPathName
         Me.ValueTextBox7.Text = AppGlobals.CommonIni.IniFileFullPathName
         Me.ValueTextBox6.Text = AppGlobals.AppIni.IniFileFullPathName
-        Me.ProxyPasswordTextBox.Text = AppGlobals.PathSettings.CredentialName
+        Me.ProxyPasswordTextBox.Text = AppGlobals.PathSettings.OutFolder
         If AppGlobals.HasCommandLineDb Then
             ' Shown as fixed English words rather than Boolean.ToString, so the text does not
             ' depend on culture.
@@ -176,7 +176,7 @@ Partial Public Class SettingsForm
 
 
             Me.UndoButton.Enabled = False
-            Me.HelpButton.Enabled = False
+            Me.BtnConnectDb2.Enabled = False
             Me.TestButton.Enabled = False
             Me.ImportButton.Enabled = False
 

@@ -12,21 +12,21 @@ Partial Public Class SettingsForm
     'キーイベント(システム設定：ＤＢ処理選択状態の画面再構築）
     '-----------------------------------------------------------------------------------
     Private Sub HandleSaveShortcut(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        ' Ctrl+Alt+S reloads the ten slot titles into these labels, in slot order 0 to 9. The
+        ' Ctrl+Alt+S shows the ten connection strings unmasked in these labels, in slot order 0 to 9. The
         ' modifiers come from Control.ModifierKeys, which is the live keyboard state, and not from
         ' e.Modifiers.
         If e.KeyCode = Keys.S And (Control.ModifierKeys And Keys.Alt) = Keys.Alt And _
             (Control.ModifierKeys And Keys.Control) = Keys.Control Then
-            NameLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(0))
-            TimeoutLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(1))
-            UserLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(2))
-            HostLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(3))
-            AuthorLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(4))
-            ModifiedLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(5))
-            OwnerLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(6))
-            SizeLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(7))
-            ColorLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(8))
-            ThemeLabel.Text = AppGlobals.PathSettings.GetTitle(CInt(9))
+            NameLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(0))
+            TimeoutLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(1))
+            UserLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(2))
+            HostLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(3))
+            AuthorLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(4))
+            ModifiedLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(5))
+            OwnerLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(6))
+            SizeLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(7))
+            ColorLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(8))
+            ThemeLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(9))
         End If
 
     End Sub
@@ -59,7 +59,7 @@ Partial Public Class SettingsForm
             AppGlobals.AccessDbFlag = AutoLoadCheckBox.Checked
 
             '2012/09/13追加新規（データバックアップフォルダの追加）
-            AppGlobals.PathSettings.BackupFolder = DropTargetTextBox.Text.Trim
+            AppGlobals.PathSettings.ComWorkFolder = DropTargetTextBox.Text.Trim
 
             'V030000_iniファイル対応
             AppGlobals.HelpWindow.HelpFolder = DropTargetTextBox2.Text   'V030000_iniファイル対応
@@ -118,7 +118,7 @@ Partial Public Class SettingsForm
     End Sub
 
 
-    Private Sub BrowseFolder(ByVal sender As Object, ByVal e As EventArgs) Handles BtnBrowseFolder.Click
+    Private Sub BrowseFolder(ByVal sender As Object, ByVal e As EventArgs) Handles AddButton.Click
         Dim folderDlg As New FolderBrowserDialog
         'フォルダを選択するダイアログを表示する
         'ダイアログには「フォルダを指定してください。」と表示する
@@ -139,9 +139,9 @@ Partial Public Class SettingsForm
         End If
     End Sub
 
-    Private Sub ResetPath(ByVal sender As Object, ByVal e As EventArgs) Handles BtnResetFolder.Click
+    Private Sub ResetPath(ByVal sender As Object, ByVal e As EventArgs) Handles RemoveButton.Click
         ' This only fills the box. The folder is stored when PromptSaveSettings is answered Yes.
-        DropTargetTextBox.Text = AppGlobals.PathSettings.DefaultFolder
+        DropTargetTextBox.Text = AppGlobals.PathSettings.BaseWorkFolder
     End Sub
 
 
@@ -169,7 +169,7 @@ Partial Public Class SettingsForm
         End If
     End Sub
 
-    Private Sub PrintScreen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPrint.Click
+    Private Sub PrintScreen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         '指定のコントロールを画面印刷する
         _screenPrinter.AtFormHardCopy(Me)
         ' The status text is set only after PrintForm returns.
@@ -177,7 +177,7 @@ Partial Public Class SettingsForm
     End Sub
 
 
-    Private Sub CloseForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.Click
+    Private Sub CloseForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
         'システム設定画面を終了する
         Me.Close()
     End Sub
@@ -188,48 +188,48 @@ Partial Public Class SettingsForm
     Private Sub EditSlot(ByVal No As Integer)
         Dim frm2 As New OdbcConnectionForm
         frm2.DbNumber = No
-        frm2.ConnectionString = AppGlobals.PathSettings.GetTitle(No)
-        frm2.EncodedSettings = AppGlobals.PathSettings.GetConnectionString(No)
+        frm2.ConnectionString = AppGlobals.PathSettings.GetConnectionString(No)
+        frm2.EncodedSettings = AppGlobals.PathSettings.GetDbDescription(No)
         frm2.ShowDialog()
         ' Result 0 leaves the slot untouched and 99 clears it. Any other result stores the edited
-        ' values. The title and the connection string are always written as a pair, so they stay
-        ' in step.
+        ' values. The connection string ("label::…") and the dialog's field settings (kept as the
+        ' slot's description, 入力画面情報) are always written as a pair, so they stay in step.
         Select Case frm2.ResultCode
             Case 0
             Case 99
-                AppGlobals.PathSettings.SetTitle(No, "")
                 AppGlobals.PathSettings.SetConnectionString(No, "")
+                AppGlobals.PathSettings.SetDbDescription(No, "")
             Case Else
-                AppGlobals.PathSettings.SetTitle(No, frm2.ConnectionString)
-                AppGlobals.PathSettings.SetConnectionString(No, frm2.EncodedSettings)
+                AppGlobals.PathSettings.SetConnectionString(No, frm2.ConnectionString)
+                AppGlobals.PathSettings.SetDbDescription(No, frm2.EncodedSettings)
         End Select
 
     End Sub
     ''' <summary>
     ''' Each label's digit is the slot number it edits. These handlers cover slots 0 to 7 only.
     ''' </summary>
-    Private Sub EditSlot0Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle0.Click
+    Private Sub EditSlot0Click(ByVal sender As Object, ByVal e As EventArgs) Handles PathLabel.Click, RedoButton.Click
         EditSlot(CInt(0))
     End Sub
-    Private Sub EditSlot1Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle1.Click
+    Private Sub EditSlot1Click(ByVal sender As Object, ByVal e As EventArgs) Handles RetriesLabel.Click, UndoButton.Click
         EditSlot(CInt(1))
     End Sub
-    Private Sub EditSlot2Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle2.Click
+    Private Sub EditSlot2Click(ByVal sender As Object, ByVal e As EventArgs) Handles PasswordLabel.Click, BtnConnectDb2.Click
         EditSlot(CInt(2))
     End Sub
-    Private Sub EditSlot3Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle3.Click
+    Private Sub EditSlot3Click(ByVal sender As Object, ByVal e As EventArgs) Handles PortLabel.Click, TestButton.Click
         EditSlot(CInt(3))
     End Sub
-    Private Sub EditSlot4Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle4.Click
+    Private Sub EditSlot4Click(ByVal sender As Object, ByVal e As EventArgs) Handles LicenseLabel.Click, ImportButton.Click
         EditSlot(CInt(4))
     End Sub
-    Private Sub EditSlot5Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle5.Click
+    Private Sub EditSlot5Click(ByVal sender As Object, ByVal e As EventArgs) Handles VersionLabel.Click, ExportButton.Click
         EditSlot(CInt(5))
     End Sub
-    Private Sub EditSlot6Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle6.Click
+    Private Sub EditSlot6Click(ByVal sender As Object, ByVal e As EventArgs) Handles DateLabel.Click, ResetButton.Click
         EditSlot(CInt(6))
     End Sub
-    Private Sub EditSlot7Click(ByVal sender As Object, ByVal e As EventArgs) Handles LblCnStrTitle7.Click
+    Private Sub EditSlot7Click(ByVal sender As Object, ByVal e As EventArgs) Handles TypeLabel.Click, RunButton.Click
         EditSlot(CInt(7))
     End Sub
 
@@ -249,10 +249,10 @@ Partial Public Class SettingsForm
         For loopCount = 0 To 9
             ' The blank-title test comes first, so a slot with no title shows grey even if it is
             ' open.
-            If AppGlobals.PathSettings.GetTitle(loopCount).Trim = "" Then
+            If AppGlobals.PathSettings.GetConnectionString(loopCount).Trim = "" Then
                 GetCaptionLabel(loopCount).ForeColor = Color.Gray
                 'データベース未定義（利用しているＤＢが１つもない場合
-            ElseIf AppGlobals.PathSettings.IsOpen(loopCount) = True Then
+            ElseIf AppGlobals.PathSettings.IsDbOpen(loopCount) = True Then
                 'データベースは、準備、またはオープン状態の場合擬似オープンされているパターン
                 'でdataSetをNothing以外とする、または、dataAｄapterの状態が「Open」
                 GetCaptionLabel(loopCount).ForeColor = Color.Fuchsia
@@ -263,7 +263,7 @@ Partial Public Class SettingsForm
         Next
     End Sub
     'V030000_マニュアル改良と前回使用カレンダーも記憶する カレンダーおよび、マニュアルの表示ボタンを追加
-    Private Sub OpenDbNumber(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpenManual.Click
+    Private Sub OpenDbNumber(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
 
         Dim objdbR As Integer
         ' Empty text gets its own message before any parsing happens.
@@ -272,7 +272,7 @@ Partial Public Class SettingsForm
             Exit Sub
         End If
         Dim DBno As Integer
-        DBno = ImportHelpers.ToDbNumber(ProfileComboBox.Text)
+        DBno = ImportHelpers.ParseDbNumber(ProfileComboBox.Text)
         ' Only DB numbers 6 to 9 are accepted here. The message shows the parsed number so the
         ' user can see what was read.
         If DBno < 6 Or DBno > 9 Then
@@ -288,10 +288,10 @@ Partial Public Class SettingsForm
     Private Sub OpenCalendarView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles thirdReloadButton.Click
         Me.Hide()
         Dim No As Integer
-        No = ImportHelpers.ToDbNumber(ModeComboBox3.Text)
+        No = ImportHelpers.ParseDbNumber(ModeComboBox3.Text)
         ' Opening can fail, so IsOpen is checked afterwards instead of assuming success.
         AppGlobals.PathSettings.OpenDb(No, 1, False)
-        If AppGlobals.PathSettings.IsOpen(No) Then
+        If AppGlobals.PathSettings.IsDbOpen(No) Then
             Dim frm2 As New MasterEditForm
             frm2.CurrentCode = ""
             frm2.DbConnection = AppGlobals.PathSettings.GetConnection(No)
@@ -322,7 +322,7 @@ Partial Public Class SettingsForm
         Next
         CalendarName.TitleText = "データメンテナンス"
         CalendarName.ShowEncryptOption = AppGlobals.SqlMaintenanceAdmin
-        CalendarName.TempFolder = AppGlobals.PathSettings.DefaultFolder ' V021400
+        CalendarName.TempFolder = AppGlobals.PathSettings.BaseWorkFolder ' V021400
         CalendarName.SafetyCheckEnabled = True
         CalendarName.SafetyCheckStartIndex = 5
         CalendarName.ShowDialog()
@@ -336,7 +336,7 @@ Partial Public Class SettingsForm
         ' The settings are saved before the calendar reloads with the same HolidayPattern.
         AppGlobals.SaveSettings()
         'ヘッダー情報を再読込み（カレンダーのタイトルバーへクエリー文のセット）
-        AppGlobals.Calendar.Reload(AppGlobals.HolidayPattern, 0)
+        AppGlobals.Calendar.SetSourceMask(AppGlobals.HolidayPattern, 0)
     End Sub
 
     Private Sub OpenCalendarInNotepad(sender As Object, e As EventArgs) Handles secondActionButton.Click
@@ -344,14 +344,14 @@ Partial Public Class SettingsForm
         'データファイルがワークフォルダに存在していれば、警告を出力する。
         'V040100_iniファイル設定　CommonApp配下にデータベース格納で起動エラー対応
         'V040000_バックアップファイルとデータファイル保存処理の共通処理化
-        If _fileMover.CanWriteFile(AppGlobals.Calendar.GetFilePath(0)) <> 0 Then
+        If _fileMover.CanWriteFile(AppGlobals.Calendar.GetDataFilePath(0)) <> 0 Then
             ' A non-zero result from CanWriteFile means the file cannot be edited where it is. The
             ' user is told to move it first and restart.
             MessageBox.Show("先に『 移動 』ボタンを押して、" & ControlChars.CrLf & "カレンダーファイルを、" & ControlChars.CrLf & "データフォルダに移動して下さい。" & ControlChars.CrLf & ControlChars.CrLf & "注意）移動が完了したら、再起動後に編集可能となります。", "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             'V040000_バックアップファイルとデータファイル保存処理の共通処理化
         Else
             ' The path is wrapped in quotes so a path with spaces reaches Notepad as one argument.
-            System.Diagnostics.Process.Start("notepad.exe", Chr(34) & AppGlobals.Calendar.GetFilePath(0) & Chr(34))
+            System.Diagnostics.Process.Start("notepad.exe", Chr(34) & AppGlobals.Calendar.GetDataFilePath(0) & Chr(34))
         End If
     End Sub
 
@@ -360,18 +360,18 @@ Partial Public Class SettingsForm
         'データファイルがワークフォルダに存在していれば、警告を出力する。
         'V040100_iniファイル設定　CommonApp配下にデータベース格納で起動エラー対応
         'V040000_バックアップファイルとデータファイル保存処理の共通処理化
-        If _fileMover.CanWriteFile(AppGlobals.Calendar.GetSecondFilePath()) <> 0 Then
+        If _fileMover.CanWriteFile(AppGlobals.Calendar.GetWarekiFilePath()) <> 0 Then
             MessageBox.Show("先に『 移動 』ボタンを押して、" & ControlChars.CrLf & "カレンダーファイルを、" & ControlChars.CrLf & "データフォルダに移動して下さい。" & ControlChars.CrLf & ControlChars.CrLf & "注意）移動が完了したら、再起動後に編集可能となります。", "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             'V040000_バックアップファイルとデータファイル保存処理の共通処理化
         Else
             ' The path is quoted for the same reason as for the first calendar file.
-            System.Diagnostics.Process.Start("notepad.exe", Chr(34) & AppGlobals.Calendar.GetSecondFilePath() & Chr(34))
+            System.Diagnostics.Process.Start("notepad.exe", Chr(34) & AppGlobals.Calendar.GetWarekiFilePath() & Chr(34))
         End If
     End Sub
 
     Private Sub OpenDataFolder(sender As Object, e As EventArgs) Handles fifthActionButton.Click
         Dim defDir As String
-        defDir = System.IO.Path.GetDirectoryName(AppGlobals.Calendar.GetFilePath(0))
+        defDir = System.IO.Path.GetDirectoryName(AppGlobals.Calendar.GetDataFilePath(0))
         ' The quoted directory is passed to the shell, which opens it as a folder window.
         System.Diagnostics.Process.Start(Chr(34) & defDir & Chr(34))
     End Sub
@@ -380,7 +380,7 @@ Partial Public Class SettingsForm
     Private Sub MoveCalendarToWork(sender As Object, e As EventArgs) Handles sixthActionButton.Click
         'V040100_iniファイル設定　CommonApp配下にデータベース格納で起動エラー対応
         'V040000_バックアップファイルとデータファイル保存処理の共通処理化
-        If _fileMover.CanWriteFile(AppGlobals.Calendar.GetFilePath(0)) = 0 Then
+        If _fileMover.CanWriteFile(AppGlobals.Calendar.GetDataFilePath(0)) = 0 Then
             'V040000_バックアップファイルとデータファイル保存処理の共通処理化
             MessageBox.Show("書込み可能なので、移動する必要がありません。", "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             ' Zero means the file is already writable, so no copy is made.
@@ -388,7 +388,7 @@ Partial Public Class SettingsForm
         End If
         Dim retcd As Integer
         ' Only a positive result counts as moved. Any other value is reported as already moved.
-        retcd = AppGlobals.CopyCalendarFiles(AppGlobals.PathSettings.DefaultFolder)
+        retcd = AppGlobals.CopyCalendarFiles(AppGlobals.PathSettings.ComWorkFolder)
         If retcd > 0 Then
             MessageBox.Show("ワークフォルダに移動完了です。" & ControlChars.CrLf & ControlChars.CrLf & "再起動後に、カレンダーファイルの編集が可能になります。", "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
         Else
@@ -398,16 +398,16 @@ Partial Public Class SettingsForm
 
     Private Sub SaveDbNames()
         ' The text boxes run in reverse order: ItemTextBox10 is slot 0 and ItemTextBox1 is slot 9.
-        AppGlobals.PathSettings.SetDbName(0, ItemTextBox10.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(1, ItemTextBox9.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(2, ItemTextBox8.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(3, ItemTextBox7.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(4, ItemTextBox6.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(5, ItemTextBox5.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(6, ItemTextBox4.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(7, ItemTextBox3.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(8, ItemTextBox2.Text.Trim)
-        AppGlobals.PathSettings.SetDbName(9, ItemTextBox1.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(0, ItemTextBox10.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(1, ItemTextBox9.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(2, ItemTextBox8.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(3, ItemTextBox7.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(4, ItemTextBox6.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(5, ItemTextBox5.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(6, ItemTextBox4.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(7, ItemTextBox3.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(8, ItemTextBox2.Text.Trim)
+        AppGlobals.PathSettings.SetEnvironmentValue(9, ItemTextBox1.Text.Trim)
     End Sub
     Private Sub SaveDbNamesAndNotify(sender As Object, e As EventArgs) Handles reloadButton.Click
         SaveDbNames()

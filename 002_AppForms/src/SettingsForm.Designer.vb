@@ -31,7 +31,7 @@ Partial Class SettingsForm
         Me.AutoLoadCheckBox = New System.Windows.Forms.CheckBox()
         Me.EnablePluginCheckBox = New System.Windows.Forms.CheckBox()
         Me.PluginPathLabel = New System.Windows.Forms.Label()
-        Me.CancelButton = New System.Windows.Forms.Button()
+        Me.BtnSave = New System.Windows.Forms.Button()
         Me.SubtitleLabel = New System.Windows.Forms.Label()
         Me.NameTextBox = New System.Windows.Forms.TextBox()
         Me.ExtrasTab = New System.Windows.Forms.TabPage()
@@ -58,7 +58,7 @@ Partial Class SettingsForm
         Me.ExportButton = New System.Windows.Forms.Button()
         Me.ImportButton = New System.Windows.Forms.Button()
         Me.TestButton = New System.Windows.Forms.Button()
-        Me.HelpButton = New System.Windows.Forms.Button()
+        Me.BtnConnectDb2 = New System.Windows.Forms.Button()
         Me.UndoButton = New System.Windows.Forms.Button()
         Me.RedoButton = New System.Windows.Forms.Button()
         Me.CacheTab = New System.Windows.Forms.TabPage()
@@ -241,7 +241,7 @@ Partial Class SettingsForm
         Me.GeneralTab.Controls.Add(Me.AutoLoadCheckBox)
         Me.GeneralTab.Controls.Add(Me.EnablePluginCheckBox)
         Me.GeneralTab.Controls.Add(Me.PluginPathLabel)
-        Me.GeneralTab.Controls.Add(Me.CancelButton)
+        Me.GeneralTab.Controls.Add(Me.BtnSave)
         Me.GeneralTab.Controls.Add(Me.SubtitleLabel)
         Me.GeneralTab.Controls.Add(Me.NameTextBox)
         Me.GeneralTab.Location = New System.Drawing.Point(4, 22)
@@ -493,15 +493,15 @@ Partial Class SettingsForm
         Me.PluginPathLabel.Text = "    注）この画面は、セキュリティ上、重要な情報が表示されているので、パスワードで保護して下さい。"
         Me.PluginPathLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'CancelButton
+        'BtnSave
         '
-        Me.CancelButton.Location = New System.Drawing.Point(556, 288)
-        Me.CancelButton.Name = "btn動作設定_登録"
-        Me.CancelButton.Size = New System.Drawing.Size(96, 24)
-        Me.CancelButton.TabIndex = 2054
-        Me.CancelButton.TabStop = False
-        Me.CancelButton.Text = "登録"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.BtnSave.Location = New System.Drawing.Point(556, 288)
+        Me.BtnSave.Name = "btn動作設定_登録"
+        Me.BtnSave.Size = New System.Drawing.Size(96, 24)
+        Me.BtnSave.TabIndex = 2054
+        Me.BtnSave.TabStop = False
+        Me.BtnSave.Text = "登録"
+        Me.BtnSave.UseVisualStyleBackColor = True
         '
         'SubtitleLabel
         '
@@ -549,7 +549,7 @@ Partial Class SettingsForm
         Me.ExtrasTab.Controls.Add(Me.ExportButton)
         Me.ExtrasTab.Controls.Add(Me.ImportButton)
         Me.ExtrasTab.Controls.Add(Me.TestButton)
-        Me.ExtrasTab.Controls.Add(Me.HelpButton)
+        Me.ExtrasTab.Controls.Add(Me.BtnConnectDb2)
         Me.ExtrasTab.Controls.Add(Me.UndoButton)
         Me.ExtrasTab.Controls.Add(Me.RedoButton)
         Me.ExtrasTab.Location = New System.Drawing.Point(4, 22)
@@ -818,15 +818,15 @@ Partial Class SettingsForm
         Me.TestButton.Text = "接続設定 DB番号 3"
         Me.TestButton.UseVisualStyleBackColor = True
         '
-        'HelpButton
+        'BtnConnectDb2
         '
-        Me.HelpButton.Location = New System.Drawing.Point(32, 96)
-        Me.HelpButton.Name = "btnDB接続設定2"
-        Me.HelpButton.Size = New System.Drawing.Size(140, 24)
-        Me.HelpButton.TabIndex = 2056
-        Me.HelpButton.TabStop = False
-        Me.HelpButton.Text = "接続設定 DB番号 2"
-        Me.HelpButton.UseVisualStyleBackColor = True
+        Me.BtnConnectDb2.Location = New System.Drawing.Point(32, 96)
+        Me.BtnConnectDb2.Name = "btnDB接続設定2"
+        Me.BtnConnectDb2.Size = New System.Drawing.Size(140, 24)
+        Me.BtnConnectDb2.TabIndex = 2056
+        Me.BtnConnectDb2.TabStop = False
+        Me.BtnConnectDb2.Text = "接続設定 DB番号 2"
+        Me.BtnConnectDb2.UseVisualStyleBackColor = True
         '
         'UndoButton
         '

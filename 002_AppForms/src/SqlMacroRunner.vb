@@ -133,8 +133,8 @@ Partial Public Class SqlMacroRunner
     Private mExeLogPath As String = Nothing ' 実行ログ
     Private mLogFilePath As String = Nothing
     Private mSqlBuilder As ClsAtCom = New ClsAtCom()
-    Private mDbAccess As DbAccess = New DbAccess()
-    Private mDataHelper As DataHelper = New DataHelper()
+    Private mDbAccess As ClsAtODBC = New ClsAtODBC()
+    Private mDataHelper As ClsAtODBC_Grid = New ClsAtODBC_Grid()
     Private mFileManager As FileManager = New FileManager()
     Private mCsvService As OdbcCsvService = New OdbcCsvService()
     Private mExcelExporter As ExcelExporter = New ExcelExporter()
@@ -833,7 +833,7 @@ Partial Public Class SqlMacroRunner
             DisconnectSlot(pi_DBNo)
             mDbSlots(pi_DBNo).IsOpen = False
         End If
-        li_pcs = mDbAccess.hcl(mDbSlots(pi_DBNo).Connection, mDbSlots(pi_DBNo).ConnectionString, pvo_date)
+        li_pcs = mDbAccess.Open(mDbSlots(pi_DBNo).Connection, mDbSlots(pi_DBNo).ConnectionString, pvo_date)
         If li_pcs > 0 Then
             mDbSlots(pi_DBNo).IsOpen = True
         Else
@@ -1309,11 +1309,17 @@ Partial Public Class SqlMacroRunner
     '-------------------------------------------------------------
     Private Function ToAccessDatabaseRef(ByVal ps_ConStr As String) As String
         Dim ls_Path As String = ""
-        If Not gqa(ps_ConStr) Then
+        If Not IsAccessConnection(ps_ConStr) Then
             Return ps_ConStr
         End If
         ls_Path = mSqlBuilder.atStrSpritRight(ps_ConStr, "DBQ=")
         Return "MS Access; DATABASE=" & ls_Path
+    End Function
+    '-------------------------------------------------------------
+    '*　接続文字列がAccess（mdb/accdb）か
+    '-------------------------------------------------------------
+    Private Function IsAccessConnection(ByVal ps_ConStr As String) As Boolean
+        Return mSqlBuilder.AtSQL_DB区分取得(ps_ConStr) = ClsAtCom.cDBtype_Access
     End Function
     '-------------------------------------------------------------
     '*　SQL文が参照する外部DBの接続文字列がDSN形式か確認
@@ -1328,7 +1334,7 @@ Partial Public Class SqlMacroRunner
             li_Pos = ps_Sql.IndexOf(ls_Key)
             If li_Pos >= 0 Then
                 ls_ConStr = mSqlBuilder.AtSQL_接続文字列取出(mDbSlots(li_i).ConnectionString).ToUpper
-                If Not gqa(ls_ConStr) Then
+                If Not IsAccessConnection(ls_ConStr) Then
                     li_Pos = ls_ConStr.IndexOf("DSN")
                     If li_Pos >= 0 Then
                         Return True
@@ -1579,14 +1585,14 @@ Partial Public Class SqlMacroRunner
                 '-------------------------------------------------------------
                 If pib_TableOnly Then
                     pdt_Table = Nothing
-                    Return mDataHelper.heq(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, pdt_Table)
+                    Return mDataHelper.GetToDT(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, pdt_Table)
                 End If
                 Select Case pi_Target
                     Case ScreenTarget
                         If Not pdg_dgv Is Nothing Then
                             ls_ResMsg = ""
                             If pib_Exec Then
-                                li_PcCunt = mDataHelper.heo(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, pdg_dgv, True, plbl_msg, ls_ResMsg, ImportHelpers.MaxRetryCount, True)
+                                li_PcCunt = mDataHelper.WriteToDGV(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, pdg_dgv, True, plbl_msg, ls_ResMsg, ImportHelpers.MaxRetryCount, True)
                             End If
                             pvo_ErrMsgStr = ls_ResMsg
                             Return li_PcCunt
@@ -1614,7 +1620,7 @@ Partial Public Class SqlMacroRunner
                             If ls_Ext = ".XLS" Then
                                 If pib_Exec Then
                                     pst_Sql.Sql = mSqlBuilder.AtSQL_一行化(pst_Sql.Sql)
-                                    li_PcCunt = mDbAccess.hdw(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ps_OutFile, ls_ResMsg, plbl_msg)
+                                    li_PcCunt = mDbAccess.SQLToXls(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ps_OutFile, ls_ResMsg, plbl_msg)
                                     If li_PcCunt < 0 Then
                                         pvo_ErrMsgStr = "★Err エクセル出力失敗" & vbCrLf & ls_ResMsg
                                         Return -1
@@ -1679,7 +1685,7 @@ Partial Public Class SqlMacroRunner
                         Return -1
                     Case DirectTarget
                         pdt_Table = Nothing
-                        Return mDataHelper.heq(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, pdt_Table)
+                        Return mDataHelper.GetToDT(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, pdt_Table)
                 End Select
                 pvo_ErrMsgStr = "★Err select文の出力先媒体が指定されていません。"
                 mFileManager.WriteLog(ps_LogFilePath, CStr(pvo_ErrMsgStr), True, False, "shift_jis")
@@ -1695,7 +1701,7 @@ Partial Public Class SqlMacroRunner
                     plbl_msg.Refresh()
                 End If
                 If pib_Exec Then
-                    li_PcCunt = mDbAccess.hdc(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ls_ResMsg)
+                    li_PcCunt = mDbAccess.SQLExe(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ls_ResMsg)
                     If li_PcCunt < -8 Then
                         If Not plbl_msg Is Nothing Then plbl_msg.Text = mStatusPrefix & "データ抽出中(into)失敗   " & mSqlBuilder.AtSQL_接続文字列表示整形(ls_ResMsg)
                         pvo_ErrMsgStr = "★Err データ抽出中(into)失敗" & vbCrLf & ls_ResMsg
@@ -1925,7 +1931,7 @@ Partial Public Class SqlMacroRunner
                     plbl_msg.Refresh()
                 End If
                 If pib_Exec Then
-                    li_PcCunt = mDbAccess.hdc(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ls_ResMsg)
+                    li_PcCunt = mDbAccess.SQLExe(pat_Db(pst_Sql.DbNo).Connection, pst_Sql.Sql, ls_ResMsg)
                     If li_PcCunt < -8 Then
                         If li_UseMode = 3 Or li_UseMode = 6 Or li_UseMode = 7 Or li_UseMode = 8 Then
                             Return 1

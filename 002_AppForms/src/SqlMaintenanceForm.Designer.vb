@@ -25,7 +25,7 @@ Partial Class SqlMaintenanceForm
     Private Sub InitializeComponent()
         Me.F1Button = New System.Windows.Forms.Button()
         Me.StatusBarLabel = New System.Windows.Forms.Label()
-        Me.CancelButton = New System.Windows.Forms.Button()
+        Me.F8Button = New System.Windows.Forms.Button()
         Me.F3Button = New System.Windows.Forms.Button()
         Me.F4Button = New System.Windows.Forms.Button()
         Me.F7Button = New System.Windows.Forms.Button()
@@ -38,7 +38,7 @@ Partial Class SqlMaintenanceForm
         Me.ResultListBox = New System.Windows.Forms.ListBox()
         Me.EncryptModeCheckBox = New System.Windows.Forms.CheckBox()
         Me.LogFileButton = New System.Windows.Forms.Button()
-        Me.MainMenuStrip = New System.Windows.Forms.MenuStrip()
+        Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.SuspendLayout()
         '
         'btnF1
@@ -64,12 +64,12 @@ Partial Class SqlMaintenanceForm
         '
         'btnF8
         '
-        Me.CancelButton.Location = New System.Drawing.Point(357, 333)
-        Me.CancelButton.Name = "btnF8"
-        Me.CancelButton.Size = New System.Drawing.Size(48, 21)
-        Me.CancelButton.TabIndex = 2066
-        Me.CancelButton.Text = "ｷｬﾝｾﾙ"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.F8Button.Location = New System.Drawing.Point(357, 333)
+        Me.F8Button.Name = "btnF8"
+        Me.F8Button.Size = New System.Drawing.Size(48, 21)
+        Me.F8Button.TabIndex = 2066
+        Me.F8Button.Text = "ｷｬﾝｾﾙ"
+        Me.F8Button.UseVisualStyleBackColor = True
         '
         'BtnF3
         '
@@ -203,11 +203,11 @@ Partial Class SqlMaintenanceForm
         '
         'MenuStrip1
         '
-        Me.MainMenuStrip.Location = New System.Drawing.Point(0, 0)
-        Me.MainMenuStrip.Name = "MenuStrip1"
-        Me.MainMenuStrip.Size = New System.Drawing.Size(413, 24)
-        Me.MainMenuStrip.TabIndex = 2082
-        Me.MainMenuStrip.Text = "MenuStrip1"
+        Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.MenuStrip1.Size = New System.Drawing.Size(413, 24)
+        Me.MenuStrip1.TabIndex = 2082
+        Me.MenuStrip1.Text = "MenuStrip1"
         '
         'FrmSQLメンテナンス
         '
@@ -226,11 +226,11 @@ Partial Class SqlMaintenanceForm
         Me.Controls.Add(Me.F7Button)
         Me.Controls.Add(Me.F4Button)
         Me.Controls.Add(Me.F3Button)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.F8Button)
         Me.Controls.Add(Me.F1Button)
         Me.Controls.Add(Me.StatusBarLabel)
-        Me.Controls.Add(Me.MainMenuStrip)
-        MyBase.MainMenuStrip = Me.MainMenuStrip
+        Me.Controls.Add(Me.MenuStrip1)
+        MyBase.MainMenuStrip = Me.MenuStrip1
         Me.Margin = New System.Windows.Forms.Padding(2)
         Me.Name = "FrmSQLメンテナンス"
         Me.Text = "Form2"
@@ -240,7 +240,7 @@ Partial Class SqlMaintenanceForm
     End Sub
     Friend WithEvents F1Button As System.Windows.Forms.Button
     Friend WithEvents StatusBarLabel As System.Windows.Forms.Label
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents F8Button As System.Windows.Forms.Button
     Friend WithEvents F3Button As System.Windows.Forms.Button
     Friend WithEvents F4Button As System.Windows.Forms.Button
     Friend WithEvents F7Button As System.Windows.Forms.Button
@@ -253,5 +253,5 @@ Partial Class SqlMaintenanceForm
     Friend WithEvents ResultListBox As System.Windows.Forms.ListBox
     Friend WithEvents EncryptModeCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents LogFileButton As System.Windows.Forms.Button
-    Friend WithEvents MainMenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
 End Class

@@ -50,13 +50,13 @@ Public Class SqlMaintenanceForm
         AssemblyName = My.Application.Info.AssemblyName
         '共通 初期化
         _sqlTextHelper = New ClsAtCom
-        _sqlExecutor = New DbAccess
+        _sqlExecutor = New ClsAtODBC
         _fileHelper = New FileManager
         Me.InitializeComponent()
     End Sub
 
     Protected _sqlTextHelper As ClsAtCom
-    Protected _sqlExecutor As DbAccess
+    Protected _sqlExecutor As ClsAtODBC
     Protected _fileHelper As FileManager
 
     'フォームが最初に表時されるときオープン前処理 (クラス名.Form_Load)
@@ -107,7 +107,7 @@ Public Class SqlMaintenanceForm
         Dim wk高 As Integer
         Dim wk幅 As Integer
 
-        wk高 = MainMenuStrip.Height
+        wk高 = MenuStrip1.Height
         wk幅 = Me.ClientSize.Width
         wk幅ボタン = wk幅 / 8
 
@@ -132,7 +132,7 @@ Public Class SqlMaintenanceForm
             .Height = 23
         End With
 
-        With Me.CancelButton
+        With Me.F8Button
             .Top = StatusBarLabel.Top
             .Left = StatusBarLabel.Width + 4 + wk幅ボタン * 3
             .Width = wk幅ボタン
@@ -247,9 +247,9 @@ Public Class SqlMaintenanceForm
         F7Button.Enabled = True
         F7Button.Text = "(F7)"
 
-        CancelButton.Visible = True
-        CancelButton.Enabled = True
-        CancelButton.Text = "ｷｬﾝｾﾙ"
+        F8Button.Visible = True
+        F8Button.Enabled = True
+        F8Button.Text = "ｷｬﾝｾﾙ"
     End Sub
 #End Region
 #End Region
@@ -299,7 +299,7 @@ Public Class SqlMaintenanceForm
 
 
     'F8コマンドボタンがマウスで押された時 (クラス名.F8Btn_Click)
-    Private Sub F8Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub F8Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles F8Button.Click
         f8_click()
     End Sub
 
@@ -537,7 +537,7 @@ Public Class SqlMaintenanceForm
                     End If
                 End If
                 wkコマンド = New System.Data.Odbc.OdbcCommand("", Connections(wkCn))
-                wkアフェクト = _sqlExecutor.hdc(wkコマンド, wkSql文, wkエラー理由)
+                wkアフェクト = _sqlExecutor.SQLExe(wkコマンド, wkSql文, wkエラー理由)
                 If wkエラー理由.Trim() <> "" Then
                     wkErrCnt = wkErrCnt + 1
                     If wkコマンド IsNot Nothing Then

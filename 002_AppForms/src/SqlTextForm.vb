@@ -1,7 +1,7 @@
 Public Class SqlTextForm
     Dim sqlToken As SqlMacroRunner
     Dim builder As New ClsAtCom
-    Dim database As New DbAccess
+    Dim database As New ClsAtODBC
     Dim fileStore As New FileManager
     Public Sub New()
 

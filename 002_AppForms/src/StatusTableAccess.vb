@@ -630,6 +630,22 @@ Partial Public Class StatusTableAccess
         End Try
     End Function
 
+    ''' <summary>
+    ''' Starts a transaction on the write connection and enlists WriteCommand in it. A second call
+    ''' while one is open returns 0; a failure returns -1 and later writes run without one.
+    ''' </summary>
+    Protected Function BeginOpenTransaction() As Integer
+        If TransactionOpen Then Return 0
+        Try
+            Transaction = SecondaryConnection.BeginTransaction()
+            If WriteCommand IsNot Nothing Then WriteCommand.Transaction = Transaction
+            TransactionOpen = True
+            Return 1
+        Catch ex As Exception
+            Return -1
+        End Try
+    End Function
+
     Protected Function CommitOpenTransaction() As Integer
         If Not TransactionOpen Then
             Return 0

@@ -143,7 +143,7 @@ Public Class TablePrinter
     Private _headerBrush As Brush = Brushes.Wheat
 
     Protected _textHelper As New ClsAtCom()
-    Protected _gridHelper As New ConfigReader()
+    Protected _gridHelper As New ClsAtDGVCSVCom()
     Protected _settingsStore As New ClsAtRegistry("", "")
 
     ''' <summary>
@@ -1812,7 +1812,7 @@ Public Class TablePrinter
     Private Function GetGridTypeCodes(ByRef grid As DataGridView) As String()
         Dim codes() As String = New String(grid.ColumnCount - 1) {}
         For i As Integer = 0 To grid.ColumnCount - 1
-            codes(i) = _gridHelper.ieb(grid, i, 100)
+            codes(i) = _gridHelper.DGCSV_DGV_列データ型推定取得(grid)(i)
         Next
         Return codes
     End Function

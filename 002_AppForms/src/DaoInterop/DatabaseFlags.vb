@@ -29,6 +29,12 @@ Namespace Global.DaoInterop
 
         Flag256 = 256
 
+        ''' <summary>DAO DatabaseTypeEnum: Jet 4.0 (.mdb), the same bit as Flag64.</summary>
+        dbVersion40 = 64
+
+        ''' <summary>DAO DatabaseTypeEnum: ACE 12.0 (.accdb), the same bit as Flag128.</summary>
+        dbVersion120 = 128
+
     End Enum
 
 End Namespace

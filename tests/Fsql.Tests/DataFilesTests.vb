@@ -1,0 +1,184 @@
+Imports System.Data.Odbc
+Imports System.Reflection
+
+''' <summary>
+''' The data Fsql ships beside Fsql.exe (the _org databases for the Access stand-in, the holiday and era
+''' files) and the classes that read them: FileCipher (SP暗号), PagedLookupCache/KeyValueStore (ST901
+''' input history), CalendarConverter, and SqlMacroRunner running a template against DB 8.
+''' </summary>
+Public Class DataFilesTests
+
+    Private Const AccessDriver As String = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
+    Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_data_" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(_Dir)
+    End Sub
+
+    ''' <summary>The folder of Fsql.exe, where the build puts the shipped data.</summary>
+    Private Shared ReadOnly Property ShippedDir As String
+        Get
+            Return Path.GetDirectoryName(GetType(FileCipher).Assembly.Location)
+        End Get
+    End Property
+
+    ''' <summary>A fresh copy of a shipped database, as Sub Main / SqlMacroRunner copy it into the work folder.</summary>
+    Private Function CopyShipped(pName As String) As String
+        Dim dest = Path.Combine(_Dir, pName.Replace("_org", ""))
+        File.Copy(Path.Combine(ShippedDir, pName), dest, True)
+        Return dest
+    End Function
+
+    Private Shared Sub Exec(cn As OdbcConnection, sql As String, ParamArray values As Object())
+        Using cmd As New OdbcCommand(sql, cn)
+            For Each v In values
+                cmd.Parameters.AddWithValue("@p", v)
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 圧縮暗号化したファイルは同じパスワードで元のバイトに戻り違うパスワードでは戻らない()
+        Dim src = Path.Combine(_Dir, "売上.csv")
+        Dim original = Text.Encoding.GetEncoding("shift_jis").GetBytes(
+            String.Join(vbCrLf, Enumerable.Range(1, 200).Select(Function(i) i & ",りんご,青森産," & (i * 120))))
+        File.WriteAllBytes(src, original)
+        Dim cipher As New FileCipher(2)
+        Dim msg As Object = ""
+
+        Assert.True(cipher.ConvertFile(src, Path.Combine(_Dir, "売上.Fgz"), "秘密pw", True, msg, Nothing, True, True) > 0)
+        Dim sealed = File.ReadAllBytes(Path.Combine(_Dir, "売上.Fgz"))
+        Assert.True(sealed.Length < original.Length)
+        Assert.DoesNotContain("りんご", Text.Encoding.GetEncoding("shift_jis").GetString(sealed))
+
+        Assert.True(cipher.ConvertFile(Path.Combine(_Dir, "売上.Fgz"), Path.Combine(_Dir, "戻し.csv"), "秘密pw", False, msg, Nothing, True, True) >= 0)
+        Assert.Equal(original, File.ReadAllBytes(Path.Combine(_Dir, "戻し.csv")))
+
+        msg = ""
+        Assert.True(cipher.ConvertFile(Path.Combine(_Dir, "売上.Fgz"), Path.Combine(_Dir, "誤り.csv"), "違うpw", False, msg, Nothing, True, True) < 0)
+        Assert.False(File.Exists(Path.Combine(_Dir, "誤り.csv")))
+        Assert.Contains("パスワード", CStr(msg))
+    End Sub
+
+    <Fact>
+    Public Sub アクセスDBの最適化は行を保ったまま差し替え元を世代ファイルに残す()
+        Dim master = CopyShipped("SQLExeMaster_org.mdb")
+        Using cn As New OdbcConnection(AccessDriver & master & ";")
+            cn.Open()
+            Exec(cn, "INSERT INTO ST902 (使用目的, pCode, 名称) VALUES (?, ?, ?)", "部署", "01", "総務")
+        End Using
+        Dim msg As Object = ""
+        Assert.Equal(1, AccessDbTools.CompactDatabaseFile(master, "", 3, msg))
+        Assert.True(File.Exists(Path.Combine(_Dir, "SQLExeMaster_001.mdb")))
+        Assert.False(File.Exists(Path.Combine(_Dir, "SQLExeMaster_tmp.mdb")))
+        Using cn As New OdbcConnection(AccessDriver & master & ";")
+            cn.Open()
+            Using cmd As New OdbcCommand("SELECT 名称 FROM ST902 WHERE pCode = '01'", cn)
+                Assert.Equal("総務", CStr(cmd.ExecuteScalar()))
+            End Using
+        End Using
+        Dim description As String = ""
+        Assert.Equal("4.0", AccessDbTools.GetDatabaseVersion(master, "", description))
+        Assert.StartsWith("(MDB)Access 2000", description)
+    End Sub
+
+    <Fact>
+    Public Sub 入力履歴は同梱のマスタDBのST901に残り目的と項目で読み戻せる()
+        Dim master = CopyShipped("SQLExeMaster_org.mdb")
+        Using cn As New OdbcConnection(AccessDriver & master & ";")
+            cn.Open()
+            Dim history As New PagedLookupCache(cn)
+            Assert.True(history.Find("商品一覧", "コード", "2") > 0)
+            Assert.True(history.Find("商品一覧", "品名", "みかん", "メモ") > 0)
+            Assert.True(history.RegisterEntry("画面", "幅", "640") > 0)
+
+            Assert.Equal("2", history.Lookup("商品一覧", "コード", False, False))
+            Assert.Equal("みかん~!メモ", history.Lookup("商品一覧", "品名", False, True))
+            Assert.Equal("640", history.ReadValue("画面", "幅"))
+            Assert.Equal("", history.Lookup("商品一覧", "無い項目", False, False))
+            Using cmd As New OdbcCommand("SELECT count(*) FROM ST901 WHERE 使用目的 = ?", cn)
+                cmd.Parameters.AddWithValue("@p", "商品一覧")
+                Assert.Equal(2, CInt(cmd.ExecuteScalar()))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 祝日と元号は同梱の暦ファイルから出る()
+        ' CalendarConverter loads once per process into Shared tables; clear them so this instance reads
+        ' the shipped files, and put back what was there afterwards.
+        Dim t = GetType(CalendarConverter)
+        Dim names = {"holidayBits", "alternateBits", "eras", "sourceMasks"}
+        Dim saved = names.Select(Function(n) t.GetField(n, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)).ToArray()
+        Try
+            t.GetField("holidayBits", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+            t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Array.CreateInstance(t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).FieldType.GetElementType(), 0))
+            t.GetField("sourceMasks", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New Integer() {193, 193, 193})
+            Dim cal As New CalendarConverter(129, 20000101, 20291231, ShippedDir)
+
+            ' 振替休日, 国民の休日 and an ordinary national holiday; a Tuesday and a Saturday are working days (mask 129).
+            Assert.Equal({1, 1, 1, 1, 0, 0}, {cal.IsHoliday(20240212), cal.IsHoliday(20260922), cal.IsHoliday(20250224),
+                                              cal.IsHoliday(20270322), cal.IsHoliday(20240213), cal.IsHoliday(20240217)})
+            ' The company file adds the year-end days; the base calendar does not have them.
+            Assert.Equal(1, cal.IsHoliday(20251230, CalendarConverter.SourceKindCompany))
+            Assert.Equal(0, cal.IsHoliday(20251230))
+
+            Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort))
+            Assert.Equal("平成 31年 4月30日", cal.FormatKey(20190430, CalendarConverter.FormatStyleKanjiShort))
+            Assert.Equal("昭和 64年 1月 7日", cal.FormatKey(19890107, CalendarConverter.FormatStyleKanjiShort))
+            Assert.Equal("大正 15年 1月 1日", cal.FormatKey(19260101, CalendarConverter.FormatStyleKanjiShort))
+            Assert.Equal("明治 45年 7月29日", cal.FormatKey(19120729, CalendarConverter.FormatStyleKanjiShort))
+            Assert.Equal("R. 7/02/24", cal.FormatKey(20250224))
+        Finally
+            For i = 0 To names.Length - 1
+                t.GetField(names(i), BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, saved(i))
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SQL雛型はDB8に対し入力値とシステム変数を置き換えて行を返す()
+        ' SqlMacroRunner copies the shipped Master/Work databases into its work folder when missing.
+        For Each n In {"SQLExeMaster_org.mdb", "SQLExeWork_org.mdb"}
+            Dim p = Path.Combine(Application.StartupPath, n)
+            If Not File.Exists(p) Then File.Copy(Path.Combine(ShippedDir, n), p)
+        Next
+        Dim master = CopyShipped("SQLExeMaster_org.mdb")
+        Using cn As New OdbcConnection(AccessDriver & master & ";")
+            cn.Open()
+            For Each r In {"在庫,A01,りんご,25", "在庫,A02,みかん,25", "在庫,A03,ぶどう,50", "売上,B01,もも,25"}
+                Dim f = r.Split(","c)
+                Exec(cn, "INSERT INTO ST901 (使用目的, 入力項目ID, Key名称, 名称, 区分) VALUES (?, ?, ?, ?, ?)", f(0), f(1), f(2), f(2), CInt(f(3)))
+            Next
+        End Using
+        Dim template = Path.Combine(_Dir, "履歴一覧.sql")
+        File.WriteAllText(template,
+            "--$ 入力履歴を区分で一覧する" & vbCrLf &
+            "--# $(KUBUN) <$ 区分;1N;1;区分 $>" & vbCrLf &
+            "$(8) SELECT 入力項目ID, 名称, '$(YYYYMMDD)' AS 日付 FROM ST901 WHERE 使用目的 = '$(ENV0)' AND 区分 = $(KUBUN) ORDER BY 入力項目ID;" & vbCrLf,
+            Text.Encoding.GetEncoding("shift_jis"))
+
+        Dim runner As New SqlMacroRunner()
+        runner.SetConnectionString(8, AccessDriver & master & ";")
+        runner.SetEnvironmentValue(0, "在庫")
+        Assert.True(runner.LoadSqlFile(template) > 0)
+        runner.ParseSqlStatements()
+        Assert.Equal(0, runner.ParseInputMacros())
+        Assert.Equal("$(KUBUN)", runner.InputDefinitions(0).VariableName)
+        runner.InputDefinitions(0).InputData = "25"
+        Using grid As New DataGridView
+            Using host As New Form
+                host.Controls.Add(grid)
+                Dim err As Object = ""
+                Dim target As DataGridView = grid
+                Assert.True(runner.ExecuteWithInputs(True, SqlMacroRunner.ScreenTarget, target, Nothing, Nothing, err) >= 0, CStr(err))
+                Dim today = DateTime.Now.ToString("yyyyMMdd")
+                Assert.Equal({"A01,りんご," & today, "A02,みかん," & today},
+                             grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+                             Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).ToArray())
+            End Using
+        End Using
+    End Sub
+
+End Class

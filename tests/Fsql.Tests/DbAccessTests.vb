@@ -1,0 +1,130 @@
+Imports System.Data.Odbc
+
+''' <summary>
+''' The database access layer (ClsAtODBC) against the Access ODBC stand-in (stubs/odbc): an .mdb in a
+''' temporary ASCII folder, opened through "Microsoft Access Driver (*.mdb)".
+''' </summary>
+Public Class DbAccessTests
+    Implements IDisposable
+
+    Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_db_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _CnStr As String
+    Private _Cn As OdbcConnection
+    Private ReadOnly _Db As New ClsAtODBC
+
+    Public Sub New()
+        Directory.CreateDirectory(_Dir)
+        _CnStr = _Db.Access接続文字列作成(Path.Combine(_Dir, "test.mdb"))
+        Assert.Equal(1, _Db.Open(_Cn, _CnStr, ""))
+        _Db.SQLExe(_Cn, "create table 商品 (コード integer primary key, 品名 varchar(20), 単価 double)", "")
+        Using cmd As New OdbcCommand("insert into 商品 values (?, ?, ?)", _Cn)
+            For Each r In {New Object() {1, "りんご", 120.5}, New Object() {2, "みかん", 80.0}, New Object() {3, "ぶどう, 大粒", 300.0}}
+                cmd.Parameters.Clear()
+                cmd.Parameters.AddWithValue("@c", r(0))
+                cmd.Parameters.AddWithValue("@n", r(1))
+                cmd.Parameters.AddWithValue("@p", r(2))
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Db.Close(_Cn, "")
+        Try
+            Directory.Delete(_Dir, True)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Function Rows(pCn As OdbcConnection, pSQL As String) As List(Of String)
+        Dim lst As New List(Of String)
+        Using cmd As New OdbcCommand(pSQL, pCn)
+            Using rd = cmd.ExecuteReader()
+                While rd.Read()
+                    lst.Add(String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) Convert.ToString(rd.GetValue(i), Globalization.CultureInfo.InvariantCulture))))
+                End While
+            End Using
+        End Using
+        Return lst
+    End Function
+
+    <Fact>
+    Public Sub テーブル一覧にテスト用テーブルが表の種類で出る()
+        Dim Tables() As ClsAtODBC.atODBCSchemaTableType = Nothing
+        Dim n = _Db.GetTableList(_Cn, Tables, "TABLE", "", True)
+        Assert.True(n >= 1)
+        Assert.Contains(Tables, Function(t) t.TableName = "商品" AndAlso t.TableType.ToUpper = "TABLE")
+        Assert.Contains("商品", _Db.JoinTableNames(Tables, 1, ",", False))
+    End Sub
+
+    <Fact>
+    Public Sub 項目一覧は名前_型_長さ_主キーを返す()
+        Dim Cols() As ClsAtODBC.atODBCSchemaColumnType = Nothing
+        Assert.Equal(3, _Db.GetSchemaColumn(_Cn, "商品", Cols, "", True, False))
+        Assert.Equal({"コード", "品名", "単価"}, Cols.Select(Function(c) c.COLUMN_NAME).ToArray())
+        ' 型: 整数 / 可変長文字 / 浮動小数（Datatype判定 のグループ）
+        Assert.Equal({12, 2, 14}, Cols.Select(Function(c) c.TYPE_GROUP).ToArray())
+        Assert.Equal(20, Cols(1).COLUMN_SIZE)
+        Assert.Equal({1, 0, 0}, Cols.Select(Function(c) c.Pkey).ToArray())
+        Assert.Equal(1, Cols(0).KeyOrder)
+        Assert.Equal({"コード"}, _Db.GetPrimaryKey(_Cn, "select * from 商品", ""))
+    End Sub
+
+    <Fact>
+    Public Sub 件数と単一値を返す()
+        Assert.Equal(3, _Db.GetRecordCount(_Cn, "select * from 商品 ", ""))
+        Assert.Equal(3, CInt(_Db.GetValue(_Cn, "select count(*) from 商品", "")))
+        Assert.Equal("みかん", CStr(_Db.GetValue(_Cn, "select 品名 from 商品 where コード = 2", "")))
+        Assert.Null(_Db.GetValue(_Cn, "select 品名 from 商品 where コード = 9", ""))
+        Dim Err As Object = ""
+        Assert.Equal(-1, CInt(_Db.GetValue(_Cn, "select * from 無いテーブル", Err)))
+        Assert.Contains("無いテーブル", CStr(Err))
+    End Sub
+
+    <Fact>
+    Public Sub SELECTをCSVに出力すると見出しと全行が書かれる()
+        Dim f = Path.Combine(_Dir, "out.csv")
+        Assert.Equal(3, _Db.SQLToCsv(_Cn, "select コード, 品名 from 商品 order by コード", f, ""))
+        Dim Lines = File.ReadAllLines(f, Text.Encoding.GetEncoding("shift_jis"))
+        Assert.Equal({"""コード"",""品名""", """1"",""りんご""", """2"",""みかん""", """3"",""ぶどう, 大粒"""}, Lines)
+    End Sub
+
+    <Fact>
+    Public Sub SELECTをエクセルに出力すると同じ行が読める()
+        Dim f = Path.Combine(_Dir, "out.xls")
+        Assert.Equal(3, _Db.SQLToXls(_Cn, "select コード, 品名, 単価 from 商品 order by コード", f, ""))
+        Using xl As New OdbcConnection(_Db.Excel接続文字列作成(f))
+            xl.Open()
+            Assert.Equal({"1|りんご|120.5", "2|みかん|80", "3|ぶどう, 大粒|300"}, Rows(xl, "select * from [Sheet1] order by コード").ToArray())
+        End Using
+        Dim Sheets() As String = Nothing
+        Assert.Equal(1, _Db.GetXlsSheetNames(f, 8, 4, Sheets))
+    End Sub
+
+    <Fact>
+    Public Sub SELECTをINSERT文に出力し実行すると同じ行になる()
+        Dim f = Path.Combine(_Dir, "out.sql")
+        Assert.Equal(3, _Db.SQLToInsertText(_Cn, "select * from 商品", f, "1", 1, "", Nothing, "utf-8"))
+        Dim Lines = File.ReadAllLines(f, Text.Encoding.UTF8)
+        Assert.Equal(3, Lines.Length)
+        Assert.StartsWith("Insert Into 商品 (コード,品名,単価) Values (", Lines(0))
+        _Db.SQLExe(_Cn, "delete from 商品", "")
+        For Each l In Lines
+            Assert.Equal(1, _Db.SQLExe(_Cn, l, ""))
+        Next
+        Assert.Equal({"1|りんご|120.5", "2|みかん|80", "3|ぶどう, 大粒|300"}, Rows(_Cn, "select * from 商品 order by コード").ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub 出力したCSVを取り込むと同じ行になる()
+        Dim f = Path.Combine(_Dir, "back.csv")
+        Assert.Equal(3, _Db.SQLToCsv(_Cn, "select * from 商品 order by コード", f, ""))
+        _Db.SQLExe(_Cn, "create table 商品2 (コード integer primary key, 品名 varchar(20), 単価 double)", "")
+        Dim Specs = Enumerable.Range(0, 3).Select(Function(i) New OdbcCsvService.ColumnSpec()).ToArray()
+        Dim Msg As String = ""
+        Dim Svc As New OdbcCsvService
+        Assert.True(Svc.ImportCsv(_CnStr, "商品2", f, Specs, Msg) >= 0, Msg)
+        Assert.Equal(Rows(_Cn, "select * from 商品 order by コード"), Rows(_Cn, "select * from 商品2 order by コード"))
+    End Sub
+
+End Class

@@ -1,0 +1,56 @@
+Imports System.Data.Odbc
+
+''' <summary>
+''' DbAnalysisForm (DB解析 SQL文作成) on DB 8 (M), pointed at an Access stand-in database (stubs/odbc).
+''' </summary>
+Public Class DbAnalysisFormTests
+
+    <Fact>
+    Public Sub DB8のテーブル一覧から選んだテーブルの列とデータを表示する()
+        Dim dir = Path.Combine(Path.GetTempPath(), "fsql_dba_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim cs = "Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(dir, "master.mdb") & ";"
+        Using cn As New OdbcConnection(cs)
+            cn.Open()
+            For Each q In {"CREATE TABLE 商品 (コード INTEGER PRIMARY KEY, 品名 VARCHAR(20))",
+                             "INSERT INTO 商品 VALUES (1, 'りんご')", "INSERT INTO 商品 VALUES (2, 'みかん')"}
+                Using cmd As New OdbcCommand(q, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        AppGlobals.PathSettings = New SqlMacroRunner
+        AppGlobals.PathSettings.SetConnectionString(8, cs)
+
+        Using f As New DbAnalysisForm
+            f.Show()
+            f.DbNumberComboBox.Text = "M"
+            Dim listed As String = Nothing
+            ' The table list dialog is modal: pick 商品 from a timer running inside its loop.
+            Dim tm As New Timer With {.Interval = 50}
+            AddHandler tm.Tick,
+                Sub()
+                    Dim d = Application.OpenForms.OfType(Of TableSelectDialog)().FirstOrDefault(Function(x) x.Visible)
+                    If d Is Nothing Then Exit Sub
+                    tm.Stop()
+                    listed = d.ListText
+                    Dim row = d.ListGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "商品")
+                    d.ListGrid.CurrentCell = row.Cells(0)
+                    d.SelectButton.PerformClick()
+                End Sub
+            tm.Start()
+            f.TableListButton.PerformClick()
+            tm.Dispose()
+
+            Assert.Contains("商品,TABLE", listed)
+            Assert.Equal("商品", f.TableNameTextBox.Text)
+            Dim cols = f.ColumnGridView.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
+            Assert.Equal({"コード", "品名"}, cols.Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
+            Assert.Equal("○", CStr(cols(0).Cells(4).Value))
+            Dim data = f.DataGridView.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
+            Assert.Equal({"りんご", "みかん"}, data.Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+            f.Close()
+        End Using
+    End Sub
+
+End Class

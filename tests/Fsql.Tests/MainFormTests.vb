@@ -1,0 +1,120 @@
+Imports System.Data.Odbc
+
+''' <summary>
+''' Job M4 on the real MainForm: a template of the template folder is chosen, its inputs filled, and
+''' 「画面表示(実行)」 shows the rows of DB 8 (the Access stand-in, stubs/odbc).
+''' </summary>
+Public Class MainFormTests
+
+    Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_m4_" & Guid.NewGuid().ToString("N"))
+    Private Const AccessDriver As String = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
+
+    Private Shared Sub Exec(cn As OdbcConnection, sql As String, ParamArray values As Object())
+        Using cmd As New OdbcCommand(sql, cn)
+            For Each v In values
+                cmd.Parameters.AddWithValue("@p", v)
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The state AppGlobals.Main builds, through the same code: SqlMacroRunner (folders, DB 8/9), then
+    ''' the template folder and DB 8 moved to a temporary work folder.
+    ''' </summary>
+    Private Sub SetUpWorkFolder()
+        Directory.CreateDirectory(Path.Combine(_Dir, "SQLHina"))
+        Environment.SetEnvironmentVariable("HOME", _Dir)
+        ' Sub Main copies these shipped originals when the work copies are missing.
+        For Each org In {"SQLExeMaster_org.mdb", "SQLExeWork_org.mdb"}
+            Dim p = Path.Combine(Application.StartupPath, org)
+            If Not File.Exists(p) Then
+                Using cn As New OdbcConnection(AccessDriver & p & ";")
+                    cn.Open()
+                End Using
+            End If
+        Next
+        AppGlobals.PathSettings = New SqlMacroRunner()
+        AppGlobals.AppIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_iniApp.xml"))
+        AppGlobals.PathSettings.ComWorkFolder = _Dir
+        Dim Master = Path.Combine(_Dir, "master.mdb")
+        Using cn As New OdbcConnection(AccessDriver & Master & ";")
+            cn.Open()
+            Exec(cn, "CREATE TABLE 商品 (コード integer, 品名 varchar(20))")
+            For Each r In {"1,りんご", "2,みかん", "3,ぶどう"}
+                Exec(cn, "INSERT INTO 商品 VALUES (?, ?)", CInt(r.Split(","c)(0)), r.Split(","c)(1))
+            Next
+        End Using
+        AppGlobals.PathSettings.SetConnectionString(8, AccessDriver & Master & ";")
+        File.WriteAllText(Path.Combine(_Dir, "SQLHina", "商品一覧.sql"),
+            "--$ 商品をコード以上で一覧する" & vbCrLf &
+            "--# $(CODE) <$ コード;1N;1;開始コード $>" & vbCrLf &
+            "$(8) SELECT コード, 品名 FROM 商品 WHERE コード >= $(CODE) ORDER BY コード;" & vbCrLf,
+            Text.Encoding.GetEncoding("shift_jis"))
+        File.WriteAllText(Path.Combine(_Dir, "SQLHina", "品名検索.sql"),
+            "--$ 品名で探す" & vbCrLf &
+            "--# $(NAME) <$ 品名;1S;;探す品名 $>" & vbCrLf &
+            "$(8) SELECT コード, 品名 FROM 商品 WHERE 品名 = '$(NAME)';" & vbCrLf,
+            Text.Encoding.GetEncoding("shift_jis"))
+    End Sub
+
+    ''' <summary>Answers the next message box with OK and hands its text to pText.</summary>
+    Private Shared Sub AnswerMessageBox(pText As Action(Of String))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
+                If f Is Nothing Then Exit Sub
+                tm.Stop()
+                Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                pText(If(fld Is Nothing, "", CStr(fld.GetValue(f))))
+                f.DialogResult = DialogResult.OK
+            End Sub
+        tm.Start()
+    End Sub
+
+    <Fact>
+    Public Sub 雛型を選び入力して画面表示するとDB8の行が表に出て入力が履歴に残る()
+        SetUpWorkFolder()
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            AppGlobals.CurrentSession.CreateTable()
+            Assert.Contains("商品一覧.sql", f.SelectorCombo.Items.Cast(Of String)())
+            f.SelectorCombo.Text = "商品一覧.sql"
+            f.ThirteenthButton.PerformClick()
+            Assert.Equal("コード", f.SixthLabel.Text)
+            f.SeventhEntryBox.Text = "2"
+            Dim Msg As String = ""
+            AnswerMessageBox(Sub(t) Msg = t)
+            f.FourthButton.PerformClick()
+            Assert.Equal("成功しました。", Msg)
+            Assert.Equal({"2,みかん", "3,ぶどう"},
+                         f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+                         Select(Function(r) r.Cells(0).Value.ToString() & "," & r.Cells(1).Value.ToString()).ToArray())
+            Assert.Equal("2", AppGlobals.CurrentSession.Lookup("商品一覧", "コード", False, False))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 危険な単語を含む入力はコードのメッセージで断られる()
+        SetUpWorkFolder()
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            f.SelectorCombo.Text = "品名検索.sql"
+            f.ThirteenthButton.PerformClick()
+            Assert.Equal("品名", f.SixthLabel.Text)
+            f.SeventhEntryBox.Text = "x'; DROP TABLE 商品"
+            Dim First As String = "", Second As String = ""
+            AnswerMessageBox(Sub(t)
+                                 First = t
+                                 AnswerMessageBox(Sub(t2) Second = t2)
+                             End Sub)
+            f.FourthButton.PerformClick()
+            Assert.Contains("入力された項目に、危険な単語が含まれています。", First)
+            Assert.Contains("SQLインジェクション  の危険性があります。", Second)
+            Assert.Equal(0, f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        End Using
+    End Sub
+
+End Class

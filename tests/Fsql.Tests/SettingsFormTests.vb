@@ -1,0 +1,233 @@
+''' <summary>
+''' SettingsForm (詳細設定, jobs S1, S6, S17): what its Load shows and locks, and what 「登録」 saves.
+''' The form reads AppGlobals, so each test sets up the part of it that Sub Main sets up, with the real
+''' classes and a temporary work folder.
+''' </summary>
+Public Class SettingsFormTests
+
+    Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_settings_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _ComDir As String
+
+    Public Sub New()
+        Directory.CreateDirectory(_Dir)
+        _ComDir = Path.Combine(_Dir, "com")
+        Directory.CreateDirectory(_ComDir)
+    End Sub
+
+    ''' <summary>
+    ''' As Main: the path settings, the three ini files, the shared work folder, and the licence state
+    ''' (pFree = the free edition, ImportHelpers.EnableFlag; pKeyValid = AppGlobals.IsKeyValid).
+    ''' </summary>
+    Private Sub SetUpGlobals(pFree As Boolean, pKeyValid As Boolean)
+        ' SqlMacroRunner copies the Master/Work databases shipped beside the program when the work
+        ' folder has none. The form never opens them, so where a run has no shipped copies, empty
+        ' files stand in for them.
+        For Each n In {"SQLExeMaster_org.mdb", "SQLExeWork_org.mdb"}
+            Dim p = Path.Combine(Application.StartupPath, n)
+            If Not File.Exists(p) Then File.WriteAllBytes(p, New Byte() {})
+        Next
+        AppGlobals.PathSettings = New SqlMacroRunner
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        AppGlobals.AppIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_iniApp.xml"))
+        AppGlobals.PathSettings.ComWorkFolder = _ComDir
+        AppGlobals.CommonIni = New ClsAtINIFileIO(Path.Combine(_ComDir, "Fsql_iniCom.xml"))
+        ImportHelpers.EnableFlag = pFree
+        AppGlobals.IsKeyValid = pKeyValid
+        AppGlobals.EditionName = If(pFree, "Free機能限定版", "フル機能版")
+    End Sub
+
+    Private Function ShowForm() As SettingsForm
+        Dim f As New SettingsForm
+        f.Show()
+        Pump()
+        Return f
+    End Function
+
+    Private Shared Sub ShowTab(f As SettingsForm, pPage As TabPage)
+        f.MainTabs.SelectedTab = pPage
+        Pump()
+    End Sub
+
+    <Fact>
+    Public Sub 無料版では読込時に動作設定が固定され1から5番の接続設定と拡張機能が使えない()
+        SetUpGlobals(True, False)
+        ' Saved settings that the free edition overrides.
+        AppGlobals.DeleteWorkMdb = False
+        AppGlobals.DeleteOutFolderDll = False
+        AppGlobals.AccessDbFlag = True
+        AppGlobals.SimpleMenu = False
+
+        Using f = ShowForm()
+            Assert.True(f.EnablePluginCheckBox.Checked)
+            Assert.True(f.EnableLoggingCheckBox.Checked)
+            Assert.False(f.AutoLoadCheckBox.Checked)
+            Assert.True(f.UseProxyCheckBox.Checked)
+            For Each c As Control In New Control() {f.EnablePluginCheckBox, f.EnableLoggingCheckBox, f.AutoLoadCheckBox,
+                                                    f.UseProxyCheckBox, f.ModeComboBox1, f.ModeComboBox2}
+                Assert.False(c.Enabled, c.Name)
+            Next
+            Assert.False(f.ShowHiddenCheckBox.Visible)
+            Assert.Equal("Free機能限定版", f.ValueTextBox5.Text)
+
+            ShowTab(f, f.ExtrasTab)
+            Assert.True(f.RedoButton.Enabled)
+            For Each c As Control In New Control() {f.UndoButton, f.BtnConnectDb2, f.TestButton, f.ImportButton, f.ExportButton,
+                                                    f.ThirdReloadButton, f.SecondReloadButton}
+                Assert.False(c.Enabled, c.Name)
+            Next
+            Assert.False(f.ResetButton.Visible)
+            Assert.False(f.RunButton.Visible)
+
+            ShowTab(f, f.CacheTab)
+            Assert.False(f.ProfileGroupBox.Enabled)
+            Assert.False(f.OptionsGroupBox.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 正規キーがあれば6と7番の接続設定と隠し項目が表示され無ければ隠れる()
+        SetUpGlobals(False, True)
+        AppGlobals.SimpleMenu = False
+        Using f = ShowForm()
+            Assert.True(f.ShowHiddenCheckBox.Visible)
+            Assert.True(f.ShowHiddenCheckBox.Checked)
+            Assert.False(f.ShowHiddenCheckBox.Enabled)
+            Assert.True(f.LogLabel.Visible)
+            ' The full edition keeps the saved value and leaves the box editable.
+            Assert.False(f.UseProxyCheckBox.Checked)
+            Assert.True(f.UseProxyCheckBox.Enabled)
+            ShowTab(f, f.ExtrasTab)
+            Assert.True(f.ResetButton.Visible)
+            Assert.True(f.RunButton.Visible)
+            Assert.True(f.UndoButton.Enabled)
+        End Using
+
+        SetUpGlobals(False, False)
+        Using f = ShowForm()
+            Assert.False(f.ShowHiddenCheckBox.Visible)
+            Assert.False(f.LogLabel.Visible)
+            ShowTab(f, f.ExtrasTab)
+            Assert.False(f.ResetButton.Visible)
+            Assert.False(f.RunButton.Visible)
+            Assert.True(f.UndoButton.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 登録すると読込で表示した設定がそのまま保存され次の起動で読み戻せる()
+        SetUpGlobals(False, True)
+        AppGlobals.EnvironmentText = "管理pw"
+        AppGlobals.DeleteWorkMdb = False
+        AppGlobals.DeleteOutFolderDll = False
+        AppGlobals.AccessDbFlag = True
+        AppGlobals.SimpleMenu = True
+        AppGlobals.XlsFixLine = 1
+        AppGlobals.InputTrimMode = 3
+        AppGlobals.HelpWindow.SetHelpFolder("http://127.0.0.1:8080/help")
+        For i = 0 To 9
+            AppGlobals.PathSettings.SetEnvironmentValue(i, "env" & i)
+        Next
+
+        Dim f = ShowForm()
+        Assert.Equal("管理pw", f.NameTextBox.Text)
+        Assert.Equal(_ComDir, f.DropTargetTextBox.Text)
+        Assert.Equal("http://127.0.0.1:8080/help", f.DropTargetTextBox2.Text)
+        Assert.Equal("1", f.ModeComboBox1.Text)
+        Assert.Equal("3", f.ModeComboBox2.Text)
+        Assert.Equal("env0", f.ItemTextBox10.Text)
+        Assert.Equal("env9", f.ItemTextBox1.Text)
+
+        Dim Question As String = ""
+        AnswerMessageBox(DialogResult.Yes, Sub(t) Question = t)
+        f.BtnSave.PerformClick()
+        Pump()
+        Assert.Contains("保存しますか", Question)
+        Assert.True(f.IsDisposed)
+
+        ' A new start reads the files back.
+        AppGlobals.EnvironmentText = ""
+        AppGlobals.DeleteWorkMdb = True
+        AppGlobals.DeleteOutFolderDll = True
+        AppGlobals.AccessDbFlag = False
+        AppGlobals.SimpleMenu = False
+        AppGlobals.XlsFixLine = 2
+        AppGlobals.InputTrimMode = 2
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        AppGlobals.CommonIni = New ClsAtINIFileIO(Path.Combine(_ComDir, "Fsql_iniCom.xml"))
+        AppGlobals.LoadSettings()
+        AppGlobals.LoadCommonSettings()
+        Assert.Equal("管理pw", AppGlobals.EnvironmentText)
+        Assert.False(AppGlobals.DeleteWorkMdb)
+        Assert.False(AppGlobals.DeleteOutFolderDll)
+        Assert.True(AppGlobals.AccessDbFlag)
+        Assert.True(AppGlobals.SimpleMenu)
+        Assert.Equal(1, AppGlobals.XlsFixLine)
+        Assert.Equal(3, AppGlobals.InputTrimMode)
+        Assert.Equal(_ComDir, AppGlobals.ComWorkFolder)
+        Assert.Equal("http://127.0.0.1:8080/help", AppGlobals.MainIni.Read("sys", "HelpURL", ""))
+        Assert.Equal("env9", AppGlobals.CommonIni.Read("sys", "ENVVAL9", ""))
+    End Sub
+
+    <Fact>
+    Public Sub 接続設定ボタンは保存済みの画面情報で接続画面を開き登録で接続文字列と画面情報を対で保存する()
+        SetUpGlobals(False, True)
+        AppGlobals.PathSettings.SetConnectionString(0, "")
+        AppGlobals.PathSettings.SetDbDescription(0, "7^|販売^|SalesDSN^|sa^|pw")
+        Dim Seen As String = ""
+        OnForm(Of OdbcConnectionForm)(Sub(o)
+                                          Seen = o.DbNumberLabel.Text & "|" & o.DsnNameBox.Text
+                                          o.DsnNameBox.Text = "NewDSN"
+                                          o.DsnRegisterButton.PerformClick()
+                                      End Sub)
+        Using f = ShowForm()
+            ShowTab(f, f.ExtrasTab)
+            f.RedoButton.PerformClick()
+        End Using
+        Assert.Equal("DB番号  0  接続設定|SalesDSN", Seen)
+        Assert.StartsWith("7^|販売^|NewDSN^|sa^|pw", AppGlobals.PathSettings.GetDbDescription(0))
+        Assert.Contains("::", AppGlobals.PathSettings.GetConnectionString(0))
+        Assert.Contains("NewDSN", AppGlobals.PathSettings.GetConnectionString(0))
+    End Sub
+
+    ' ---- driving the modal dialogs (a timer keeps ticking inside ShowDialog / MessageBox) ----
+
+    Private Shared Sub OnForm(pMatch As Func(Of Form, Boolean), pAction As Action(Of Form))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick,
+            Sub()
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso pMatch(x))
+                If f Is Nothing Then Exit Sub
+                tm.Stop()
+                tm.Dispose()
+                pAction(f)
+            End Sub
+        tm.Start()
+    End Sub
+
+    Private Shared Sub OnForm(Of T As Form)(pAction As Action(Of T))
+        OnForm(Function(f) TypeOf f Is T, Sub(f) pAction(DirectCast(f, T)))
+    End Sub
+
+    Private Shared Sub AnswerMessageBox(pAnswer As DialogResult, Optional pText As Action(Of String) = Nothing)
+        OnForm(Function(f) f.GetType().Name = "MessageBoxForm",
+               Sub(f)
+                   If pText IsNot Nothing Then
+                       Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                       pText(If(fld Is Nothing, "", CStr(fld.GetValue(f))))
+                   End If
+                   Dim btn = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = pAnswer)
+                   If btn IsNot Nothing Then btn.PerformClick() Else f.DialogResult = pAnswer
+               End Sub)
+    End Sub
+
+    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    Private Shared Sub Pump()
+        For i = 1 To 5
+            Application.DoEvents()
+        Next
+    End Sub
+
+End Class

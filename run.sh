@@ -35,32 +35,43 @@ setup_printer() {
   install -m 0700 "$ROOT/stubs/printer/stubfile" /usr/lib/cups/backend/stubfile
   pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
   for i in 1 2 3 4 5 6 7 8 9 10; do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
-  lpadmin -p StubPrinter -E -v "stubfile:$STUB_PRINTER_FILE" -m raw 2>/dev/null
+  lpadmin -p StubPrinter -E -v "stubfile:$STUB_PRINTER_FILE" -P "$ROOT/stubs/printer/StubPrinter.ppd" 2>/dev/null
   lpadmin -d StubPrinter
 }
 
 build() {
   dotnet build "$ROOT/tests/Fcsvcmp.Tests/Fcsvcmp.Tests.vbproj" -c Debug -nologo -v q
+  dotnet build "$ROOT/tests/Fsql.Tests/Fsql.Tests.vbproj" -c Debug -nologo -v q
 }
 
+# Runs each test assembly with xunit's console runner copied beside it (so Application.StartupPath is the test's own
+# output folder, where the programs' shipped files are), under Mono and Xvfb, with HOME set to a new temporary folder.
 run_tests() {
-  local out="$ROOT/tests/Fcsvcmp.Tests/bin/Debug/net48"
-  cp -n "$(dirname "$(readlink -f "$(command -v dotnet)")")"/sdk/*/Microsoft/Microsoft.NET.Build.Extensions/net461/lib/*.dll "$out"/ 2>/dev/null || true
-  local runner; runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-  local home; home=$(mktemp -d)
-  set +e
-  HOME="$home" xvfb-run -a mono --debug "$runner" "$out/Fcsvcmp.Tests.dll" -noshadow -parallel none -xml "$home/result.xml" 2>&1 | tee "$home/log.txt"
-  local rc=${PIPESTATUS[0]}
-  set -e
-  python3 - "$home/result.xml" "$rc" <<'PY'
+  local facades runner home rc=0
+  facades=$(dirname "$(readlink -f "$(command -v dotnet)")")/sdk
+  runner=$(dirname "$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)")
+  home=$(mktemp -d)
+  for name in Fcsvcmp.Tests Fsql.Tests; do
+    local out="$ROOT/tests/$name/bin/Debug/net48"
+    cp -n "$facades"/*/Microsoft/Microsoft.NET.Build.Extensions/net461/lib/*.dll "$out"/ 2>/dev/null || true
+    cp -n "$runner"/* "$out"/ 2>/dev/null || true
+    mkdir -p "$home/$name"
+    set +e
+    (cd "$out" && HOME="$home/$name" xvfb-run -a mono --debug ./xunit.console.exe "$name.dll" -noshadow -parallel none -xml "$home/$name.xml")
+    [ $? -eq 0 ] || rc=1
+    set -e
+  done
+  python3 - "$rc" "$home"/*.Tests.xml <<'PY'
 import sys, xml.etree.ElementTree as ET
-try:
-    a = ET.parse(sys.argv[1]).getroot().find("assembly")
-    total, failed = int(a.get("total")), int(a.get("failed")) + int(a.get("errors", 0))
-except Exception:
-    total, failed = 0, 1
+total = failed = 0
+for f in sys.argv[2:]:
+    try:
+        a = ET.parse(f).getroot().find("assembly")
+        total += int(a.get("total")); failed += int(a.get("failed")) + int(a.get("errors", 0))
+    except Exception:
+        failed += 1
 print(f"{total - failed} passed, {failed} failed")
-sys.exit(1 if total == 0 or failed or sys.argv[2] != "0" else 0)
+sys.exit(1 if total == 0 or failed or sys.argv[1] != "0" or len(sys.argv) < 4 else 0)
 PY
 }
 

@@ -567,7 +567,7 @@ Partial Public Class ClsAtODBC
     End Function
 
     ''' <summary>
-    ''' Writes pSQL's rows to pCsvFileName (Shift_JIS): a header line of column names, then one line
+    ''' Writes pSQL's rows to pCsvFileName (in the system encoding, which the program's CSV import reads: Shift_JIS on Japanese Windows): a header line of column names, then one line
     ''' per row, each value in double quotes ("" inside). Returns the rows written, or -1 (text to
     ''' pErrMsg).
     ''' </summary>
@@ -577,7 +577,7 @@ Partial Public Class ClsAtODBC
         Try
             Using Cmd As New OdbcCommand(pSQL, pCn)
                 Using Rd As OdbcDataReader = Cmd.ExecuteReader()
-                    Using Wr As New System.IO.StreamWriter(pCsvFileName, False, System.Text.Encoding.GetEncoding("shift_jis"))
+                    Using Wr As New System.IO.StreamWriter(pCsvFileName, False, System.Text.Encoding.Default)
                         Dim Vals(Rd.FieldCount - 1) As String
                         For i As Integer = 0 To Rd.FieldCount - 1
                             Vals(i) = _CSV項目(Rd.GetName(i))

@@ -464,6 +464,37 @@ Partial Public Class MasterEditForm
         Dim ret As Integer = データグリッド_CellDoubleClick(DbConnection, MainGrid, sp, e.RowIndex, e.ColumnIndex)
     End Sub
 
+    ''' <summary>
+    ''' Double-click on a cell: pick one of the values already stored in that column of the master
+    ''' table (with how many rows hold it; the system rows left out) and put it in the cell. Only a
+    ''' data cell of a visible column that is neither read-only in the grid nor in the column
+    ''' settings (pSp) takes a value. Returns 1 when the cell was set, 0 when nothing was picked, -1 otherwise.
+    ''' </summary>
+    Private Function データグリッド_CellDoubleClick(ByVal pCn As OdbcConnection, ByVal pDGV As DataGridView, ByVal pSp() As ClsAtDGVCSVCom.DGCSV_列設定Type, ByVal pRow As Integer, ByVal pCol As Integer) As Integer
+
+        If pRow < 0 OrElse pCol < 0 OrElse pCol >= pDGV.ColumnCount OrElse pRow >= pDGV.RowCount Then Return -1
+        If pCn Is Nothing OrElse pCn.State <> ConnectionState.Open Then Return -1
+        Dim col As DataGridViewColumn = pDGV.Columns(pCol)
+        If Not col.Visible OrElse col.ReadOnly OrElse col.Name = "" Then Return -1
+        If pSp IsNot Nothing AndAlso pSp.Any(Function(s) s.列番号 = pCol AndAlso s.読取専用) Then Return -1
+
+        Dim fld As String = "[" & col.Name.Replace("]", "]]") & "]"
+        ' The picker hides its first column, so the value comes twice: hidden, then under the header.
+        Dim sql As String = "select " & fld & " as [_値], " & fld & " as [" & col.HeaderText.Replace("]", "]]") & "], count(*) as 件数" &
+            " from " & MasterTableName & " where 使用目的 <> '" & SYSTEM_CODE & "' and " & fld & " is not null" &
+            " group by " & fld & " order by " & fld
+
+        Dim ans() As Object = {}
+        Dim picker As New Frm一覧選択ODBC
+        Dim n As Integer = picker.表示選択(pCn, sql, ans, "", -1, 1, col.HeaderText & "  入力済みの値", 400, 300)
+        If n > 0 AndAlso ans.Length >= 2 Then
+            pDGV.Item(pCol, pRow).Value = CStr(ans(1))
+            Return 1
+        End If
+        Return 0
+
+    End Function
+
     Private Sub dgv_main_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles MainGrid.CellMouseClick
 
         Dim FR As Integer = 0

@@ -84,6 +84,32 @@ Public Class DataFilesTests
     End Sub
 
     <Fact>
+    Public Sub エクセル整形出力は見出し行を表の上に挿入して保存する()
+        ' An .xls of the Excel stand-in is an SQLite file whose sheet table has row 1 as its column names.
+        Dim xls = Path.Combine(_Dir, "sales.xls")
+        Using cn As New OdbcConnection("Driver={Microsoft Excel Driver (*.xls)};DBQ=" & xls & ";")
+            cn.Open()
+            Exec(cn, "CREATE TABLE [Sheet1$] (コード integer, 品名 varchar(20), 金額 integer)")
+            Exec(cn, "INSERT INTO [Sheet1$] VALUES (?, ?, ?)", 1, "りんご", 120)
+            Exec(cn, "INSERT INTO [Sheet1$] VALUES (?, ?, ?)", 2, "みかん", 80)
+        End Using
+
+        Assert.True(New ExcelExporter().WriteExcelFile(xls, "売上一覧", "2024年度") >= 0)
+
+        Using cn As New OdbcConnection("Driver={Microsoft Excel Driver (*.xls)};DBQ=" & xls & ";")
+            cn.Open()
+            Using cmd As New OdbcCommand("SELECT * FROM [Sheet1$]", cn), rd = cmd.ExecuteReader()
+                Assert.Equal({"売上一覧", "F2", "2024年度"}, Enumerable.Range(0, rd.FieldCount).Select(Function(i) rd.GetName(i)).ToArray())
+                Dim rows As New List(Of String)
+                While rd.Read()
+                    rows.Add(String.Join(",", Enumerable.Range(0, rd.FieldCount).Select(Function(i) CStr(rd.GetValue(i)))))
+                End While
+                Assert.Equal({"コード,品名,金額", "1,りんご,120", "2,みかん,80"}, rows.ToArray())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 入力履歴は同梱のマスタDBのST901に残り目的と項目で読み戻せる()
         Dim master = CopyShipped("SQLExeMaster_org.mdb")
         Using cn As New OdbcConnection(AccessDriver & master & ";")
@@ -93,10 +119,12 @@ Public Class DataFilesTests
             Assert.True(history.Find("商品一覧", "品名", "みかん", "メモ") > 0)
             Assert.True(history.RegisterEntry("画面", "幅", "640") > 0)
 
-            Assert.Equal("2", history.Lookup("商品一覧", "コード", False, False))
-            Assert.Equal("みかん~!メモ", history.Lookup("商品一覧", "品名", False, True))
+            ' Find keeps the value as the row's key and name, with the memo beside it.
+            Dim rec As New KeyValueStore.KeyValueRecord
+            Assert.True(history.LoadByKeys("商品一覧", "品名", "みかん", rec) > 0)
+            Assert.Equal({"みかん", "メモ"}, {rec.Name, rec.Reserved1})
             Assert.Equal("640", history.ReadValue("画面", "幅"))
-            Assert.Equal("", history.Lookup("商品一覧", "無い項目", False, False))
+            Assert.Equal("", history.ReadValue("画面", "高さ"))
             Using cmd As New OdbcCommand("SELECT count(*) FROM ST901 WHERE 使用目的 = ?", cn)
                 cmd.Parameters.AddWithValue("@p", "商品一覧")
                 Assert.Equal(2, CInt(cmd.ExecuteScalar()))
@@ -160,6 +188,7 @@ Public Class DataFilesTests
             Text.Encoding.GetEncoding("shift_jis"))
 
         Dim runner As New SqlMacroRunner()
+        runner.ExecutionState = New TablePrinter()
         runner.SetConnectionString(8, AccessDriver & master & ";")
         runner.SetEnvironmentValue(0, "在庫")
         Assert.True(runner.LoadSqlFile(template) > 0)

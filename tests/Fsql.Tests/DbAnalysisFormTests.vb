@@ -19,6 +19,16 @@ Public Class DbAnalysisFormTests
                 End Using
             Next
         End Using
+        ' SqlMacroRunner copies the Master/Work databases shipped beside the program; where a run has
+        ' none, empty stand-in databases take their place.
+        For Each org In {"SQLExeMaster_org.mdb", "SQLExeWork_org.mdb"}
+            Dim p = Path.Combine(Application.StartupPath, org)
+            If Not File.Exists(p) Then
+                Using c As New OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & p & ";")
+                    c.Open()
+                End Using
+            End If
+        Next
         AppGlobals.PathSettings = New SqlMacroRunner
         AppGlobals.PathSettings.SetConnectionString(8, cs)
 
@@ -26,21 +36,14 @@ Public Class DbAnalysisFormTests
             f.Show()
             f.DbNumberComboBox.Text = "M"
             Dim listed As String = Nothing
-            ' The table list dialog is modal: pick 商品 from a timer running inside its loop.
-            Dim tm As New Timer With {.Interval = 50}
-            AddHandler tm.Tick,
-                Sub()
-                    Dim d = Application.OpenForms.OfType(Of TableSelectDialog)().FirstOrDefault(Function(x) x.Visible)
-                    If d Is Nothing Then Exit Sub
-                    tm.Stop()
+            ' The table list dialog is modal: pick 商品 while it is shown.
+            OnForm(Of TableSelectDialog)(
+                Sub(d)
                     listed = d.ListText
-                    Dim row = d.ListGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "商品")
-                    d.ListGrid.CurrentCell = row.Cells(0)
+                    d.ListGrid.CurrentCell = d.ListGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "商品").Cells(0)
                     d.SelectButton.PerformClick()
-                End Sub
-            tm.Start()
+                End Sub)
             f.TableListButton.PerformClick()
-            tm.Dispose()
 
             Assert.Contains("商品,TABLE", listed)
             Assert.Equal("商品", f.TableNameTextBox.Text)

@@ -48,26 +48,42 @@ Public Class MainFormTests
         AppGlobals.PathSettings.SetConnectionString(8, AccessDriver & Master & ";")
         File.WriteAllText(Path.Combine(_Dir, "SQLHina", "商品一覧.sql"),
             "--$ 商品をコード以上で一覧する" & vbCrLf &
-            "--# $(CODE) <$ コード;1N;1;開始コード $>" & vbCrLf &
+            "--# $(CODE) <$コード;1N;1;開始コード$>" & vbCrLf &
             "$(8) SELECT コード, 品名 FROM 商品 WHERE コード >= $(CODE) ORDER BY コード;" & vbCrLf,
             Text.Encoding.GetEncoding("shift_jis"))
         File.WriteAllText(Path.Combine(_Dir, "SQLHina", "品名検索.sql"),
             "--$ 品名で探す" & vbCrLf &
-            "--# $(NAME) <$ 品名;1S;;探す品名 $>" & vbCrLf &
+            "--# $(NAME) <$品名;1S;;探す品名$>" & vbCrLf &
             "$(8) SELECT コード, 品名 FROM 商品 WHERE 品名 = '$(NAME)';" & vbCrLf,
             Text.Encoding.GetEncoding("shift_jis"))
     End Sub
 
-    ''' <summary>Answers the next message box with OK and hands its text to pText.</summary>
+    ' Keeps the waiting timers reachable until they have answered.
+    Private Shared ReadOnly Timers As New List(Of Timer)
+    Private Shared ReadOnly Claimed As New HashSet(Of Form)
+
+    ''' <summary>
+    ''' Answers the next message box with OK and hands its text to pText. OK is set again on each tick
+    ''' until the box has closed, as a box can be visible before its modal loop runs.
+    ''' </summary>
     Private Shared Sub AnswerMessageBox(pText As Action(Of String))
         Dim tm As New Timer With {.Interval = 50}
+        Dim Box As Form = Nothing
+        Timers.Add(tm)
         AddHandler tm.Tick, Sub()
-                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
-                If f Is Nothing Then Exit Sub
-                tm.Stop()
-                Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                pText(If(fld Is Nothing, "", CStr(fld.GetValue(f))))
-                f.DialogResult = DialogResult.OK
+                If Box Is Nothing Then
+                    Box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm" AndAlso Not Claimed.Contains(x))
+                    If Box Is Nothing Then Exit Sub
+                    Claimed.Add(Box)
+                    Dim fld = Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    pText(If(fld Is Nothing, "", CStr(fld.GetValue(Box))))
+                End If
+                If Box.IsDisposed OrElse Not Box.Visible Then
+                    tm.Stop()
+                    Timers.Remove(tm)
+                    Exit Sub
+                End If
+                Box.DialogResult = DialogResult.OK
             End Sub
         tm.Start()
     End Sub
@@ -91,7 +107,14 @@ Public Class MainFormTests
             Assert.Equal({"2,みかん", "3,ぶどう"},
                          f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
                          Select(Function(r) r.Cells(0).Value.ToString() & "," & r.Cells(1).Value.ToString()).ToArray())
-            Assert.Equal("2", AppGlobals.CurrentSession.Lookup("商品一覧", "コード", False, False))
+            ' The history row (ST901 in DB 8): purpose = template name, item = caption, 名称 = value.
+            Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)),
+                  cmd As New OdbcCommand("SELECT 名称 FROM ST901 WHERE 使用目的 = ? AND 入力項目ID = ?", cn)
+                cn.Open()
+                cmd.Parameters.AddWithValue("@u", "商品一覧")
+                cmd.Parameters.AddWithValue("@i", "コード")
+                Assert.Equal("2", CStr(cmd.ExecuteScalar()))
+            End Using
         End Using
     End Sub
 
@@ -101,6 +124,7 @@ Public Class MainFormTests
         Using f As New MainForm
             f.Show()
             Application.DoEvents()
+            AppGlobals.CurrentSession.CreateTable()
             f.SelectorCombo.Text = "品名検索.sql"
             f.ThirteenthButton.PerformClick()
             Assert.Equal("品名", f.SixthLabel.Text)

@@ -6,7 +6,7 @@ Imports System.Text
 Public Class SecondaryFormTests
 
     Private Shared ReadOnly Sjis As Encoding = Encoding.GetEncoding("shift_jis")
-    Private ReadOnly _Dir As String = NewDir()
+    Private ReadOnly _Dir As String = NewTempDir()
 
     <Fact>
     Public Sub CSV暗号化したファイルは同じパスワードの復号化で元に戻る()
@@ -20,7 +20,7 @@ Public Class SecondaryFormTests
             f.FileNameTextBox.Text = Src
             f.PasswordTextBox.Text = "pass1"
             f.EncryptRadio.Checked = True
-            AnswerMessageBox()
+            AnswerMessageBox(DialogResult.OK)
             f.RunButton.PerformClick()
 
             Dim Cip = Path.Combine(_Dir, "一覧_Cipher.csv")
@@ -30,7 +30,7 @@ Public Class SecondaryFormTests
 
             f.FileNameTextBox.Text = Cip
             f.DecryptRadio.Checked = True
-            AnswerMessageBox()
+            AnswerMessageBox(DialogResult.OK)
             f.RunButton.PerformClick()
 
             Assert.Equal(Text, File.ReadAllText(Path.Combine(_Dir, "一覧_Cipher_Decoding.csv"), Sjis))
@@ -58,30 +58,5 @@ Public Class SecondaryFormTests
         AnswerMessageBox(DialogResult.Yes)
         f.Close()
     End Sub
-
-    ''' <summary>Answers the next message box (from a timer that ticks inside its modal loop).</summary>
-    Private Shared Sub AnswerMessageBox(Optional pAnswer As DialogResult = DialogResult.OK)
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick,
-            Sub()
-                Dim m = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
-                If m Is Nothing Then Exit Sub
-                tm.Stop()
-                tm.Dispose()
-                Dim b = AllControls(m).OfType(Of Button)().FirstOrDefault(Function(x) x.DialogResult = pAnswer)
-                If b IsNot Nothing Then b.PerformClick() Else m.DialogResult = pAnswer
-            End Sub
-        tm.Start()
-    End Sub
-
-    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
-    Private Shared Function NewDir() As String
-        Dim d = Path.Combine(Path.GetTempPath(), "fsql_sec_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(d)
-        Return d
-    End Function
 
 End Class

@@ -174,19 +174,27 @@ Public Class SettingsFormTests
         AppGlobals.PathSettings.SetConnectionString(0, "")
         AppGlobals.PathSettings.SetDbDescription(0, "7^|販売^|SalesDSN^|sa^|pw")
         Dim Seen As String = ""
+        Dim Returned As String = ""
         OnForm(Of OdbcConnectionForm)(Sub(o)
                                           Seen = o.DbNumberLabel.Text & "|" & o.DsnNameBox.Text
+                                          ' As a user does: into the box, type, on to the button (Validated rebuilds the settings).
+                                          o.DsnNameBox.Select()
                                           o.DsnNameBox.Text = "NewDSN"
+                                          o.DsnRegisterButton.Select()
+                                          AnswerMessageBox(DialogResult.Yes)   ' 閉じますか?
                                           o.DsnRegisterButton.PerformClick()
+                                          Returned = o.ConnectionString & "|" & o.EncodedSettings
                                       End Sub)
         Using f = ShowForm()
             ShowTab(f, f.ExtrasTab)
             f.RedoButton.PerformClick()
         End Using
         Assert.Equal("DB番号  0  接続設定|SalesDSN", Seen)
-        Assert.StartsWith("7^|販売^|NewDSN^|sa^|pw", AppGlobals.PathSettings.GetDbDescription(0))
-        Assert.Contains("::", AppGlobals.PathSettings.GetConnectionString(0))
-        Assert.Contains("NewDSN", AppGlobals.PathSettings.GetConnectionString(0))
+        ' The slot keeps what the dialog hands back: its connection string as the connection string and
+        ' its field settings as the description.
+        Assert.Equal(Returned, AppGlobals.PathSettings.GetConnectionString(0) & "|" & AppGlobals.PathSettings.GetDbDescription(0))
+        Assert.StartsWith("販売::", AppGlobals.PathSettings.GetConnectionString(0))
+        Assert.Contains("DSN=NewDSN", AppGlobals.PathSettings.GetConnectionString(0))
     End Sub
 
     ' ---- driving the modal dialogs (a timer keeps ticking inside ShowDialog / MessageBox) ----

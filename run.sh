@@ -2,6 +2,7 @@
 # Build, test and start the two programs under Mono (see README.md).
 #   ./run.sh test      install what is missing, build everything, run all tests
 #   ./run.sh fcsvcmp   build and start Fcsvcmp (CSV比較)
+#   ./run.sh fsql      build and start Fsql
 set -euo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD
@@ -82,5 +83,11 @@ case "${1:-}" in
     dotnet build "$ROOT/001_Fcsvcmp/src/Fcsvcmp.vbproj" -nologo -v q
     exe="$ROOT/001_Fcsvcmp/src/bin/Debug/net48/Fcsvcmp.exe"
     if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe"; else xvfb-run -a mono --debug "$exe"; fi ;;
-  *) echo "usage: $0 test|fcsvcmp"; exit 2 ;;
+  fsql)
+    install_packages; setup_printer
+    dotnet build "$ROOT/002_AppForms/src/AppForms.vbproj" -nologo -v q
+    exe="$ROOT/002_AppForms/src/bin/Debug/net48/Fsql.exe"
+    cd "$(dirname "$exe")"
+    if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe"; else xvfb-run -a mono --debug "$exe"; fi ;;
+  *) echo "usage: $0 test|fcsvcmp|fsql"; exit 2 ;;
 esac

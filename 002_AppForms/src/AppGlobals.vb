@@ -385,6 +385,7 @@ Module AppGlobals
 
         Dim frMa As MainForm
         frMa = New MainForm
+        Splash.Close()
         frMa.ShowDialog()
 
 

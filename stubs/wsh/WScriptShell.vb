@@ -42,6 +42,8 @@ Namespace Global.StandIn.WScript
             lines.Add("Path=" & WorkingDirectory)
             lines.Add("Icon=" & IconLocation)
             lines.Add("X-WindowStyle=" & WindowStyle.ToString())
+            ' A Windows desktop folder always exists; a fresh Linux home may have none.
+            Directory.CreateDirectory(Path.GetDirectoryName(p))
             File.WriteAllLines(p, lines.ToArray(), New System.Text.UTF8Encoding(False))
         End Sub
 

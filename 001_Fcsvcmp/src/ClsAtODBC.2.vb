@@ -532,15 +532,7 @@ Partial Public Class ClsAtODBC
                     End Using
                     Dim Marks As String = String.Join(",", Enumerable.Repeat("?", Rd.FieldCount))
                     Using ICmd As New OdbcCommand("Insert Into [Sheet1] (" & String.Join(",", Names) & ") Values (" & Marks & ")", XlsCn)
-                        While Rd.Read()
-                            ICmd.Parameters.Clear()
-                            For i As Integer = 0 To Rd.FieldCount - 1
-                                ICmd.Parameters.AddWithValue("?", Rd.GetValue(i))
-                            Next
-                            ICmd.ExecuteNonQuery()
-                            cnt += 1
-                            _状態表示(pStatusBar, cnt)
-                        End While
+                        cnt = _行複写(Rd, ICmd, pStatusBar)
                     End Using
                 End Using
             End Using
@@ -723,15 +715,7 @@ Partial Public Class ClsAtODBC
                     End If
                     Dim Marks As String = String.Join(",", Enumerable.Repeat("?", Rd.FieldCount))
                     Using ICmd As New OdbcCommand("Insert Into " & pTableName & " (" & String.Join(",", Names) & ") Values (" & Marks & ")", pCn)
-                        While Rd.Read()
-                            ICmd.Parameters.Clear()
-                            For i As Integer = 0 To Rd.FieldCount - 1
-                                ICmd.Parameters.AddWithValue("?", Rd.GetValue(i))
-                            Next
-                            ICmd.ExecuteNonQuery()
-                            cnt += 1
-                            _状態表示(pStatusBar, cnt)
-                        End While
+                        cnt = _行複写(Rd, ICmd, pStatusBar)
                     End Using
                 End Using
             End Using
@@ -759,6 +743,23 @@ Partial Public Class ClsAtODBC
     '**************************************************************************************
     '**  共通
     '**************************************************************************************
+
+    ''' <summary>
+    ''' Inserts every row of pRd through pInsert (one "?" per column); returns the rows inserted.
+    ''' </summary>
+    Private Function _行複写(ByVal pRd As OdbcDataReader, ByVal pInsert As OdbcCommand, ByVal pStatusBar As System.Windows.Forms.Label) As Integer
+        Dim cnt As Integer = 0
+        While pRd.Read()
+            pInsert.Parameters.Clear()
+            For i As Integer = 0 To pRd.FieldCount - 1
+                pInsert.Parameters.AddWithValue("?", pRd.GetValue(i))
+            Next
+            pInsert.ExecuteNonQuery()
+            cnt += 1
+            _状態表示(pStatusBar, cnt)
+        End While
+        Return cnt
+    End Function
 
     Private Sub _状態表示(ByVal pStatusBar As System.Windows.Forms.Label, ByVal pCnt As Integer)
         If pStatusBar IsNot Nothing AndAlso pCnt Mod 100 = 0 Then

@@ -1245,18 +1245,25 @@ Partial Public Class ClsAtCom
     End Function
 
     ''' <summary>
-    ''' YYYYMMDD の整数に日数を加算する（マイナスは減算）。日付として正しくない数値は 0 を返す。
-    ''' 例) (20150228, 1) → 20150301
+    ''' YYYYMMDD の整数を日付にして pAdd で加算し、YYYYMMDD の整数に戻す。正しくない日付や範囲外は 0。
     ''' </summary>
-    Public Function at日付加算日(ByVal pYMD As Integer, ByVal pAdd As Integer) As Integer
+    Private Function _日付加算(ByVal pYMD As Integer, ByVal pAdd As Func(Of DateTime, DateTime)) As Integer
         Dim dt As DateTime
         If Not atYYYYMMDDToDate(pYMD, dt) Then Return 0
         Try
-            dt = dt.AddDays(pAdd)
+            dt = pAdd(dt)
         Catch ex As ArgumentOutOfRangeException
             Return 0
         End Try
         Return dt.Year * 10000 + dt.Month * 100 + dt.Day
+    End Function
+
+    ''' <summary>
+    ''' YYYYMMDD の整数に日数を加算する（マイナスは減算）。日付として正しくない数値は 0 を返す。
+    ''' 例) (20150228, 1) → 20150301
+    ''' </summary>
+    Public Function at日付加算日(ByVal pYMD As Integer, ByVal pAdd As Integer) As Integer
+        Return _日付加算(pYMD, Function(d) d.AddDays(pAdd))
     End Function
 
     ''' <summary>
@@ -1264,14 +1271,7 @@ Partial Public Class ClsAtCom
     ''' 例) (20150131, 1) → 20150228
     ''' </summary>
     Public Function at日付加算月(ByVal pYMD As Integer, ByVal pAdd As Integer) As Integer
-        Dim dt As DateTime
-        If Not atYYYYMMDDToDate(pYMD, dt) Then Return 0
-        Try
-            dt = dt.AddMonths(pAdd)
-        Catch ex As ArgumentOutOfRangeException
-            Return 0
-        End Try
-        Return dt.Year * 10000 + dt.Month * 100 + dt.Day
+        Return _日付加算(pYMD, Function(d) d.AddMonths(pAdd))
     End Function
 
     ''' <summary>
@@ -1279,14 +1279,7 @@ Partial Public Class ClsAtCom
     ''' 例) (20160229, 1) → 20170228
     ''' </summary>
     Public Function at日付加算年(ByVal pYMD As Integer, ByVal pAdd As Integer) As Integer
-        Dim dt As DateTime
-        If Not atYYYYMMDDToDate(pYMD, dt) Then Return 0
-        Try
-            dt = dt.AddYears(pAdd)
-        Catch ex As ArgumentOutOfRangeException
-            Return 0
-        End Try
-        Return dt.Year * 10000 + dt.Month * 100 + dt.Day
+        Return _日付加算(pYMD, Function(d) d.AddYears(pAdd))
     End Function
 
     ''' <summary>

@@ -132,15 +132,7 @@ Partial Public Class ClsAtODBC
             Case Else
                 Return False
         End Select
-        Try
-            Using Cmd As New OdbcCommand("select * from " & pTableName & " where 1=0", pCn)
-                Using Rd As OdbcDataReader = Cmd.ExecuteReader()
-                End Using
-            End Using
-            Return True
-        Catch ex As Exception
-            Return False
-        End Try
+        Return _テーブル有無(pCn, pTableName)
     End Function
 
     '**************************************************************************************

@@ -197,45 +197,4 @@ Public Class SettingsFormTests
         Assert.Contains("DSN=NewDSN", AppGlobals.PathSettings.GetConnectionString(0))
     End Sub
 
-    ' ---- driving the modal dialogs (a timer keeps ticking inside ShowDialog / MessageBox) ----
-
-    Private Shared Sub OnForm(pMatch As Func(Of Form, Boolean), pAction As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick,
-            Sub()
-                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso pMatch(x))
-                If f Is Nothing Then Exit Sub
-                tm.Stop()
-                tm.Dispose()
-                pAction(f)
-            End Sub
-        tm.Start()
-    End Sub
-
-    Private Shared Sub OnForm(Of T As Form)(pAction As Action(Of T))
-        OnForm(Function(f) TypeOf f Is T, Sub(f) pAction(DirectCast(f, T)))
-    End Sub
-
-    Private Shared Sub AnswerMessageBox(pAnswer As DialogResult, Optional pText As Action(Of String) = Nothing)
-        OnForm(Function(f) f.GetType().Name = "MessageBoxForm",
-               Sub(f)
-                   If pText IsNot Nothing Then
-                       Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                       pText(If(fld Is Nothing, "", CStr(fld.GetValue(f))))
-                   End If
-                   Dim btn = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = pAnswer)
-                   If btn IsNot Nothing Then btn.PerformClick() Else f.DialogResult = pAnswer
-               End Sub)
-    End Sub
-
-    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
-    Private Shared Sub Pump()
-        For i = 1 To 5
-            Application.DoEvents()
-        Next
-    End Sub
-
 End Class

@@ -850,7 +850,6 @@ Public Class ClsCSV比較ODBC
                 pStatusBar.Refresh()
                 Application.DoEvents()
 
-                dgv.SuspendLayout()
 
                 ' Width is the widest field times _CSVFontSize, at least 3 and at most
                 ' _CSVColMaxSize units. Example with font 10: widest 12 gives 120 px, widest 2 is
@@ -1171,7 +1170,6 @@ Public Class ClsCSV比較ODBC
             pStatusBar.Text = "列幅調整中"
             pStatusBar.Refresh()
 
-            dgv.SuspendLayout()
 
             For ln = 0 To dgv.ColumnCount - 1
                 CmpColMaxSize = 0
@@ -2035,12 +2033,31 @@ Public Class ClsCSV比較ODBC
     End Sub
 
     ''' <summary>
+    ''' The first row shown in pDGV. Under Mono, FirstDisplayedScrollingRowIndex neither follows the
+    ''' view nor moves it; making a row the current cell scrolls it into view, at the top when it is
+    ''' above the view and at the bottom when below, so a row a screen below the asked one is used.
+    ''' </summary>
+    Protected Property _先頭表示行(ByVal pDGV As DataGridView) As Integer
+        Get
+            Return pDGV.HitTest(1, pDGV.ColumnHeadersHeight + 1).RowIndex
+        End Get
+        Set(ByVal value As Integer)
+            pDGV.FirstDisplayedScrollingRowIndex = value
+            Dim Top As Integer = _先頭表示行(pDGV)
+            If Top = value Then Exit Property
+            If value > Top Then value = Math.Min(value + pDGV.DisplayedRowCount(False) - 1, pDGV.RowCount - 1)
+            pDGV.CurrentCell = pDGV(Math.Max(pDGV.HitTest(pDGV.RowHeadersWidth + 1, pDGV.ColumnHeadersHeight + 1).ColumnIndex, 0), value)
+            pDGV.CurrentCell = Nothing
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Keeps the other grid aligned with the scrolled one, using the row correspondence from the
     ''' last grid comparison and the first displayed column.
     ''' </summary>
     Protected Sub _HScroll(ByVal pDGVNo As Integer)
-        Dim SL As Integer = _DGVL.FirstDisplayedScrollingRowIndex
-        Dim SR As Integer = _DGVR.FirstDisplayedScrollingRowIndex
+        Dim SL As Integer = _先頭表示行(_DGVL)
+        Dim SR As Integer = _先頭表示行(_DGVR)
 
         Dim Lp As Integer
         ' Any exception while scrolling is discarded.
@@ -2053,7 +2070,7 @@ Public Class ClsCSV比較ODBC
                 If SL + 1 < 対応行L.Length Then
                     Lp = 対応行L(SL + 1)
                     If Lp - 1 > -1 Then
-                        _DGVR.FirstDisplayedScrollingRowIndex = Lp - 1
+                        _先頭表示行(_DGVR) = Lp - 1
                     End If
                 End If
 
@@ -2065,7 +2082,7 @@ Public Class ClsCSV比較ODBC
                 If SR + 1 < 対応行R.Length Then
                     Lp = 対応行R(SR + 1)
                     If Lp - 1 > -1 Then
-                        _DGVL.FirstDisplayedScrollingRowIndex = Lp - 1
+                        _先頭表示行(_DGVL) = Lp - 1
                     End If
                 End If
 
@@ -2087,8 +2104,8 @@ Public Class ClsCSV比較ODBC
     ''' <remarks>2012.10</remarks>
     Protected Function _次検索() As Integer
 
-        Dim SL As Integer = _DGVL.FirstDisplayedScrollingRowIndex
-        Dim SR As Integer = _DGVR.FirstDisplayedScrollingRowIndex
+        Dim SL As Integer = _先頭表示行(_DGVL)
+        Dim SR As Integer = _先頭表示行(_DGVR)
         Dim m As Boolean
         Dim LI As Integer
         Dim RI As Integer
@@ -2116,18 +2133,18 @@ Public Class ClsCSV比較ODBC
                 RI = RI1
 
             ElseIf (判定L(LI1) = cDGV部分一致) And (判定R(RI1) = cDGV部分一致) Then
-                _DGVL.FirstDisplayedScrollingRowIndex = LI1 - 1
-                _DGVR.FirstDisplayedScrollingRowIndex = RI1 - 1
+                _先頭表示行(_DGVL) = LI1 - 1
+                _先頭表示行(_DGVR) = RI1 - 1
                 m = True
                 Exit While
             ElseIf 判定L(LI1) = cDGV不一致 Then
-                _DGVL.FirstDisplayedScrollingRowIndex = LI1 - 1
-                _DGVR.FirstDisplayedScrollingRowIndex = RI
+                _先頭表示行(_DGVL) = LI1 - 1
+                _先頭表示行(_DGVR) = RI
                 m = True
                 Exit While
             ElseIf 判定R(RI1) = cDGV不一致 Then
-                _DGVL.FirstDisplayedScrollingRowIndex = LI
-                _DGVR.FirstDisplayedScrollingRowIndex = RI1 - 1
+                _先頭表示行(_DGVL) = LI
+                _先頭表示行(_DGVR) = RI1 - 1
                 m = True
                 Exit While
             End If
@@ -2179,7 +2196,7 @@ Public Class ClsCSV比較ODBC
 
         End If
 
-        Dim SL As Integer = dgv.FirstDisplayedScrollingRowIndex
+        Dim SL As Integer = _先頭表示行(dgv)
         Dim LI As Integer = SL
         ' Uses the same two-row offset as _次検索, so the duplicate already shown is skipped.
         Dim LI2 As Integer = SL + 2
@@ -2191,7 +2208,7 @@ Public Class ClsCSV比較ODBC
                 ' ">= c重複行1" matches both the first and the second row of a duplicate pair.
                 If 判定R(LI2) >= c重複行1 Then
                     'OK
-                    dgv.FirstDisplayedScrollingRowIndex = LI2 - 1
+                    _先頭表示行(dgv) = LI2 - 1
                     m = True
                     Exit Do
                 End If
@@ -2199,7 +2216,7 @@ Public Class ClsCSV比較ODBC
             Else
                 If 判定L(LI2) >= c重複行1 Then
                     'OK
-                    dgv.FirstDisplayedScrollingRowIndex = LI2 - 1
+                    _先頭表示行(dgv) = LI2 - 1
                     m = True
                     Exit Do
                 End If
@@ -2369,6 +2386,8 @@ Public Class ClsCSV比較ODBC
             End If
         Next L
 
+        _DGVL.ResumeLayout()
+        _DGVR.ResumeLayout()
         Return 1
 
     End Function
@@ -2524,6 +2543,8 @@ Public Class ClsCSV比較ODBC
             Next R
         Next L
 
+        _DGVL.ResumeLayout()
+        _DGVR.ResumeLayout()
         Return 1
 
     End Function
@@ -2640,7 +2661,8 @@ Public Class ClsCSV比較ODBC
     End Function
 
     ''' <summary>
-    ''' Font size, line height, column width cap and delimiter are not saved.
+    ''' Font size, line height and column width cap are not saved. The delimiter is kept as its
+    ''' character code, because the reader trims strings and a tab would be lost.
     ''' </summary>
     Protected Sub _レジストリ保存()
         Dim rt As Integer
@@ -2658,6 +2680,7 @@ Public Class ClsCSV比較ODBC
         rt = _AtRegistrySet(_RgAppName, _RgKeyName, "ColAutoSizeFg", _ColAutoSizeFg)
 
         rt = _AtRegistrySet(_RgAppName, _RgKeyName, "NextLineMax", _NextLineMax)
+        rt = _AtRegistrySet(_RgAppName, _RgKeyName, "区切文字", AscW(_区切文字))
 
     End Sub
 
@@ -2674,6 +2697,7 @@ Public Class ClsCSV比較ODBC
 
         _ColAutoSizeFg = _AtRegistryRead(_RgAppName, _RgKeyName, "ColAutoSizeFg", True)
         _NextLineMax = _AtRegistryRead(_RgAppName, _RgKeyName, "NextLineMax", 10)
+        _区切文字 = ChrW(_AtRegistryRead(_RgAppName, _RgKeyName, "区切文字", AscW(",")))
 
     End Sub
 

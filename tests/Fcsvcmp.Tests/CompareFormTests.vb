@@ -48,19 +48,31 @@ Public Class CompareFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The row drawn at the top of the grid.
+    ''' </summary>
+    Private Shared Function 先頭行(g As DataGridView) As Integer
+        Return g.HitTest(1, g.ColumnHeadersHeight + 1).RowIndex
+    End Function
+
     <Fact>
     Public Sub 次検索は次の相違行へ移り無ければそう示す()
         Dim L = Enumerable.Range(1, 80).Select(Function(i) i & ",品" & i).ToArray()
         Dim R = L.ToArray()
         R(59) = "60,変更"
         Using f = ShowCompare(WriteCsv(_Dir, "L.csv", L), WriteCsv(_Dir, "R.csv", R))
+            ' Low enough that the row above the difference can be the first row shown.
+            f.Height = 400
             f.btn次検索.PerformClick()
-            Assert.Equal(57, f.dgvL.FirstDisplayedScrollingRowIndex)
-            Assert.Equal(57, f.dgvR.FirstDisplayedScrollingRowIndex)
+            Assert.Equal(57, 先頭行(f.dgvL))
+            Assert.Equal(57, 先頭行(f.dgvR))
             Dim Said As String = Nothing
             AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
             f.btn次検索.PerformClick()
             Assert.Contains("相違点は、見つかりませんでした。", Said)
+            ' Scrolling one grid brings the other along.
+            f.dgvL.CurrentCell = f.dgvL(0, 0)
+            Assert.Equal(0, 先頭行(f.dgvR))
         End Using
     End Sub
 

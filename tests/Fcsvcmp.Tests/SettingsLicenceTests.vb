@@ -36,6 +36,29 @@ Public Class SettingsLicenceTests
     End Sub
 
     <Fact>
+    Public Sub 区切文字タブは保存され次の起動でタブのファイルを列に分ける()
+        Dim p = WriteCsv(_Dir, "a.tsv", "コード" & vbTab & "品名", "1" & vbTab & "りんご")
+        Try
+            Using f As New CompareForm
+                f.Show()
+                OpenSettings(f, Sub(s)
+                                    s.Cmb区切文字.SelectedIndex = 1
+                                    s.btn設定保存.PerformClick()
+                                End Sub)
+            End Using
+            Using f As New CompareForm With {.SQLText = p}
+                f.Show()
+                f.btn読込L.PerformClick()
+                Assert.Equal(2, f.dgvL.ColumnCount)
+                Assert.Equal("りんご", f.dgvL(1, 0).Value)
+            End Using
+        Finally
+            Dim g As New ClsCSV比較ODBC(New DataGridView, New DataGridView) With {.区切文字 = ","}
+            g.初期設定書込()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub 起動時のライセンス確認は未登録を示し解除キー画面は断れば再表示しない()
         Dim Dialogs As Integer = 0
         Dim HiddenShown As Boolean = True

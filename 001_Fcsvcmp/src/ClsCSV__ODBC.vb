@@ -78,6 +78,7 @@ Public Class ClsCSV比較ODBC
 
     Private _NextLineMax As Integer = 10
     Private _NextLineCnt As Integer = 0
+    Private _先頭表示行移動中 As Boolean = False    '_先頭表示行 がグリッドを動かしている間
 
     Private _cellStyle_Empty As New DataGridViewCellStyle
     Private _cellStyle_Yellow As New DataGridViewCellStyle
@@ -2036,18 +2037,27 @@ Public Class ClsCSV比較ODBC
     ''' The first row shown in pDGV. Under Mono, FirstDisplayedScrollingRowIndex neither follows the
     ''' view nor moves it; making a row the current cell scrolls it into view, at the top when it is
     ''' above the view and at the bottom when below, so a row a screen below the asked one is used.
+    ''' Never the last row: Mono then runs the scroll bar to its end, past the last row, and the
+    ''' mouse wheel seems dead until it is back. The grid's Scroll events during the move would set
+    ''' the other grid, and that one this grid again while it is still moving: they are let pass.
     ''' </summary>
     Protected Property _先頭表示行(ByVal pDGV As DataGridView) As Integer
         Get
             Return pDGV.HitTest(1, pDGV.ColumnHeadersHeight + 1).RowIndex
         End Get
         Set(ByVal value As Integer)
+            If _先頭表示行移動中 Then Exit Property
             pDGV.FirstDisplayedScrollingRowIndex = value
             Dim Top As Integer = _先頭表示行(pDGV)
             If Top = value Then Exit Property
-            If value > Top Then value = Math.Min(value + pDGV.DisplayedRowCount(False) - 1, pDGV.RowCount - 1)
-            pDGV.CurrentCell = pDGV(Math.Max(pDGV.HitTest(pDGV.RowHeadersWidth + 1, pDGV.ColumnHeadersHeight + 1).ColumnIndex, 0), value)
-            pDGV.CurrentCell = Nothing
+            If value > Top Then value = Math.Min(value + pDGV.DisplayedRowCount(False) - 1, pDGV.RowCount - 2)
+            _先頭表示行移動中 = True
+            Try
+                pDGV.CurrentCell = pDGV(Math.Max(pDGV.HitTest(pDGV.RowHeadersWidth + 1, pDGV.ColumnHeadersHeight + 1).ColumnIndex, 0), value)
+                pDGV.CurrentCell = Nothing
+            Finally
+                _先頭表示行移動中 = False
+            End Try
         End Set
     End Property
 

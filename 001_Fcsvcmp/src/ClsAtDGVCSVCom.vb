@@ -202,6 +202,22 @@ Public Class ClsAtDGVCSVCom
     End Sub
 
     ''' <summary>
+    ''' 列見出しのマウスダウンを CellMouseDown の処理 pHandler に渡す（行 -1、座標はセル内）。
+    ''' Windows の DataGridView は列見出しでも CellMouseDown を出すが、Mono は MouseDown しか出さないため、
+    ''' Mono の場合だけ MouseDown から同じ引数で呼ぶ。
+    ''' </summary>
+    Public Shared Sub DGCSV_DGV_見出しCellMouseDown(ByVal dgv As DataGridView, ByVal pHandler As DataGridViewCellMouseEventHandler)
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        AddHandler dgv.MouseDown,
+            Sub(sender As Object, e As MouseEventArgs)
+                Dim ht As DataGridView.HitTestInfo = dgv.HitTest(e.X, e.Y)
+                If ht.Type <> DataGridViewHitTestType.ColumnHeader Then Exit Sub
+                Dim rc As Rectangle = dgv.GetCellDisplayRectangle(ht.ColumnIndex, -1, False)
+                pHandler(dgv, New DataGridViewCellMouseEventArgs(ht.ColumnIndex, -1, e.X - rc.X, e.Y - rc.Y, e))
+            End Sub
+    End Sub
+
+    ''' <summary>
     ''' グリッドの初期設定（行を追加する前）
     ''' 描画を止め、行の追加なし・行全体の単一選択・交互の背景色にする。
     ''' 描画は DGCSV_DGV_グリッドの終了設定 で再開する。

@@ -25,6 +25,8 @@ Public Class CompareForm
         Dim Ver = My.Application.Info.Version
         Me.Text = "CSV比較  Ver " & Ver.Major & "." & Ver.Minor & "." & Ver.Build & "." & Ver.Revision
         CSVGDV = New ClsCSV比較ODBC(dgvL, dgvR)
+        ClsAtDGVCSVCom.DGCSV_DGV_見出しCellMouseDown(dgvL, AddressOf dgv_CellMouseDown)
+        ClsAtDGVCSVCom.DGCSV_DGV_見出しCellMouseDown(dgvR, AddressOf dgv_CellMouseDown)
         lblStatusBar.Text = ""
         lbl結果.Text = ""
         lblSheetL.Text = ""

@@ -107,6 +107,7 @@ Public Class Frm一覧選択ODBC
     End Function
 
     Private Sub Frm一覧選択ODBC_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        ClsAtDGVCSVCom.DGCSV_DGV_見出しCellMouseDown(dgv, AddressOf dgv_CellMouseDown1)
 
         If me_caption.Trim <> "" Then
             Me.Text = me_caption

@@ -189,7 +189,7 @@ Module AppGlobals
 
         '２重起動チェック c0チェック初期
         If objArgs.Length = 1 Then
-            If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
+            If RunningCopies(Process.GetCurrentProcess.ProcessName) > 1 Then
                 C_ = Process.GetCurrentProcess.ProcessName
                 If C_ = "Fsql.vshost" Then
                 Else
@@ -675,6 +675,16 @@ Module AppGlobals
 
 
         Return 1
+    End Function
+
+    ''' <summary>
+    ''' The running copies of the program named pName, this one included. Under Mono another copy is listed as
+    ''' mono-sgen (or mono), not by its name: those whose command line (/proc/id/cmdline) names pName.exe count too.
+    ''' </summary>
+    Friend Function RunningCopies(ByVal pName As String) As Integer
+        Return Process.GetProcessesByName(pName).Length + Process.GetProcessesByName("mono-sgen").Concat(Process.GetProcessesByName("mono")).Count(
+            Function(p) System.IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso System.IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0)).
+                Any(Function(a) System.IO.Path.GetFileName(a).Equals(pName & ".exe", StringComparison.OrdinalIgnoreCase)))
     End Function
 
 

@@ -171,6 +171,7 @@ Public Class CalendarForm
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
         DateConfirmed = 1
         SelectedDate = データ変換日付(SelectedDateBox.Text)
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
@@ -178,6 +179,7 @@ Public Class CalendarForm
     Private Sub CancelButton_Click(sender As Object, e As EventArgs) Handles btnキャンセル.Click
         ' データは出力しない情報
         SelectedDate = 0
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 

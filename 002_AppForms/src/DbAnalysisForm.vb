@@ -25,6 +25,7 @@ Public Class DbAnalysisForm
         ' この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
+        ClsAtDGVCSVCom.DGCSV_DGV_見出しCellMouseDown(Me.DataGridView, AddressOf DataGridView_CellMouseDown)
     End Sub
     Private Const DataTabIndex As Integer = 0 ' 0=データ参照タブ
     Private Const FirstUpdatableDb As Integer = 6
@@ -149,7 +150,9 @@ Public Class DbAnalysisForm
         Me.StatusBarLabel.Text = "絞り込み開始。行数が多いと時間がかかります。"
         ' Refresh paints the message before the filter call blocks the UI thread.
         Me.StatusBarLabel.Refresh()
-        u = New FrmAtGuridFilterB().画面表示(Me.DataGridView, e, Nothing, "", True, False)
+        Using filter As New FrmAtGuridFilterB
+            u = filter.画面表示(Me.DataGridView, e, Nothing, "", True, False)
+        End Using
         ' A negative result clears the status text. Zero or more is shown as the row count.
         If u >= 0 Then
             Me.StatusBarLabel.Text = "絞り込み処理終了  件数=" & CStr(u)
@@ -1389,6 +1392,7 @@ Public Class DbAnalysisForm
             Me.WhereFilters(scc - 1) = My.Forms.WhereConditionEditor.Filter
             Me.ShowWhereConditions()
         End If
+        My.Forms.WhereConditionEditor.Dispose()
 
     End Sub
 

@@ -153,6 +153,7 @@ Partial Public Class MainForm
         Frm._selectedLot = ThirdTextBox.Text
 
         Frm.ShowDialog()
+        Frm.Dispose()
 
         ' Both -1 and -2 delete every row of the chosen lot. They differ only in which radio
         ' button is checked afterwards: -2 is the re-read path. 0 and any other value change

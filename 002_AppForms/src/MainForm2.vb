@@ -20,6 +20,7 @@ Public Class MainForm2
         InitializeComponent()
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
+        ClsAtDGVCSVCom.DGCSV_DGV_見出しCellMouseDown(Me.dgv_main, AddressOf dgv_main_CellMouseDown)
 
     End Sub
 
@@ -320,7 +321,9 @@ Public Class MainForm2
     Private Sub dgv_main_CellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgv_main.CellMouseDown
         Dim RtCd As Integer
 
-        RtCd = New FrmAtGuridFilterB().画面表示(Me.dgv_main, e, Me.txt絞込履歴.Text, "0 01", False, False)
+        Using filter As New FrmAtGuridFilterB
+            RtCd = filter.画面表示(Me.dgv_main, e, Me.txt絞込履歴.Text, "0 01", False, False)
+        End Using
 
         If RtCd >= 0 Then
             lblStatusBar.Text = "絞り込み処理終了  件数=" & RtCd

@@ -68,6 +68,7 @@ Partial Public Class MasterEditForm
     Public Sub New()
         InitializeComponent()
         AddHandler btnキャンセル.Click, AddressOf CancelButton_Click
+        ClsAtDGVCSVCom.DGCSV_DGV_見出しCellMouseDown(MainGrid, AddressOf dgv_main_CellMouseDown)
     End Sub
 
     Private Sub Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -451,6 +452,7 @@ Partial Public Class MasterEditForm
         Dim ret As Integer
 
         ret = filter.画面表示(MainGrid, e, Nothing, "0 01", False, False)
+        filter.Dispose()
         If ret >= 0 Then
             StatusLabel.Text = "絞り込み処理終了  件数=" & ret
         Else

@@ -172,6 +172,11 @@ Public Class TablePrinter
     ''' to the document.
     ''' </summary>
     Private Sub Initialize(Optional ByVal as_pageFmt As String = "", Optional ByVal as_Hdr1 As String = "")
+        ' Mono's preview has a ToolBar whose Print button (the first) does nothing: there it prints the previewed
+        ' document, as the Windows preview (a ToolStrip) does by itself.
+        For Each bar As ToolBar In mo_MsgPreview.Controls.OfType(Of ToolBar)()
+            AddHandler bar.ButtonClick, Sub(s, e) If e.Button Is bar.Buttons(0) Then mo_MsgPreview.Document.Print()
+        Next
         LoadPrintSettings()
         ApplyPaperSize()
         ApplyOrientation()
@@ -465,6 +470,7 @@ Public Class TablePrinter
 
             SavePrintSettings()
         End If
+        tmlh0dgCall_PSet.Dispose()
 
     End Sub
 
@@ -665,10 +671,10 @@ Public Class TablePrinter
         previewHeight = mo_MsgPreview.Height
         previewWidth = mo_MsgPreview.Width
 
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Top", previewTop))
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "left", previewLeft))
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Height", previewHeight))
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Width", previewWidth))
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "Top", previewTop)
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "left", previewLeft)
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "Height", previewHeight)
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "Width", previewWidth)
     End Sub
 
     Public Function PrintPage(ByVal e As PrintPageEventArgs, Optional ByVal title As String = "") As Integer

@@ -11,7 +11,7 @@ Public Class WhereConditionEditor
     Public IsTable As Boolean = True                                        'テーブルとして参照できるか
     Public Result As Integer = 0
 
-    ' The default instance is shown again without being disposed, so the fields are loaded on each showing, not only at Load.
+    ' The fields are loaded on each showing, not only at Load, as a default instance can be shown again.
     Private Sub WhereConditionEditor_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
         If Not Me.Visible Then Exit Sub
         Result = 0

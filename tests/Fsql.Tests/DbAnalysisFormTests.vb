@@ -5,8 +5,10 @@ Imports System.Data.Odbc
 ''' </summary>
 Public Class DbAnalysisFormTests
 
-    <Fact>
-    Public Sub DB8のテーブル一覧から選んだテーブルの列とデータを表示する()
+    ''' <summary>
+    ''' DB 8 is an Access stand-in database holding 商品 (りんご, みかん).
+    ''' </summary>
+    Private Shared Sub SetUpDb8()
         Dim dir = Path.Combine(Path.GetTempPath(), "fsql_dba_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Dim cs = "Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(dir, "master.mdb") & ";"
@@ -31,7 +33,11 @@ Public Class DbAnalysisFormTests
         Next
         AppGlobals.PathSettings = New SqlMacroRunner
         AppGlobals.PathSettings.SetConnectionString(8, cs)
+    End Sub
 
+    <Fact>
+    Public Sub DB8のテーブル一覧から選んだテーブルの列とデータを表示する()
+        SetUpDb8()
         Using f As New DbAnalysisForm
             f.Show()
             f.DbNumberComboBox.Text = "M"
@@ -52,6 +58,39 @@ Public Class DbAnalysisFormTests
             Assert.Equal("○", CStr(cols(0).Cells(4).Value))
             Dim data = f.DataGridView.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
             Assert.Equal({"りんご", "みかん"}, data.Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub データ参照の列見出しを右クリックすると絞り込み画面が開き選んだ値の行だけが残る()
+        SetUpDb8()
+        Using f As New DbAnalysisForm
+            f.Show()
+            f.DbNumberComboBox.Text = "M"
+            OnForm(Of TableSelectDialog)(
+                Sub(d)
+                    d.ListGrid.CurrentCell = d.ListGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "商品").Cells(0)
+                    d.SelectButton.PerformClick()
+                End Sub)
+            f.TableListButton.PerformClick()
+            ModCSV比較_Main.gAtReg = AppGlobals.Registry   ' as Sub Main sets it for 001's filter screen
+            Dim Values As String() = Nothing
+            OnForm(Of FrmAtGuridFilterB)(
+                Sub(g)
+                    Values = g.FilterGuridView.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
+                    g.FilterGuridView.CurrentCell = g.FilterGuridView.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "みかん").Cells(0)
+                    g.btnOK.PerformClick()
+                End Sub)
+            ' The right button pressed on the header of 品名, as the window system hands it to the grid.
+            Dim rc = f.DataGridView.GetCellDisplayRectangle(1, -1, False)
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                Invoke(f.DataGridView, {Message.Create(f.DataGridView.Handle, &H204, New IntPtr(2), New IntPtr((rc.Y + 5) << 16 Or (rc.X + 5)))})
+
+            Assert.Equal({"みかん", "りんご"}, Values)
+            Assert.Equal({"みかん"}, f.DataGridView.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible AndAlso Not r.IsNewRow).
+                                     Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+            Assert.Equal("絞り込み処理終了  件数=1", f.StatusBarLabel.Text)
             f.Close()
         End Using
     End Sub

@@ -417,6 +417,7 @@ Public Class CalendarForm
 
         ' Hide keeps the instance alive, so the caller can still read SelectedDate and
         ' DateConfirmed.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
 
     End Sub
@@ -894,6 +895,7 @@ Public Class CalendarForm
     Private Sub SelectedDateBox_Validated(sender As Object, e As EventArgs) Handles SelectedDateBox.Validated
         DateConfirmed = 1
         SelectedDate = データ変換日付(SelectedDateBox.Text)
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 

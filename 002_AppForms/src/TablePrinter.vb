@@ -172,10 +172,16 @@ Public Class TablePrinter
     ''' to the document.
     ''' </summary>
     Private Sub Initialize(Optional ByVal as_pageFmt As String = "", Optional ByVal as_Hdr1 As String = "")
-        ' Mono's preview has a ToolBar whose Print button (the first) does nothing: there it prints the previewed
-        ' document, as the Windows preview (a ToolStrip) does by itself.
+        ' Mono's preview has a ToolBar whose Print button (the first) does nothing, and it leaves the document on its
+        ' preview controller: there the button prints the previewed document to the printer, as the Windows preview
+        ' (a ToolStrip) does by itself.
         For Each bar As ToolBar In mo_MsgPreview.Controls.OfType(Of ToolBar)()
-            AddHandler bar.ButtonClick, Sub(s, e) If e.Button Is bar.Buttons(0) Then mo_MsgPreview.Document.Print()
+            AddHandler bar.ButtonClick,
+                Sub(s, e)
+                    If e.Button IsNot bar.Buttons(0) Then Exit Sub
+                    mo_MsgPreview.Document.PrintController = New StandardPrintController()
+                    mo_MsgPreview.Document.Print()
+                End Sub
         Next
         LoadPrintSettings()
         ApplyPaperSize()

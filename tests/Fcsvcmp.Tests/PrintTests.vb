@@ -4,18 +4,6 @@
 ''' </summary>
 Public Class PrintTests
 
-    Private Shared Sub AssertPrinted(pPrint As Action)
-        Dim Out = Environment.GetEnvironmentVariable("STUB_PRINTER_FILE")
-        Assert.False(String.IsNullOrEmpty(Out), "run.sh sets STUB_PRINTER_FILE")
-        File.Delete(Out)
-        pPrint()
-        Dim Until = Now.AddSeconds(20)
-        Do Until File.Exists(Out) AndAlso New FileInfo(Out).Length > 0 OrElse Now > Until
-            Threading.Thread.Sleep(200)
-        Loop
-        Assert.True(File.Exists(Out) AndAlso New FileInfo(Out).Length > 0, "no print job reached the printer")
-    End Sub
-
     <Fact>
     Public Sub 画面印刷は比較画面と設定画面から既定のプリンタに出る()
         Using f As New CompareForm

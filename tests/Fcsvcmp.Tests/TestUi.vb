@@ -59,6 +59,21 @@ Friend Module TestUi
         Return Seen
     End Function
 
+    ''' <summary>
+    ''' Runs pPrint and waits until a print job has reached the stand-in printer's file (STUB_PRINTER_FILE, set by run.sh).
+    ''' </summary>
+    Sub AssertPrinted(pPrint As Action)
+        Dim Out = Environment.GetEnvironmentVariable("STUB_PRINTER_FILE")
+        Assert.False(String.IsNullOrEmpty(Out), "run.sh sets STUB_PRINTER_FILE")
+        File.Delete(Out)
+        pPrint()
+        Dim Until = Now.AddSeconds(20)
+        Do Until File.Exists(Out) AndAlso New FileInfo(Out).Length > 0 OrElse Now > Until
+            Threading.Thread.Sleep(200)
+        Loop
+        Assert.True(File.Exists(Out) AndAlso New FileInfo(Out).Length > 0, "no print job reached the printer")
+    End Sub
+
     Sub Pump(Optional pTimes As Integer = 5)
         For i = 1 To pTimes
             Application.DoEvents()

@@ -119,6 +119,54 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub 表示印刷のプレビューの印刷ボタンで表の行がプリンタに出る()
+        SetUpWorkFolder()
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            Dim Rows As New DataTable
+            Rows.Columns.Add("コード")
+            Rows.Columns.Add("品名")
+            Rows.Rows.Add("1", "りんご")
+            f.ResultGrid.DataSource = Rows
+            OnForm(Of PrintPreviewDialog)(
+                Sub(p)
+                    ' Mono's preview has a ToolBar: a click on its Print button raises ButtonClick.
+                    Dim Bar = p.Controls.OfType(Of ToolBar)().Single()
+                    GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                        Invoke(Bar, {New ToolBarButtonClickEventArgs(Bar.Buttons(0))})
+                    p.Close()
+                End Sub)
+            AssertPrinted(Sub() f.TwelfthButton.PerformClick())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 日付入力の参で開くカレンダーは決定で選んだ日付を返し主画面が使える()
+        SetUpWorkFolder()
+        File.WriteAllText(Path.Combine(_Dir, "SQLHina", "日付指定.sql"),
+            "--$ 日付を選ぶ" & vbCrLf & "--# $(DAY) <$日付;1S;;日付;C$>" & vbCrLf & "$(8) SELECT コード FROM 商品;" & vbCrLf,
+            Text.Encoding.GetEncoding("shift_jis"))
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            f.SelectorCombo.Text = "日付指定.sql"
+            f.ThirteenthButton.PerformClick()
+            f.SeventhEntryBox.Text = "20240115"
+            Dim Shown As String = ""
+            OnForm(Of CalendarForm)(Sub(c)
+                                        Shown = c.SelectedDateBox.Text
+                                        c.SelectedDateBox.Text = "2024/01/20"
+                                        c.OkButton.PerformClick()
+                                    End Sub)
+            f.EleventhButton.PerformClick()
+            Assert.Equal("2024/01/15", Shown)
+            Assert.Equal("20240120", f.SeventhEntryBox.Text)
+            Assert.True(f.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 危険な単語を含む入力はコードのメッセージで断られる()
         SetUpWorkFolder()
         Using f As New MainForm

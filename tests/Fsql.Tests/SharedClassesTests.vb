@@ -4,7 +4,8 @@ Imports System.Xml
 ''' <summary>
 ''' Fsql's shared classes as Sub Main joins them to 001's: the settings file (ClsAtINIFileIO) with the
 ''' connection strings and the password kept in TextCipher form, the registry (AppGlobals.Registry,
-''' ClsAtRegistry) for values and window positions, and the start log (AppGlobals.Log, ClsAtLapTime).
+''' ClsAtRegistry) for values and window positions, the start log (AppGlobals.Log, ClsAtLapTime) and the
+''' running copies that the second-start check counts.
 ''' Each test sets up the part of AppGlobals that Main sets up, in a temporary work folder.
 ''' </summary>
 Public Class SharedClassesTests
@@ -375,6 +376,24 @@ Public Class SharedClassesTests
         Assert.Contains("二回目", cur)
         Assert.DoesNotContain("一回目", cur)
         Assert.Contains("一回目", prev)
+    End Sub
+
+    ' ---- 5. the second start ----
+
+    ''' <summary>
+    ''' Main refuses a second start with no arguments when RunningCopies of its own name is above 1. Under Mono
+    ''' another copy runs as mono with Fsql.exe on its command line.
+    ''' </summary>
+    <Fact>
+    Public Sub 起動中のFsqlはMonoの下でも二重起動の数に入る()
+        Dim Before = AppGlobals.RunningCopies("Fsql")
+        Using First = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(Application.StartupPath, "Fsql.exe") & """") With {.UseShellExecute = False})
+            Try
+                Assert.Equal(Before + 1, AppGlobals.RunningCopies("Fsql"))
+            Finally
+                First.Kill()
+            End Try
+        End Using
     End Sub
 
 End Class

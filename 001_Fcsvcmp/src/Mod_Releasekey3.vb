@@ -299,6 +299,7 @@ Public Module Mod_Releasekey3
                 End If
                 .p青い鳥 = Bc復号化(Bc臨時_氏名, _BcodeOmByte)
                 .ShowDialog()
+                .Dispose()
                 p氏名 = .氏名
                 p解除キー = .解除
                 If _

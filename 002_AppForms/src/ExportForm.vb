@@ -646,6 +646,7 @@ Public Class ExportForm
 
 
         wfrm.ShowDialog()
+        wfrm.Dispose()
         '
     End Sub
     Private Sub fncPasswdSet()

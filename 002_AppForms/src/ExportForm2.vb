@@ -870,6 +870,7 @@ Public Class ExportForm2
 
         ' This is modal, so this dialog waits until the comparison form closes.
         frm1.ShowDialog()                                   'フォームオープン
+        frm1.Dispose()
 
     End Sub
 

@@ -134,6 +134,7 @@ Partial Public Class MainForm
         Dim obj As AgentForm
         obj = New AgentForm
         obj.ShowDialog()
+        obj.Dispose()
 
         Me.Show()
         '
@@ -156,6 +157,7 @@ Partial Public Class MainForm
         obj01.SafetyCheckStartIndex = 5
         Dim iRet As Integer
         iRet = obj01.ShowDialog()
+        obj01.Dispose()
 
         Me.Show()
         '
@@ -173,6 +175,7 @@ Partial Public Class MainForm
         obj1.CurrentCode = ""
         obj1.DbConnection = AppGlobals.PathSettings.GetConnection(iDB番号0)
         obj1.ShowDialog()
+        obj1.Dispose()
     End Sub
     '
     '■[menu] [ Advanced  ]
@@ -185,6 +188,7 @@ Partial Public Class MainForm
         If AppGlobals.EnvironmentText.Trim() <> "" Then
             Dim obj52 As Frm_パスワード = New Frm_パスワード
             obj52.ShowDialog()
+            obj52.Dispose()
             ' A pRt of zero or less means the dialog was left without a password.
             If obj52.pRt <= 0 Then Return
 
@@ -197,6 +201,7 @@ Partial Public Class MainForm
         '
         frm = New SettingsForm
         frm.ShowDialog()
+        frm.Dispose()
 
         '
     End Sub
@@ -1172,6 +1177,7 @@ Partial Public Class MainForm
             .mFM_KeyWord = ""
             .mFM_DefTable = ""
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

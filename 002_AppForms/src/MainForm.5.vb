@@ -1058,6 +1058,7 @@ Partial Public Class MainForm
 
             '' 接続を閉じる
             _dbConnector.Close(conn, Nothing)
+            dlg.Dispose()
 
             Return 2
 

@@ -311,6 +311,7 @@ Public Class MainForm2
                     System.Windows.Forms.MessageBox.Show("データベースの読みに失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "ＳＱＬ=" & Me.CmbSQL.Text, "ＤＢ読込", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
                 End If
             End If
+            .Dispose()
         End With
     End Sub
     '削除
@@ -446,6 +447,7 @@ Public Class MainForm2
                     Me.Me_formLoadADO()
                 End If
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -538,6 +540,7 @@ Public Class MainForm2
             ._baseDirectory = CsvImportDefFolder
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -548,6 +551,7 @@ Public Class MainForm2
             ._lastDirectory = Me.CmbSQL.Text
             ._selectedPath = CsvImpFileName
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -557,6 +561,7 @@ Public Class MainForm2
             ._odbcConnection = mOdbcCn
             ._lastTableName = CsvImpFolder
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -567,12 +572,14 @@ Public Class MainForm2
             ._odbcConnection = mOdbcCn
             ._outputFolder = CsvXlsExpFolder
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
     Private Sub ToolStripMenuCSV暗号化復号化_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuCSV暗号化復号化.Click
         With New CsvCipherForm
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -605,6 +612,7 @@ Public Class MainForm2
             .mCnstr = _exportFolderSetting
             .mFolder = CsvImportDefFolder
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -725,6 +733,7 @@ Public Class MainForm2
             .Connections(0) = mOdbcCn
             ' (SqlMaintenanceForm keeps no ini: .mIniFile = AppGlobals.MainIni)
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -762,6 +771,7 @@ Public Class MainForm2
             .mFM_KeyWord = ""
             .mFM_DefTable = ""
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -769,6 +779,7 @@ Public Class MainForm2
         With New AccessDialog
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

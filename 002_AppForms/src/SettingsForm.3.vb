@@ -203,6 +203,7 @@ Partial Public Class SettingsForm
                 AppGlobals.PathSettings.SetConnectionString(No, frm2.ConnectionString)
                 AppGlobals.PathSettings.SetDbDescription(No, frm2.EncodedSettings)
         End Select
+        frm2.Dispose()
 
     End Sub
     ''' <summary>
@@ -326,6 +327,7 @@ Partial Public Class SettingsForm
         CalendarName.SafetyCheckEnabled = True
         CalendarName.SafetyCheckStartIndex = 5
         CalendarName.ShowDialog()
+        CalendarName.Dispose()
         Me.Show()
 
     End Sub

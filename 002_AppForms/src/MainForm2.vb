@@ -20,6 +20,7 @@ Public Class MainForm2
         InitializeComponent()
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
+        ClsAtDGVCSVCom.DGCSV_DGV_見出しCellMouseDown(Me.dgv_main, AddressOf dgv_main_CellMouseDown)
 
     End Sub
 
@@ -310,6 +311,7 @@ Public Class MainForm2
                     System.Windows.Forms.MessageBox.Show("データベースの読みに失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "ＳＱＬ=" & Me.CmbSQL.Text, "ＤＢ読込", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
                 End If
             End If
+            .Dispose()
         End With
     End Sub
     '削除
@@ -320,7 +322,9 @@ Public Class MainForm2
     Private Sub dgv_main_CellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgv_main.CellMouseDown
         Dim RtCd As Integer
 
-        RtCd = New FrmAtGuridFilterB().画面表示(Me.dgv_main, e, Me.txt絞込履歴.Text, "0 01", False, False)
+        Using filter As New FrmAtGuridFilterB
+            RtCd = filter.画面表示(Me.dgv_main, e, Me.txt絞込履歴.Text, "0 01", False, False)
+        End Using
 
         If RtCd >= 0 Then
             lblStatusBar.Text = "絞り込み処理終了  件数=" & RtCd
@@ -443,6 +447,7 @@ Public Class MainForm2
                     Me.Me_formLoadADO()
                 End If
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -535,6 +540,7 @@ Public Class MainForm2
             ._baseDirectory = CsvImportDefFolder
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -545,6 +551,7 @@ Public Class MainForm2
             ._lastDirectory = Me.CmbSQL.Text
             ._selectedPath = CsvImpFileName
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -554,6 +561,7 @@ Public Class MainForm2
             ._odbcConnection = mOdbcCn
             ._lastTableName = CsvImpFolder
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -564,12 +572,14 @@ Public Class MainForm2
             ._odbcConnection = mOdbcCn
             ._outputFolder = CsvXlsExpFolder
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
     Private Sub ToolStripMenuCSV暗号化復号化_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuCSV暗号化復号化.Click
         With New CsvCipherForm
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -602,6 +612,7 @@ Public Class MainForm2
             .mCnstr = _exportFolderSetting
             .mFolder = CsvImportDefFolder
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -722,6 +733,7 @@ Public Class MainForm2
             .Connections(0) = mOdbcCn
             ' (SqlMaintenanceForm keeps no ini: .mIniFile = AppGlobals.MainIni)
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -759,6 +771,7 @@ Public Class MainForm2
             .mFM_KeyWord = ""
             .mFM_DefTable = ""
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -766,6 +779,7 @@ Public Class MainForm2
         With New AccessDialog
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

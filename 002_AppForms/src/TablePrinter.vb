@@ -172,6 +172,17 @@ Public Class TablePrinter
     ''' to the document.
     ''' </summary>
     Private Sub Initialize(Optional ByVal as_pageFmt As String = "", Optional ByVal as_Hdr1 As String = "")
+        ' Mono's preview has a ToolBar whose Print button (the first) does nothing, and it leaves the document on its
+        ' preview controller: there the button prints the previewed document to the printer, as the Windows preview
+        ' (a ToolStrip) does by itself.
+        For Each bar As ToolBar In mo_MsgPreview.Controls.OfType(Of ToolBar)()
+            AddHandler bar.ButtonClick,
+                Sub(s, e)
+                    If e.Button IsNot bar.Buttons(0) Then Exit Sub
+                    mo_MsgPreview.Document.PrintController = New StandardPrintController()
+                    mo_MsgPreview.Document.Print()
+                End Sub
+        Next
         LoadPrintSettings()
         ApplyPaperSize()
         ApplyOrientation()
@@ -465,6 +476,7 @@ Public Class TablePrinter
 
             SavePrintSettings()
         End If
+        tmlh0dgCall_PSet.Dispose()
 
     End Sub
 
@@ -665,10 +677,10 @@ Public Class TablePrinter
         previewHeight = mo_MsgPreview.Height
         previewWidth = mo_MsgPreview.Width
 
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Top", previewTop))
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "left", previewLeft))
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Height", previewHeight))
-        result = CInt(_settingsStore.AtRegistryRead(appName, PreviewSection, "Width", previewWidth))
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "Top", previewTop)
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "left", previewLeft)
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "Height", previewHeight)
+        result = _settingsStore.AtRegistrySet(appName, PreviewSection, "Width", previewWidth)
     End Sub
 
     Public Function PrintPage(ByVal e As PrintPageEventArgs, Optional ByVal title As String = "") As Integer

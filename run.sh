@@ -11,7 +11,8 @@ install_packages() {
   export LANG=C.UTF-8 LC_ALL=C.UTF-8
   local pkgs="mono-runtime libmono-system-windows-forms4.0-cil libmono-system-data4.0-cil libmono-system-xml-linq4.0-cil
     libmono-i18n-cjk4.0-cil libmono-system-runtime-serialization4.0-cil xvfb xauth fonts-ipafont-gothic fonts-ipafont-mincho
-    locales unixodbc odbcinst libsqliteodbc unixodbc-dev gcc cups-daemon cups-client"
+    locales unixodbc odbcinst libsqliteodbc unixodbc-dev gcc cups-daemon cups-client
+    mariadb-server postgresql odbc-mariadb odbc-postgresql"
   local missing=""
   for p in $pkgs; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
   if [ -n "$missing" ]; then
@@ -38,6 +39,27 @@ setup_printer() {
   for i in 1 2 3 4 5 6 7 8 9 10; do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
   lpadmin -p StubPrinter -E -v "stubfile:$STUB_PRINTER_FILE" -P "$ROOT/stubs/printer/StubPrinter.ppd" 2>/dev/null
   lpadmin -d StubPrinter
+}
+
+# Stand-ins for the MySQL and SQL Server connection kinds (C1/C2): MariaDB and PostgreSQL on 127.0.0.1, default
+# ports, each with the database fsqltest and the user fsql (password fsql). Safe to run again, and while another
+# run is starting them.
+start_servers() {
+  exec 9>/tmp/fsql-servers.lock; flock 9
+  mysqladmin ping --silent 2>/dev/null || /etc/init.d/mariadb start >/dev/null 2>&1
+  mysql -u root -e "CREATE DATABASE IF NOT EXISTS fsqltest;
+    CREATE USER IF NOT EXISTS 'fsql'@'localhost' IDENTIFIED BY 'fsql'; CREATE USER IF NOT EXISTS 'fsql'@'%' IDENTIFIED BY 'fsql';
+    GRANT ALL ON fsqltest.* TO 'fsql'@'localhost'; GRANT ALL ON fsqltest.* TO 'fsql'@'%';"
+  local cluster
+  cluster=$(pg_lsclusters -h | head -1 | awk '{print $1" "$2}')
+  [ -n "$cluster" ] || { cluster="$(ls /usr/lib/postgresql | sort -n | tail -1) main"; pg_createcluster $cluster >/dev/null; }
+  pg_lsclusters -h | grep -q ' online ' || pg_ctlcluster $cluster start
+  (cd /tmp && runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 <<'SQL'
+SELECT 'CREATE ROLE fsql LOGIN PASSWORD ''fsql''' WHERE NOT EXISTS (SELECT 1 FROM pg_roles WHERE rolname = 'fsql')\gexec
+SELECT 'CREATE DATABASE fsqltest OWNER fsql' WHERE NOT EXISTS (SELECT 1 FROM pg_database WHERE datname = 'fsqltest')\gexec
+SQL
+  )
+  flock -u 9
 }
 
 build() {
@@ -77,14 +99,14 @@ PY
 }
 
 case "${1:-}" in
-  test) install_packages; setup_printer; build; run_tests ;;
+  test) install_packages; setup_printer; start_servers; build; run_tests ;;
   fcsvcmp)
     install_packages; setup_printer
     dotnet build "$ROOT/001_Fcsvcmp/src/Fcsvcmp.vbproj" -nologo -v q
     exe="$ROOT/001_Fcsvcmp/src/bin/Debug/net48/Fcsvcmp.exe"
     if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe"; else xvfb-run -a mono --debug "$exe"; fi ;;
   fsql)
-    install_packages; setup_printer
+    install_packages; setup_printer; start_servers
     dotnet build "$ROOT/002_AppForms/src/AppForms.vbproj" -nologo -v q
     exe="$ROOT/002_AppForms/src/bin/Debug/net48/Fsql.exe"
     cd "$(dirname "$exe")"

@@ -128,13 +128,13 @@ Public Class ClsAtODBC
 
     ''' <summary>
     ''' Runs pSQL on pCmd, keeping the command's Parameters and Transaction. Returns the affected row
-    ''' count (0 when the driver does not report one), or -1; on failure the SQL and the error text
+    ''' count (0 when the driver does not report one), or -9; on failure the SQL and the error text
     ''' go to pErrSQL when one is passed, otherwise they are shown in a message box.
     ''' </summary>
     Public Function SQLExe(ByVal pCmd As OdbcCommand, ByVal pSQL As String, Optional ByRef pErrSQL As Object = Nothing) As Integer
         '************************************************************************************************
         '** 機能      : SQL実行（更新系）
-        '** 返り値    : 処理件数, -1=エラー
+        '** 返り値    : 処理件数, -9=エラー（呼出し元は < 0、< -8、<= -9 で失敗を判定する）
         '************************************************************************************************
         Dim rtn As Integer
         Try
@@ -146,7 +146,7 @@ Public Class ClsAtODBC
 
         Catch ex As Exception
             _SQLExeエラー通知(pSQL, ex, pErrSQL)
-            Return -1
+            Return -9
         End Try
 
     End Function
@@ -162,7 +162,7 @@ Public Class ClsAtODBC
             Return SQLExe(Cmd, pSQL, pErrSQL)
         Catch ex As Exception
             _SQLExeエラー通知(pSQL, ex, pErrSQL)
-            Return -1
+            Return -9
         Finally
             If Cmd IsNot Nothing Then Cmd.Dispose()
         End Try

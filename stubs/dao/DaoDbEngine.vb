@@ -2,8 +2,8 @@
 ' object it returns, as AccessDbTools calls them (CreateDatabase, OpenDatabase, CompactDatabase,
 ' Database.Name/Close), and for ADOX's Catalog.Create (AccessDatabaseHelper.CreateMdb).
 ' There is no Jet/ACE here: an Access database is an SQLite file reached through the Access ODBC
-' stand-in (stubs/odbc, "Driver={Microsoft Access Driver (*.mdb)};DBQ=..."). Creating opens a new
-' file through that driver; compacting copies it with SQLite's VACUUM INTO. The file format asked for
+' stand-in (stubs/odbc, "Driver={Microsoft Access Driver (*.mdb)};DBQ=..."). Creating makes an empty
+' file and opens it through that driver; compacting copies it with SQLite's VACUUM INTO. The file format asked for
 ' (dbVersion40 / dbVersion120) is kept in SQLite's user_version, and OpenDatabase reports it back as
 ' "4.0" / "12.0". SQLite has no database password, so a "MS Access;PWD=...;" argument is accepted
 ' and not applied.
@@ -41,6 +41,7 @@ Namespace Global.DaoInterop
         Public Function CreateDatabase(ByVal name As String, ByVal locale As String, Optional ByVal options As Object = Nothing) As DaoDatabase
             name = DaoFiles.LocalPath(name)
             If File.Exists(name) Then Throw New IOException("データベース '" & name & "' は既に存在します。")
+            File.WriteAllBytes(name, New Byte() {}) ' the Access driver opens only an existing file; SQLite takes an empty one
             Dim cn As OdbcConnection = DaoFiles.Connect(name)
             Dim version As Integer = 0
             If options IsNot Nothing AndAlso Not TypeOf options Is System.Reflection.Missing Then version = CInt(options) And (DatabaseFlags.dbVersion40 Or DatabaseFlags.dbVersion120)

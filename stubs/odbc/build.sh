@@ -1,34 +1,40 @@
 #!/usr/bin/env bash
-# Builds the Access/Excel ODBC stand-in (accessxls_odbc.c) into build/ beside this script and writes
-# build/odbcinst.ini (from the template odbcinst.ini, with absolute paths) and an empty build/odbc.ini.
+# Builds the Access/Excel ODBC stand-in (accessxls_odbc.c) into build/ beside this script, once for the Access driver
+# names and once for the Excel ones (-DSTANDIN_EXCEL=1), and writes build/odbcinst.ini (from the template
+# odbcinst.ini, with absolute paths) and an empty build/odbc.ini.
 # Installs nothing: needs gcc, unixodbc-dev (headers) and libsqliteodbc. Safe to run again.
 # Its only output on stdout is the folder to use as ODBCSYSINI:
 #   export ODBCSYSINI=$(stubs/odbc/build.sh)
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd -P)
 out=$here/build
-lib=$out/libaccessxls_odbc.so
 
 fail() { echo "build.sh: $*" >&2; exit 1; }
 command -v gcc >/dev/null || fail "gcc is missing (Debian package gcc)"
 [ -f /usr/include/sqlext.h ] || fail "ODBC headers are missing (Debian package unixodbc-dev)"
 sqliteodbc=${SQLITEODBC:-/usr/lib/$(gcc -print-multiarch)/odbc/libsqlite3odbc.so}
 [ -f "$sqliteodbc" ] || fail "$sqliteodbc is missing (Debian package libsqliteodbc)"
-# The stand-in overrides only the ANSI SQLDriverConnect and SQLColAttribute, which unixODBC calls for W calls
+# The stand-in overrides only ANSI functions, which unixODBC calls for W calls
 # because SQLite's driver has no W functions. Were there any, unixODBC would call them and bypass the overrides.
-if nm -D --defined-only "$sqliteodbc" | grep -qE ' (SQLDriverConnectW|SQLColAttributeW)$'; then
+if nm -D --defined-only "$sqliteodbc" | grep -qE ' SQL[A-Za-z]+W$'; then
   fail "$sqliteodbc exports W functions, which would bypass accessxls_odbc.c: the stand-in needs rework"
 fi
 
 mkdir -p "$out"
 printf '*\n' > "$out/.gitignore"
-gcc -shared -fPIC -O2 -Wall -Wextra -o "$lib.tmp" "$here/accessxls_odbc.c" \
-  -DSQLITEODBC_PATH="\"$sqliteodbc\"" \
-  -Wl,--no-as-needed "$sqliteodbc" -Wl,-rpath,"$(dirname "$sqliteodbc")" -ldl
-mv -f "$lib.tmp" "$lib"
+for kind in access:0 excel:1; do
+  lib=$out/lib${kind%:*}_odbc.so
+  gcc -shared -fPIC -O2 -Wall -Wextra -o "$lib.tmp" "$here/accessxls_odbc.c" -DSTANDIN_EXCEL=${kind#*:} \
+    -DSQLITEODBC_PATH="\"$sqliteodbc\"" \
+    -Wl,--no-as-needed "$sqliteodbc" -Wl,-rpath,"$(dirname "$sqliteodbc")" -ldl
+  mv -f "$lib.tmp" "$lib"
+done
 
 ini=""
-while IFS= read -r line || [ -n "$line" ]; do ini+="${line//@DRIVER@/$lib}"$'\n'; done < "$here/odbcinst.ini"
+while IFS= read -r line || [ -n "$line" ]; do
+  line=${line//@ACCESS@/$out/libaccess_odbc.so}; line=${line//@EXCEL@/$out/libexcel_odbc.so}
+  ini+="${line//@ODBCDIR@/$(dirname "$sqliteodbc")}"$'\n'
+done < "$here/odbcinst.ini"
 printf '%s' "$ini" > "$out/odbcinst.ini"
 : > "$out/odbc.ini"
 echo "$out"

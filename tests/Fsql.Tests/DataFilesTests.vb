@@ -210,4 +210,56 @@ Public Class DataFilesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DB8はプログラムが組む接続文字列で同梱の表を開く()
+        ' SqlMacroRunner joins the work folder and the file name with "\", as on Windows.
+        Dim runner As New SqlMacroRunner()
+        Assert.EndsWith("\SQLExeMaster.mdb;", runner.GetConnectionString(8))
+        Assert.True(runner.OpenDb(8) > 0)
+        Try
+            Dim tables() As ClsAtODBC.atODBCSchemaTableType = Nothing
+            Assert.True(New ClsAtODBC().GetTableList(runner.GetConnection(8), tables, "TABLE", "", True) > 0)
+            Assert.Contains(tables, Function(t) t.TableName = "ST901")
+            Assert.Contains(tables, Function(t) t.TableName = "ST902")
+        Finally
+            runner.CloseDb(8)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub 全件SelectIntoはDB8の表をDB9に写し無い表は失敗を返す()
+        Dim master = CopyShipped("SQLExeMaster_org.mdb")
+        Dim work = CopyShipped("SQLExeWork_org.mdb")
+        Using cn As New OdbcConnection(AccessDriver & master & ";")
+            cn.Open()
+            Exec(cn, "INSERT INTO ST902 (使用目的, pCode, 名称) VALUES (?, ?, ?)", "部署", "01", "総務")
+            Exec(cn, "INSERT INTO ST902 (使用目的, pCode, 名称) VALUES (?, ?, ?)", "部署", "02", "営業")
+        End Using
+        Dim runner As New SqlMacroRunner()
+        runner.ExecutionState = New TablePrinter()
+        runner.SetConnectionString(8, AccessDriver & master & ";")
+        runner.SetConnectionString(9, AccessDriver & work & ";")
+        runner.OpenAllDbs()
+        Dim msg As Object = ""
+        Using status As New Label
+            Try
+                Assert.True(ExportHelper.CopyTableToNew(runner, 8, "ST902", msg, status, "9") >= 0, CStr(msg))
+                Using cmd As New OdbcCommand("SELECT pCode || 名称 FROM ST902 ORDER BY pCode", runner.GetConnection(9)), rd = cmd.ExecuteReader()
+                    Dim rows As New List(Of String)
+                    While rd.Read()
+                        rows.Add(rd.GetString(0))
+                    End While
+                    Assert.Equal({"01総務", "02営業"}, rows.ToArray())
+                End Using
+
+                Dim shown As String = ""
+                AnswerMessageBox(DialogResult.OK, Sub(t) shown = t)
+                Assert.True(ExportHelper.CopyTableToNew(runner, 8, "無い表", msg, status, "9") < 0)
+                Assert.Contains("データ抽出中(into)失敗", shown)
+            Finally
+                runner.CloseAllDbs()
+            End Try
+        End Using
+    End Sub
+
 End Class

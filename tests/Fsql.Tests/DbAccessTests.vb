@@ -14,6 +14,7 @@ Public Class DbAccessTests
 
     Public Sub New()
         Directory.CreateDirectory(_Dir)
+        File.WriteAllBytes(Path.Combine(_Dir, "test.mdb"), {}) ' the Access driver opens only an existing file
         _CnStr = _Db.Access接続文字列作成(Path.Combine(_Dir, "test.mdb"))
         Assert.Equal(1, _Db.Open(_Cn, _CnStr, ""))
         _Db.SQLExe(_Cn, "create table 商品 (コード integer primary key, 品名 varchar(20), 単価 double)", "")
@@ -125,6 +126,38 @@ Public Class DbAccessTests
         Dim Svc As New OdbcCsvService
         Assert.True(Svc.ImportCsv(_CnStr, "商品2", f, Specs, Msg) >= 0, Msg)
         Assert.Equal(Rows(_Cn, "select * from 商品 order by コード"), Rows(_Cn, "select * from 商品2 order by コード"))
+    End Sub
+
+    <Fact>
+    Public Sub グリッドをエクセルに書くと末尾ドルのシート名で一覧され行が読み戻せる()
+        ' ClsAtODBC_Grid.DGVToXls makes the sheet with "Create Table Sheet1" and fills "[Sheet1$]";
+        ' N2 (OdbcImportForm) lists the sheets and copies the one it picks into a table.
+        Dim f = Path.Combine(_Dir, "grid.xls")
+        Using grid As New DataGridView With {.AllowUserToAddRows = False}
+            grid.Columns.Add("コード", "コード")
+            grid.Columns.Add("品名", "品名")
+            grid.Rows.Add("1", "りんご")
+            grid.Rows.Add("2", "みかん")
+            Assert.True(New ClsAtODBC_Grid().DGVToXls(grid, f) >= 0)
+        End Using
+        Dim Sheets() As String = Nothing
+        Assert.Equal(1, _Db.GetXlsSheetNames(f, 8, 4, Sheets))
+        Assert.Equal("Sheet1$", Sheets(0))
+        Assert.Equal(2, _Db.XlsToDB(_Cn, "取込", f, Sheets(0), 8, True, 4, False, ""))
+        Assert.Equal({"1|りんご", "2|みかん"}, Rows(_Cn, "select コード, 品名 from 取込 order by コード").ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub 大きさの無い文字列の列はCSV取込で切られない()
+        ' As the shipped ST901/ST902: memo and text columns declared without a size.
+        _Db.SQLExe(_Cn, "create table メモ (コード integer, 本文 memo, 備考 text)", "")
+        Dim Body = String.Concat(Enumerable.Repeat("長い本文です。", 50))
+        Dim f = Path.Combine(_Dir, "memo.csv")
+        File.WriteAllText(f, """コード"",""本文"",""備考""" & vbCrLf & """1"",""" & Body & """,""備考欄""" & vbCrLf, Text.Encoding.Default)
+        Dim Specs = Enumerable.Range(0, 3).Select(Function(i) New OdbcCsvService.ColumnSpec()).ToArray()
+        Dim Msg As String = ""
+        Assert.True(New OdbcCsvService().ImportCsv(_CnStr, "メモ", f, Specs, Msg) >= 0, Msg)
+        Assert.Equal({"1|" & Body & "|備考欄"}, Rows(_Cn, "select * from メモ").ToArray())
     End Sub
 
 End Class

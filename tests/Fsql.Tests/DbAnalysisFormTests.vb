@@ -10,6 +10,7 @@ Public Class DbAnalysisFormTests
         Dim dir = Path.Combine(Path.GetTempPath(), "fsql_dba_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Dim cs = "Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(dir, "master.mdb") & ";"
+        File.WriteAllBytes(Path.Combine(dir, "master.mdb"), {}) ' the Access driver opens only an existing file
         Using cn As New OdbcConnection(cs)
             cn.Open()
             For Each q In {"CREATE TABLE 商品 (コード INTEGER PRIMARY KEY, 品名 VARCHAR(20))",
@@ -23,11 +24,7 @@ Public Class DbAnalysisFormTests
         ' none, empty stand-in databases take their place.
         For Each org In {"SQLExeMaster_org.mdb", "SQLExeWork_org.mdb"}
             Dim p = Path.Combine(Application.StartupPath, org)
-            If Not File.Exists(p) Then
-                Using c As New OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & p & ";")
-                    c.Open()
-                End Using
-            End If
+            If Not File.Exists(p) Then File.WriteAllBytes(p, {})
         Next
         AppGlobals.PathSettings = New SqlMacroRunner
         AppGlobals.PathSettings.SetConnectionString(8, cs)

@@ -149,6 +149,7 @@ Public Class DialogTests
         Dim Db As New ClsAtODBC
         Dim Cn As OdbcConnection = Nothing
         ModCSV比較_Main.gAtReg = AppGlobals.Registry
+        File.WriteAllBytes(Path.Combine(Dir, "m.mdb"), {}) ' the Access driver opens only an existing file
         Assert.Equal(1, Db.Open(Cn, Db.Access接続文字列作成(Path.Combine(Dir, "m.mdb")), ""))
         Try
             Db.SQLExe(Cn, "create table ST902 (pCode varchar(10), 名称 varchar(20))", "")

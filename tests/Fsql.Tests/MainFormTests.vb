@@ -28,16 +28,13 @@ Public Class MainFormTests
         ' Sub Main copies these shipped originals when the work copies are missing.
         For Each org In {"SQLExeMaster_org.mdb", "SQLExeWork_org.mdb"}
             Dim p = Path.Combine(Application.StartupPath, org)
-            If Not File.Exists(p) Then
-                Using cn As New OdbcConnection(AccessDriver & p & ";")
-                    cn.Open()
-                End Using
-            End If
+            If Not File.Exists(p) Then File.WriteAllBytes(p, {})
         Next
         AppGlobals.PathSettings = New SqlMacroRunner()
         AppGlobals.AppIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_iniApp.xml"))
         AppGlobals.PathSettings.ComWorkFolder = _Dir
         Dim Master = Path.Combine(_Dir, "master.mdb")
+        File.WriteAllBytes(Master, {}) ' the Access driver opens only an existing file
         Using cn As New OdbcConnection(AccessDriver & Master & ";")
             cn.Open()
             Exec(cn, "CREATE TABLE 商品 (コード integer, 品名 varchar(20))")

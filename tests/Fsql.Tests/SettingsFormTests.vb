@@ -1,3 +1,5 @@
+Imports System.Data.Odbc
+
 ''' <summary>
 ''' SettingsForm (詳細設定, jobs S1, S6, S17): what its Load shows and locks, and what 「登録」 saves.
 ''' The form reads AppGlobals, so each test sets up the part of it that Sub Main sets up, with the real
@@ -195,6 +197,61 @@ Public Class SettingsFormTests
         Assert.Equal(Returned, AppGlobals.PathSettings.GetConnectionString(0) & "|" & AppGlobals.PathSettings.GetDbDescription(0))
         Assert.StartsWith("販売::", AppGlobals.PathSettings.GetConnectionString(0))
         Assert.Contains("DSN=NewDSN", AppGlobals.PathSettings.GetConnectionString(0))
+    End Sub
+
+    <Fact>
+    Public Sub 接続テストはMySQLとSQLServerのタブの接続文字列でサーバーに届き無いmdbでは失敗する()
+        ' run.sh starts MariaDB (the MySQL driver name) and PostgreSQL (the SQL Server driver name) on
+        ' this machine's default ports, with the database fsqltest and the user fsql.
+        SetUpGlobals(False, True)
+        Using o As New OdbcConnectionForm
+            o.Show()
+            Pump()
+            Dim Fill = Sub(pTab As TabPage, pBoxes As TextBox(), pValues As String())
+                           o.SettingsTabs.SelectedTab = pTab
+                           Pump()
+                           For i = 0 To pBoxes.Length - 1
+                               ' As a user does: into the box, type, on (Validated rebuilds the string).
+                               pBoxes(i).Select()
+                               pBoxes(i).Text = pValues(i)
+                               o.TestConnectionButton.Select()
+                           Next
+                       End Sub
+            Dim Test = Function() As String
+                           Dim Shown = ""
+                           AnswerMessageBox(DialogResult.OK, Sub(t) Shown = t)
+                           o.TestConnectionButton.PerformClick()
+                           Return Shown
+                       End Function
+            Dim Cl As New ClsAtCom
+            Dim Login = {"127.0.0.1", "fsqltest", "fsql", "fsql"}
+
+            Fill(o.MySqlTab, {o.MySqlServerNameBox, o.MySqlDatabaseNameBox, o.MySqlUserIdBox, o.MySqlPasswordBox}, Login)
+            Assert.Contains("Driver={mySQL ODBC 5.1 Driver};", o.ConnectionStringBox.Text)
+            Assert.Contains("成功", Test())
+            Using cn As New OdbcConnection(Cl.AtSQL_接続文字列取出(o.ConnectionStringBox.Text)), cmd As New OdbcCommand("SELECT VERSION()", cn)
+                cn.Open()
+                Assert.Contains("MariaDB", CStr(cmd.ExecuteScalar()))
+            End Using
+
+            Fill(o.SqlServerTab, {o.SqlServerServerNameBox, o.SqlServerDatabaseNameBox, o.SqlServerUserIdBox, o.SqlServerPasswordBox}, Login)
+            Assert.Contains("Driver={SQL Server};", o.ConnectionStringBox.Text)
+            Assert.Contains("成功", Test())
+            Using cn As New OdbcConnection(Cl.AtSQL_接続文字列取出(o.ConnectionStringBox.Text)), cmd As New OdbcCommand("SELECT version()", cn)
+                cn.Open()
+                Assert.Contains("PostgreSQL", CStr(cmd.ExecuteScalar()))
+            End Using
+
+            ' A mistyped Access file is an error, as with the real driver, and no file is made: the
+            ' driver's error, then the test's result.
+            Dim Missing = Path.Combine(_Dir, "missing.mdb")
+            Fill(o.AccessTab, {o.AccessFileNameBox}, {Missing})
+            Dim Failed = ""
+            AnswerMessageBox(DialogResult.OK, Sub(t) AnswerMessageBox(DialogResult.OK, Sub(t2) Failed = t2))
+            o.TestConnectionButton.PerformClick()
+            Assert.Contains("接続テスト に、失敗しました。", Failed)
+            Assert.False(File.Exists(Missing))
+        End Using
     End Sub
 
 End Class

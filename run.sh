@@ -21,11 +21,17 @@ install_packages() {
     sed -i 's/^# *ja_JP.UTF-8/ja_JP.UTF-8/' /etc/locale.gen; grep -q '^ja_JP.UTF-8' /etc/locale.gen || echo 'ja_JP.UTF-8 UTF-8' >> /etc/locale.gen
     locale-gen >/dev/null
   fi
+  # Shift_JIS (code page 932) as on the Japanese Windows the programs are written for: Mono's Encoding.Default
+  # follows the locale.
+  locale -a | grep -qi '^ja_JP.sjis$' || localedef --no-warnings=ascii -f SHIFT_JIS -i ja_JP ja_JP.SJIS
   [ -f /usr/lib/mono/gac/Microsoft.VisualBasic/10.0.0.0__b03f5f7f11d50a3a/Microsoft.VisualBasic.dll ] ||
     { echo "Visual Basic run-time for Mono is missing from /usr/lib/mono/gac/Microsoft.VisualBasic"; exit 1; }
-  export LANG=ja_JP.UTF-8 LC_ALL=ja_JP.UTF-8 MONO_IOMAP=all
+  export LANG=ja_JP.SJIS LC_ALL=ja_JP.SJIS MONO_IOMAP=all
   # Access/Excel ODBC stand-in (stubs/odbc): built here, registered in the project's own odbcinst.ini
   ODBCSYSINI=$("$ROOT/stubs/odbc/build.sh"); export ODBCSYSINI
+  # The desktop's file association and Notepad (stubs/desktop): what the programs open is written to STUB_OPEN_FILE.
+  export PATH="$ROOT/stubs/desktop:$PATH" STUB_OPEN_FILE=/tmp/stub-open/open.log
+  mkdir -p /tmp/stub-open && chmod 777 /tmp/stub-open
 }
 
 # Stand-in printer: a CUPS queue on the backend stubs/printer/stubfile, writing each job to $STUB_PRINTER_FILE,

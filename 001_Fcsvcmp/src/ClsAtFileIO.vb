@@ -457,7 +457,7 @@ Public Class ClsAtFileIO
         If ofd.ShowDialog() = DialogResult.OK Then
             sFileName = ofd.FileName
             If pExeFG Then
-                System.Diagnostics.Process.Start(ofd.FileName)
+                ClsAtFileIO.at関連付け起動(ofd.FileName)
             End If
             ofd.Dispose()
             Return (sFileName)
@@ -466,6 +466,29 @@ Public Class ClsAtFileIO
         ofd.Dispose()
         Return ("")
 
+    End Function
+
+    ''------------------------------------------------------
+    ''
+    ''  関連付けされたソフトで起動（ファイル、フォルダ、URL）
+    ''
+    ''    Process.Start(pPath, pArguments) as on Windows. Where the run-time cannot (Mono on Linux refuses a
+    ''    document, folder or URL with a Win32Exception), the path goes to the desktop's opener xdg-open.
+    ''    A missing file or folder still throws, as Process.Start does.
+    ''
+    ''------------------------------------------------------
+    Public Shared Function at関連付け起動(ByVal pPath As String, Optional ByVal pArguments As String = "") As Process
+        Try
+            Return Process.Start(pPath, pArguments)
+        Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
+            Dim sTarget As String = pPath.Trim().Trim(""""c)
+            ' Without a scheme (http:, file:, mailto:) it is a path: xdg-open does not read "\".
+            If Not sTarget.Contains(":") Then
+                sTarget = sTarget.Replace("\", "/")
+                If Not System.IO.File.Exists(sTarget) AndAlso Not System.IO.Directory.Exists(sTarget) Then Throw
+            End If
+            Return Process.Start("xdg-open", """" & sTarget & pArguments & """")
+        End Try
     End Function
 
 #End Region

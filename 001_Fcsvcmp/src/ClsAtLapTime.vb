@@ -358,7 +358,7 @@ Public Class ClsAtLapTime
                    _ErrCnt(cStatus_警告) > 0 Or _
                    _ErrCnt(cStatus_重大) > 0 Then
 
-                    Process.Start(_LogFileName)
+                    ClsAtFileIO.at関連付け起動(_LogFileName)
 
                 End If
             Case cStatus_注意
@@ -366,25 +366,25 @@ Public Class ClsAtLapTime
                    _ErrCnt(cStatus_警告) > 0 Or _
                    _ErrCnt(cStatus_重大) > 0 Then
 
-                    Process.Start(_LogFileName)
+                    ClsAtFileIO.at関連付け起動(_LogFileName)
 
                 End If
             Case cStatus_警告
                 If _ErrCnt(cStatus_警告) > 0 Or _
                    _ErrCnt(cStatus_重大) > 0 Then
 
-                    Process.Start(_LogFileName)
+                    ClsAtFileIO.at関連付け起動(_LogFileName)
 
                 End If
             Case cStatus_重大
                 If _ErrCnt(cStatus_重大) > 0 Then
 
-                    Process.Start(_LogFileName)
+                    ClsAtFileIO.at関連付け起動(_LogFileName)
 
                 End If
             Case Else
 
-                Process.Start(_LogFileName)
+                ClsAtFileIO.at関連付け起動(_LogFileName)
 
         End Select
 

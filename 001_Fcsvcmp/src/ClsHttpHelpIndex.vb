@@ -220,12 +220,12 @@ Public Class ClsHttpHelpIndex
             pSTR = pSTR.Trim
             ' The part before "#" is started and the anchor is passed as its argument.
             If pSTR.IndexOf("#") < 0 Then
-                System.Diagnostics.Process.Start(pSTR.Trim)
+                ClsAtFileIO.at関連付け起動(pSTR.Trim)
             Else
                 s1 = _AtCom.atStrSpritLeft(pSTR, "#")
                 s2 = _AtCom.atStrSpritRight(pSTR, "#")
 
-                System.Diagnostics.Process.Start(s1, "#" + s2)
+                ClsAtFileIO.at関連付け起動(s1, "#" + s2)
             End If
 
             RTN = 1

@@ -698,7 +698,7 @@ Friend Class FrmAtGuridFilterB
         Next
         _AtFileIO.atLogOutSjis(LogFileName, OutString, True, "shift_jis")
         '確認表示
-        System.Diagnostics.Process.Start(LogFileName)
+        ClsAtFileIO.at関連付け起動(LogFileName)
     End Sub
 
     Private Sub btn件数一覧出力_項目のみ_Click(sender As Object, e As EventArgs) Handles btn件数一覧出力_項目のみ.Click
@@ -713,7 +713,7 @@ Friend Class FrmAtGuridFilterB
         Next
         _AtFileIO.atLogOutSjis(LogFileName, OutString, True, "shift_jis")
         '確認表示
-        System.Diagnostics.Process.Start(LogFileName)
+        ClsAtFileIO.at関連付け起動(LogFileName)
     End Sub
 
 End Class

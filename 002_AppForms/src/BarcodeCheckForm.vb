@@ -254,7 +254,7 @@ Public Class BarcodeCheckForm
             If n > 0 Then
                 ' The path is quoted so a folder with spaces opens as one file in its associated
                 ' program.
-                System.Diagnostics.Process.Start("""" & Path & """")
+                ClsAtFileIO.at関連付け起動("""" & Path & """")
 
 
                 Me.ResultTextBox.Text = ""

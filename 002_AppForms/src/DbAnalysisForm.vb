@@ -367,7 +367,7 @@ Public Class DbAnalysisForm
             ' The previous _Test.txt is archived before it is overwritten.
             Me.FileTool.ArchiveFile(fnm, 10)
             Me.FileTool.WriteLog(fnm, sch1, True, False, "shift_jis")
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
             ' 出力ファイルのテキストボックスに追加
             Dim u As MainForm = CType(Me.Owner, MainForm)
             u.RefreshFileList()
@@ -407,7 +407,7 @@ Public Class DbAnalysisForm
         fnm = AppGlobals.PathSettings.OutFolder & "\_Select_" & Me.TableNameTextBox.Text & ".txt"
         Me.FileTool.ArchiveFileSilently(fnm, 5)
         Me.FileTool.WriteLog(fnm, "-- 注意）このSQL文は、参照用です。テスト実行はできません。" & vbCrLf & sch1, True, False, "shift_jis")
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
 
         Return 1
 
@@ -624,7 +624,7 @@ Public Class DbAnalysisForm
         sch1 = DbScriptTools.CreateAccessTableScript(Me.ColumnInfos, Me.TableNameTextBox.Text.Trim, False, "")
         Me.FileTool.ArchiveFile(fnm, 3)
         Me.FileTool.WriteLog(fnm, sch1, True, False, "shift_jis")
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
         Return 1
 
     End Function
@@ -648,7 +648,7 @@ Public Class DbAnalysisForm
             Fnm = AppGlobals.PathSettings.DbDefinitionFolder & "\View定義_" & Me.TableNameTextBox.Text.Trim & ".XLS"
         End If
         If System.IO.File.Exists(Fnm) = True Then
-            System.Diagnostics.Process.Start(Fnm)
+            ClsAtFileIO.at関連付け起動(Fnm)
         Else
             MessageBox.Show("定義ファイルは、まだ作成されていません")
         End If
@@ -686,7 +686,7 @@ Public Class DbAnalysisForm
             fnm0 = System.IO.Path.GetFileNameWithoutExtension(Fnm)
             r = Me.ExcelTool.WriteExcelFile(Fnm, fnm0, "", "", "", Me.SqlTool.atGetNow日時文字列(), Me.StatusBarLabel, False, 14, True, 1, 1)
 
-            System.Diagnostics.Process.Start(Fnm)
+            ClsAtFileIO.at関連付け起動(Fnm)
         End If
     End Sub
 
@@ -835,7 +835,7 @@ Public Class DbAnalysisForm
 
             Me.FileTool.ArchiveFile(fnm, 2)
             Me.FileTool.WriteLog(fnm, sch1, True, False, "shift_jis")
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
 
             Me.StatusBarLabel.Text = "データ件数 一括調査  終了"
             Me.StatusBarLabel.Refresh()
@@ -895,7 +895,7 @@ Public Class DbAnalysisForm
             Me.FileTool.ArchiveFile(fnm, 2)
             sic1 = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
 
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
             Me.StatusBarLabel.Text = ""
 
         Catch ex As System.Exception
@@ -944,7 +944,7 @@ Public Class DbAnalysisForm
             Me.FileTool.ArchiveFile(fnm, 2)
             sic1 = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
 
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
             Me.StatusBarLabel.Text = ""
 
         Catch ex As System.Exception
@@ -1041,7 +1041,7 @@ Public Class DbAnalysisForm
         Dim fnm As String
 
         fnm = AppGlobals.PathSettings.SqlTemplateFolder & "\_Test.txt"
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
 
     End Sub
 
@@ -1052,7 +1052,7 @@ Public Class DbAnalysisForm
         Dim fnm As String
 
         fnm = AppGlobals.PathSettings.SqlTemplateFolder & "\_Test.txt"
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
 
     End Sub
 

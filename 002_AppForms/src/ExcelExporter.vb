@@ -325,7 +325,7 @@ Partial Public Class ExcelExporter
                 stage = 20
                 ' Opens the saved file with its associated application, after the automation
                 ' instance has already been closed.
-                System.Diagnostics.Process.Start(iXlsFile)
+                ClsAtFileIO.at関連付け起動(iXlsFile)
             Catch ex As Exception
                 MessageBox.Show("Excel エクセル表示 Error On AtModDBXls行固定(表示)  Ver=" & version & "Err=" & stage & vbCrLf & "XlsFileName=" & iXlsFile & vbCrLf & vbCrLf & "Err=" & ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ShowStatus("", iLabel)

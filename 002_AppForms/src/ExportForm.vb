@@ -294,7 +294,7 @@ Public Class ExportForm
         ' GetDirectoryName returns the parent of the folder in the text box. For example,
         ' C:\out\data opens C:\out.
         Dim DirAddress As String = System.IO.Path.GetDirectoryName(Me.OutputFileTextBox.Text)
-        System.Diagnostics.Process.Start(DirAddress)
+        ClsAtFileIO.at関連付け起動(DirAddress)
     End Sub
     Private Sub btn出力_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton.Click
         Dim intERR As Integer

@@ -581,7 +581,7 @@ Public Class ExportForm2
         Dim FilePath4 As String
         FilePath4 = System.IO.Path.GetDirectoryName(OutFileTextBox.Text)
         ' This opens the output file's folder through the shell.
-        System.Diagnostics.Process.Start(FilePath4)
+        ClsAtFileIO.at関連付け起動(FilePath4)
     End Sub
 
     '''=========================================================================
@@ -647,9 +647,9 @@ Public Class ExportForm2
 
             '出力結果表示
             If XlsRadio.Checked = True Then
-                Process.Start(OutFileName)              '関連付けされたソフトで起動
+                ClsAtFileIO.at関連付け起動(OutFileName)              '関連付けされたソフトで起動
             ElseIf EncodeTypeCombo.Text = "shift_jis" Then
-                Process.Start(OutFileName)              '関連付けされたソフトで起動
+                ClsAtFileIO.at関連付け起動(OutFileName)              '関連付けされたソフトで起動
             Else
                 Process.Start("Notepad", OutFileName)     'メモ帳で起動
 

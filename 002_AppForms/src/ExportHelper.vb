@@ -81,7 +81,7 @@ Module ExportHelper
         Dim rssheetname As String = IO.Path.GetFileNameWithoutExtension(ris)
         Dim ress As Integer = clsXL.WriteExcelFile(ris, rssheetname, "", "", "", clsHt.atGetNow日時文字列(), rsende, False, 14, True, 1, 1)
 
-        System.Diagnostics.Process.Start(ris)
+        ClsAtFileIO.at関連付け起動(ris)
         rsende.Text = "エクセル出力成功 件数= " & CStr(ri2)
 
         Return ri2
@@ -107,7 +107,7 @@ Module ExportHelper
 
         ' Outputs of 100000 rows or more are not opened automatically. Only the path is shown.
         If ri2 < 100000 Then
-            System.Diagnostics.Process.Start(ris)
+            ClsAtFileIO.at関連付け起動(ris)
         Else
             System.Windows.Forms.MessageBox.Show("CSV出力終了" & vbCrLf & vbCrLf & "ファイル名= " & ris & vbCrLf & vbCrLf, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If

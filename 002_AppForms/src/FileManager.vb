@@ -450,7 +450,7 @@ Public Class FileManager
             ' opens it with its associated program.
             selectedName = Dialog.FileName
             If openSelected = True Then
-                System.Diagnostics.Process.Start(Dialog.FileName)   '選択したファイルを表示する
+                ClsAtFileIO.at関連付け起動(Dialog.FileName)   '選択したファイルを表示する
             End If
 
             Dialog.Dispose()
@@ -4124,7 +4124,7 @@ L0:
             WriteLogLine(logPath, "追加", lines(wkf), "")
         Next
 
-        System.Diagnostics.Process.Start("""" & logPath & """")
+        ClsAtFileIO.at関連付け起動("""" & logPath & """")
 
         Return 1
     End Function

@@ -187,9 +187,9 @@ Partial Public Class HelpIndex
                 If rsTmpURL.IndexOf("#") >= 0 Then
                     Dim ris As String = clsHt.atStrSpritLeft(rsTmpURL, "#")
                     Dim ris2 As String = clsHt.atStrSpritRight(rsTmpURL, "#")
-                    System.Diagnostics.Process.Start(ris, "#" & ris2)
+                    ClsAtFileIO.at関連付け起動(ris, "#" & ris2)
                 Else
-                    System.Diagnostics.Process.Start(rsTmpURL.Trim)
+                    ClsAtFileIO.at関連付け起動(rsTmpURL.Trim)
                 End If
                 riRes = 1
             Catch ex As Exception

@@ -71,7 +71,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OnHomepageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeventeenthMenuItem.Click
-        System.Diagnostics.Process.Start(AppGlobals.PathSettings.LoadedSqlPath)
+        ClsAtFileIO.at関連付け起動(AppGlobals.PathSettings.LoadedSqlPath)
     End Sub
     Private Sub OnBrowseSqlClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitMenuItem.Click
         Dim str_Filename As String
@@ -117,14 +117,14 @@ Partial Public Class MainForm
     Private Sub OnOpenFolderClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirdMenuItem.Click
         Dim cFile_name As String
         cFile_name = AppGlobals.PathSettings.SqlTemplateFolder + "\" + Me.SelectorCombo.Text.Trim()
-        System.Diagnostics.Process.Start(cFile_name)
+        ClsAtFileIO.at関連付け起動(cFile_name)
     End Sub
     Private Sub OnOpenOutputFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighteenthMenuItem.Click
         Dim cXlsPath As String
         cXlsPath = AppGlobals.PathSettings.OutFile
         ' A missing output file is skipped without a message.
         If System.IO.File.Exists(cXlsPath) = True Then
-            System.Diagnostics.Process.Start(cXlsPath)
+            ClsAtFileIO.at関連付け起動(cXlsPath)
         End If
     End Sub
     '
@@ -217,7 +217,7 @@ Partial Public Class MainForm
                 s_opn_file_path = Application.StartupPath + "\Fsql_Manual_Useonly.pdf"
 
             End If
-            System.Diagnostics.Process.Start(s_opn_file_path)
+            ClsAtFileIO.at関連付け起動(s_opn_file_path)
 
         Catch ex As Exception
             '
@@ -232,7 +232,7 @@ Partial Public Class MainForm
 
         Try
             s_opn_file_path = Application.StartupPath + "\Fsql_Manual_Free.pdf"
-            System.Diagnostics.Process.Start(s_opn_file_path)
+            ClsAtFileIO.at関連付け起動(s_opn_file_path)
 
         Catch ex As Exception
             '
@@ -250,7 +250,7 @@ Partial Public Class MainForm
         Try
             'マニュアルは、オープンの時のままにする。
             s_opn_file_path = Application.StartupPath + "\Fsql_Manual.pdf"
-            System.Diagnostics.Process.Start(s_opn_file_path)
+            ClsAtFileIO.at関連付け起動(s_opn_file_path)
 
         Catch ex As Exception
             MessageBox.Show("表示するファイルがありません。" + vbCrLf + _
@@ -265,7 +265,7 @@ Partial Public Class MainForm
         Try
             'マニュアルは、オープンの時のままにする。
             s_opn_file_path = Application.StartupPath + "\Fsql_ConnectDB.pdf"
-            System.Diagnostics.Process.Start(s_opn_file_path)
+            ClsAtFileIO.at関連付け起動(s_opn_file_path)
 
         Catch ex As Exception
             MessageBox.Show("表示するファイルがありません。" + vbCrLf + _
@@ -300,7 +300,7 @@ Partial Public Class MainForm
 
         _fileSelector.WriteLog(s_Path, sData, True, False, "shift_jis")
         Try
-            System.Diagnostics.Process.Start(s_Path)
+            ClsAtFileIO.at関連付け起動(s_Path)
         Catch ex As Exception
         End Try
 
@@ -310,7 +310,7 @@ Partial Public Class MainForm
         Dim s_file_path As String
         s_file_path = AppGlobals.PathSettings.ExeLogPath
         Try
-            System.Diagnostics.Process.Start(s_file_path)
+            ClsAtFileIO.at関連付け起動(s_file_path)
 
         Catch ex As Exception
         End Try
@@ -471,7 +471,7 @@ Partial Public Class MainForm
             MessageBox.Show("エラーが発生しました。" + vbCrLf + vbCrLf + "Err=" + sErr, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' On failure the execution log is opened. An error while opening it is ignored.
             Try
-                System.Diagnostics.Process.Start(AppGlobals.PathSettings.ExeLogPath)
+                ClsAtFileIO.at関連付け起動(AppGlobals.PathSettings.ExeLogPath)
             Catch ex As Exception
             End Try
         End If
@@ -1088,7 +1088,7 @@ Partial Public Class MainForm
         If iRet >= 0 Then
             AppGlobals.PathSettings.OutFile = sOutFile
             Try
-                System.Diagnostics.Process.Start(sOutFile)
+                ClsAtFileIO.at関連付け起動(sOutFile)
             Catch ex As Exception
             End Try
         End If

@@ -796,7 +796,7 @@ Public Class MainForm2
         Next
         mbp.ArchiveFile(FM_Dic, 3)
         mbp.WriteLog(FM_Dic, ListText, True, False, "shift_jis")
-        System.Diagnostics.Process.Start(FM_Dic)
+        ClsAtFileIO.at関連付け起動(FM_Dic)
     End Sub
 
     Private Sub ToolStripMenu予約語調査_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu予約語調査.Click
@@ -899,7 +899,7 @@ Public Class MainForm2
 
         mbp.ArchiveFile(FM_Dic, 20)
         mbp.WriteLog(FM_Dic, LInCntF, True, False, "shift_jis")
-        System.Diagnostics.Process.Start(FM_Dic)
+        ClsAtFileIO.at関連付け起動(FM_Dic)
         Return LInCntF
     End Function
 
@@ -935,7 +935,7 @@ Public Class MainForm2
         ret = dlg.ShowDialog()
 
         If ret = System.Windows.Forms.DialogResult.OK Then
-            System.Diagnostics.Process.Start(dlg.FileName)
+            ClsAtFileIO.at関連付け起動(dlg.FileName)
         End If
 
         dlg.Dispose()
@@ -996,7 +996,7 @@ Public Class MainForm2
 
         mbp.ArchiveFile(FM_Dic, 20)
         mbp.WriteLog(FM_Dic, LInCntF, True, False, "shift_jis")
-        System.Diagnostics.Process.Start(FM_Dic)
+        ClsAtFileIO.at関連付け起動(FM_Dic)
 
         Return aFM_ARRY_TablesDef.Length
     End Function

@@ -17,7 +17,7 @@ Public Class RecordFolderDialog
             MessageBox.Show("フォルダがありません。" & vbCrLf & vbCrLf & mFolder, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
-        System.Diagnostics.Process.Start(mFolder)
+        ClsAtFileIO.at関連付け起動(mFolder)
     End Sub
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click

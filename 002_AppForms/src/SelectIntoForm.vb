@@ -303,7 +303,7 @@ Partial Public Class SelectIntoForm
         Next
 
         ' The log opens in its associated program before the success box appears.
-        Call Process.Start(logFileName)
+        Call ClsAtFileIO.at関連付け起動(logFileName)
 
         MessageBox.Show("Select InTo 成功" _
                  & vbCrLf & vbCrLf _
@@ -470,8 +470,8 @@ Partial Public Class SelectIntoForm
         Next
 
         sqlHelper.atStatusBar("", Me.StatusLabel)
-        Call Process.Start(AppGlobals.PathSettings.DbDefinitionFolder)
-        Call Process.Start(logFileName)
+        Call ClsAtFileIO.at関連付け起動(AppGlobals.PathSettings.DbDefinitionFolder)
+        Call ClsAtFileIO.at関連付け起動(logFileName)
 
         MessageBox.Show("定義書 出力完了" _
                   & vbCrLf _
@@ -551,7 +551,7 @@ Partial Public Class SelectIntoForm
             Dim str As String = System.IO.Path.GetFileNameWithoutExtension(defname) 'フルパス名から、ファイル名を抽出
             Dim RefNo As Integer
             RefNo = excel.WriteExcelFile(defname, str, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
-            Call Process.Start(defname)
+            Call ClsAtFileIO.at関連付け起動(defname)
             Return 1
         Else
             Return -1
@@ -632,7 +632,7 @@ Partial Public Class SelectIntoForm
                 ' export touches its file, so an older export of it is left in place.
                 cntTbl = db.GetRecordCount(AppGlobals.PathSettings.GetConnection(inpDB), selectStr, tblname)
                 If cntTbl < 0 Then
-                    Call Process.Start(logFileName)
+                    Call ClsAtFileIO.at関連付け起動(logFileName)
                     MessageBox.Show("Error  " & TblFolderName _
                      & vbCrLf & tblname _
                     & vbCrLf & "" _
@@ -664,7 +664,7 @@ Partial Public Class SelectIntoForm
                         fileMgr.WriteLog(logFileName, "Err:      -:" & ExcelFileName _
                          & vbCrLf _
                         & tblname, True, False, "shift_jis")
-                        Call Process.Start(logFileName)
+                        Call ClsAtFileIO.at関連付け起動(logFileName)
                         MessageBox.Show("Error  " & TblFolderName _
                          & vbCrLf & tblname _
                         & vbCrLf & "" _
@@ -681,8 +681,8 @@ Partial Public Class SelectIntoForm
 
         sqlHelper.atStatusBar("", Me.StatusLabel)
         ' The folder is opened only if at least one file was written; the log always opens.
-        If LogCnt > 0 Then Call Process.Start(AppGlobals.PathSettings.OutFolder)
-        Call Process.Start(logFileName)
+        If LogCnt > 0 Then Call ClsAtFileIO.at関連付け起動(AppGlobals.PathSettings.OutFolder)
+        Call ClsAtFileIO.at関連付け起動(logFileName)
 
         MessageBox.Show("エクセル 出力完了" _
                          & vbCrLf _
@@ -792,7 +792,7 @@ Partial Public Class SelectIntoForm
         If ret > 0 Then
             Dim str As String = System.IO.Path.GetFileNameWithoutExtension(ExcelFileName) 'フルパス名から、ファイル名を抽出
             RefNo = excel.WriteExcelFile(ExcelFileName, str, "", "", "", sqlHelper.atGetNow日時文字列(), Me.StatusLabel, False, 14, True, 1, 1)
-            Call Process.Start(ExcelFileName)
+            Call ClsAtFileIO.at関連付け起動(ExcelFileName)
             Return 1
         Else
             MessageBox.Show("Error " _
@@ -868,7 +868,7 @@ Partial Public Class SelectIntoForm
                     fileMgr.WriteLog(logFileName, "Err:      -:" & CsvFileName _
                      & vbCrLf _
                      & tblname, True, False, "shift_jis")
-                    Call Process.Start(logFileName)
+                    Call ClsAtFileIO.at関連付け起動(logFileName)
                     MessageBox.Show("Error  " & TblFolderName _
                      & vbCrLf & tblname _
                      & vbCrLf & "" _
@@ -882,8 +882,8 @@ Partial Public Class SelectIntoForm
         Next
 
         sqlHelper.atStatusBar("", Me.StatusLabel)
-        If LogCnt > 0 Then Call Process.Start(AppGlobals.PathSettings.OutFolder)
-        Call Process.Start(logFileName)
+        If LogCnt > 0 Then Call ClsAtFileIO.at関連付け起動(AppGlobals.PathSettings.OutFolder)
+        Call ClsAtFileIO.at関連付け起動(logFileName)
         MessageBox.Show("csv 出力完了" _
                          & vbCrLf _
                          & vbCrLf _
@@ -962,7 +962,7 @@ Partial Public Class SelectIntoForm
             ' Files under 100,000 rows are opened directly; larger ones only report the file name.
             ' For example, 99,999 rows opens the file, while 100,000 shows the box.
             If ret < 100000 Then
-                Call Process.Start(CsvFileName)
+                Call ClsAtFileIO.at関連付け起動(CsvFileName)
             Else
                 MessageBox.Show("CSV出力終了" _
                          & vbCrLf _
@@ -1131,7 +1131,7 @@ Partial Public Class SelectIntoForm
         If ret > 0 Then
 
             sqlHelper.atStatusBar("  エクセル表示中。。", Me.StatusLabel)
-            Call Process.Start(OutPutFileName)
+            Call ClsAtFileIO.at関連付け起動(OutPutFileName)
 
         End If
 

@@ -113,7 +113,7 @@ Partial Public Class SettingsForm
         StartPos = AppGlobals.Log.LogFileName
         ' Process.Start passes the address to the shell, which opens it with its registered
         ' handler.
-        System.Diagnostics.Process.Start(StartPos)
+        ClsAtFileIO.at関連付け起動(StartPos)
 
     End Sub
 
@@ -373,7 +373,7 @@ Partial Public Class SettingsForm
         Dim defDir As String
         defDir = System.IO.Path.GetDirectoryName(AppGlobals.Calendar.GetDataFilePath(0))
         ' The quoted directory is passed to the shell, which opens it as a folder window.
-        System.Diagnostics.Process.Start(Chr(34) & defDir & Chr(34))
+        ClsAtFileIO.at関連付け起動(Chr(34) & defDir & Chr(34))
     End Sub
 
 

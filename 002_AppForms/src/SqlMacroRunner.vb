@@ -1644,7 +1644,7 @@ Partial Public Class SqlMacroRunner
                                             End If
                                         End If
                                         Try
-                                            System.Diagnostics.Process.Start("""" & ps_OutFile & """")
+                                            ClsAtFileIO.at関連付け起動("""" & ps_OutFile & """")
                                         Catch ex As Exception
                                             MessageBox.Show("エクセルがインストールされていません。", "エラーメッセージ", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                         End Try

@@ -551,7 +551,7 @@ Public Class SqlMaintenanceForm
                     _fileHelper.ArchiveFile(ファイル名, 10)
                     Dim wk出力 As String = 一覧取得()
                     _fileHelper.WriteLog(ファイル名, wk出力, True, False, "shift_jis")
-                    Diagnostics.Process.Start(ファイル名)
+                    ClsAtFileIO.at関連付け起動(ファイル名)
                     Return -1
                 End If
                 wkCnt = wkCnt + 1
@@ -676,7 +676,7 @@ Public Class SqlMaintenanceForm
         can既存 = can既存 & vbCrLf & "＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠＠" & vbCrLf & can連結
         _fileHelper.WriteLog(wkパス, can既存, True, False, "shift_jis")
 
-        Diagnostics.Process.Start(wkパス)
+        ClsAtFileIO.at関連付け起動(wkパス)
     End Sub
 
 #End Region

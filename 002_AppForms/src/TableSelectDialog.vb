@@ -73,7 +73,7 @@ Public Class TableSelectDialog
     Private Sub ListFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListFileButton.Click
         System.IO.File.WriteAllText(ListFile, ListText, System.Text.Encoding.GetEncoding("shift_jis"))
         Try
-            System.Diagnostics.Process.Start(ListFile)
+            ClsAtFileIO.at関連付け起動(ListFile)
         Catch ex As Exception
             MessageBox.Show("一覧を出力しました。" & vbCrLf & ListFile, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

@@ -26,6 +26,11 @@ gcc -shared -fPIC -O2 -Wall -Wextra -o "$lib.tmp" "$here/accessxls_odbc.c" \
   -DSQLITEODBC_PATH="\"$sqliteodbc\"" \
   -Wl,--no-as-needed "$sqliteodbc" -Wl,-rpath,"$(dirname "$sqliteodbc")" -ldl
 mv -f "$lib.tmp" "$lib"
+# In front of it the ANSI code page layer (codepage_odbc.c), which is the library unixODBC loads.
+gcc -shared -fPIC -O2 -Wall -Wextra -o "$out/libcodepage_odbc.so.tmp" "$here/codepage_odbc.c" \
+  -DACCESSXLS_PATH="\"$lib\"" -Wl,--no-as-needed "$lib" -Wl,-rpath,"$out" -ldl
+mv -f "$out/libcodepage_odbc.so.tmp" "$out/libcodepage_odbc.so"
+lib=$out/libcodepage_odbc.so
 
 ini=""
 while IFS= read -r line || [ -n "$line" ]; do ini+="${line//@DRIVER@/$lib}"$'\n'; done < "$here/odbcinst.ini"

@@ -88,6 +88,41 @@ Public Class MainFormTests
         tm.Start()
     End Sub
 
+    ''' <summary>Answers every message box with OK and adds its text to pMsgs, until StopAnswering.</summary>
+    Private Shared Sub AnswerEveryMessageBox(pMsgs As List(Of String))
+        AnswerMessageBox(Sub(t)
+                             pMsgs.Add(t)
+                             AnswerEveryMessageBox(pMsgs)
+                         End Sub)
+    End Sub
+
+    Private Shared Sub StopAnswering()
+        Timers.ForEach(Sub(t) t.Stop())
+        Timers.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' The text that the desktop stand-in (stubs/desktop: xdg-open, Notepad) writes to STUB_OPEN_FILE, which run.sh
+    ''' sets, from pFrom on: the paths the program asked to open. Waits up to 5 s for pExpected, as the stand-in runs
+    ''' as its own process.
+    ''' </summary>
+    Private Shared Function OpenedSince(pFrom As Long, pExpected As String) As String
+        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
+        Assert.False(String.IsNullOrEmpty(Log), "run.sh sets STUB_OPEN_FILE")
+        Dim Seen As String = ""
+        For i = 1 To 100
+            If File.Exists(Log) Then Seen = Text.Encoding.UTF8.GetString(File.ReadAllBytes(Log).Skip(CInt(pFrom)).ToArray())
+            If Seen.Contains(pExpected) Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Return Seen
+    End Function
+
+    Private Shared Function OpenLogLength() As Long
+        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
+        Return If(String.IsNullOrEmpty(Log) OrElse Not File.Exists(Log), 0, New FileInfo(Log).Length)
+    End Function
+
     <Fact>
     Public Sub 雛型を選び入力して画面表示するとDB8の行が表に出て入力が履歴に残る()
         SetUpWorkFolder()
@@ -115,6 +150,48 @@ Public Class MainFormTests
                 cmd.Parameters.AddWithValue("@i", "コード")
                 Assert.Equal("2", CStr(cmd.ExecuteScalar()))
             End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 雛型をCSV出力するとOutに行が書かれメモ帳で開かれる()
+        SetUpWorkFolder()
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            AppGlobals.CurrentSession.CreateTable()
+            f.SelectorCombo.Text = "商品一覧.sql"
+            f.ThirteenthButton.PerformClick()
+            f.SeventhEntryBox.Text = "2"
+            Dim Msgs As New List(Of String)
+            Dim From = OpenLogLength()
+            AnswerEveryMessageBox(Msgs)
+            f.SettingsMenuItem.PerformClick()
+            StopAnswering()
+            Assert.Equal({"成功しました。"}, Msgs)
+            Dim Csv = AppGlobals.PathSettings.OutFolder & "\商品一覧.csv"
+            Assert.Equal({"コード,品名", "2,""みかん""", "3,""ぶどう"""}, File.ReadAllLines(Csv, Text.Encoding.GetEncoding("shift_jis")))
+            Assert.Contains(Csv & vbLf, OpenedSince(From, Csv))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ヘルプの場所を代役のフォルダにするとHPメニューの項目がそのページを開かせる()
+        SetUpWorkFolder()
+        Dim Help = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "..", "stubs", "help"))
+        AppGlobals.HelpWindow = New HelpIndex("")
+        AppGlobals.HelpWindow.Online = "True"
+        AppGlobals.HelpWindow.SetHelpFolder(Help)
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            Dim From = OpenLogLength()
+            Dim Msgs As New List(Of String)
+            AnswerEveryMessageBox(Msgs)
+            f.QaMenuItem.PerformClick()
+            StopAnswering()
+            Assert.Empty(Msgs)
+            Assert.Contains(Help & "/qa.html" & vbLf, OpenedSince(From, "qa.html"))
         End Using
     End Sub
 

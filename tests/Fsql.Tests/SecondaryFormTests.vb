@@ -37,6 +37,49 @@ Public Class SecondaryFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' N1 after X1 with the defaults of both screens: the export writes Shift_JIS and the import reads
+    ''' Encoding.Default, which is Shift_JIS only under the ja_JP.SJIS locale that run.sh sets, as on a Japanese
+    ''' Windows.
+    ''' </summary>
+    <Fact>
+    Public Sub 日本語の表を既定のままCSVにExportし別の表にInportすると同じ行になる()
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "n1.mdb") & ";")
+            cn.Open()
+            For Each Stmt In {"create table 商品 (コード integer, 品名 varchar(20))", "create table 商品2 (コード integer, 品名 varchar(20))",
+                             "insert into 商品 values (1, 'りんご')", "insert into 商品 values (2, 'みかん 愛媛')", "insert into 商品 values (3, 'ぶどう')"}
+                Using cmd As New Data.Odbc.OdbcCommand(Stmt, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Dim Csv As String
+            Using x As New ExportForm2 With {._connection = cn, ._connectionString = "select * from 商品 order by コード", ._outFileName = Path.Combine(_Dir, "商品.csv")}
+                x.Show()
+                Application.DoEvents()
+                x.OutputButton.PerformClick()
+                Csv = x.OutFileTextBox.Text
+            End Using
+            Using m As New OdbcImportForm With {._connection = cn, ._lastDirectory = "select * from 商品2"}
+                m.Show()
+                Application.DoEvents()
+                m.TxtInFileName.Text = Csv
+                AnswerMessageBox(DialogResult.Yes)
+                m.LoadButton.PerformClick()
+            End Using
+            Dim Rows = Function(t As String)
+                           Dim r As New List(Of String)
+                           Using cmd As New Data.Odbc.OdbcCommand("select コード, 品名 from " & t & " order by コード", cn), rd = cmd.ExecuteReader()
+                               While rd.Read()
+                                   r.Add(rd(0).ToString() & "|" & rd(1).ToString())
+                               End While
+                           End Using
+                           Return r
+                       End Function
+            Assert.Equal({"1|りんご", "2|みかん 愛媛", "3|ぶどう"}, Rows("商品2"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub 連続InportのFileList作成は読込フォルダのCSV名を一覧にする()
         For Each n In {"受注.csv", "得意先.CSV", "メモ.txt", "商品.XLS"}

@@ -370,7 +370,7 @@ Public Class DbAnalysisForm
             ' The previous _Test.txt is archived before it is overwritten.
             Me.FileTool.ArchiveFile(fnm, 10)
             Me.FileTool.WriteLog(fnm, sch1, True, False, "shift_jis")
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
             ' 出力ファイルのテキストボックスに追加
             Dim u As MainForm = CType(Me.Owner, MainForm)
             u.RefreshFileList()
@@ -410,7 +410,7 @@ Public Class DbAnalysisForm
         fnm = AppGlobals.PathSettings.OutFolder & "\_Select_" & Me.TableNameTextBox.Text & ".txt"
         Me.FileTool.ArchiveFileSilently(fnm, 5)
         Me.FileTool.WriteLog(fnm, "-- 注意）このSQL文は、参照用です。テスト実行はできません。" & vbCrLf & sch1, True, False, "shift_jis")
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
 
         Return 1
 
@@ -627,7 +627,7 @@ Public Class DbAnalysisForm
         sch1 = DbScriptTools.CreateAccessTableScript(Me.ColumnInfos, Me.TableNameTextBox.Text.Trim, False, "")
         Me.FileTool.ArchiveFile(fnm, 3)
         Me.FileTool.WriteLog(fnm, sch1, True, False, "shift_jis")
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
         Return 1
 
     End Function
@@ -651,7 +651,7 @@ Public Class DbAnalysisForm
             Fnm = AppGlobals.PathSettings.DbDefinitionFolder & "\View定義_" & Me.TableNameTextBox.Text.Trim & ".XLS"
         End If
         If System.IO.File.Exists(Fnm) = True Then
-            System.Diagnostics.Process.Start(Fnm)
+            ClsAtFileIO.at関連付け起動(Fnm)
         Else
             MessageBox.Show("定義ファイルは、まだ作成されていません")
         End If
@@ -689,7 +689,7 @@ Public Class DbAnalysisForm
             fnm0 = System.IO.Path.GetFileNameWithoutExtension(Fnm)
             r = Me.ExcelTool.WriteExcelFile(Fnm, fnm0, "", "", "", Me.SqlTool.atGetNow日時文字列(), Me.StatusBarLabel, False, 14, True, 1, 1)
 
-            System.Diagnostics.Process.Start(Fnm)
+            ClsAtFileIO.at関連付け起動(Fnm)
         End If
     End Sub
 
@@ -838,7 +838,7 @@ Public Class DbAnalysisForm
 
             Me.FileTool.ArchiveFile(fnm, 2)
             Me.FileTool.WriteLog(fnm, sch1, True, False, "shift_jis")
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
 
             Me.StatusBarLabel.Text = "データ件数 一括調査  終了"
             Me.StatusBarLabel.Refresh()
@@ -898,7 +898,7 @@ Public Class DbAnalysisForm
             Me.FileTool.ArchiveFile(fnm, 2)
             sic1 = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
 
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
             Me.StatusBarLabel.Text = ""
 
         Catch ex As System.Exception
@@ -947,7 +947,7 @@ Public Class DbAnalysisForm
             Me.FileTool.ArchiveFile(fnm, 2)
             sic1 = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
 
-            System.Diagnostics.Process.Start(fnm)
+            ClsAtFileIO.at関連付け起動(fnm)
             Me.StatusBarLabel.Text = ""
 
         Catch ex As System.Exception
@@ -1044,7 +1044,7 @@ Public Class DbAnalysisForm
         Dim fnm As String
 
         fnm = AppGlobals.PathSettings.SqlTemplateFolder & "\_Test.txt"
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
 
     End Sub
 
@@ -1055,7 +1055,7 @@ Public Class DbAnalysisForm
         Dim fnm As String
 
         fnm = AppGlobals.PathSettings.SqlTemplateFolder & "\_Test.txt"
-        System.Diagnostics.Process.Start(fnm)
+        ClsAtFileIO.at関連付け起動(fnm)
 
     End Sub
 

@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds the Access/Excel ODBC stand-in (accessxls_odbc.c) into build/ beside this script, once for the Access driver
-# names and once for the Excel ones (-DSTANDIN_EXCEL=1), and writes build/odbcinst.ini (from the template
+# names and once for the Excel ones (-DSTANDIN_EXCEL=1), each behind the code page layer (codepage_odbc.c), and writes build/odbcinst.ini (from the template
 # odbcinst.ini, with absolute paths) and an empty build/odbc.ini.
 # Installs nothing: needs gcc, unixodbc-dev (headers) and libsqliteodbc. Safe to run again.
 # Its only output on stdout is the folder to use as ODBCSYSINI:
@@ -22,17 +22,23 @@ fi
 
 mkdir -p "$out"
 printf '*\n' > "$out/.gitignore"
+# Each build of the stand-in gets the ANSI code page layer (codepage_odbc.c) in front of it, which is the library
+# unixODBC loads.
 for kind in access:0 excel:1; do
   lib=$out/lib${kind%:*}_odbc.so
   gcc -shared -fPIC -O2 -Wall -Wextra -o "$lib.tmp" "$here/accessxls_odbc.c" -DSTANDIN_EXCEL=${kind#*:} \
     -DSQLITEODBC_PATH="\"$sqliteodbc\"" \
     -Wl,--no-as-needed "$sqliteodbc" -Wl,-rpath,"$(dirname "$sqliteodbc")" -ldl
   mv -f "$lib.tmp" "$lib"
+  cp=$out/libcodepage_${kind%:*}_odbc.so
+  gcc -shared -fPIC -O2 -Wall -Wextra -o "$cp.tmp" "$here/codepage_odbc.c" \
+    -DACCESSXLS_PATH="\"$lib\"" -Wl,--no-as-needed "$lib" -Wl,-rpath,"$out" -ldl
+  mv -f "$cp.tmp" "$cp"
 done
 
 ini=""
 while IFS= read -r line || [ -n "$line" ]; do
-  line=${line//@ACCESS@/$out/libaccess_odbc.so}; line=${line//@EXCEL@/$out/libexcel_odbc.so}
+  line=${line//@ACCESS@/$out/libcodepage_access_odbc.so}; line=${line//@EXCEL@/$out/libcodepage_excel_odbc.so}
   ini+="${line//@ODBCDIR@/$(dirname "$sqliteodbc")}"$'\n'
 done < "$here/odbcinst.ini"
 printf '%s' "$ini" > "$out/odbcinst.ini"

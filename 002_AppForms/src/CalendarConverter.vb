@@ -1285,7 +1285,7 @@ Partial Public Class CalendarConverter
         sql += "   and Holiday <= " & endKey & " "
         result = ReadHolidayRows(connection, sql)
         ' Sorted by start date because FormatWarekiText takes the last entry that has started.
-        sql = "select * from " & eraTable.Trim & " order by start_date"
+        sql = "select * from " & eraTable.Trim & " order by StartDate"
         result = ReadEraRows(connection, sql)
 
         Return &H1

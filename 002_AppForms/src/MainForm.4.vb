@@ -1005,25 +1005,17 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Template-screen menus show only on the template screen. The simple menu (and the free
-    ''' edition, which forces it) hides the tools; DB 1-5 show only in the full edition and DB 6/7
-    ''' only with a valid key, as the connections themselves are limited.
+    ''' Template-screen menus show only on the template screen. 汎用テーブル編集, メンテナンス用SQL実行
+    ''' and SQL文テキスト参照, which the designer starts hidden, show only when the simple menu is off.
     ''' </summary>
     Private Sub SetMenuVisible(ByVal visible As Boolean)
         For Each item As ToolStripItem In New ToolStripItem() {OpenMenuItem, ExportMenuItem, FourteenthMenuItem, ImportMenuItem, SettingsMenuItem, _
                 TwentiethMenuItem, TwentyFirstMenuItem, SaveMenuItem, SecondMenuItem, BackupMenuItem, TwelfthMenuItem, RestoreMenuItem}
             item.Visible = visible
         Next
-        Dim full As Boolean = Not AppGlobals.SimpleMenu
-        For Each item As ToolStripItem In New ToolStripItem() {FourthMenuItem, BulkExtractMenuItem, SixteenthMenuItem, FifteenthMenuItem, _
-                NineteenthMenuItem, ToolsMenuItem}
-            item.Visible = full
+        For Each item As ToolStripItem In New ToolStripItem() {FifteenthMenuItem, NineteenthMenuItem, ThirdMenuItem}
+            item.Visible = Not AppGlobals.SimpleMenu
         Next
-        For Each item As ToolStripItem In New ToolStripItem() {UpdateMenuItem, LogMenuItem, LanguageMenuItem, ThemeMenuItem, FontMenuItem}
-            item.Visible = Not ImportHelpers.EnableFlag
-        Next
-        ZoomMenuItem.Visible = AppGlobals.IsKeyValid
-        FilterMenuItem.Visible = AppGlobals.IsKeyValid
     End Sub
 
     ''' <summary>

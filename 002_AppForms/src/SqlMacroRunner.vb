@@ -600,7 +600,9 @@ Partial Public Class SqlMacroRunner
         If InputDefinitions Is Nothing Then
             li_OutRowCnt = 0
         Else
-            li_OutRowCnt = InputDefinitions.Length
+            ' 前回の実行で追加したシステム変数は、今回の値に置き換える
+            li_OutRowCnt = Array.FindIndex(InputDefinitions, Function(d) d.VariableName = lat_Ext(0).Name)
+            If li_OutRowCnt < 0 Then li_OutRowCnt = InputDefinitions.Length
         End If
         ReDim Preserve InputDefinitions(li_OutRowCnt + lat_Ext.Length - 1)
         Dim li_i As Integer
@@ -833,7 +835,7 @@ Partial Public Class SqlMacroRunner
             DisconnectSlot(pi_DBNo)
             mDbSlots(pi_DBNo).IsOpen = False
         End If
-        li_pcs = mDbAccess.Open(mDbSlots(pi_DBNo).Connection, mDbSlots(pi_DBNo).ConnectionString, pvo_date)
+        li_pcs = mDbAccess.Open(mDbSlots(pi_DBNo).Connection, mSqlBuilder.AtSQL_接続文字列取出(mDbSlots(pi_DBNo).ConnectionString), pvo_date)
         If li_pcs > 0 Then
             mDbSlots(pi_DBNo).IsOpen = True
         Else

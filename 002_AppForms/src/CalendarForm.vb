@@ -327,7 +327,7 @@ Public Class CalendarForm
         faa(5) = ""
         faa(6) = ""
 
-        For i = 0 To 4 ' MAX 5週と想定
+        For i = 0 To 5 ' MAX 6週
             gdt.Rows.Add(faa) ' 配置行列数を FORで反復
         Next
 

@@ -3938,7 +3938,7 @@ L0:
             wkpath = System.IO.Path.GetDirectoryName(posfiles(posf4))
             wkpathfile = System.IO.Path.GetFileNameWithoutExtension(posfiles(posf4))
             wkext = System.IO.Path.GetExtension(posfiles(posf4))
-            wkpathfile2 = NormalizePath(pDest & "\" & _helper.atStrLeftIsDell(wkpath & "\", pSrc) & "\")
+            wkpathfile2 = NormalizePath(pDest & "\" & _helper.atStrLeftIsDell(wkpath.Replace("/", "\") & "\", pSrc.Replace("/", "\")) & "\")
 
             System.IO.Directory.CreateDirectory(wkpathfile2)
             wkwk2 = NormalizePath(wkpathfile2 & "\" & wkpathfile & wkext)

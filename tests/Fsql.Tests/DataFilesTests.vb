@@ -166,6 +166,55 @@ Public Class DataFilesTests
     End Sub
 
     <Fact>
+    Public Sub 起動時に元号と祝日を指定のmdbから読むと暦ファイルと同じに変換する()
+        ' /UM~path: the tables sys0806 (holidays) and sys0807 (eras, as in warekiCnv.csv).
+        Dim mdb = Path.Combine(_Dir, "calendar.mdb")
+        File.WriteAllBytes(mdb, {})
+        Using cn As New OdbcConnection(AccessDriver & mdb & ";")
+            cn.Open()
+            Exec(cn, "CREATE TABLE sys0806 (Holiday integer, HdName varchar(20), Country varchar(4), HWFG varchar(2))")
+            Exec(cn, "INSERT INTO sys0806 VALUES (?, ?, ?, ?)", 20240212, "振替休日", "J", "")
+            Exec(cn, "CREATE TABLE sys0807 (番号 integer, HeaderCh varchar(2), Wareki varchar(8), StartDate integer)")
+            For Each Line In File.ReadAllLines(Path.Combine(ShippedDir, "warekiCnv.csv"), Text.Encoding.GetEncoding("shift_jis")).Skip(1).Reverse()
+                Dim f = Line.Split(","c)
+                Exec(cn, "INSERT INTO sys0807 VALUES (?, ?, ?, ?)", CInt(f(0)), f(1), f(2), CInt(f(3)))
+            Next
+        End Using
+        Dim t = GetType(CalendarConverter)
+        Dim names = {"holidayBits", "eras"}
+        Dim saved = names.Select(Function(n) t.GetField(n, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)).ToArray()
+        Try
+            t.GetField("holidayBits", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+            t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Array.CreateInstance(t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).FieldType.GetElementType(), 0))
+            Dim cal As New CalendarConverter(mdb, 193, 20000101, 20291231, "sys0806", "sys0807")
+            Assert.Equal(1, cal.IsHoliday(20240212))
+            Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort))
+            Assert.Equal("平成 31年 4月30日", cal.FormatKey(20190430, CalendarConverter.FormatStyleKanjiShort))
+        Finally
+            For i = 0 To names.Length - 1
+                t.GetField(names(i), BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, saved(i))
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub 雛型フォルダが作業フォルダと同じなら起動の複写は何も写さない()
+        ' The program's folder is its work folder here, so SQLHina is copied onto itself at each start.
+        Dim Hina = Path.Combine(Application.StartupPath, "SQLHina")
+        Directory.CreateDirectory(Hina)
+        Dim Template = Path.Combine(Hina, "複写確認.sql")
+        File.WriteAllText(Template, "$(8) SELECT 1;")
+        Try
+            Dim Runner1 As New SqlMacroRunner(), Runner2 As New SqlMacroRunner()
+            Assert.Empty(Directory.GetDirectories(Hina))
+            Assert.Equal("$(8) SELECT 1;", File.ReadAllText(Template))
+        Finally
+            File.Delete(Template)
+            Array.ForEach(Directory.GetDirectories(Hina), Sub(d) Directory.Delete(d, True))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SQL雛型はDB8に対し入力値とシステム変数を置き換えて行を返す()
         ' SqlMacroRunner copies the shipped Master/Work databases into its work folder when missing.
         For Each n In {"SQLExeMaster_org.mdb", "SQLExeWork_org.mdb"}

@@ -85,6 +85,14 @@ Public Class MainFormTests
         tm.Start()
     End Sub
 
+    ''' <summary>Answers each message box with OK up to the one saying 成功しました。, handing each text to pText.</summary>
+    Private Shared Sub AnswerUntilSuccess(pText As Action(Of String))
+        AnswerMessageBox(Sub(t)
+                             pText(t)
+                             If t <> "成功しました。" Then AnswerUntilSuccess(pText)
+                         End Sub)
+    End Sub
+
     <Fact>
     Public Sub 雛型を選び入力して画面表示するとDB8の行が表に出て入力が履歴に残る()
         SetUpWorkFolder()
@@ -113,6 +121,81 @@ Public Class MainFormTests
                 Assert.Equal("2", CStr(cmd.ExecuteScalar()))
             End Using
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ラベル付きで保存したDB0の雛型は二度続けて画面表示しても同じ行を返す()
+        SetUpWorkFolder()
+        ' 接続設定 stores a slot as "label::connection string".
+        AppGlobals.PathSettings.SetConnectionString(0, "商品DB::" & AppGlobals.PathSettings.GetConnectionString(8))
+        AppGlobals.PathSettings.SetEnvironmentValue(0, "本社")
+        File.WriteAllText(Path.Combine(_Dir, "SQLHina", "商品DB0.sql"),
+            "--$ DB0の商品" & vbCrLf & "--# $(CODE) <$コード;1N;1;開始コード$>" & vbCrLf &
+            "$(0) SELECT コード, 品名, '$(ENV0)' AS 場所, '$(YYYYMMDD)' AS 日付 FROM 商品 WHERE コード >= $(CODE) ORDER BY コード;" & vbCrLf,
+            Text.Encoding.GetEncoding("shift_jis"))
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            AppGlobals.CurrentSession.CreateTable()
+            f.SelectorCombo.Text = "商品DB0.sql"
+            f.ThirteenthButton.PerformClick()
+            f.SeventhEntryBox.Text = "2"
+            Dim Today = DateTime.Now.ToString("yyyyMMdd")
+            For Each Run In {1, 2}
+                Dim Msgs As New List(Of String)
+                AnswerUntilSuccess(AddressOf Msgs.Add)
+                f.FourthButton.PerformClick()
+                Assert.Equal({"成功しました。"}, Msgs.ToArray())
+                Assert.Equal({"2,みかん,本社," & Today, "3,ぶどう,本社," & Today},
+                             f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+                             Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).ToArray())
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 無料版のメニューは道具を出し汎用テーブル編集とメンテナンスとSQL文参照は簡易メニューでない時だけ出す()
+        SetUpWorkFolder()
+        Dim Saved = {ImportHelpers.EnableFlag, AppGlobals.SimpleMenu}
+        Try
+            ' The free edition forces the simple menu (Sub Main).
+            ImportHelpers.EnableFlag = True
+            AppGlobals.SimpleMenu = True
+            Using f As New MainForm
+                f.Show()
+                Application.DoEvents()
+                ' M20 解析結果表示, M24 DB解析, M25 データ一括抽出, M26 エクセル DB取込, DB参照 1-7.
+                Assert.All({f.ToolsMenuItem, f.FourthMenuItem, f.BulkExtractMenuItem, f.SixteenthMenuItem, f.UpdateMenuItem, f.FilterMenuItem},
+                           Sub(m) Assert.True(m.Available, m.Text))
+                ' M15 SQL文テキスト参照, M27 汎用テーブル編集, M28 メンテナンス用SQL実行.
+                Assert.All({f.ThirdMenuItem, f.FifteenthMenuItem, f.NineteenthMenuItem}, Sub(m) Assert.False(m.Available, m.Text))
+            End Using
+            ' Behind the licence check: the full edition with the simple menu off.
+            ImportHelpers.EnableFlag = False
+            AppGlobals.SimpleMenu = False
+            Using f As New MainForm
+                f.Show()
+                Application.DoEvents()
+                Assert.All({f.ThirdMenuItem, f.FifteenthMenuItem, f.NineteenthMenuItem}, Sub(m) Assert.True(m.Available, m.Text))
+                Dim Opened As New List(Of String)
+                OnForm(Of MasterEditForm)(Sub(m)
+                                              Opened.Add("M27")
+                                              TestUi.AnswerMessageBox(DialogResult.Yes) ' 閉じますか?
+                                              m.Close()
+                                          End Sub)
+                f.FifteenthMenuItem.PerformClick()
+                OnForm(Of SqlMaintenanceForm)(Sub(m)
+                                                  Opened.Add("M28")
+                                                  TestUi.AnswerMessageBox(DialogResult.Yes)
+                                                  m.Close()
+                                              End Sub)
+                f.NineteenthMenuItem.PerformClick()
+                Assert.Equal({"M27", "M28"}, Opened.ToArray())
+            End Using
+        Finally
+            ImportHelpers.EnableFlag = Saved(0)
+            AppGlobals.SimpleMenu = Saved(1)
+        End Try
     End Sub
 
     <Fact>
@@ -149,16 +232,18 @@ Public Class MainFormTests
             Application.DoEvents()
             f.SelectorCombo.Text = "日付指定.sql"
             f.ThirteenthButton.PerformClick()
-            f.SeventhEntryBox.Text = "20240115"
+            f.SeventhEntryBox.Text = "20241015"
             Dim Shown As String = ""
             OnForm(Of CalendarForm)(Sub(c)
                                         Shown = c.SelectedDateBox.Text
-                                        c.SelectedDateBox.Text = "2024/01/20"
+                                        ' September 2024 (the first month shown) has a sixth week: the 30th.
+                                        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                            Invoke(c.FirstMonthGrid, {New DataGridViewCellEventArgs(0, 5)})
                                         c.OkButton.PerformClick()
                                     End Sub)
             f.EleventhButton.PerformClick()
-            Assert.Equal("2024/01/15", Shown)
-            Assert.Equal("20240120", f.SeventhEntryBox.Text)
+            Assert.Equal("2024/10/15", Shown)
+            Assert.Equal("20240930", f.SeventhEntryBox.Text)
             Assert.True(f.Enabled)
         End Using
     End Sub

@@ -373,7 +373,7 @@ Public Class MainForm2
             openCnString = ""
         End If
 
-        RtCd = mbn.Open(mOdbcCn, ConStr, Nothing)
+        RtCd = mbn.Open(mOdbcCn, mbg.AtSQL_接続文字列取出(ConStr), Nothing)
         If RtCd < 1 Then
             Return -1
         End If

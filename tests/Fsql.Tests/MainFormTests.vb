@@ -85,11 +85,11 @@ Public Class MainFormTests
         tm.Start()
     End Sub
 
-    ''' <summary>Answers each message box with OK up to the one saying 成功しました。, handing each text to pText.</summary>
-    Private Shared Sub AnswerUntilSuccess(pText As Action(Of String))
+    ''' <summary>Answers each message box with OK up to the one saying pLast, handing each text to pText.</summary>
+    Private Shared Sub AnswerUntil(pLast As String, pText As Action(Of String))
         AnswerMessageBox(Sub(t)
                              pText(t)
-                             If t <> "成功しました。" Then AnswerUntilSuccess(pText)
+                             If t <> pLast Then AnswerUntil(pLast, pText)
                          End Sub)
     End Sub
 
@@ -143,13 +143,24 @@ Public Class MainFormTests
             Dim Today = DateTime.Now.ToString("yyyyMMdd")
             For Each Run In {1, 2}
                 Dim Msgs As New List(Of String)
-                AnswerUntilSuccess(AddressOf Msgs.Add)
+                AnswerUntil("成功しました。", AddressOf Msgs.Add)
                 f.FourthButton.PerformClick()
                 Assert.Equal({"成功しました。"}, Msgs.ToArray())
                 Assert.Equal({"2,みかん,本社," & Today, "3,ぶどう,本社," & Today},
                              f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
                              Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).ToArray())
             Next
+            ' DB参照のみ 0 (M29) opens the same slot in the table viewer.
+            AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+            Dim Boxes As New List(Of String), Status As String = ""
+            AnswerUntil("閉じますか?", AddressOf Boxes.Add)
+            OnForm(Of MainForm2)(Sub(v)
+                                     Status = v.lblStatusBar.Text
+                                     v.Close()
+                                 End Sub)
+            f.AboutMenuItem.PerformClick()
+            Assert.Equal({"閉じますか?"}, Boxes.ToArray())
+            Assert.StartsWith("データベース  オープン成功", Status)
         End Using
     End Sub
 

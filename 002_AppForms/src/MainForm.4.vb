@@ -704,9 +704,9 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ApplyEnvironmentColors()
-        ' Colours and fonts are applied only while _isImporting is set. Otherwise radio changes
-        ' leave the barcode boxes as they are.
-        If Not _isImporting Then
+        ' Nothing is applied while the designer builds the form (the barcode boxes are not on their
+        ' page yet); it checks 本番, the default.
+        If GetBarcodeTextBox(1) Is Nothing Then
             Return
         End If
         Dim cColor As Color
@@ -1046,8 +1046,9 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Places the result area (grid and description share it) between the last input row and the
-    ''' buttons, and the item notes up to the scroll bar. The panel of the current mode covers the
-    ''' template area, from the template choice down to the buttons; in mode 0 the rows show again.
+    ''' buttons, and the item notes up to the scroll bar. The panel of the current mode, at its
+    ''' designed height, covers the template area from the template choice down, and the result
+    ''' area moves below it; in mode 0 the rows show again.
     ''' </summary>
     Private Sub RefreshLayout()
         Dim iTop As Integer = HeaderLabel.Bottom + 4
@@ -1060,8 +1061,10 @@ Partial Public Class MainForm
         Next
         For Each tab As TabControl In New TabControl() {MainTabControl, SecondTabControl, ThirdTabControl, FourthTabControl, FifthTabControl}
             If tab.Visible Then
-                tab.Bounds = New Rectangle(0, SelectorCombo.Top, Me.ClientSize.Width, Math.Max(iBottom - SelectorCombo.Top, 100))
+                tab.SetBounds(0, SelectorCombo.Top, Me.ClientSize.Width, 0, BoundsSpecified.Location Or BoundsSpecified.Width)
                 tab.BringToFront()
+                ResultGrid.Bounds = New Rectangle(0, tab.Bottom + 4, Me.ClientSize.Width, Math.Max(iBottom - tab.Bottom - 4, 40))
+                NoteBox.Bounds = ResultGrid.Bounds
             End If
         Next
     End Sub

@@ -1040,7 +1040,7 @@ Partial Public Class MainForm
         Cd = _dbConnector.GetTableList(conn, Dts, "", Nothing, True)
 
         '' フォーム表示設定
-        dlg.ListText = _dbConnector.JoinTableNames(Dts, 2, ",", True)
+        dlg.ListText = _dbConnector.JoinTableNames(Dts, 2, ",", False)
         dlg.SelectMode = 1
         dlg.DialogHeight = 350
         dlg.DialogWidth = 500
@@ -1073,5 +1073,154 @@ Partial Public Class MainForm
         Return 0
 
     End Function
+
+    '----------------------------------------------------------------------------------
+    '   機能      :   環境登録  作業番号選択（登録済みの設定を表示）
+    '----------------------------------------------------------------------------------
+    Private Sub EnvSlotSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EnvJobNumberCombo.SelectedIndexChanged
+        Dim ia As Integer = CInt(Val(EnvJobNumberCombo.Text))
+
+        ' Only the seven slots are shown; any other text leaves the fields as they are.
+        If ia < 1 Or ia > 7 Then Return
+        EnvJobNameBox.Text = _slots(ia - 1).WorkName
+        EnvDbNumberCombo.Text = _slots(ia - 1).DbNo
+        EnvTableNameBox.Text = _slots(ia - 1).TableName
+        EnvCreateFlagCheck.Checked = (_slots(ia - 1).CreateFlag.Trim = "1")
+        EnvCreateTableBox.Text = _slots(ia - 1).CreateTableSql
+        EnvAfterReadSqlBox.Text = _slots(ia - 1).PostReadSql
+        EnvSqlReserveABox.Text = _slots(ia - 1).SqlSpareA
+        EnvSqlReserveBBox.Text = _slots(ia - 1).SqlSpareB
+        EnvSqlReserveCBox.Text = _slots(ia - 1).SqlSpareC
+        EnvButtonReserveABox.Text = _slots(ia - 1).ButtonSpareA
+        EnvButtonReserveBBox.Text = _slots(ia - 1).ButtonSpareB
+        EnvButtonReserveCBox.Text = _slots(ia - 1).ButtonSpareC
+        EnvWhereLabel01Box.Text = _slots(ia - 1).Where01
+        EnvWhereLabel02Box.Text = _slots(ia - 1).Where02
+        EnvWhereLabel03Box.Text = _slots(ia - 1).Where03
+    End Sub
+
+    '----------------------------------------------------------------------------------
+    '   機能      :   設定 登録（環境登録タブの内容を作業番号に登録し、全作業設定を保存）
+    '----------------------------------------------------------------------------------
+    Private Sub RegisterSlot(ByVal sender As Object, ByVal e As System.EventArgs) Handles EnvRegisterButton.Click
+        Dim ia As Integer = CInt(Val(EnvJobNumberCombo.Text))
+
+        If ia < 1 Or ia > 7 Then
+            MessageBox.Show("作業番号を指定して下さい。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+        _slots(ia - 1).WorkName = EnvJobNameBox.Text
+        _slots(ia - 1).DbNo = EnvDbNumberCombo.Text
+        _slots(ia - 1).TableName = EnvTableNameBox.Text
+        _slots(ia - 1).CreateFlag = If(EnvCreateFlagCheck.Checked, "1", "0")
+        _slots(ia - 1).CreateTableSql = EnvCreateTableBox.Text
+        _slots(ia - 1).PostReadSql = EnvAfterReadSqlBox.Text
+        _slots(ia - 1).SqlSpareA = EnvSqlReserveABox.Text
+        _slots(ia - 1).SqlSpareB = EnvSqlReserveBBox.Text
+        _slots(ia - 1).SqlSpareC = EnvSqlReserveCBox.Text
+        _slots(ia - 1).ButtonSpareA = EnvButtonReserveABox.Text
+        _slots(ia - 1).ButtonSpareB = EnvButtonReserveBBox.Text
+        _slots(ia - 1).ButtonSpareC = EnvButtonReserveCBox.Text
+        _slots(ia - 1).Where01 = EnvWhereLabel01Box.Text
+        _slots(ia - 1).Where02 = EnvWhereLabel02Box.Text
+        _slots(ia - 1).Where03 = EnvWhereLabel03Box.Text
+        SaveAllSlots()
+        ' The processing tab shows the slot again when it is the one registered.
+        If ia = _currentSlotNo Then SlotSelectionChanged(sender, e)
+        SeventhLabel.Text = "設定 登録  作業番号=" & ia.ToString
+    End Sub
+
+    '----------------------------------------------------------------------------------
+    '   機能      :   構文自動作成（読込後SQL の雛型を作成）
+    '----------------------------------------------------------------------------------
+    Private Sub BuildAfterReadScript(ByVal sender As Object, ByVal e As System.EventArgs) Handles AutoSyntaxButton.Click
+        Dim script As String = ""
+
+        If EnvDbNumberCombo.Text.Trim = "" Or EnvTableNameBox.Text.Trim = "" Then
+            MessageBox.Show("DB番号とテーブル名を指定して下さい。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+        ExcelImportScripts.BuildExcelLoadScript(ImportHelpers.ParseDbNumber(EnvDbNumberCombo.Text), EnvTableNameBox.Text, script)
+        EnvAfterReadSqlBox.Text = script
+    End Sub
+
+    '----------------------------------------------------------------------------------
+    '   機能      :   ③エクセル読込（作業番号のテーブルにシートを読み込む）
+    '----------------------------------------------------------------------------------
+    Private Sub ReadExcelIntoTable(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExcelReadButton.Click
+        Dim Cd As Integer = 0
+        Dim ZMsg As Object = ""
+        Dim conn As OdbcConnection
+        Dim dbNo As Integer = ImportHelpers.ParseDbNumber(_slots(_currentSlotNo - 1).DbNo)
+        Dim sTable As String = _slots(_currentSlotNo - 1).TableName.Trim
+
+        If ExcelFileNameBox.Text.Trim = "" Or ExcelFileNameBox.Text.Trim = DropHintText Or SheetNameBox.Text.Trim = "" Or sTable = "" Then
+            MessageBox.Show("エクセルファイル、シート名と、作業番号のテーブル名を指定して下さい。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+        AppGlobals.PathSettings.OpenDb(dbNo, 1, False)
+        conn = AppGlobals.PathSettings.GetConnection(dbNo)
+        ' An existing table is emptied when the slot says so (CreateFG "1"). A missing one is made by
+        ' the slot's CREATE TABLE, or else by XlsToDB from the sheet's first row.
+        If _dbConnector.IsSelectable(conn, sTable) Then
+            If _slots(_currentSlotNo - 1).CreateFlag.Trim = "1" Then Cd = _dbConnector.SQLExe(conn, "Delete From " & sTable, ZMsg)
+        ElseIf _slots(_currentSlotNo - 1).CreateTableSql.Trim <> "" Then
+            Cd = _dbConnector.SQLExe(conn, _slots(_currentSlotNo - 1).CreateTableSql, ZMsg)
+        End If
+        If Cd >= 0 Then
+            Cd = _dbConnector.XlsToDB(conn, sTable, ExcelFileNameBox.Text.Trim, SheetNameBox.Text.Trim, 8, True, 4, False, ZMsg, SeventhLabel)
+        End If
+        AppGlobals.PathSettings.CloseDb(dbNo)
+        If Cd < 0 Then
+            MessageBox.Show("エクセル読込  失敗" & vbCrLf & vbCrLf & CStr(ZMsg), "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+        ' The file and sheet read are kept with the slot, and shown again when it is chosen.
+        _slots(_currentSlotNo - 1).ExcelFileName = ExcelFileNameBox.Text.Trim
+        _slots(_currentSlotNo - 1).SheetName = SheetNameBox.Text.Trim
+        SaveAllSlots()
+        SeventhLabel.Text = "エクセル読込  終了  テーブル=" & sTable & "  件数=" & Cd.ToString
+    End Sub
+
+    '----------------------------------------------------------------------------------
+    '   機能      :   ④読込後 処理 / 読込後処理 予備A（作業番号の SQL を実行し、結果を表示）
+    '----------------------------------------------------------------------------------
+    Private Sub RunAfterReadSql(ByVal sender As Object, ByVal e As System.EventArgs) Handles AfterReadButton.Click, AfterReadReserveAButton.Click
+        Dim Prm() As SqlMacroRunner.SystemVariable
+        Dim Sql() As String
+        Dim sqlText As String
+        Dim ZMsg As String = ""
+        Dim Cd As Integer
+
+        If sender Is AfterReadReserveAButton Then
+            sqlText = _slots(_currentSlotNo - 1).SqlSpareA
+        Else
+            sqlText = _slots(_currentSlotNo - 1).PostReadSql
+        End If
+        If sqlText.Trim = "" Then
+            MessageBox.Show("読込後処理用 ＳＱＬ文が指定されていません。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+        ' The three conditions are $(ex02_001) to $(ex02_003) of the SQL, as $(ex01_00n) are on the
+        ' barcode panel.
+        ReDim Prm(2)
+        Prm(0).Name = Ex02Placeholder1
+        Prm(0).Value = Where01Box.Text.Trim
+        Prm(1).Name = Ex02Placeholder2
+        Prm(1).Value = Where02Box.Text.Trim
+        Prm(2).Name = Ex02Placeholder3
+        Prm(2).Value = Where03Box.Text.Trim
+        ' Comments are cut and the statements split at ";", as in a template file. A line comment
+        ' ends only at CRLF, and the settings file gives line ends back as LF.
+        sqlText = Replace(Replace(sqlText, vbCrLf, vbLf), vbLf, vbCrLf)
+        Sql = Split(New ClsAtCom().AtSQL_CommentCut(sqlText), ";")
+        Cd = AppGlobals.PathSettings.ExecuteStatements(Sql, Prm, 1, ResultGrid, "", _slots(_currentSlotNo - 1).WorkName, SeventhLabel, ZMsg)
+        If Cd < 0 Then
+            MessageBox.Show("<< エラー >>" + vbNewLine + vbNewLine + ZMsg, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Else
+            NoteBox.Visible = False
+            ResultGrid.Visible = True
+        End If
+    End Sub
 
 End Class

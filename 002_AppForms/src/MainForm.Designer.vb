@@ -1562,7 +1562,7 @@ Partial Class MainForm
         Me.SecondButton2.Size = New System.Drawing.Size(144, 24)
         Me.SecondButton2.TabIndex = 2125
         Me.SecondButton2.TabStop = False
-        Me.SecondButton2.Text = "作業開始"
+        Me.SecondButton2.Text = "取込開始 "
         Me.SecondButton2.UseVisualStyleBackColor = True
         '
         'SecondTabPage

@@ -60,10 +60,10 @@ Public Class MainFormTests
     Private Shared ReadOnly Claimed As New HashSet(Of Form)
 
     ''' <summary>
-    ''' Answers the next message box with OK and hands its text to pText. OK is set again on each tick
-    ''' until the box has closed, as a box can be visible before its modal loop runs.
+    ''' Answers the next message box with pAnswer (OK) and hands its text to pText. The answer is set again
+    ''' on each tick until the box has closed, as a box can be visible before its modal loop runs.
     ''' </summary>
-    Private Shared Sub AnswerMessageBox(pText As Action(Of String))
+    Private Shared Sub AnswerMessageBox(pText As Action(Of String), Optional pAnswer As DialogResult = DialogResult.OK)
         Dim tm As New Timer With {.Interval = 50}
         Dim Box As Form = Nothing
         Timers.Add(tm)
@@ -80,7 +80,7 @@ Public Class MainFormTests
                     Timers.Remove(tm)
                     Exit Sub
                 End If
-                Box.DialogResult = DialogResult.OK
+                Box.DialogResult = pAnswer
             End Sub
         tm.Start()
     End Sub
@@ -260,6 +260,171 @@ Public Class MainFormTests
             Assert.Contains("入力された項目に、危険な単語が含まれています。", First)
             Assert.Contains("SQLインジェクション  の危険性があります。", Second)
             Assert.Equal(0, f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        End Using
+    End Sub
+
+    Private Shared Function GridRows(g As DataGridView) As String()
+        Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+            Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.FormattedValue)))).ToArray()
+    End Function
+
+    ''' <summary>The barcode panel (B1) with ApBar_001 made anew in DB 8 by テーブル初期化 (B12), answered Yes.</summary>
+    Private Shared Sub OpenBarcodePanel(f As MainForm)
+        f.EighthMenuItem.PerformClick()
+        Dim Done As String = ""
+        AnswerMessageBox(Sub(t) AnswerMessageBox(Sub(t2) Done = t2), DialogResult.Yes)
+        f.TableInitButton.PerformClick()
+        Assert.Contains("テーブル初期化  完了", Done)
+    End Sub
+
+    ''' <summary>
+    ''' One lot as the user scans it: the start button, each code typed into box 1 and Enter released (the
+    ''' panel saves on KeyUp), then the button again to stop. Returns the lot number, and waits a second so
+    ''' that the next lot's number (yyyyMMdd_HHmmss) differs.
+    ''' </summary>
+    Private Shared Function ScanLot(f As MainForm, ParamArray codes As String()) As String
+        f.SecondButton2.PerformClick()
+        Assert.Equal("取込終了 ", f.SecondButton2.Text)
+        Dim KeyUp = GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each c In codes
+            f.FirstTextBox.Text = c
+            KeyUp.Invoke(f.FirstTextBox, {New KeyEventArgs(Keys.Return)})
+            Threading.Thread.Sleep(20) ' a row's key holds the scan's TickCount (ms)
+        Next
+        f.SecondButton2.PerformClick()
+        Threading.Thread.Sleep(1100)
+        Return f.ThirdLabel2.Text
+    End Function
+
+    Private Shared Function Query(sql As String) As String()
+        Dim Rows As New List(Of String)
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand(sql, cn)
+            cn.Open()
+            Using rd = cmd.ExecuteReader()
+                While rd.Read()
+                    Rows.Add(String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) rd.GetValue(i).ToString())))
+                End While
+            End Using
+        End Using
+        Return Rows.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub 作業開始の初回で読み始め確認再読込の行は確認で入り取込確認のチェックで一致行に7が付き相違行が出る()
+        SetUpWorkFolder()
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            OpenBarcodePanel(f)
+            Dim Honban = ScanLot(f, "A", "B", "C")
+            f.FirstRadioButton.Checked = True
+            Dim Kakunin = ScanLot(f, "A", "B", "X")
+            Assert.Equal({Honban & "|本番|3", Kakunin & "|確認|3"},
+                         Query("select LotNo, 確認区分, count(*) from ApBar_001 group by LotNo, 確認区分 order by LotNo"))
+            Dim Shown As String = ""
+            Dim Msgs As New List(Of String)
+            OnForm(Of BarcodeCheckForm)(Sub(c)
+                                            Shown = c.ProductionLotNoTextBox.Text & "/" & c.ConfirmationLotNoTextBox.Text
+                                            AnswerEveryMessageBox(Msgs)
+                                            ' The differing rows then go to Out\BarCode読取結果比較_相違データ.xls, to be opened. That
+                                            ' cannot work here: unixODBC hands a DBQ path that is not ASCII to the Excel stand-in
+                                            ' mangled (README), so the sheet lands under another name (where the next run fails to
+                                            ' make it again) and the opener finds no file.
+                                            Try
+                                                c.RunCheckButton.PerformClick()
+                                            Catch ex As ComponentModel.Win32Exception
+                                            End Try
+                                            c.BackButton.PerformClick()
+                                        End Sub)
+            f.TenthButton2.PerformClick()
+            StopAnswering()
+            Assert.Equal(Honban & "/" & Kakunin, Shown)
+            Assert.Equal({"A|7", "B|7", "C|0", "A|7", "B|7", "X|0"},
+                         Query("select BarCode01, CheckFG_確認 from ApBar_001 order by LotNo, TickCount"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 読取ごとと読取後のSQLを使う作業でプルーフリストと読取後処理の行がパネルの下の表に出る()
+        SetUpWorkFolder()
+        Dim PerScan = Path.Combine(_Dir, "SQLHina", "scan.sql"), PostLot = Path.Combine(_Dir, "SQLHina", "lot.sql")
+        File.WriteAllText(PerScan, "$(8)update ApBar_001 set CheckFG_01 = 1 where TickCount = $(TickCount);" & vbCrLf)
+        File.WriteAllText(PostLot, "$(8)select BarCode01, CheckFG_01 from ApBar_001 where LotNo = '$(LotNo)' order by TickCount;" & vbCrLf)
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            AppGlobals.CurrentSession.CreateTable()
+            OpenBarcodePanel(f)
+            f.FourthTextBox.Text = PerScan
+            f.EighthTextBox.Text = PostLot
+            f.FirstComboBox.Text = "画面"
+            Dim Lot = ScanLot(f, "A", "B")
+            Dim Msgs As New List(Of String)
+            AnswerEveryMessageBox(Msgs)
+            f.ThirdButton2.PerformClick()
+            Assert.Contains("件数=2", f.SeventhLabel.Text)
+            Assert.Equal({Lot & ",本番,A", Lot & ",本番,B"},
+                         GridRows(f.ResultGrid).Select(Function(r) String.Join(",", r.Split(","c).Where(Function(v, i) i = 0 OrElse i = 3 OrElse i = 4))).ToArray())
+            Assert.True(f.ResultGrid.Visible)
+            Assert.True(f.ResultGrid.Top >= f.MainTabControl.Bottom AndAlso f.ResultGrid.Bottom <= f.ClientSize.Height, "grid below the panel")
+            f.EighthButton2.PerformClick()
+            StopAnswering()
+            Assert.Empty(Msgs)
+            Assert.Equal({"A,1", "B,1"}, GridRows(f.ResultGrid))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 作業番号を登録しシート参照で選んだシートを表に読み込み条件付きの読込後SQLの行が表に出る()
+        SetUpWorkFolder()
+        Dim Xls = Path.Combine(_Dir, "uriage.xls")
+        Using cn As New OdbcConnection(New ClsAtODBC().Excel接続文字列作成(Xls))
+            cn.Open()
+            Exec(cn, "CREATE TABLE [Sheet1$] (コード integer, 品名 varchar(20))")
+            For Each r In {"1,りんご", "2,みかん", "3,ぶどう"}
+                Exec(cn, "INSERT INTO [Sheet1$] VALUES (?, ?)", CInt(r.Split(","c)(0)), r.Split(","c)(1))
+            Next
+        End Using
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            f.NinthMenuItem.PerformClick()
+            f.SecondTabControl.SelectedIndex = 1 ' 環境登録
+            f.EnvJobNumberCombo.Text = "2"
+            f.EnvJobNameBox.Text = "売上取込"
+            f.EnvDbNumberCombo.Text = "M"
+            f.EnvTableNameBox.Text = "売上XLS"
+            f.EnvWhereLabel01Box.Text = "最小コード"
+            f.AutoSyntaxButton.PerformClick()
+            Assert.Contains("$(8)Select * from 売上XLS;", f.EnvAfterReadSqlBox.Text)
+            f.EnvAfterReadSqlBox.Text = f.EnvAfterReadSqlBox.Text.Replace("$(8)Select * from 売上XLS;",
+                "$(8)Select コード, 品名 from 売上XLS" & vbCrLf & "  where コード >= $(ex02_001) -- 条件1" & vbCrLf & "  order by コード;")
+            f.EnvRegisterButton.PerformClick()
+            Assert.Equal("売上XLS", AppGlobals.AppIni.Read("ex02Ex02_作業環境", "TableName2", ""))
+            f.SecondTabControl.SelectedIndex = 0
+            f.JobNumberCombo.Text = "2"
+            Assert.Equal("最小コード", f.Where01Label.Text)
+            f.ExcelFileNameBox.Text = Xls
+            Dim Listed As String() = Nothing
+            OnForm(Of TableSelectDialog)(Sub(d)
+                                             Listed = GridRows(d.ListGrid)
+                                             d.SelectButton.PerformClick()
+                                         End Sub)
+            f.SheetLookupButton.PerformClick()
+            Assert.Equal({"Sheet1$,TABLE"}, Listed)
+            Assert.Equal("Sheet1$", f.SheetNameBox.Text)
+            ' Read twice: the slot clears its table first (読込前にテーブルクリア).
+            f.ExcelReadButton.PerformClick()
+            f.ExcelReadButton.PerformClick()
+            Assert.Contains("件数=3", f.SeventhLabel.Text)
+            Assert.Equal({"1|りんご", "2|みかん", "3|ぶどう"}, Query("select コード, 品名 from 売上XLS order by コード"))
+            f.Where01Box.Text = "2"
+            Dim Msgs As New List(Of String)
+            AnswerEveryMessageBox(Msgs)
+            f.AfterReadButton.PerformClick()
+            StopAnswering()
+            Assert.Empty(Msgs)
+            Assert.Equal({"2,みかん", "3,ぶどう"}, GridRows(f.ResultGrid))
         End Using
     End Sub
 

@@ -327,6 +327,7 @@ Partial Public Class OdbcConnectionForm
     End Function
 
     Private Sub chkDSN_SQL_CheckChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DsnNameBox.Validated, DsnPasswordBox.Validated, DsnUserIdBox.Validated, DsnLabelBox.Validated
+        If SettingsTabs.SelectedTab IsNot DsnTab Then Exit Sub ' closing validates every tab (Mono): only the shown one rebuilds
         DSN_SQL()
     End Sub
 
@@ -375,6 +376,7 @@ Partial Public Class OdbcConnectionForm
     End Sub
 
     Private Sub chkSQL確認_CheckChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SqlServerUserIdBox.Validated, SqlServerServerNameBox.Validated, SqlServerDatabaseNameBox.Validated, SqlServerPasswordBox.Validated, SqlServerLabelBox.Validated
+        If SettingsTabs.SelectedTab IsNot SqlServerTab Then Exit Sub
         SQL確認()
     End Sub
 
@@ -462,6 +464,7 @@ Partial Public Class OdbcConnectionForm
 
     ' preview update after entry and before leave
     Private Sub chkAccess_CheckChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles AccessFileNameBox.Validated, AccessPasswordBox.Validated, AccessProviderComboBox.Validated, AccessLabelBox.Validated
+        If SettingsTabs.SelectedTab IsNot AccessTab Then Exit Sub
         Call DRIVE_DSN_Match()
     End Sub
 
@@ -510,6 +513,15 @@ Partial Public Class OdbcConnectionForm
         Me.Close()
     End Sub
 
+    ' 「参照」: an .mdb/.accdb chosen with the file dialog, then the driver for its extension, as the drop does.
+    Private Sub btnAccess参照_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AccessBrowseButton.Click
+        Dim st_File As String = New FileManager().SelectFileDialog(AppGlobals.PathSettings.BaseWorkFolder, "Access(*.mdb;*.accdb)|*.mdb;*.accdb|すべてのファイル(*.*)|*.*", "Access 参照", False)
+        If st_File = "" Then Exit Sub
+        AccessFileNameBox.Text = st_File
+        AccessProviderComboBox.Text = ""
+        Call DRIVE_DSN_Match()
+    End Sub
+
     Private Sub btn画面クリアAccess_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AccessClearButton.Click
         Dim RtnVal As DialogResult
         RtnVal = MessageBox.Show("画面をクリアしますか ？", "画面クリア", MessageBoxButtons.YesNo, _
@@ -522,6 +534,7 @@ Partial Public Class OdbcConnectionForm
     End Sub
 
     Private Sub Chk確認_CheckChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MySqlUserIdBox.Validated, MySqlDriverComboBox.Validated, MySqlServerNameBox.Validated, MySqlCharacterSetComboBox.Validated, MySqlPortBox.Validated, MySqlOptionBox.Validated, MySqlDatabaseNameBox.Validated, MySqlPasswordBox.Validated, MySqlLabelBox.Validated
+        If SettingsTabs.SelectedTab IsNot MySqlTab Then Exit Sub
         MySQL確認()
     End Sub
 
@@ -591,6 +604,7 @@ Partial Public Class OdbcConnectionForm
 
     'その他
     Private Sub lblその他ファイル_checkChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OtherConnectionStringBox.Validated, OtherLabelBox.Validated
+        If SettingsTabs.SelectedTab IsNot OtherTab Then Exit Sub
         Call Folder_Match()
     End Sub
 

@@ -50,6 +50,111 @@ Public Class SettingsFormTests
         Pump()
     End Sub
 
+    ''' <summary>
+    ''' As a user opens it: MainForm's 設定 編集>詳細設定 shows SettingsForm; pAction runs on it while it is shown,
+    ''' then it is closed (キャンセル).
+    ''' </summary>
+    Private Sub OnSettingsFromMenu(pAction As Action(Of SettingsForm))
+        AppGlobals.EnvironmentText = ""   ' no admin password: no password prompt
+        Using m As New MainForm
+            m.Show()
+            Pump()
+            OnForm(Of SettingsForm)(Sub(s)
+                                        pAction(s)
+                                        If Not s.IsDisposed Then s.ApplyButton.PerformClick()
+                                    End Sub)
+            m.CheckMenuItem.PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>As a user does: into each box, type, on to the next (Validated rebuilds the dialog's settings).</summary>
+    Private Shared Sub Type(pNext As Control, pBoxes As Control(), pValues As String())
+        For i = 0 To pBoxes.Length - 1
+            pBoxes(i).Select()
+            pBoxes(i).Text = pValues(i)
+            pNext.Select()
+        Next
+    End Sub
+
+    ''' <summary>The paths the desktop stand-in (STUB_OPEN_FILE, set by run.sh) was asked to open after pFrom bytes.</summary>
+    Private Shared Function OpenedSince(pFrom As Long) As String
+        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
+        Assert.False(String.IsNullOrEmpty(Log), "run.sh sets STUB_OPEN_FILE")
+        Threading.Thread.Sleep(1500)   ' the stand-in runs as its own process
+        Return If(File.Exists(Log), Text.Encoding.UTF8.GetString(File.ReadAllBytes(Log).Skip(CInt(pFrom)).ToArray()), "")
+    End Function
+
+    Private Shared Function OpenLogLength() As Long
+        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
+        Return If(String.IsNullOrEmpty(Log) OrElse Not File.Exists(Log), 0, New FileInfo(Log).Length)
+    End Function
+
+    ''' <summary>DB 8 (Master) on a copy of the shipped Master database in the test's folder.</summary>
+    Private Function UseMasterCopy() As String
+        Dim Mdb = Path.Combine(_Dir, "master.mdb")
+        File.Copy(Path.Combine(Application.StartupPath, "SQLExeMaster_org.mdb"), Mdb, True)
+        AppGlobals.PathSettings.SetConnectionString(8, "Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Mdb & ";")
+        Return Mdb
+    End Function
+
+    <Fact>
+    Public Sub MySQLタブで登録した接続は開き直すとサーバーとDBとユーザーが入っている()
+        SetUpGlobals(True, False)
+        AppGlobals.PathSettings.SetConnectionString(0, "")
+        AppGlobals.PathSettings.SetDbDescription(0, "")
+        Dim Reopened As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               OnForm(Of OdbcConnectionForm)(Sub(o)
+                                                                 o.SettingsTabs.SelectedTab = o.MySqlTab
+                                                                 Pump()
+                                                                 Type(o.MySqlRegisterButton, {o.MySqlServerNameBox, o.MySqlDatabaseNameBox, o.MySqlUserIdBox, o.MySqlPasswordBox},
+                                                                      {"127.0.0.1", "fsqltest", "fsql", "fsql"})
+                                                                 AnswerMessageBox(DialogResult.Yes)   ' 閉じますか?
+                                                                 o.MySqlRegisterButton.PerformClick()
+                                                             End Sub)
+                               s.RedoButton.PerformClick()   ' 接続設定 DB番号 0
+                               OnForm(Of OdbcConnectionForm)(Sub(o)
+                                                                 Reopened = String.Join("|", o.MySqlServerNameBox.Text, o.MySqlDatabaseNameBox.Text, o.MySqlUserIdBox.Text, o.MySqlPasswordBox.Text)
+                                                                 AnswerMessageBox(DialogResult.Yes)
+                                                                 o.CancelMainButton.PerformClick()
+                                                             End Sub)
+                               s.RedoButton.PerformClick()
+                           End Sub)
+        Assert.Equal("127.0.0.1|fsqltest|fsql|fsql", Reopened)
+        Assert.StartsWith("5^|", AppGlobals.PathSettings.GetDbDescription(0))
+        Assert.Contains("Driver={mySQL ODBC 5.1 Driver};Server=127.0.0.1;Database=fsqltest;", AppGlobals.PathSettings.GetConnectionString(0))
+    End Sub
+
+    <Fact>
+    Public Sub Accessタブの参照で選んだファイルに拡張子のドライバーが選ばれ接続文字列になる()
+        SetUpGlobals(True, False)
+        Dim Accdb = Path.Combine(_Dir, "sales.accdb")
+        File.Copy(Path.Combine(Application.StartupPath, "SQLExeWork_org.mdb"), Accdb)
+        Dim Driver As String = "", Preview As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               OnForm(Of OdbcConnectionForm)(Sub(o)
+                                                                 o.SettingsTabs.SelectedTab = o.AccessTab
+                                                                 Pump()
+                                                                 ' Mono's file dialog: the name typed into its file-name box, then its Open button.
+                                                                 OnForm(Function(f) f.GetType().Name = "DialogForm",
+                                                                        Sub(d)
+                                                                            AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Accdb
+                                                                            CType(d.AcceptButton, Button).PerformClick()
+                                                                        End Sub)
+                                                                 o.AccessBrowseButton.PerformClick()
+                                                                 Driver = o.AccessProviderComboBox.Text
+                                                                 Preview = o.ConnectionStringBox.Text
+                                                                 AnswerMessageBox(DialogResult.Yes)
+                                                                 o.CancelMainButton.PerformClick()
+                                                             End Sub)
+                               s.RedoButton.PerformClick()
+                           End Sub)
+        Assert.Equal("Driver={Microsoft Access Driver (*.mdb, *.accdb)};", Driver)
+        Assert.Equal("::Driver={Microsoft Access Driver (*.mdb, *.accdb)};DBQ=" & Accdb & ";", Preview)
+    End Sub
+
     <Fact>
     Public Sub 無料版では読込時に動作設定が固定され1から5番の接続設定と拡張機能が使えない()
         SetUpGlobals(True, False)

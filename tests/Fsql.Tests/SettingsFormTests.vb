@@ -89,6 +89,15 @@ Public Class SettingsFormTests
         Return If(String.IsNullOrEmpty(Log) OrElse Not File.Exists(Log), 0, New FileInfo(Log).Length)
     End Function
 
+    ''' <summary>
+    ''' The calendar of a new start on pFolder: Sub Main builds it first, and the class loads its files only while its
+    ''' shared tables are empty (a later instance keeps what the first one loaded).
+    ''' </summary>
+    Private Shared Function StartCalendar(pFolder As String) As CalendarConverter
+        GetType(CalendarConverter).GetField("holidayBits", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Return New CalendarConverter(129, 20000101, 20291231, pFolder)
+    End Function
+
     ''' <summary>DB 8 (Master) on a copy of the shipped Master database in the test's folder.</summary>
     Private Function UseMasterCopy() As String
         Dim Mdb = Path.Combine(_Dir, "master.mdb")
@@ -153,6 +162,196 @@ Public Class SettingsFormTests
                            End Sub)
         Assert.Equal("Driver={Microsoft Access Driver (*.mdb, *.accdb)};", Driver)
         Assert.Equal("::Driver={Microsoft Access Driver (*.mdb, *.accdb)};DBQ=" & Accdb & ";", Preview)
+    End Sub
+
+    <Fact>
+    Public Sub 共有フォルダ作成で出荷のmdbからDB7が作られ初期状態に戻すで元の作業フォルダが出る()
+        SetUpGlobals(True, False)
+        AppGlobals.Calendar = New CalendarConverter(129, 20000101, 20291231, "")
+        Dim Share = Path.Combine(_Dir, "share")
+        Dim Reset As String = "", Asked As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               s.RemoveButton.PerformClick()   ' 初期状態に戻す
+                               Reset = s.DropTargetTextBox.Text
+                               s.DropTargetTextBox.Text = Share
+                               AnswerMessageBox(DialogResult.Yes, Sub(t) Asked = t)
+                               s.SeventhActionButton.PerformClick()   ' 共有フォルダ作成
+                           End Sub)
+        Assert.Equal(AppGlobals.PathSettings.BaseWorkFolder, Reset)
+        Assert.Contains("保存しますか", Asked)
+        Assert.Equal(Share, AppGlobals.PathSettings.ComWorkFolder)
+        Assert.True(Directory.Exists(Path.Combine(Share, "SQLHina")))
+        Assert.True(File.Exists(Path.Combine(Share, "HolidayCalendar_Base.csv")))
+        ' DB 7 is the copy of the shipped SQLExeApp7_org.mdb, and opens in the free edition too.
+        Assert.Contains(Share & "\SQLExeApp7.mdb", AppGlobals.PathSettings.GetConnectionString(7))
+        Assert.True(File.Exists(Path.Combine(Share, "SQLExeApp7.mdb")))
+        AppGlobals.PathSettings.OpenDb(7, 0, False)
+        Assert.True(AppGlobals.PathSettings.IsDbOpen(7))
+        AppGlobals.PathSettings.CloseDb(7)
+    End Sub
+
+    <Fact>
+    Public Sub アクセスmdbの最適化はDB8を縮めて控えを残し開き直す()
+        SetUpGlobals(True, False)
+        Dim Mdb = UseMasterCopy()
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand("", cn)
+            cn.Open()
+            cmd.CommandText = "CREATE TABLE 捨て (a varchar(200))" : cmd.ExecuteNonQuery()
+            For i = 1 To 200
+                cmd.CommandText = "INSERT INTO 捨て VALUES ('" & New String("x"c, 200) & "')" : cmd.ExecuteNonQuery()
+            Next
+            cmd.CommandText = "DROP TABLE 捨て" : cmd.ExecuteNonQuery()
+        End Using
+        Dim Before = New FileInfo(Mdb).Length
+        Dim Said As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               s.ProfileComboBox.Text = "M"
+                               AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+                               s.ClearButton.PerformClick()   ' アクセス MdbDB を最適化する。
+                           End Sub)
+        Assert.Contains("最適化成功", Said)
+        Assert.True(New FileInfo(Mdb).Length < Before)
+        Assert.True(AppGlobals.PathSettings.IsDbOpen(8))
+        AppGlobals.PathSettings.CloseDb(8)
+    End Sub
+
+    <Fact>
+    Public Sub 環境定数を登録すると雛型の環境定数がその値で実行される()
+        SetUpGlobals(False, True)   ' behind the licence check: the group is locked in the free edition
+        UseMasterCopy()
+        File.WriteAllText(Path.Combine(AppGlobals.PathSettings.SqlTemplateFolder, "場所.sql"),
+            "--$ 場所" & vbCrLf & "$(8) SELECT '$(ENV1)' AS 場所 FROM ST902 WHERE 使用目的 = 'ST999';" & vbCrLf, Text.Encoding.GetEncoding("shift_jis"))
+        Dim Said As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               s.ItemTextBox9.Text = "大阪"   ' 定数1
+                               AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+                               s.ReloadButton.PerformClick()   ' 登録
+                           End Sub)
+        Assert.Contains("保存  終了しました。", Said)
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand("INSERT INTO ST902 (使用目的, pCode, 名称) VALUES ('ST999', 'ST999', 'x')", cn)
+            cn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Using m As New MainForm
+            m.Show()
+            Pump()
+            AppGlobals.CurrentSession.CreateTable()
+            m.SelectorCombo.Text = "場所.sql"
+            m.ThirteenthButton.PerformClick()   ' 読込
+            AnswerMessageBox(DialogResult.OK)   ' 成功しました。
+            m.FourthButton.PerformClick()   ' 画面表示(実行)
+            Assert.Equal("大阪", CStr(m.ResultGrid.Rows(0).Cells(0).Value))
+        End Using
+        Assert.Equal("大阪", AppGlobals.PathSettings.GetEnvironmentValue(1))
+    End Sub
+
+    <Fact>
+    Public Sub 週の休日パタンを登録すると保存されカレンダーの土曜が休日になる()
+        SetUpGlobals(False, True)   ' behind the licence check
+        AppGlobals.HolidayPattern = 129
+        AppGlobals.Calendar = New CalendarConverter(129, 20000101, 20291231, "")
+        Dim Saturday = 20240914
+        Assert.Equal(0, AppGlobals.Calendar.IsWeekdayHoliday(Saturday))
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               s.OptionCheckBox1.Checked = True   ' 土
+                               s.FirstActionButton.PerformClick()   ' 登録
+                           End Sub)
+        Assert.Equal(129 Or 64, AppGlobals.HolidayPattern)
+        Assert.Equal(CStr(129 Or 64), AppGlobals.CommonIni.Read("sys", "HolidayPattern", ""))
+        Assert.NotEqual(0, AppGlobals.Calendar.IsWeekdayHoliday(Saturday))
+        AppGlobals.HolidayPattern = 129
+        AppGlobals.Calendar.SetSourceMask(129, 0)
+    End Sub
+
+    <Fact>
+    Public Sub 書けない場所のカレンダーは移動で作業フォルダへ写され再起動後にメモ帳とフォルダで開ける()
+        SetUpGlobals(False, True)   ' behind the licence check
+        ' The program folder as a user who may not write there: its write test cannot create its file.
+        Dim Program = Path.Combine(_Dir, "program")
+        Directory.CreateDirectory(Path.Combine(Program, "__Fs.xxx"))
+        For Each n In {"HolidayCalendar_Base.csv", "HolidayCalendar_Company.csv", "HolidayCalendar_Other.csv", "warekiCnv.csv"}
+            File.Copy(Path.Combine(Application.StartupPath, n), Path.Combine(Program, n))
+        Next
+        AppGlobals.Calendar = StartCalendar(Program)
+        Dim Msgs As New List(Of String)
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
+                               s.SecondActionButton.PerformClick()   ' 祝祭日編集
+                               AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
+                               s.SixthActionButton.PerformClick()   ' 移動
+                           End Sub)
+        Assert.Contains("先に『 移動 』ボタンを押して", Msgs(0))
+        Assert.Contains("ワークフォルダに移動完了です。", Msgs(1))
+        Assert.True(File.Exists(Path.Combine(_ComDir, "warekiCnv.csv")))
+        Assert.Equal("True", AppGlobals.CommonIni.Read("sys", "CalendarWorkFG", ""))
+        ' After a restart Sub Main reads the calendar from the work folder.
+        AppGlobals.Calendar = StartCalendar(_ComDir)
+        Dim From = OpenLogLength()
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               s.SecondActionButton.PerformClick()   ' 祝祭日編集
+                               s.ThirdActionButton.PerformClick()    ' 和暦編集
+                               s.FifthActionButton.PerformClick()    ' 祝祭日フォルダ開く
+                           End Sub)
+        Dim Opened = OpenedSince(From)
+        Assert.Contains(_ComDir & "\HolidayCalendar_Base.csv", Opened)
+        Assert.Contains(_ComDir & "\warekiCnv.csv", Opened)
+        Assert.Contains(_ComDir & vbLf, Opened)
+        AppGlobals.Calendar = StartCalendar("")
+    End Sub
+
+    <Fact>
+    Public Sub 汎用テーブル編集とメンテナンス用SQL実行は選んだDBでそれぞれの画面を開く()
+        SetUpGlobals(False, True)   ' behind the licence check
+        UseMasterCopy()
+        Dim Seen As New List(Of String)
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               s.ModeComboBox3.Text = "M"
+                               OnForm(Of MasterEditForm)(Sub(m)
+                                                             Seen.Add(m.DbConnection.ConnectionString)
+                                                             AnswerMessageBox(DialogResult.Yes)
+                                                             m.Close()
+                                                         End Sub)
+                               s.ThirdReloadButton.PerformClick()   ' 汎用テーブル編集
+                               OnForm(Of SqlMaintenanceForm)(Sub(q)
+                                                                 Seen.Add(q.TitleLabel.Text & "|" & q.SafetyCheckStartIndex & "|" & (q.Connections(8) Is AppGlobals.PathSettings.GetConnection(8)))
+                                                                 AnswerMessageBox(DialogResult.Yes)
+                                                                 q.Close()
+                                                             End Sub)
+                               s.SecondReloadButton.PerformClick()   ' メンテナンス用SQL実行
+                           End Sub)
+        Assert.Equal({AppGlobals.PathSettings.GetConnectionString(8), "データメンテナンス|5|True"}, Seen.ToArray())
+        AppGlobals.PathSettings.CloseDb(8)
+    End Sub
+
+    <Fact>
+    Public Sub ログ表示とヘルプと画面印刷()
+        SetUpGlobals(True, False)
+        AppGlobals.Log = New ClsAtLapTime(Path.Combine(_Dir, "Log.txt"), 0)
+        AppGlobals.Log.Add("start")
+        AppGlobals.Log.Write()
+        Dim Help = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "..", "stubs", "help"))
+        AppGlobals.HelpWindow = New HelpIndex("")
+        AppGlobals.HelpWindow.Online = "True"
+        AppGlobals.HelpWindow.SetHelpFolder(Help)
+        Dim From = OpenLogLength()
+        Dim Status As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               s.FourthActionButton.PerformClick()   ' ログ表示
+                               ShowTab(s, s.MainTabs.TabPages(2))
+                               s.AboutMenuItem.PerformClick()        ' Help on the calendar tab
+                               AssertPrinted(Sub() s.BrowseButton.PerformClick())   ' 画面印刷
+                               Status = s.TitleLabel.Text
+                           End Sub)
+        Dim Opened = OpenedSince(From)
+        Assert.Contains(Path.Combine(_Dir, "Log.txt") & vbLf, Opened)
+        Assert.Contains(Help & "/calendar.html" & vbLf, Opened)
+        Assert.Equal("画面印刷が終了しました。", Status)
     End Sub
 
     <Fact>

@@ -390,7 +390,7 @@ Public Class SqlMaintenanceForm
 
     Public Function LoadFileText(ByVal inFile As String, ByRef outText As String, Optional ByVal dec As Boolean = True) As Boolean
 
-        Dim wkパス As Byte() = ToKeyBytes("")
+        Dim wkパス As Byte() = ToKeyBytes(パスワード)
         Dim wkStr As String = ""
         Dim wkCnt As Integer
         outText = ""
@@ -621,7 +621,7 @@ Public Class SqlMaintenanceForm
     Private Function FileSave(ByVal inFile As String, ByVal inText As String) As Integer
 
         Dim wkEndStr As String
-        Dim wkパス As Byte() = ToKeyBytes("")
+        Dim wkパス As Byte() = ToKeyBytes(パスワード)
         Dim wkStr As String
         Dim wkSar() As String
 

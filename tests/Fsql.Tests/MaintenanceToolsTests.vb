@@ -1,0 +1,167 @@
+Imports System.Data.Odbc
+
+''' <summary>
+''' The full menu's tools, opened as a user opens them from MainForm's 設定 編集 menu: 汎用テーブル編集 (M27,
+''' MasterEditForm on ST902 of DB 8, jobs G1-G6) and メンテナンス用SQL実行 (M28, SqlMaintenanceForm, jobs Q1-Q4).
+''' Both are full-edition menus: each test begins behind the licence check (the full-edition state set here).
+''' </summary>
+Public Class MaintenanceToolsTests
+
+    Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_tools_" & Guid.NewGuid().ToString("N"))
+    Private Const AccessDriver As String = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
+
+    ''' <summary>
+    ''' As Sub Main leaves it for the full edition with the simple menu off: the work folder, DB 8 and DB 9 on copies
+    ''' of the shipped databases, opened.
+    ''' </summary>
+    Private Sub SetUpFullEdition()
+        Directory.CreateDirectory(_Dir)
+        AppGlobals.PathSettings = New SqlMacroRunner()
+        AppGlobals.AppIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_iniApp.xml"))
+        AppGlobals.PathSettings.ComWorkFolder = _Dir
+        For Each Db In {8, 9}
+            Dim Mdb = Path.Combine(_Dir, "db" & Db & ".mdb")
+            File.Copy(Path.Combine(Application.StartupPath, If(Db = 8, "SQLExeMaster_org.mdb", "SQLExeWork_org.mdb")), Mdb)
+            AppGlobals.PathSettings.SetConnectionString(Db, AccessDriver & Mdb & ";")
+            AppGlobals.PathSettings.OpenDb(Db, 0, False)
+        Next
+        ImportHelpers.EnableFlag = False
+        AppGlobals.IsKeyValid = True
+        AppGlobals.SimpleMenu = False
+    End Sub
+
+    Private Function Query(pDb As Integer, pSQL As String) As List(Of String)
+        Dim Rows As New List(Of String)
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(pDb)), cmd As New OdbcCommand(pSQL, cn)
+            cn.Open()
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    Rows.Add(String.Join(",", Enumerable.Range(0, r.FieldCount).Select(Function(i) CStr(If(r.IsDBNull(i), "", r(i))))))
+                End While
+            End Using
+        End Using
+        Return Rows
+    End Function
+
+    Private Shared Function GridRows(pGrid As DataGridView, ParamArray pCols As Integer()) As String()
+        Return pGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+            Select(Function(r) String.Join(",", pCols.Select(Function(c) CStr(r.Cells(c).Value)))).ToArray()
+    End Function
+
+    ''' <summary>Drops pFile onto pBox as the desktop does (the box's DragDrop handler runs).</summary>
+    Private Shared Sub Drop(pBox As Control, pFile As String)
+        GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(pBox, {New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {pFile}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+    End Sub
+
+    Private Sub OnMainMenu(pItem As Func(Of MainForm, ToolStripMenuItem))
+        Using f As New MainForm
+            f.Show()
+            Pump()
+            pItem(f).PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub 汎用テーブル編集は使用目的の一覧から行を読み桁数と文字種を守って保存しキャンセルで閉じる()
+        SetUpFullEdition()
+        ' A purpose 地域 (code AREA): three-digit numeric codes (ST902_Y04 "3_1" of its row under ST999), two rows.
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand("", cn)
+            cn.Open()
+            For Each v In {"ST999,AREA,地域,3_1", "AREA,001,札幌,", "AREA,002,仙台,"}
+                Dim a = v.Split(","c)
+                cmd.CommandText = "INSERT INTO ST902 (使用目的, pCode, 名称, ST902_Y04) VALUES ('" & a(0) & "','" & a(1) & "','" & a(2) & "','" & a(3) & "')"
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+        Dim Purposes As String() = {}, Rows As String() = {}, Refused As New List(Of String), Saved As String = "", CancelAsked As String = ""
+        ' Once its Load has read the rows (its Resize pumps messages while Load runs).
+        OnForm(Function(f) TypeOf f Is MasterEditForm AndAlso CType(f, MasterEditForm).StatusLabel.Text.StartsWith("読み込み終了"),
+            Sub(f)
+                Dim m = CType(f, MasterEditForm)
+                Purposes = GridRows(m.MainGrid, 1, 2)   ' G1: the list of purposes
+                m.MainGrid.CurrentCell = m.MainGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "AREA").Cells(1)
+                m.LoadButton.PerformClick()             ' G3: 読込 → the rows of AREA
+                Rows = GridRows(m.MainGrid, 1, 2)
+                m.AppendBlankRowMenuItem.PerformClick() ' G4: 末尾空行挿入
+                Dim NewRow = m.MainGrid.Rows.Cast(Of DataGridViewRow)().Last(Function(r) Not r.IsNewRow)
+                NewRow.Cells(2).Value = "東京"
+                For Each Code In {"03", "0A3"}          ' G5: the code's rules refuse a short and a non-numeric code
+                    NewRow.Cells(1).Value = Code
+                    AnswerMessageBox(DialogResult.OK, AddressOf Refused.Add)
+                    m.SaveButton.PerformClick()
+                Next
+                NewRow.Cells(1).Value = "003"
+                AnswerMessageBox(DialogResult.Yes, Sub(t) AnswerMessageBox(DialogResult.OK, Sub(t2) Saved = t2))   ' 保存しますか？ → 成功!
+                m.SaveButton.PerformClick()
+            End Sub)
+        OnMainMenu(Function(f) f.FifteenthMenuItem)
+        Assert.Contains("AREA,地域", Purposes)
+        Assert.Equal({"001,札幌", "002,仙台"}, Rows)
+        Assert.Contains("コードの桁数が違います", Refused(0))
+        Assert.Contains("コードに数値以外が含まれています。", Refused(1))
+        Assert.Contains("成功!", Saved)
+        Assert.Equal({"001,札幌", "002,仙台", "003,東京"}, Query(8, "SELECT pCode, 名称 FROM ST902 WHERE 使用目的 = 'AREA' ORDER BY pCode").ToArray())
+        ' G6: キャンセル asks before closing.
+        OnForm(Of MasterEditForm)(Sub(m)
+                                      AnswerMessageBox(DialogResult.Yes, Sub(t) CancelAsked = t)
+                                      m.btnキャンセル.PerformClick()
+                                  End Sub)
+        OnMainMenu(Function(f) f.FifteenthMenuItem)
+        Assert.Contains("閉じますか?", CancelAsked)
+    End Sub
+
+    <Fact>
+    Public Sub メンテナンス用SQLは暗号化した台本をDB8と9で実行し5番から危険な文を断りログを開く()
+        SetUpFullEdition()
+        AppGlobals.SqlMaintenanceAdmin = True   ' shows 暗号化モード
+        Dim Script = Path.Combine(_Dir, "保守.sql")
+        File.WriteAllText(Script, "$(8) CREATE TABLE 保守 (コード varchar(10), 名称 varchar(20));" & vbCrLf &
+                                  "$(8) INSERT INTO 保守 VALUES ('1', 'りんご');" & vbCrLf &
+                                  "$(9) CREATE TABLE 作業 (a varchar(5));" & vbCrLf, Text.Encoding.GetEncoding("shift_jis"))
+        Dim Encrypted = Path.Combine(_Dir, "保守.txB")
+        Dim Msgs As New List(Of String), Decrypted As String = "", LogFrom As Long = 0
+        OnForm(Of SqlMaintenanceForm)(
+            Sub(q)
+                ' Q2: with 暗号化モード the dropped script is read as it is, and F2 writes it encrypted beside it.
+                q.EncryptModeCheckBox.Checked = True
+                Drop(q.FileNameTextBox, Script)
+                AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
+                q.ExecuteButton.PerformClick()
+                ' Q1: the encrypted script dropped is decrypted line by line, and F2 runs each statement on its DB.
+                q.EncryptModeCheckBox.Checked = False
+                Drop(q.FileNameTextBox, Encrypted)
+                Decrypted = q.SqlTextBox.Text
+                AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
+                q.ExecuteButton.PerformClick()
+                ' From DB 5 up an update command that is not the statement's head is refused before it runs.
+                q.SqlTextBox.Text = "$(9) DELETE FROM 作業 DROP TABLE 作業;"
+                AnswerMessageBox(DialogResult.OK, Sub(t)
+                                                      Msgs.Add(t)
+                                                      AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
+                                                  End Sub)
+                q.ExecuteButton.PerformClick()
+                ' Q3: the result list is saved to Log.txt in the temporary folder and opened.
+                LogFrom = If(File.Exists(Environment.GetEnvironmentVariable("STUB_OPEN_FILE")), New FileInfo(Environment.GetEnvironmentVariable("STUB_OPEN_FILE")).Length, 0)
+                q.LogFileButton.PerformClick()
+                ' Q4: ｷｬﾝｾﾙ closes after asking.
+                AnswerMessageBox(DialogResult.Yes, AddressOf Msgs.Add)
+                q.F8Button.PerformClick()
+            End Sub)
+        OnMainMenu(Function(f) f.NineteenthMenuItem)
+        Assert.Contains("暗号化ファイル 作成成功", Msgs(0))
+        Assert.DoesNotContain("CREATE", File.ReadAllText(Encrypted))
+        Assert.Equal(File.ReadAllText(Script, Text.Encoding.GetEncoding("shift_jis")).TrimEnd(), Decrypted.TrimEnd())
+        Assert.Contains("件数=3", Msgs(1))
+        Assert.Equal({"1,りんご"}, Query(8, "SELECT コード, 名称 FROM 保守").ToArray())
+        Assert.Empty(Query(9, "SELECT a FROM 作業"))
+        Assert.Contains("危険なＳＱＬ文の為、処理を中断します。", Msgs(2))
+        Assert.Contains("失敗", Msgs(3))
+        Assert.Contains("閉じますか?", Msgs(4))
+        Dim Log = AppGlobals.PathSettings.BaseWorkFolder & "\Log.txt"
+        Assert.Contains("失敗：危険なＳＱＬ文 =DELETE FROM 作業 DROP TABLE 作業", File.ReadAllText(Log, Text.Encoding.GetEncoding("shift_jis")))
+        Threading.Thread.Sleep(1500)   ' the desktop stand-in runs as its own process
+        Assert.Contains(Log.Replace("\", "/") & vbLf, Text.Encoding.UTF8.GetString(File.ReadAllBytes(Environment.GetEnvironmentVariable("STUB_OPEN_FILE")).Skip(CInt(LogFrom)).ToArray()))
+    End Sub
+
+End Class

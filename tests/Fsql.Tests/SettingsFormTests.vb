@@ -50,6 +50,310 @@ Public Class SettingsFormTests
         Pump()
     End Sub
 
+    ''' <summary>
+    ''' As a user opens it: MainForm's 設定 編集>詳細設定 shows SettingsForm; pAction runs on it while it is shown,
+    ''' then it is closed (キャンセル).
+    ''' </summary>
+    Private Sub OnSettingsFromMenu(pAction As Action(Of SettingsForm))
+        AppGlobals.EnvironmentText = ""   ' no admin password: no password prompt
+        Using m As New MainForm
+            m.Show()
+            Pump()
+            OnForm(Of SettingsForm)(Sub(s)
+                                        pAction(s)
+                                        If Not s.IsDisposed Then s.ApplyButton.PerformClick()
+                                    End Sub)
+            m.CheckMenuItem.PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>As a user does: into each box, type, on to the next (Validated rebuilds the dialog's settings).</summary>
+    Private Shared Sub Type(pNext As Control, pBoxes As Control(), pValues As String())
+        For i = 0 To pBoxes.Length - 1
+            pBoxes(i).Select()
+            pBoxes(i).Text = pValues(i)
+            pNext.Select()
+        Next
+    End Sub
+
+    ''' <summary>The paths the desktop stand-in (STUB_OPEN_FILE, set by run.sh) was asked to open after pFrom bytes.</summary>
+    Private Shared Function OpenedSince(pFrom As Long) As String
+        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
+        Assert.False(String.IsNullOrEmpty(Log), "run.sh sets STUB_OPEN_FILE")
+        Threading.Thread.Sleep(1500)   ' the stand-in runs as its own process
+        Return If(File.Exists(Log), Text.Encoding.UTF8.GetString(File.ReadAllBytes(Log).Skip(CInt(pFrom)).ToArray()), "")
+    End Function
+
+    Private Shared Function OpenLogLength() As Long
+        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
+        Return If(String.IsNullOrEmpty(Log) OrElse Not File.Exists(Log), 0, New FileInfo(Log).Length)
+    End Function
+
+    ''' <summary>
+    ''' The calendar of a new start on pFolder: Sub Main builds it first, and the class loads its files only while its
+    ''' shared tables are empty (a later instance keeps what the first one loaded).
+    ''' </summary>
+    Private Shared Function StartCalendar(pFolder As String) As CalendarConverter
+        GetType(CalendarConverter).GetField("holidayBits", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Return New CalendarConverter(129, 20000101, 20291231, pFolder)
+    End Function
+
+    ''' <summary>DB 8 (Master) on a copy of the shipped Master database in the test's folder.</summary>
+    Private Function UseMasterCopy() As String
+        Dim Mdb = Path.Combine(_Dir, "master.mdb")
+        File.Copy(Path.Combine(Application.StartupPath, "SQLExeMaster_org.mdb"), Mdb, True)
+        AppGlobals.PathSettings.SetConnectionString(8, "Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Mdb & ";")
+        Return Mdb
+    End Function
+
+    <Fact>
+    Public Sub MySQLタブで登録した接続は開き直すとサーバーとDBとユーザーが入っている()
+        SetUpGlobals(True, False)
+        AppGlobals.PathSettings.SetConnectionString(0, "")
+        AppGlobals.PathSettings.SetDbDescription(0, "")
+        Dim Reopened As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               OnForm(Of OdbcConnectionForm)(Sub(o)
+                                                                 o.SettingsTabs.SelectedTab = o.MySqlTab
+                                                                 Pump()
+                                                                 Type(o.MySqlRegisterButton, {o.MySqlServerNameBox, o.MySqlDatabaseNameBox, o.MySqlUserIdBox, o.MySqlPasswordBox},
+                                                                      {"127.0.0.1", "fsqltest", "fsql", "fsql"})
+                                                                 AnswerMessageBox(DialogResult.Yes)   ' 閉じますか?
+                                                                 o.MySqlRegisterButton.PerformClick()
+                                                             End Sub)
+                               s.RedoButton.PerformClick()   ' 接続設定 DB番号 0
+                               OnForm(Of OdbcConnectionForm)(Sub(o)
+                                                                 Reopened = String.Join("|", o.MySqlServerNameBox.Text, o.MySqlDatabaseNameBox.Text, o.MySqlUserIdBox.Text, o.MySqlPasswordBox.Text)
+                                                                 AnswerMessageBox(DialogResult.Yes)
+                                                                 o.CancelMainButton.PerformClick()
+                                                             End Sub)
+                               s.RedoButton.PerformClick()
+                           End Sub)
+        Assert.Equal("127.0.0.1|fsqltest|fsql|fsql", Reopened)
+        Assert.StartsWith("5^|", AppGlobals.PathSettings.GetDbDescription(0))
+        Assert.Contains("Driver={mySQL ODBC 5.1 Driver};Server=127.0.0.1;Database=fsqltest;", AppGlobals.PathSettings.GetConnectionString(0))
+    End Sub
+
+    <Fact>
+    Public Sub Accessタブの参照で選んだファイルに拡張子のドライバーが選ばれ接続文字列になる()
+        SetUpGlobals(True, False)
+        Dim Accdb = Path.Combine(_Dir, "sales.accdb")
+        File.Copy(Path.Combine(Application.StartupPath, "SQLExeWork_org.mdb"), Accdb)
+        Dim Driver As String = "", Preview As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               OnForm(Of OdbcConnectionForm)(Sub(o)
+                                                                 o.SettingsTabs.SelectedTab = o.AccessTab
+                                                                 Pump()
+                                                                 ' Mono's file dialog: the name typed into its file-name box, then its Open button.
+                                                                 OnForm(Function(f) f.GetType().Name = "DialogForm",
+                                                                        Sub(d)
+                                                                            AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Accdb
+                                                                            CType(d.AcceptButton, Button).PerformClick()
+                                                                        End Sub)
+                                                                 o.AccessBrowseButton.PerformClick()
+                                                                 Driver = o.AccessProviderComboBox.Text
+                                                                 Preview = o.ConnectionStringBox.Text
+                                                                 AnswerMessageBox(DialogResult.Yes)
+                                                                 o.CancelMainButton.PerformClick()
+                                                             End Sub)
+                               s.RedoButton.PerformClick()
+                           End Sub)
+        Assert.Equal("Driver={Microsoft Access Driver (*.mdb, *.accdb)};", Driver)
+        Assert.Equal("::Driver={Microsoft Access Driver (*.mdb, *.accdb)};DBQ=" & Accdb & ";", Preview)
+    End Sub
+
+    <Fact>
+    Public Sub 共有フォルダ作成で出荷のmdbからDB7が作られ初期状態に戻すで元の作業フォルダが出る()
+        SetUpGlobals(True, False)
+        AppGlobals.Calendar = New CalendarConverter(129, 20000101, 20291231, "")
+        Dim Share = Path.Combine(_Dir, "share")
+        Dim Reset As String = "", Asked As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               s.RemoveButton.PerformClick()   ' 初期状態に戻す
+                               Reset = s.DropTargetTextBox.Text
+                               s.DropTargetTextBox.Text = Share
+                               AnswerMessageBox(DialogResult.Yes, Sub(t) Asked = t)
+                               s.SeventhActionButton.PerformClick()   ' 共有フォルダ作成
+                           End Sub)
+        Assert.Equal(AppGlobals.PathSettings.BaseWorkFolder, Reset)
+        Assert.Contains("保存しますか", Asked)
+        Assert.Equal(Share, AppGlobals.PathSettings.ComWorkFolder)
+        Assert.True(Directory.Exists(Path.Combine(Share, "SQLHina")))
+        Assert.True(File.Exists(Path.Combine(Share, "HolidayCalendar_Base.csv")))
+        ' DB 7 is the copy of the shipped SQLExeApp7_org.mdb, and opens in the free edition too.
+        Assert.Contains(Share & "\SQLExeApp7.mdb", AppGlobals.PathSettings.GetConnectionString(7))
+        Assert.True(File.Exists(Path.Combine(Share, "SQLExeApp7.mdb")))
+        AppGlobals.PathSettings.OpenDb(7, 0, False)
+        Assert.True(AppGlobals.PathSettings.IsDbOpen(7))
+        AppGlobals.PathSettings.CloseDb(7)
+    End Sub
+
+    <Fact>
+    Public Sub アクセスmdbの最適化はDB8を縮めて控えを残し開き直す()
+        SetUpGlobals(True, False)
+        Dim Mdb = UseMasterCopy()
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand("", cn)
+            cn.Open()
+            cmd.CommandText = "CREATE TABLE 捨て (a varchar(200))" : cmd.ExecuteNonQuery()
+            For i = 1 To 200
+                cmd.CommandText = "INSERT INTO 捨て VALUES ('" & New String("x"c, 200) & "')" : cmd.ExecuteNonQuery()
+            Next
+            cmd.CommandText = "DROP TABLE 捨て" : cmd.ExecuteNonQuery()
+        End Using
+        Dim Before = New FileInfo(Mdb).Length
+        Dim Said As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               s.ProfileComboBox.Text = "M"
+                               AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+                               s.ClearButton.PerformClick()   ' アクセス MdbDB を最適化する。
+                           End Sub)
+        Assert.Contains("最適化成功", Said)
+        Assert.True(New FileInfo(Mdb).Length < Before)
+        Assert.True(AppGlobals.PathSettings.IsDbOpen(8))
+        AppGlobals.PathSettings.CloseDb(8)
+    End Sub
+
+    <Fact>
+    Public Sub 環境定数を登録すると雛型の環境定数がその値で実行される()
+        SetUpGlobals(False, True)   ' behind the licence check: the group is locked in the free edition
+        UseMasterCopy()
+        File.WriteAllText(Path.Combine(AppGlobals.PathSettings.SqlTemplateFolder, "場所.sql"),
+            "--$ 場所" & vbCrLf & "$(8) SELECT '$(ENV1)' AS 場所 FROM ST902 WHERE 使用目的 = 'ST999';" & vbCrLf, Text.Encoding.GetEncoding("shift_jis"))
+        Dim Said As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               s.ItemTextBox9.Text = "大阪"   ' 定数1
+                               AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+                               s.ReloadButton.PerformClick()   ' 登録
+                           End Sub)
+        Assert.Contains("保存  終了しました。", Said)
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand("INSERT INTO ST902 (使用目的, pCode, 名称) VALUES ('ST999', 'ST999', 'x')", cn)
+            cn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Using m As New MainForm
+            m.Show()
+            Pump()
+            AppGlobals.CurrentSession.CreateTable()
+            m.SelectorCombo.Text = "場所.sql"
+            m.ThirteenthButton.PerformClick()   ' 読込
+            AnswerMessageBox(DialogResult.OK)   ' 成功しました。
+            m.FourthButton.PerformClick()   ' 画面表示(実行)
+            Assert.Equal("大阪", CStr(m.ResultGrid.Rows(0).Cells(0).Value))
+        End Using
+        Assert.Equal("大阪", AppGlobals.PathSettings.GetEnvironmentValue(1))
+    End Sub
+
+    <Fact>
+    Public Sub 週の休日パタンを登録すると保存されカレンダーの土曜が休日になる()
+        SetUpGlobals(False, True)   ' behind the licence check
+        AppGlobals.HolidayPattern = 129
+        AppGlobals.Calendar = New CalendarConverter(129, 20000101, 20291231, "")
+        Dim Saturday = 20240914
+        Assert.Equal(0, AppGlobals.Calendar.IsWeekdayHoliday(Saturday))
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               s.OptionCheckBox1.Checked = True   ' 土
+                               s.FirstActionButton.PerformClick()   ' 登録
+                           End Sub)
+        Assert.Equal(129 Or 64, AppGlobals.HolidayPattern)
+        Assert.Equal(CStr(129 Or 64), AppGlobals.CommonIni.Read("sys", "HolidayPattern", ""))
+        Assert.NotEqual(0, AppGlobals.Calendar.IsWeekdayHoliday(Saturday))
+        AppGlobals.HolidayPattern = 129
+        AppGlobals.Calendar.SetSourceMask(129, 0)
+    End Sub
+
+    <Fact>
+    Public Sub 書けない場所のカレンダーは移動で作業フォルダへ写され再起動後にメモ帳とフォルダで開ける()
+        SetUpGlobals(False, True)   ' behind the licence check
+        ' The program folder as a user who may not write there: its write test cannot create its file.
+        Dim Program = Path.Combine(_Dir, "program")
+        Directory.CreateDirectory(Path.Combine(Program, "__Fs.xxx"))
+        For Each n In {"HolidayCalendar_Base.csv", "HolidayCalendar_Company.csv", "HolidayCalendar_Other.csv", "warekiCnv.csv"}
+            File.Copy(Path.Combine(Application.StartupPath, n), Path.Combine(Program, n))
+        Next
+        AppGlobals.Calendar = StartCalendar(Program)
+        Dim Msgs As New List(Of String)
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
+                               s.SecondActionButton.PerformClick()   ' 祝祭日編集
+                               AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
+                               s.SixthActionButton.PerformClick()   ' 移動
+                           End Sub)
+        Assert.Contains("先に『 移動 』ボタンを押して", Msgs(0))
+        Assert.Contains("ワークフォルダに移動完了です。", Msgs(1))
+        Assert.True(File.Exists(Path.Combine(_ComDir, "warekiCnv.csv")))
+        Assert.Equal("True", AppGlobals.CommonIni.Read("sys", "CalendarWorkFG", ""))
+        ' After a restart Sub Main reads the calendar from the work folder.
+        AppGlobals.Calendar = StartCalendar(_ComDir)
+        Dim From = OpenLogLength()
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.CacheTab)
+                               s.SecondActionButton.PerformClick()   ' 祝祭日編集
+                               s.ThirdActionButton.PerformClick()    ' 和暦編集
+                               s.FifthActionButton.PerformClick()    ' 祝祭日フォルダ開く
+                           End Sub)
+        Dim Opened = OpenedSince(From)
+        Assert.Contains(_ComDir & "\HolidayCalendar_Base.csv", Opened)
+        Assert.Contains(_ComDir & "\warekiCnv.csv", Opened)
+        Assert.Contains(_ComDir & vbLf, Opened)
+        AppGlobals.Calendar = StartCalendar("")
+    End Sub
+
+    <Fact>
+    Public Sub 汎用テーブル編集とメンテナンス用SQL実行は選んだDBでそれぞれの画面を開く()
+        SetUpGlobals(False, True)   ' behind the licence check
+        UseMasterCopy()
+        Dim Seen As New List(Of String)
+        OnSettingsFromMenu(Sub(s)
+                               ShowTab(s, s.ExtrasTab)
+                               s.ModeComboBox3.Text = "M"
+                               OnForm(Of MasterEditForm)(Sub(m)
+                                                             Seen.Add(m.DbConnection.ConnectionString)
+                                                             AnswerMessageBox(DialogResult.Yes)
+                                                             m.Close()
+                                                         End Sub)
+                               s.ThirdReloadButton.PerformClick()   ' 汎用テーブル編集
+                               OnForm(Of SqlMaintenanceForm)(Sub(q)
+                                                                 Seen.Add(q.TitleLabel.Text & "|" & q.SafetyCheckStartIndex & "|" & (q.Connections(8) Is AppGlobals.PathSettings.GetConnection(8)))
+                                                                 AnswerMessageBox(DialogResult.Yes)
+                                                                 q.Close()
+                                                             End Sub)
+                               s.SecondReloadButton.PerformClick()   ' メンテナンス用SQL実行
+                           End Sub)
+        Assert.Equal({AppGlobals.PathSettings.GetConnectionString(8), "データメンテナンス|5|True"}, Seen.ToArray())
+        AppGlobals.PathSettings.CloseDb(8)
+    End Sub
+
+    <Fact>
+    Public Sub ログ表示とヘルプと画面印刷()
+        SetUpGlobals(True, False)
+        AppGlobals.Log = New ClsAtLapTime(Path.Combine(_Dir, "Log.txt"), 0)
+        AppGlobals.Log.Add("start")
+        AppGlobals.Log.Write()
+        Dim Help = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "..", "stubs", "help"))
+        AppGlobals.HelpWindow = New HelpIndex("")
+        AppGlobals.HelpWindow.Online = "True"
+        AppGlobals.HelpWindow.SetHelpFolder(Help)
+        Dim From = OpenLogLength()
+        Dim Status As String = ""
+        OnSettingsFromMenu(Sub(s)
+                               s.FourthActionButton.PerformClick()   ' ログ表示
+                               ShowTab(s, s.MainTabs.TabPages(2))
+                               s.AboutMenuItem.PerformClick()        ' Help on the calendar tab
+                               AssertPrinted(Sub() s.BrowseButton.PerformClick())   ' 画面印刷
+                               Status = s.TitleLabel.Text
+                           End Sub)
+        Dim Opened = OpenedSince(From)
+        Assert.Contains(Path.Combine(_Dir, "Log.txt") & vbLf, Opened)
+        Assert.Contains(Help & "/calendar.html" & vbLf, Opened)
+        Assert.Equal("画面印刷が終了しました。", Status)
+    End Sub
+
     <Fact>
     Public Sub 無料版では読込時に動作設定が固定され1から5番の接続設定と拡張機能が使えない()
         SetUpGlobals(True, False)

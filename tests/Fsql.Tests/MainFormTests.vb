@@ -189,10 +189,12 @@ Public Class MainFormTests
             AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
             Dim Boxes As New List(Of String), Status As String = ""
             AnswerUntil("閉じますか?", AddressOf Boxes.Add)
-            OnForm(Of MainForm2)(Sub(v)
-                                     Status = v.lblStatusBar.Text
-                                     v.Close()
-                                 End Sub)
+            ' Mono pumps messages from MainForm2's Resize while its Load runs: wait for Load's status.
+            OnForm(Function(v) TypeOf v Is MainForm2 AndAlso DirectCast(v, MainForm2).lblStatusBar.Text <> "",
+                   Sub(v)
+                       Status = DirectCast(v, MainForm2).lblStatusBar.Text
+                       v.Close()
+                   End Sub)
             f.AboutMenuItem.PerformClick()
             Assert.Equal({"閉じますか?"}, Boxes.ToArray())
             Assert.StartsWith("データベース  オープン成功", Status)

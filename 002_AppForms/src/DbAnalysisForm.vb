@@ -1121,8 +1121,8 @@ Public Class DbAnalysisForm
         My.Forms.SqlMaintenanceForm.TitleText = "任意のＳＱＬ文実行"
         My.Forms.SqlMaintenanceForm.Connections(0) = AppGlobals.PathSettings.GetConnection(js)
         ' (SqlMaintenanceForm keeps no ini: My.Forms.SqlRunnerForm.Settings = AppGlobals.MainIni)
-        ' Dangerous statements are refused, even for DB numbers 6 and above.
-        My.Forms.SqlMaintenanceForm.SafetyCheckEnabled = True
+        ' Statements run read-only even for DB numbers 6 and above.
+        My.Forms.SqlMaintenanceForm.AllowUpdate = False
         My.Forms.SqlMaintenanceForm.ShowDialog()
 
     End Sub

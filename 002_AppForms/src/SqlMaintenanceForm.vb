@@ -25,6 +25,8 @@ Public Class SqlMaintenanceForm
     Public Connections() As System.Data.Odbc.OdbcConnection
     Public SafetyCheckEnabled As Boolean
     Public SafetyCheckStartIndex As Integer
+    ''' <summary>False: every statement but a SELECT is refused (the read-only runner).</summary>
+    Public AllowUpdate As Boolean = True
     Public TitleText As String
     Public ShowEncryptOption As Boolean
     Public TempFolder As String
@@ -527,6 +529,11 @@ Public Class SqlMaintenanceForm
                 Log(wkSql文)
                 ResultListBox.Items.Add("-------------------------------------")
                 ResultListBox.Refresh()
+                If Not AllowUpdate AndAlso _sqlTextHelper.AtSQL_Select文判定(wkSql文, "") = 0 Then
+                    ResultListBox.Items.Add("失敗：SELECT文以外は実行できません =" & wkSql文)
+                    MessageBox.Show("SELECT文以外は実行できません。" & vbCrLf & vbCrLf & "SQL=" & wkSql文, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return -1
+                End If
                 If SafetyCheckEnabled And SafetyCheckStartIndex <= wkCn Then
                     wkアフェクト = _sqlTextHelper.AtSQL_SQL文検査(wkSql文, wkErr, wk開始, wk終了, 危険, wk危, 危険理由)
                     If 危険 Or wk危 Then       '危険??????

@@ -92,4 +92,35 @@ Public Class DbAnalysisFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SQL文実行はSELECT以外の文を断り表の行は残る()
+        SetUpDb8()
+        Using f As New DbAnalysisForm
+            f.Show()
+            f.DbNumberComboBox.Text = "M"
+            Dim Refused As String = ""
+            Dim Runner As SqlMaintenanceForm = Nothing
+            OnForm(Of SqlMaintenanceForm)(
+                Sub(r)
+                    Runner = r
+                    r.FileNameTextBox.Text = "delete.sql"
+                    r.SqlTextBox.Text = "delete from 商品"
+                    AnswerMessageBox(DialogResult.OK, Sub(t)
+                                                          Refused = t
+                                                          AnswerMessageBox(DialogResult.OK) ' 「失敗」
+                                                      End Sub)
+                    r.ExecuteButton.PerformClick()
+                    AnswerMessageBox(DialogResult.Yes)
+                    r.Close()
+                End Sub)
+            f.RunSqlMenuItem.PerformClick()
+            Runner.Dispose() ' the form's default instance (My.Forms), which the program keeps
+            Assert.Contains("SELECT文以外は実行できません。", Refused)
+            Using cmd As New OdbcCommand("SELECT COUNT(*) FROM 商品", AppGlobals.PathSettings.GetConnection(8))
+                Assert.Equal(2, CInt(cmd.ExecuteScalar()))
+            End Using
+            f.Close()
+        End Using
+    End Sub
+
 End Class

@@ -692,7 +692,8 @@ Public Class MainForm2
         If ret <> vbYes Then
             Exit Sub
         End If
-        RtCd = mbo.DGVToDB(mOdbcCn, SqlString, Me.dgv_main, FM_TableName, _
+        ' The table is emptied and the grid written into it, in one transaction.
+        RtCd = mbo.DGVToDB(mOdbcCn, SqlString, Me.dgv_main, "Delete From " & FM_TableName, _
                                           Me.lblStatusBar)
         If RtCd >= 0 Then
             Me.lblStatusBar.Text = "追加成功"
@@ -714,7 +715,7 @@ Public Class MainForm2
             Exit Sub
         End If
         Dim RtCd As Integer
-        RtCd = mbn.SQLExe(mOdbcCn, FM_TableName, Nothing)
+        RtCd = mbn.SQLExe(mOdbcCn, "Delete From " & FM_TableName, Nothing)
         If RtCd < 0 Then
             Me.lblStatusBar.Text = "削除失敗"
             MessageBox.Show("削除に失敗しました。", _

@@ -240,6 +240,57 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' DB参照更新 Master opens the table editor (MainForm2) on DB 8 with 商品 read into its grid; there pMenu gives
+    ''' the File menu item to run, answered Yes and then OK. Returns the rows of 商品 afterwards as "コード|品名".
+    ''' </summary>
+    Private Function InDb8Editor(pMenu As Func(Of MainForm2, ToolStripItem)) As String()
+        SetUpWorkFolder()
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            ' Once its Load has opened the database.
+            OnForm(Function(x) TypeOf x Is MainForm2 AndAlso DirectCast(x, MainForm2).lblStatusBar.Text.Contains("オープン成功"),
+                   Sub(x)
+                       Dim m = DirectCast(x, MainForm2)
+                       m.CmbSQL.Text = "select * from 商品 order by コード"
+                       m.btn読込.PerformClick()
+                       Dim Item = pMenu(m)
+                       TestUi.AnswerMessageBox(DialogResult.Yes, Sub(t) AnswerEveryMessageBox(New List(Of String)))
+                       Item.PerformClick()
+                       StopAnswering()
+                       TestUi.AnswerMessageBox(DialogResult.Yes)
+                       m.Close()
+                   End Sub)
+            f.SortMenuItem.PerformClick()
+        End Using
+        Dim Rows As New List(Of String)
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand("SELECT コード, 品名 FROM 商品 ORDER BY コード", cn)
+            cn.Open()
+            Using rd = cmd.ExecuteReader()
+                While rd.Read()
+                    Rows.Add(rd(0).ToString() & "|" & rd(1).ToString())
+                End While
+            End Using
+        End Using
+        Return Rows.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub 表の編集の保存は編集した表の行でテーブルを置き換える()
+        Assert.Equal({"1|りんご", "2|なつみかん", "3|ぶどう"},
+                     InDb8Editor(Function(m)
+                                     m.dgv_main(1, 1).Value = "なつみかん"
+                                     Return m.ToolStripMenu保存
+                                 End Function))
+    End Sub
+
+    <Fact>
+    Public Sub 表の編集の削除はテーブルの行を全て消す()
+        Assert.Empty(InDb8Editor(Function(m) m.ToolStripMenu削除))
+    End Sub
+
     <Fact>
     Public Sub 危険な単語を含む入力はコードのメッセージで断られる()
         SetUpWorkFolder()

@@ -53,7 +53,7 @@ Public Class ClsAtODBC
         Public DATA_TYPE As Integer
         Public TYPE_NAME As String
         Public COLUMN_SIZE As Integer
-        ''' <summary>Datatype判定(DATA_TYPE): 1 fixed text, 2 variable text, 3 long text, 11 date, 12-14 numbers, 21 bit.</summary>
+        ''' <summary>DatatypeGroup(DATA_TYPE): 0 number, 1 text, 2 date/time, 3 other.</summary>
         Public TYPE_GROUP As Integer
         ''' <summary>1 when the column is part of the primary key (SQLPrimaryKeys), else 0.</summary>
         Public Pkey As Integer
@@ -207,6 +207,23 @@ Public Class ClsAtODBC
     End Function
 
     ''' <summary>
+    ''' The group a caller quotes a value by: 0 = number (bit included, written as it is), 1 = text
+    ''' (quoted), 2 = date/time, 3 = anything else (binary, GUID, unknown).
+    ''' </summary>
+    Public Function DatatypeGroup(ByVal pDataType As Integer) As Integer
+        Select Case Datatype判定(pDataType)
+            Case 1, 2, 3
+                Return 1
+            Case 11
+                Return 2
+            Case 12, 13, 14, 21
+                Return 0
+            Case Else
+                Return 3
+        End Select
+    End Function
+
+    ''' <summary>
     ''' Reads the columns of pTableName, in ordinal order, through the ODBC catalog (SQLColumns) on
     ''' a separate catalog connection made from pCn.ConnectionString. Returns the column count, or
     ''' -1; on failure the text goes to pErrMsg when one is passed, and a message box is shown when
@@ -243,7 +260,7 @@ Public Class ClsAtODBC
                 pColumnArr(cnt).DATA_TYPE = CInt(row(4))
                 pColumnArr(cnt).TYPE_NAME = row(5).ToString()
                 pColumnArr(cnt).COLUMN_SIZE = If(IsDBNull(row(6)), 0, CInt(row(6)))
-                pColumnArr(cnt).TYPE_GROUP = Datatype判定(pColumnArr(cnt).DATA_TYPE)
+                pColumnArr(cnt).TYPE_GROUP = DatatypeGroup(pColumnArr(cnt).DATA_TYPE)
                 cnt = cnt + 1
             Next
             ReDim Preserve pColumnArr(cnt - 1)

@@ -44,11 +44,11 @@ Public Class WhereConditionEditor
         Dim col As ClsAtODBC.atODBCSchemaColumnType = ColumnInfos(FieldCombo.SelectedIndex)
         Filter.FieldName = col.COLUMN_NAME
         Filter.FieldIndex = FieldCombo.SelectedIndex
-        ' TYPE_GROUP (ClsAtODBC.Datatype判定): 11 date, 12-14 numbers, others text.
+        ' TYPE_GROUP (ClsAtODBC.DatatypeGroup): 2 date, 0 numbers, others text.
         Select Case col.TYPE_GROUP
-            Case 11
+            Case 2
                 Filter.FieldKind = "日付"
-            Case 12 To 14
+            Case 0
                 Filter.FieldKind = "数値"
             Case Else
                 Filter.FieldKind = "文字"

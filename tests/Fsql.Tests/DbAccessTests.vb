@@ -63,8 +63,8 @@ Public Class DbAccessTests
         Dim Cols() As ClsAtODBC.atODBCSchemaColumnType = Nothing
         Assert.Equal(3, _Db.GetSchemaColumn(_Cn, "商品", Cols, "", True, False))
         Assert.Equal({"コード", "品名", "単価"}, Cols.Select(Function(c) c.COLUMN_NAME).ToArray())
-        ' 型: 整数 / 可変長文字 / 浮動小数（Datatype判定 のグループ）
-        Assert.Equal({12, 2, 14}, Cols.Select(Function(c) c.TYPE_GROUP).ToArray())
+        ' 型: 数値 / 文字 / 数値（DatatypeGroup のグループ）
+        Assert.Equal({0, 1, 0}, Cols.Select(Function(c) c.TYPE_GROUP).ToArray())
         Assert.Equal(20, Cols(1).COLUMN_SIZE)
         Assert.Equal({1, 0, 0}, Cols.Select(Function(c) c.Pkey).ToArray())
         Assert.Equal(1, Cols(0).KeyOrder)

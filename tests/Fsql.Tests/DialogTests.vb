@@ -90,8 +90,8 @@ Public Class DialogTests
 
     <Fact>
     Public Sub 抽出条件は確定で条件文を作り数値項目は引用符なしキャンセルは条件を変えない()
-        Dim Cols = {New ClsAtODBC.atODBCSchemaColumnType With {.COLUMN_NAME = "品名", .TYPE_GROUP = 2},
-                    New ClsAtODBC.atODBCSchemaColumnType With {.COLUMN_NAME = "単価", .TYPE_GROUP = 13}}
+        Dim Cols = {New ClsAtODBC.atODBCSchemaColumnType With {.COLUMN_NAME = "品名", .TYPE_GROUP = 1},
+                    New ClsAtODBC.atODBCSchemaColumnType With {.COLUMN_NAME = "単価", .TYPE_GROUP = 0}}
         Using d As New WhereConditionEditor With {.ConditionNumber = 2, .ColumnInfos = Cols}
             OnForm(Of WhereConditionEditor)(Sub(f)
                                                 f.FieldCombo.SelectedIndex = 1

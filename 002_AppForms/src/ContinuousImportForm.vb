@@ -37,7 +37,7 @@ Public Class ContinuousImportForm
         Dim X軸描画位置 As Integer = 0
 
         Initファイル名 = Initファイル名 + _logSuffix
-        AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, _appName, Initファイル名, Me.Width, Me.Height)
+        AppGlobals.Registry.AtRegistry固定画面位置読込表示(Me, _appName, Initファイル名)
 
         '---------- 初期値設定
         '-- コンボボックス　設定
@@ -91,6 +91,17 @@ Public Class ContinuousImportForm
         Me.Close()
         Exit Sub
 
+    End Sub
+
+    Private Sub btnLog表示_Click(sender As System.Object, e As System.EventArgs) Handles btnLog表示.Click
+        'Log 表示: 連続Export と同じく、結果一覧を 1 行ずつエディタ画面に出す
+        Dim wkStr As String = ""
+        For Each wkItem As Object In Lbx結果.Items
+            wkStr = wkStr & wkItem & vbCrLf
+        Next
+        Using wfrm As New SqlEditorDialog With {.SettingsKey = "SQLEditor", .rtpx内容 = wkStr, .ApptitleC1 = Me.Text, .ApWidth = 1000, .ApHeight = 700}
+            wfrm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub Cmb暗号化_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles Cmb暗号化.SelectedIndexChanged

@@ -103,4 +103,56 @@ Public Class SecondaryFormTests
         f.Close()
     End Sub
 
+    ''' <summary>
+    ''' R1 and R4 on the form as MainForm2 opens it, after 「Inport」 saved its smaller size under the same
+    ''' registry key: two CSV files of the read folder fill their tables, text columns quoted, and 「Log 表示」 shows
+    ''' the result list in the editor window.
+    ''' </summary>
+    <Fact>
+    Public Sub 連続InportはフォルダのCSVを各テーブルに読み込みLog表示で結果一覧を出す()
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        File.WriteAllBytes(Path.Combine(_Dir, "r1.mdb"), {})
+        File.WriteAllText(Path.Combine(_Dir, "商品.csv"), "コード,品名,数量" & vbCrLf & "K1,かき,4" & vbCrLf & "K2,なし,2" & vbCrLf, Sjis)
+        File.WriteAllText(Path.Combine(_Dir, "仕入.csv"), "コード,名称" & vbCrLf & "S1,りんご箱" & vbCrLf, Sjis)
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "r1.mdb") & ";")
+            cn.Open()
+            For Each Stmt In {"create table 商品 (コード varchar(10), 品名 varchar(20), 数量 integer)", "create table 仕入 (コード varchar(10), 名称 varchar(20))"}
+                Using cmd As New Data.Odbc.OdbcCommand(Stmt, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Dim Log As String = ""
+            Using f As New ContinuousImportForm With {._currentFolder = "インスポート", ._odbcConnection = cn}
+                AppGlobals.Registry.AtRegistrySet(f._appName, "InPort", "FmHeight", "300")
+                f.Show()
+                Application.DoEvents()
+                Assert.True(f.btn読込.Bottom <= f.ClientSize.Height, "the buttons show")
+                f._txtInFileName.Text = _Dir
+                f._txtTableName.Text = "商品" & vbCrLf & "仕入"
+                AnswerMessageBox(DialogResult.Yes, Sub(t) AnswerMessageBox(DialogResult.OK)) ' 「作業 正常終了！」
+                f.btn読込.PerformClick()
+                OnForm(Of SqlEditorDialog)(Sub(d)
+                                               Log = d.ContentBox.Text
+                                               d.Close()
+                                           End Sub)
+                f.btnLog表示.PerformClick()
+                AnswerMessageBox(DialogResult.Yes)
+                f.Close()
+            End Using
+            Dim Rows = Function(q As String)
+                           Dim r As New List(Of String)
+                           Using cmd As New Data.Odbc.OdbcCommand(q, cn), rd = cmd.ExecuteReader()
+                               While rd.Read()
+                                   r.Add(String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) rd(i).ToString())))
+                               End While
+                           End Using
+                           Return r
+                       End Function
+            Assert.Equal({"K1|かき|4", "K2|なし|2"}, Rows("select * from 商品 order by コード"))
+            Assert.Equal({"S1|りんご箱"}, Rows("select * from 仕入"))
+            Assert.Contains("成功  件数=2", Log)
+            Assert.Contains("成功  件数=1", Log)
+        End Using
+    End Sub
+
 End Class

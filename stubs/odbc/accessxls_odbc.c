@@ -25,7 +25,9 @@
  *                     count a Japanese column name such as 品名 came back padded with NUL characters.
  *   SQLExecDirect,    rewrite the SQL first (rewrite_sql):
  *   SQLPrepare        - Access's reference to another database, [MS Access; DATABASE=path;].Table, becomes
- *                       fsql_extN.Table, with that file ATTACHed to the connection as fsql_extN first;
+ *                       fsql_extN.Table, with that file ATTACHed to the connection as fsql_extN first; what an
+ *                       earlier statement attached is detached before each statement, for SQLite would find a
+ *                       table this database lacks there (DROP TABLE T dropped the source's T);
  *                     - Access's SELECT ... INTO Target FROM ... becomes CREATE TABLE Target AS SELECT ... FROM ...;
  *                     - under the Excel names, a sheet [X$] is the table X, as the Excel driver takes `X` and
  *                       `[X$]` for the same sheet.
@@ -332,7 +334,22 @@ static char *rewrite_sql(const char *in, size_t len, char **paths, int *npaths)
     return sql;
 }
 
-/* Attaches the database file PATH to STMT's connection as fsql_extN (replacing an earlier one of that name). */
+static int attached_max; /* the highest N of an fsql_extN attached so far, on any connection */
+
+/* Detaches fsql_ext1 ... fsql_ext<attached_max> from STMT's connection (where one is not attached, that fails). */
+static void detach_all(SQLHSTMT stmt)
+{
+    exec_fn real = (exec_fn)real_function("SQLExecDirect", NULL);
+    char sql[64];
+    int n;
+    for (n = 1; n <= attached_max; n++) {
+        sprintf(sql, "DETACH DATABASE fsql_ext%d", n);
+        real(stmt, (SQLCHAR *)sql, SQL_NTS);
+        REAL(SQLFreeStmt)(stmt, SQL_CLOSE);
+    }
+}
+
+/* Attaches the database file PATH to STMT's connection as fsql_extN. */
 static SQLRETURN attach(SQLHSTMT stmt, int n, char *path)
 {
     exec_fn real = (exec_fn)real_function("SQLExecDirect", NULL);
@@ -340,9 +357,7 @@ static SQLRETURN attach(SQLHSTMT stmt, int n, char *path)
     SQLLEN ind = SQL_NTS;
     SQLRETURN ret;
     if (access(path, F_OK) != 0) return SQL_SUCCESS; /* a missing file is not created: the statement fails */
-    sprintf(sql, "DETACH DATABASE fsql_ext%d", n);
-    real(stmt, (SQLCHAR *)sql, SQL_NTS); /* fails when it was not attached */
-    REAL(SQLFreeStmt)(stmt, SQL_CLOSE);
+    if (n > attached_max) attached_max = n;
     sprintf(sql, "ATTACH DATABASE ? AS fsql_ext%d", n);
     REAL(SQLBindParameter)(stmt, 1, SQL_PARAM_INPUT, SQL_C_CHAR, SQL_VARCHAR, strlen(path), 0, path, 0, &ind);
     ret = real(stmt, (SQLCHAR *)sql, SQL_NTS);
@@ -362,6 +377,7 @@ static SQLRETURN run_rewritten(const char *name, void *self, SQLHSTMT stmt, SQLC
     if (!sql || (len != SQL_NTS && len < 0)) return real(stmt, sql, len);
     rewritten = rewrite_sql((const char *)sql, len == SQL_NTS ? strlen((const char *)sql) : (size_t)len, paths, &npaths);
     if (!rewritten) return SQL_ERROR;
+    detach_all(stmt);
     for (k = 0; k < npaths && SQL_SUCCEEDED(ret); k++)
         ret = paths[k] ? attach(stmt, k + 1, paths[k]) : SQL_ERROR;
     if (SQL_SUCCEEDED(ret)) ret = real(stmt, (SQLCHAR *)rewritten, SQL_NTS);

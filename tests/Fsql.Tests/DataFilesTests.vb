@@ -262,4 +262,39 @@ Public Class DataFilesTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' I2 on the shipped databases: Master holds ST901 and ST902, Work none. Each table is dropped in Work, then
+    ''' copied from Master, which the Access stand-in attaches to Work's connection for the copy.
+    ''' </summary>
+    <Fact>
+    Public Sub データコンバートはDB8の全テーブルをDB9に写し元のテーブルは残る()
+        Dim master = CopyShipped("SQLExeMaster_org.mdb")
+        Dim work = CopyShipped("SQLExeWork_org.mdb")
+        AppGlobals.PathSettings = New SqlMacroRunner()
+        AppGlobals.PathSettings.ExecutionState = New TablePrinter()
+        AppGlobals.PathSettings.SetConnectionString(8, AccessDriver & master & ";")
+        AppGlobals.PathSettings.SetConnectionString(9, AccessDriver & work & ";")
+        Dim Msg As String = ""
+        Using f As New SelectIntoForm
+            f.Show()
+            f.SourceDbCombo.Text = "M"
+            AnswerMessageBox(DialogResult.OK, Sub(t) Msg = t)
+            f.SelectIntoButton.PerformClick()
+        End Using
+        AppGlobals.PathSettings.CloseAllDbs()
+        Assert.Contains("Select InTo 成功", Msg)
+        For Each Db In {master, work}
+            Using cn As New OdbcConnection(AccessDriver & Db & ";"), cmd As New OdbcCommand("SELECT name FROM sqlite_master WHERE type = 'table' ORDER BY name", cn)
+                cn.Open()
+                Using rd = cmd.ExecuteReader()
+                    Dim Names As New List(Of String)
+                    While rd.Read()
+                        Names.Add(rd.GetString(0))
+                    End While
+                    Assert.Equal({"ST901", "ST902"}, Names.ToArray())
+                End Using
+            End Using
+        Next
+    End Sub
+
 End Class

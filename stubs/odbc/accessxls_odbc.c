@@ -18,11 +18,6 @@
  *                     programs join Windows paths with '\'), then calls SQLite's SQLDriverConnect. Under the Access
  *                     names it adds NoCreat=1: as with the real driver, a missing database file is an error (the
  *                     DAO/ADOX stand-ins create databases). Under the Excel names a missing workbook is created.
- *   SQLColAttribute   after SQLite's SQLColAttribute, reports the length of a string attribute in characters
- *                     (UTF-16 code units of the UTF-8 string) instead of bytes. unixODBC's SQLColAttributeW, which
- *                     Mono's System.Data.Odbc calls, turns an ANSI driver's length into bytes by multiplying it by
- *                     sizeof(SQLWCHAR), and Mono divides that by 2 to get characters: with SQLite's UTF-8 byte
- *                     count a Japanese column name such as 品名 came back padded with NUL characters.
  *   SQLExecDirect,    rewrite the SQL first (rewrite_sql):
  *   SQLPrepare        - Access's reference to another database, [MS Access; DATABASE=path;].Table, becomes
  *                       fsql_extN.Table, with that file ATTACHed to the connection as fsql_extN first; what an
@@ -36,17 +31,9 @@
  *                     which SQLite's driver reports COLUMN_SIZE 0, gets the size the Access driver reports for a
  *                     long text (LONG_TEXT_SIZE).
  *
- * No W (Unicode) function is defined. Debian's libsqlite3odbc.so has none, so unixODBC converts each W call (Mono
- * makes only W calls) to UTF-8 and calls the ANSI function, that is, the ones above. Defining SQLDriverConnectW here
- * would break everything: after a driver's own SQLDriverConnectW, unixODBC marks the connection as one with a Unicode
- * driver and then demands the W form of every later call (SQLExecDirectW: "IM001 Driver does not support this
- * function"). build.sh refuses to build if SQLite's driver ever exports a W function, which the driver manager would
- * call directly, bypassing this file.
- *
- * Known limit (unixODBC 2.3.11, not this file): in SQLDriverConnectW for an ANSI driver the driver manager
- * converts the connection string into a buffer of one byte per character; iconv fails on any non-ASCII
- * character and it falls back to keeping the low byte of each one, so DBQ=/tmp/表.xls arrives here as
- * DBQ=/tmp/h.xls. Keep the DBQ paths ASCII. SQL text, names and data are converted correctly.
+ * No W (Unicode) function is defined here: Mono makes only W calls, which unicode_odbc.c, the library unixODBC
+ * loads in front of this one, converts to UTF-8 and hands to the ANSI functions, that is, the ones above. build.sh
+ * refuses to build if SQLite's driver ever exports a W function.
  *
  * The real functions are taken from a dlopen() handle of libsqlite3odbc.so (already loaded as our dependency, so
  * the same copy), never from the global scope, where unixODBC's own SQLDriverConnect could be found instead.
@@ -72,8 +59,6 @@
 
 typedef SQLRETURN (SQL_API *driver_connect_fn)(SQLHDBC, SQLHWND, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT,
                                                SQLSMALLINT *, SQLUSMALLINT);
-typedef SQLRETURN (SQL_API *col_attribute_fn)(SQLHSTMT, SQLUSMALLINT, SQLUSMALLINT, SQLPOINTER, SQLSMALLINT,
-                                              SQLSMALLINT *, SQLLEN *);
 typedef SQLRETURN (SQL_API *exec_fn)(SQLHSTMT, SQLCHAR *, SQLINTEGER); /* SQLExecDirect, SQLPrepare */
 typedef SQLRETURN (SQL_API *get_data_fn)(SQLHSTMT, SQLUSMALLINT, SQLSMALLINT, SQLPOINTER, SQLLEN, SQLLEN *);
 
@@ -193,67 +178,6 @@ SQLRETURN SQL_API SQLDriverConnect(SQLHDBC hdbc, SQLHWND hwnd, SQLCHAR *szConnSt
     ret = real(hdbc, hwnd, rewritten ? rewritten : szConnStrIn, rewritten ? SQL_NTS : cbConnStrIn, szConnStrOut,
                cbConnStrOutMax, pcbConnStrOut, fDriverCompletion);
     free(rewritten);
-    return ret;
-}
-
-/* The descriptor fields whose value is a string. */
-static int is_string_field(SQLUSMALLINT field)
-{
-    switch (field) {
-    case SQL_COLUMN_NAME: /* ODBC 2 */
-    case SQL_DESC_BASE_COLUMN_NAME:
-    case SQL_DESC_BASE_TABLE_NAME:
-    case SQL_DESC_CATALOG_NAME:
-    case SQL_DESC_LABEL:
-    case SQL_DESC_LITERAL_PREFIX:
-    case SQL_DESC_LITERAL_SUFFIX:
-    case SQL_DESC_LOCAL_TYPE_NAME:
-    case SQL_DESC_NAME:
-    case SQL_DESC_SCHEMA_NAME:
-    case SQL_DESC_TABLE_NAME:
-    case SQL_DESC_TYPE_NAME:
-        return 1;
-    default:
-        return 0;
-    }
-}
-
-/* Characters, counted as UTF-16 code units, in the first LEN bytes of the UTF-8 string S (up to a NUL). */
-static SQLSMALLINT utf8_length_in_chars(const unsigned char *s, size_t len)
-{
-    size_t i, n = 0;
-    for (i = 0; i < len && s[i]; i++) {
-        if ((s[i] & 0xC0) == 0x80) continue; /* continuation byte */
-        n += (s[i] >= 0xF0 && s[i] <= 0xF7) ? 2 : 1; /* 4-byte sequences are surrogate pairs in UTF-16 */
-    }
-    return (SQLSMALLINT)n;
-}
-
-SQLRETURN SQL_API SQLColAttribute(SQLHSTMT StatementHandle, SQLUSMALLINT ColumnNumber,
-                                  SQLUSMALLINT FieldIdentifier, SQLPOINTER CharacterAttribute,
-                                  SQLSMALLINT BufferLength, SQLSMALLINT *StringLength, SQLLEN *NumericAttribute)
-{
-    col_attribute_fn real = (col_attribute_fn)real_function("SQLColAttribute", (void *)SQLColAttribute);
-    SQLRETURN ret;
-    if (!real) return SQL_ERROR;
-    ret = real(StatementHandle, ColumnNumber, FieldIdentifier, CharacterAttribute, BufferLength, StringLength,
-               NumericAttribute);
-    if (SQL_SUCCEEDED(ret) && CharacterAttribute && StringLength && BufferLength > 0 && *StringLength >= 0 &&
-        is_string_field(FieldIdentifier)) {
-        SQLSMALLINT bytes = *StringLength;
-        if (bytes < BufferLength) {
-            *StringLength = utf8_length_in_chars(CharacterAttribute, (size_t)bytes);
-        } else {
-            /* truncated: count the whole string from a buffer large enough for it */
-            SQLSMALLINT size = bytes < 32767 ? (SQLSMALLINT)(bytes + 1) : 32767, whole_bytes = 0;
-            unsigned char *whole = malloc((size_t)size);
-            SQLLEN numeric = 0;
-            if (whole && SQL_SUCCEEDED(real(StatementHandle, ColumnNumber, FieldIdentifier, whole, size,
-                                             &whole_bytes, &numeric)) && whole_bytes >= 0)
-                *StringLength = utf8_length_in_chars(whole, (size_t)(whole_bytes < size ? whole_bytes : size - 1));
-            free(whole);
-        }
-    }
     return ret;
 }
 

@@ -44,7 +44,10 @@ static void *ansi(const char *name)
     return fn;
 }
 
-#define NEXT(type, name) type next = (type)ansi(name); if (!next) return SQL_ERROR
+/* next: the ANSI function NAME, taking the arguments of the given types. */
+#define NEXT(name, ...) \
+    SQLRETURN (SQL_API *next)(__VA_ARGS__) = (SQLRETURN (SQL_API *)(__VA_ARGS__))ansi(name); \
+    if (!next) return SQL_ERROR
 
 /* LEN characters (or SQL_NTS) of the UTF-16 string S as a new NUL-terminated UTF-8 string; NULL when S is NULL. */
 static SQLCHAR *utf8(const SQLWCHAR *s, SQLINTEGER len)
@@ -95,8 +98,8 @@ static SQLINTEGER utf16(const SQLCHAR *s, SQLWCHAR *out, SQLINTEGER size)
 SQLRETURN SQL_API SQLDriverConnectW(SQLHDBC hdbc, SQLHWND hwnd, SQLWCHAR *in, SQLSMALLINT inlen, SQLWCHAR *out,
                                     SQLSMALLINT outmax, SQLSMALLINT *outlen, SQLUSMALLINT completion)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHDBC, SQLHWND, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLSMALLINT *,
-                               SQLUSMALLINT), "SQLDriverConnect");
+    NEXT("SQLDriverConnect", SQLHDBC, SQLHWND, SQLCHAR *, SQLSMALLINT, SQLCHAR *, SQLSMALLINT, SQLSMALLINT *,
+         SQLUSMALLINT);
     SQLCHAR *u = utf8(in, inlen), back[BUF] = "";
     SQLSMALLINT n = 0;
     SQLRETURN ret = next(hdbc, hwnd, IN(u), back, sizeof back, &n, completion);
@@ -108,7 +111,7 @@ SQLRETURN SQL_API SQLDriverConnectW(SQLHDBC hdbc, SQLHWND hwnd, SQLWCHAR *in, SQ
 
 static SQLRETURN with_text(const char *name, SQLHSTMT hstmt, SQLWCHAR *text, SQLINTEGER len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHSTMT, SQLCHAR *, SQLINTEGER), name);
+    NEXT(name, SQLHSTMT, SQLCHAR *, SQLINTEGER);
     SQLCHAR *u = utf8(text, len);
     SQLRETURN ret = next(hstmt, u, u ? SQL_NTS : 0);
     free(u);
@@ -207,8 +210,8 @@ SQLRETURN SQL_API SQLDescribeColW(SQLHSTMT hstmt, SQLUSMALLINT col, SQLWCHAR *na
                                   SQLSMALLINT *len, SQLSMALLINT *type, SQLULEN *colsize, SQLSMALLINT *digits,
                                   SQLSMALLINT *nullable)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHSTMT, SQLUSMALLINT, SQLCHAR *, SQLSMALLINT, SQLSMALLINT *, SQLSMALLINT *,
-                               SQLULEN *, SQLSMALLINT *, SQLSMALLINT *), "SQLDescribeCol");
+    NEXT("SQLDescribeCol", SQLHSTMT, SQLUSMALLINT, SQLCHAR *, SQLSMALLINT, SQLSMALLINT *, SQLSMALLINT *, SQLULEN *,
+         SQLSMALLINT *, SQLSMALLINT *);
     SQLCHAR back[BUF] = "";
     SQLSMALLINT n;
     SQLRETURN ret = next(hstmt, col, back, sizeof back, &n, type, colsize, digits, nullable);
@@ -244,8 +247,7 @@ static void string_back(SQLRETURN ret, SQLCHAR *back, SQLPOINTER out, SQLINTEGER
 SQLRETURN SQL_API SQLColAttributeW(SQLHSTMT hstmt, SQLUSMALLINT col, SQLUSMALLINT field, SQLPOINTER text,
                                    SQLSMALLINT size, SQLSMALLINT *len, SQLLEN *number)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHSTMT, SQLUSMALLINT, SQLUSMALLINT, SQLPOINTER, SQLSMALLINT, SQLSMALLINT *,
-                               SQLLEN *), "SQLColAttribute");
+    NEXT("SQLColAttribute", SQLHSTMT, SQLUSMALLINT, SQLUSMALLINT, SQLPOINTER, SQLSMALLINT, SQLSMALLINT *, SQLLEN *);
     SQLCHAR back[BUF] = "";
     SQLRETURN ret;
     if (!string_field(field)) return next(hstmt, col, field, text, size, len, number);
@@ -257,8 +259,7 @@ SQLRETURN SQL_API SQLColAttributeW(SQLHSTMT hstmt, SQLUSMALLINT col, SQLUSMALLIN
 SQLRETURN SQL_API SQLGetDescFieldW(SQLHDESC hdesc, SQLSMALLINT rec, SQLSMALLINT field, SQLPOINTER value,
                                    SQLINTEGER size, SQLINTEGER *len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHDESC, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLINTEGER, SQLINTEGER *),
-         "SQLGetDescField");
+    NEXT("SQLGetDescField", SQLHDESC, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLINTEGER, SQLINTEGER *);
     SQLCHAR back[BUF] = "";
     SQLRETURN ret;
     if (!string_field((SQLUSMALLINT)field)) return next(hdesc, rec, field, value, size, len);
@@ -270,7 +271,7 @@ SQLRETURN SQL_API SQLGetDescFieldW(SQLHDESC hdesc, SQLSMALLINT rec, SQLSMALLINT 
 SQLRETURN SQL_API SQLSetDescFieldW(SQLHDESC hdesc, SQLSMALLINT rec, SQLSMALLINT field, SQLPOINTER value,
                                    SQLINTEGER len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHDESC, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLINTEGER), "SQLSetDescField");
+    NEXT("SQLSetDescField", SQLHDESC, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLINTEGER);
     SQLCHAR *u;
     SQLRETURN ret;
     if (!string_field((SQLUSMALLINT)field) || !value) return next(hdesc, rec, field, value, len);
@@ -283,8 +284,8 @@ SQLRETURN SQL_API SQLSetDescFieldW(SQLHDESC hdesc, SQLSMALLINT rec, SQLSMALLINT 
 SQLRETURN SQL_API SQLGetDiagRecW(SQLSMALLINT htype, SQLHANDLE handle, SQLSMALLINT rec, SQLWCHAR *state,
                                  SQLINTEGER *native, SQLWCHAR *msg, SQLSMALLINT size, SQLSMALLINT *len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLCHAR *, SQLINTEGER *, SQLCHAR *, SQLSMALLINT,
-                               SQLSMALLINT *), "SQLGetDiagRec");
+    NEXT("SQLGetDiagRec", SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLCHAR *, SQLINTEGER *, SQLCHAR *, SQLSMALLINT,
+         SQLSMALLINT *);
     SQLCHAR st[6] = "", back[BUF] = "";
     SQLSMALLINT n;
     SQLRETURN ret = next(htype, handle, rec, st, native, back, sizeof back, &n);
@@ -298,8 +299,7 @@ SQLRETURN SQL_API SQLGetDiagRecW(SQLSMALLINT htype, SQLHANDLE handle, SQLSMALLIN
 SQLRETURN SQL_API SQLGetDiagFieldW(SQLSMALLINT htype, SQLHANDLE handle, SQLSMALLINT rec, SQLSMALLINT id,
                                    SQLPOINTER info, SQLSMALLINT size, SQLSMALLINT *len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLSMALLINT,
-                               SQLSMALLINT *), "SQLGetDiagField");
+    NEXT("SQLGetDiagField", SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLSMALLINT, SQLPOINTER, SQLSMALLINT, SQLSMALLINT *);
     SQLCHAR back[BUF] = "";
     SQLRETURN ret;
     switch (id) {
@@ -314,7 +314,7 @@ SQLRETURN SQL_API SQLGetDiagFieldW(SQLSMALLINT htype, SQLHANDLE handle, SQLSMALL
 
 SQLRETURN SQL_API SQLGetInfoW(SQLHDBC hdbc, SQLUSMALLINT type, SQLPOINTER value, SQLSMALLINT size, SQLSMALLINT *len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHDBC, SQLUSMALLINT, SQLPOINTER, SQLSMALLINT, SQLSMALLINT *), "SQLGetInfo");
+    NEXT("SQLGetInfo", SQLHDBC, SQLUSMALLINT, SQLPOINTER, SQLSMALLINT, SQLSMALLINT *);
     SQLCHAR back[BUF] = "";
     SQLRETURN ret;
     switch (type) { /* the information types whose value is a string */
@@ -344,7 +344,7 @@ static int string_attribute(SQLINTEGER attr)
 SQLRETURN SQL_API SQLGetConnectAttrW(SQLHDBC hdbc, SQLINTEGER attr, SQLPOINTER value, SQLINTEGER size,
                                      SQLINTEGER *len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHDBC, SQLINTEGER, SQLPOINTER, SQLINTEGER, SQLINTEGER *), "SQLGetConnectAttr");
+    NEXT("SQLGetConnectAttr", SQLHDBC, SQLINTEGER, SQLPOINTER, SQLINTEGER, SQLINTEGER *);
     SQLCHAR back[BUF] = "";
     SQLRETURN ret;
     if (!string_attribute(attr)) return next(hdbc, attr, value, size, len);
@@ -355,7 +355,7 @@ SQLRETURN SQL_API SQLGetConnectAttrW(SQLHDBC hdbc, SQLINTEGER attr, SQLPOINTER v
 
 SQLRETURN SQL_API SQLSetConnectAttrW(SQLHDBC hdbc, SQLINTEGER attr, SQLPOINTER value, SQLINTEGER len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHDBC, SQLINTEGER, SQLPOINTER, SQLINTEGER), "SQLSetConnectAttr");
+    NEXT("SQLSetConnectAttr", SQLHDBC, SQLINTEGER, SQLPOINTER, SQLINTEGER);
     SQLCHAR *u;
     SQLRETURN ret;
     if (!string_attribute(attr) || !value) return next(hdbc, attr, value, len);
@@ -369,12 +369,12 @@ SQLRETURN SQL_API SQLSetConnectAttrW(SQLHDBC hdbc, SQLINTEGER attr, SQLPOINTER v
 SQLRETURN SQL_API SQLGetStmtAttrW(SQLHSTMT hstmt, SQLINTEGER attr, SQLPOINTER value, SQLINTEGER size,
                                   SQLINTEGER *len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHSTMT, SQLINTEGER, SQLPOINTER, SQLINTEGER, SQLINTEGER *), "SQLGetStmtAttr");
+    NEXT("SQLGetStmtAttr", SQLHSTMT, SQLINTEGER, SQLPOINTER, SQLINTEGER, SQLINTEGER *);
     return next(hstmt, attr, value, size, len);
 }
 
 SQLRETURN SQL_API SQLSetStmtAttrW(SQLHSTMT hstmt, SQLINTEGER attr, SQLPOINTER value, SQLINTEGER len)
 {
-    NEXT(SQLRETURN (SQL_API *)(SQLHSTMT, SQLINTEGER, SQLPOINTER, SQLINTEGER), "SQLSetStmtAttr");
+    NEXT("SQLSetStmtAttr", SQLHSTMT, SQLINTEGER, SQLPOINTER, SQLINTEGER);
     return next(hstmt, attr, value, len);
 }

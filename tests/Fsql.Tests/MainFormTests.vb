@@ -472,17 +472,11 @@ Public Class MainFormTests
                          Query("select LotNo, 確認区分, count(*) from ApBar_001 group by LotNo, 確認区分 order by LotNo"))
             Dim Shown As String = ""
             Dim Msgs As New List(Of String)
+            Dim From = OpenLogLength()
             OnForm(Of BarcodeCheckForm)(Sub(c)
                                             Shown = c.ProductionLotNoTextBox.Text & "/" & c.ConfirmationLotNoTextBox.Text
                                             AnswerEveryMessageBox(Msgs)
-                                            ' The differing rows then go to Out\BarCode読取結果比較_相違データ.xls, to be opened. That
-                                            ' cannot work here: unixODBC hands a DBQ path that is not ASCII to the Excel stand-in
-                                            ' mangled (README), so the sheet lands under another name (where the next run fails to
-                                            ' make it again) and the opener finds no file.
-                                            Try
-                                                c.RunCheckButton.PerformClick()
-                                            Catch ex As ComponentModel.Win32Exception
-                                            End Try
+                                            c.RunCheckButton.PerformClick()
                                             c.BackButton.PerformClick()
                                         End Sub)
             f.TenthButton2.PerformClick()
@@ -490,6 +484,19 @@ Public Class MainFormTests
             Assert.Equal(Honban & "/" & Kakunin, Shown)
             Assert.Equal({"A|7", "B|7", "C|0", "A|7", "B|7", "X|0"},
                          Query("select BarCode01, CheckFG_確認 from ApBar_001 order by LotNo, TickCount"))
+            ' The differing rows go to a workbook with a Japanese name, which is opened.
+            Dim Xls = AppGlobals.PathSettings.OutFolder & "\BarCode読取結果比較_相違データ.xls"
+            Assert.Contains("BarCode読取結果比較_相違データ.xls", OpenedSince(From, "相違データ.xls"))
+            Using xl As New OdbcConnection(New ClsAtODBC().Excel接続文字列作成(Xls)), cmd As New OdbcCommand("select BarCode01 from [Sheet1$]", xl)
+                xl.Open()
+                Using rd = cmd.ExecuteReader()
+                    Dim Codes As New List(Of String)
+                    While rd.Read()
+                        Codes.Add(rd.GetString(0))
+                    End While
+                    Assert.Equal({"C", "X"}, Codes.ToArray())
+                End Using
+            End Using
         End Using
     End Sub
 

@@ -301,7 +301,8 @@ Public Class ContinuousImportForm
 
         Lbx結果.Items.Clear()
 
-        VWork行 = Split(_txtTableName.Text, vbCrLf)
+        ' Lines typed into the list end with LF alone under Mono (CR LF on Windows)
+        VWork行 = Split(_txtTableName.Text.Replace(vbCrLf, vbLf), vbLf)
 
         XLStableSU = 0
         件数UPD = 0
@@ -518,7 +519,8 @@ Public Class ContinuousImportForm
 
         Lbx結果.Items.Clear()
 
-        VWork行 = Split(_txtTableName.Text, vbCrLf)
+        ' Lines typed into the list end with LF alone under Mono (CR LF on Windows)
+        VWork行 = Split(_txtTableName.Text.Replace(vbCrLf, vbLf), vbLf)
 
         件数 = 0
         件数UPD = 0

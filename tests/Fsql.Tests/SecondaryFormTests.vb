@@ -128,7 +128,7 @@ Public Class SecondaryFormTests
                 Application.DoEvents()
                 Assert.True(f.btn読込.Bottom <= f.ClientSize.Height, "the buttons show")
                 f._txtInFileName.Text = _Dir
-                f._txtTableName.Text = "商品" & vbCrLf & "仕入"
+                f._txtTableName.Text = "商品" & vbLf & "仕入" ' typed lines end with LF under Mono
                 AnswerMessageBox(DialogResult.Yes, Sub(t) AnswerMessageBox(DialogResult.OK)) ' 「作業 正常終了！」
                 f.btn読込.PerformClick()
                 OnForm(Of SqlEditorDialog)(Sub(d)

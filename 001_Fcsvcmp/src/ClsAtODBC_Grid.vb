@@ -550,7 +550,7 @@ Public Class ClsAtODBC_Grid
                                 ' Option Strict Off lets a non-string cell value convert
                                 ' implicitly to text here.
                                 wStr = pDGV(j, i).Value
-                                ParamVal = _AtCom.atCutStringSQL(wStr, AllType(j).COLUMN_SIZE, False)
+                                ParamVal = _AtCom.atCutString(wStr, AllType(j).COLUMN_SIZE)
                             End If
                         Case 11
                             If (pDGV(j, i).Value Is Nothing) Then

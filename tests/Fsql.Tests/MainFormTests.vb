@@ -377,9 +377,9 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub 表の編集の保存は編集した表の行でテーブルを置き換える()
-        Assert.Equal({"1|りんご", "2|なつみかん", "3|ぶどう"},
+        Assert.Equal({"1|りんご", "2|なつ'みかん", "3|ぶどう"},
                      InDb8Editor(Function(m)
-                                     m.dgv_main(1, 1).Value = "なつみかん"
+                                     m.dgv_main(1, 1).Value = "なつ'みかん"
                                      Return m.ToolStripMenu保存
                                  End Function))
     End Sub

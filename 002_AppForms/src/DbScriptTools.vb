@@ -1242,7 +1242,7 @@ Module DbScriptTools
 
                         ' hqb is used as a Boolean here, so any non-zero value turns padding on
                         ' for a column where hdh returns 1. And evaluates both operands.
-                        If (db.Datatype判定(columns(CntCom).DATA_TYPE) = 1 And columns(CntCom).CodeSize) Then
+                        If (db.DatatypeGroup(columns(CntCom).DATA_TYPE) = 1 And columns(CntCom).CodeSize) Then
                             padValue = CStr(data(CntCom))
                             padValue = padValue.Trim
                             ' Only values no longer than hqb are padded. A run of zeros goes in
@@ -1385,7 +1385,7 @@ Module DbScriptTools
             For CntCom = 0 To mp_Flist.Length - 1
                 If CntCom > 0 Then wk_SQL = wk_SQL & ","
 
-                Select Case db.Datatype判定(mp_Flist(CntCom).DATA_TYPE)
+                Select Case db.DatatypeGroup(mp_Flist(CntCom).DATA_TYPE)
                     Case 0
                         ' A DBNull becomes an empty string here, leaving nothing between its
                         ' commas.
@@ -1393,7 +1393,7 @@ Module DbScriptTools
 
                     Case 1
 
-                        ' This chain is the one ExecuteInsertRow binds, so the text shown on
+                        ' The value ExecuteInsertRow binds, quoted for SQL, so the text shown on
                         ' failure carries the value that was sent.
                         wk_SQL = wk_SQL & mp_MarkZen & builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(mp_data(CntCom).ToString.Trim, mp_Flist(CntCom).COLUMN_SIZE, False), zeroPad), False) & mp_MarkZen
 
@@ -1443,7 +1443,7 @@ Module DbScriptTools
 
         For CntCom = 0 To mp_Flist.Length - 1
             If CntCom > 0 Then wf_SQL_data = wf_SQL_data & ","
-            Select Case db.Datatype判定(mp_Flist(CntCom).DATA_TYPE)
+            Select Case db.DatatypeGroup(mp_Flist(CntCom).DATA_TYPE)
                 Case 0
                     wf_SQL_data = wf_SQL_data & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_data(CntCom).ToString
                 Case 1
@@ -1457,7 +1457,7 @@ Module DbScriptTools
             If mp_Flist(CntCom).Pkey = 1 Then
                 If rd_PkNum > 0 Then wf_SQL_PK = wf_SQL_PK & " and "
 
-                Select Case db.Datatype判定(mp_Flist(CntCom).DATA_TYPE)
+                Select Case db.DatatypeGroup(mp_Flist(CntCom).DATA_TYPE)
                     Case 0
                         wf_SQL_PK = wf_SQL_PK & mp_Flist(CntCom).COLUMN_NAME & "=" & mp_data(CntCom).ToString
                     Case 1
@@ -1577,13 +1577,13 @@ Module DbScriptTools
 
     ''' <summary>
     ''' Converts one value for binding. The group 1 branch runs before the Nothing test. A DBNull
-    ''' string column is therefore bound as fyt of an empty string, not as DBNull, and a Nothing
+    ''' string column is therefore bound as an empty string, not as DBNull, and a Nothing
     ''' there raises an exception. Other groups pass through unchanged, except that Nothing becomes
     ''' DBNull.
     ''' </summary>
     Private Function RowParameterValue(ByVal column As ClsAtODBC.atODBCSchemaColumnType, ByVal value As Object) As Object
-        If db.Datatype判定(column.DATA_TYPE) = 1 Then
-            Return builder.atCutStringSQL(value.ToString.Trim, column.COLUMN_SIZE, False)
+        If db.DatatypeGroup(column.DATA_TYPE) = 1 Then
+            Return builder.atCutString(value.ToString.Trim, column.COLUMN_SIZE)
         End If
         If value Is Nothing Then Return DBNull.Value
         Return value
@@ -1591,7 +1591,7 @@ Module DbScriptTools
 
     ''' <summary>
     ''' Inserts one row with one '?' per column and no column list, so data must be in table column
-    ''' order. Group 1 goes through the same fyt, ggr and gbn chain as BuildInsertStatement; other
+    ''' order. Group 1 is cut and unescaped (ggr) as in BuildInsertStatement, but not quoted for SQL; other
     ''' groups go through RowParameterValue. Returns rows affected, or -1 with errorText set.
     ''' errorText is cleared on entry because the caller judges failure from it.
     ''' </summary>
@@ -1604,8 +1604,8 @@ Module DbScriptTools
                 For CntCom = 0 To columns.Length - 1
                     If CntCom > 0 Then marks = marks & ","
                     marks = marks & "?"
-                    If db.Datatype判定(columns(CntCom).DATA_TYPE) = 1 Then
-                        command.Parameters.AddWithValue("?", builder.atEscape変換SQL(builder.atEscape戻し(builder.atCutStringSQL(data(CntCom).ToString.Trim, columns(CntCom).COLUMN_SIZE, False), zeroPad), False))
+                    If db.DatatypeGroup(columns(CntCom).DATA_TYPE) = 1 Then
+                        command.Parameters.AddWithValue("?", builder.atEscape戻し(builder.atCutString(data(CntCom).ToString.Trim, columns(CntCom).COLUMN_SIZE), zeroPad))
                     Else
                         command.Parameters.AddWithValue("?", RowParameterValue(columns(CntCom), data(CntCom)))
                     End If
@@ -1677,7 +1677,7 @@ Module DbScriptTools
             If columns(col).Pkey = 1 Then
                 If whereText <> "" Then whereText = whereText & " and  "
                 whereText = whereText & columns(col).COLUMN_NAME & "=?"
-                Select Case db.Datatype判定(columns(col).DATA_TYPE)
+                Select Case db.DatatypeGroup(columns(col).DATA_TYPE)
                     Case 0, 2
                         command.Parameters.AddWithValue("?", reader(col))
                     Case Else
@@ -2440,7 +2440,7 @@ Module DbScriptTools
             End If
             nameList = nameList & columns(col).COLUMN_NAME
 
-            Select Case db.Datatype判定(columns(col).DATA_TYPE)
+            Select Case db.DatatypeGroup(columns(col).DATA_TYPE)
                 Case 0
                     valueList = valueList & reader(col).ToString
                 Case 1
@@ -2485,7 +2485,7 @@ Module DbScriptTools
             If columns(col).Pkey = 1 Then
                 If pkCount > 0 Then whereText = whereText & " and  "
 
-                Select Case db.Datatype判定(columns(col).DATA_TYPE)
+                Select Case db.DatatypeGroup(columns(col).DATA_TYPE)
                     Case 0
                         whereText = whereText & columns(col).COLUMN_NAME & "=" & reader(col).ToString
                     Case 1

@@ -312,6 +312,61 @@ Public Class DataFilesTests
     End Sub
 
     ''' <summary>
+    ''' A template's $(CREATETABLE) and $(RECORDADD) copy a DB 8 table into a new DB 9 table with its types, a quote
+    ''' in the text kept as it is; the Insert text DbScriptTools renders for the row (what $(RECORDADD) shows when it
+    ''' fails) quotes the text, marks the date with # and leaves the number bare.
+    ''' </summary>
+    <Fact>
+    Public Sub 雛型のCREATETABLEとRECORDADDはDB8の表をDB9に型ごと写す()
+        Dim master = CopyShipped("SQLExeMaster_org.mdb")
+        Dim work = CopyShipped("SQLExeWork_org.mdb")
+        Using cn As New OdbcConnection(AccessDriver & master & ";")
+            cn.Open()
+            Exec(cn, "CREATE TABLE 商品 (コード varchar(10) NOT NULL PRIMARY KEY, 品名 varchar(40), 単価 integer, 登録日 datetime, 備考 memo)")
+            Exec(cn, "INSERT INTO 商品 VALUES (?, ?, ?, ?, ?)", "A01", "O'Brien", 120, New DateTime(2026, 1, 5), "長い備考")
+        End Using
+        Dim template = Path.Combine(_Dir, "写し.sql")
+        File.WriteAllText(template,
+            "$(CREATETABLE) 8^商品^9^商品W^D;" & vbCrLf &
+            "$(RECORDADD) 8^select コード, 品名, 単価, 登録日, 備考 from 商品^9^商品W;" & vbCrLf,
+            Text.Encoding.GetEncoding("shift_jis"))
+        Dim runner As New SqlMacroRunner()
+        runner.ExecutionState = New TablePrinter()
+        runner.SetConnectionString(8, AccessDriver & master & ";")
+        runner.SetConnectionString(9, AccessDriver & work & ";")
+        runner.OpenAllDbs()
+        Try
+            Assert.True(runner.LoadSqlFile(template) > 0)
+            runner.ParseSqlStatements()
+            Using grid As New DataGridView
+                Using host As New Form
+                    host.Controls.Add(grid)
+                    Dim err As Object = ""
+                    Dim target As DataGridView = grid
+                    Assert.True(runner.ExecuteWithInputs(True, SqlMacroRunner.ScreenTarget, target, Nothing, Nothing, err) >= 0, CStr(err))
+                End Using
+            End Using
+        Finally
+            runner.CloseAllDbs()
+        End Try
+        Using cn As New OdbcConnection(AccessDriver & work & ";")
+            cn.Open()
+            Dim columns() As ClsAtODBC.atODBCSchemaColumnType = Nothing
+            Assert.Equal(5, New ClsAtODBC().GetSchemaColumn(cn, "商品W", columns))
+            Using cmd As New OdbcCommand("SELECT * FROM 商品W", cn), rd = cmd.ExecuteReader()
+                Assert.True(rd.Read())
+                Dim row(4) As Object
+                rd.GetValues(row)
+                Assert.Equal("O'Brien", row(1))
+                Dim Insert = DbScriptTools.BuildInsertStatement(columns, row, "商品W")
+                Assert.StartsWith("Insert Into 商品W Values ('A01','O'", Insert)
+                Assert.Contains("Brien',120,#2026/01/05", Insert)
+                Assert.EndsWith("#,'長い備考')", Insert)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' I2 on the shipped databases: Master holds ST901 and ST902, Work none. Each table is dropped in Work, then
     ''' copied from Master, which the Access stand-in attaches to Work's connection for the copy.
     ''' </summary>

@@ -518,7 +518,7 @@ Partial Public Class ClsAtCom
             Dim It As Integer = pSrc.ToUpper.LastIndexOf(pDls.ToUpper)
             ' Only a match that ends exactly at the end is removed, and only one copy: "abc/def//"
             ' with "/" gives "abc/def/".
-            If pSrc.Length - It = pDls.Length Then
+            If It >= 0 AndAlso pSrc.Length - It = pDls.Length Then
                 Return atStrLeft(pSrc, It)
 
             End If

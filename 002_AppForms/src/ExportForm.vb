@@ -417,7 +417,8 @@ Public Class ExportForm
 
         ' Split always returns at least one element, so OutRec(0) on the next line exists even for
         ' an empty line. Blank lines are skipped and are not counted in cntAll.
-        OutData = Split(Me.SqlTextBox.Text, vbCrLf)
+        ' Lines typed into the list end with LF alone under Mono (CR LF on Windows)
+        OutData = Split(Me.SqlTextBox.Text.Replace(vbCrLf, vbLf), vbLf)
         cntAll = 0
         cntERR = 0
         '
@@ -537,7 +538,8 @@ Public Class ExportForm
         '
         Me.ResultListBox.Items.Clear()
 
-        OutData = Split(Me.SqlTextBox.Text, vbCrLf)
+        ' Lines typed into the list end with LF alone under Mono (CR LF on Windows)
+        OutData = Split(Me.SqlTextBox.Text.Replace(vbCrLf, vbLf), vbLf)
         cntAll = 0
         cntERR = 0
         '

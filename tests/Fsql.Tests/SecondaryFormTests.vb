@@ -155,4 +155,31 @@ Public Class SecondaryFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Y1 as MainForm2 opens it: a list typed on two lines (LF under Mono) gives one CSV per line in the output folder.
+    ''' </summary>
+    <Fact>
+    Public Sub 連続Exportは一覧の各行を出力フォルダのCSVに書く()
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        File.WriteAllBytes(Path.Combine(_Dir, "y1.mdb"), {})
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "y1.mdb") & ";")
+            cn.Open()
+            For Each Stmt In {"create table 商品 (コード integer, 品名 varchar(20))", "insert into 商品 values (1, 'りんご')"}
+                Using cmd As New Data.Odbc.OdbcCommand(Stmt, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Using f As New ExportForm With {._formTitle = "連続エクスポート", ._odbcConnection = cn, ._outputFolder = _Dir}
+                f.Show()
+                Application.DoEvents()
+                f.CsvRadioButton.Checked = True
+                f.SqlTextBox.Text = "商品" & vbLf & "商品,商品2"
+                AnswerMessageBox(DialogResult.OK) ' 「作業 正常終了！」
+                f.ExportButton.PerformClick()
+            End Using
+        End Using
+        Assert.Contains("りんご", File.ReadAllText(Path.Combine(_Dir, "商品.csv"), Sjis))
+        Assert.Contains("りんご", File.ReadAllText(Path.Combine(_Dir, "商品2.csv"), Sjis))
+    End Sub
+
 End Class

@@ -90,7 +90,7 @@ run_tests() {
     [ $? -eq 0 ] || rc=1
     set -e
   done
-  python3 - "$rc" "$home"/*.Tests.xml <<'PY'
+  python3 - "$rc" "$home"/Fcsvcmp.Tests.xml "$home"/Fsql.Tests.xml <<'PY'
 import sys, xml.etree.ElementTree as ET
 total = failed = 0
 for f in sys.argv[2:]:

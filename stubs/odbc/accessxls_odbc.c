@@ -25,7 +25,9 @@
  *                       table this database lacks there (DROP TABLE T dropped the source's T);
  *                     - Access's SELECT ... INTO Target FROM ... becomes CREATE TABLE Target AS SELECT ... FROM ...;
  *                     - under the Excel names, a sheet [X$] is the table X, as the Excel driver takes `X` and
- *                       `[X$]` for the same sheet.
+ *                       `[X$]` for the same sheet;
+ *                     - in CREATE and ALTER, the type memo is written `memo text`: SQLite gives a column typed
+ *                       memo numeric affinity, so a text such as 0012 would be kept as the number 12.
  *   SQLTables         under the Excel names, lists every sheet as X$, as the Excel driver does.
  *   SQLGetData        in the result of SQLColumns, a text column declared without a size (TEXT, memo, ...), for
  *                     which SQLite's driver reports COLUMN_SIZE 0, gets the size the Access driver reports for a
@@ -209,12 +211,23 @@ static int word_at(const char *s, size_t i, size_t len, const char *word)
  */
 static char *rewrite_sql(const char *in, size_t len, char **paths, int *npaths)
 {
-    char *out = malloc(len + 32), *sql, *p;
-    size_t i = 0, o = 0, n, into = 0, target = 0, target_end = 0, start;
-    int depth = 0;
+    char *out = malloc(len * 3 + 32), *sql, *p;
+    size_t i = 0, o = 0, n, into = 0, target = 0, target_end = 0, start, k;
+    int depth = 0, ddl;
     if (!out) return NULL;
+    for (start = 0; start < len && isspace((unsigned char)in[start]); start++) ;
+    ddl = word_at(in, start, len, "CREATE") || word_at(in, start, len, "ALTER");
     while (i < len) {
         n = token_end(in, i, len) - i;
+        if (ddl && word_at(in, i, len, "MEMO")) { /* the type memo (not a column named memo): a text */
+            for (k = i + 4; k < len && isspace((unsigned char)in[k]); k++) ;
+            if (k == len || in[k] == ',' || in[k] == ')' || word_at(in, k, len, "NULL") || word_at(in, k, len, "NOT") ||
+                word_at(in, k, len, "DEFAULT") || word_at(in, k, len, "PRIMARY") || word_at(in, k, len, "UNIQUE")) {
+                o += (size_t)sprintf(out + o, "%.4s text", in + i);
+                i += 4;
+                continue;
+            }
+        }
         if (in[i] == '[' && n > 11 && ieq_prefix(in + i + 1, "MS ACCESS;") && *npaths < MAX_ATTACH) {
             const char *db = in + i + 11, *end = in + i + n - 1, *v;
             while (db < end && !ieq_prefix(db, "DATABASE=")) db++;

@@ -139,7 +139,7 @@ Public Class MainFormTests
             f.SelectorCombo.Text = "商品一覧.sql"
             f.ThirteenthButton.PerformClick()
             Assert.Equal("コード", f.SixthLabel.Text)
-            f.SeventhEntryBox.Text = "2"
+            f.SeventhEntryBox.Text = "02"
             Dim Msg As String = ""
             AnswerMessageBox(Sub(t) Msg = t)
             f.FourthButton.PerformClick()
@@ -147,13 +147,13 @@ Public Class MainFormTests
             Assert.Equal({"2,みかん", "3,ぶどう"},
                          f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
                          Select(Function(r) r.Cells(0).Value.ToString() & "," & r.Cells(1).Value.ToString()).ToArray())
-            ' The history row (ST901 in DB 8): purpose = template name, item = caption, 名称 = value.
+            ' The history row (ST901 in DB 8): purpose = template name, item = caption, 名称 (memo) = the value as typed.
             Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)),
                   cmd As New OdbcCommand("SELECT 名称 FROM ST901 WHERE 使用目的 = ? AND 入力項目ID = ?", cn)
                 cn.Open()
                 cmd.Parameters.AddWithValue("@u", "商品一覧")
                 cmd.Parameters.AddWithValue("@i", "コード")
-                Assert.Equal("2", CStr(cmd.ExecuteScalar()))
+                Assert.Equal("02", CStr(cmd.ExecuteScalar()))
             End Using
         End Using
     End Sub

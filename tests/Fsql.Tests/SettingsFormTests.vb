@@ -149,6 +149,11 @@ Public Class SettingsFormTests
                                                                  ' Mono's file dialog: the name typed into its file-name box, then its Open button.
                                                                  OnForm(Function(f) f.GetType().Name = "DialogForm",
                                                                         Sub(d)
+                                                                            ' Mono reads the folder on a thread that fails if the dialog is gone first.
+                                                                            Dim Until = Now.AddSeconds(1)
+                                                                            While Now < Until
+                                                                                Application.DoEvents()
+                                                                            End While
                                                                             AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Accdb
                                                                             CType(d.AcceptButton, Button).PerformClick()
                                                                         End Sub)
@@ -252,6 +257,7 @@ Public Class SettingsFormTests
         SetUpGlobals(False, True)   ' behind the licence check
         AppGlobals.HolidayPattern = 129
         AppGlobals.Calendar = New CalendarConverter(129, 20000101, 20291231, "")
+        AppGlobals.Calendar.SetSourceMask(129, 0)   ' the masks are shared by every instance: another test may have set them
         Dim Saturday = 20240914
         Assert.Equal(0, AppGlobals.Calendar.IsWeekdayHoliday(Saturday))
         OnSettingsFromMenu(Sub(s)

@@ -1,5 +1,6 @@
 -- SQLExeApp7_org.mdb (DB 7, copied to <work folder>\SQLExeApp7.mdb by AppGlobals.PrepareWorkFolder when missing).
--- For the Access stand-in an .mdb is an SQLite file: sqlite3 SQLExeApp7_org.mdb < SQLExeApp7_org.sql
+-- For the Access stand-in an .mdb is an SQLite file, its memo columns written `memo text` as the stand-in
+-- writes them (stubs/odbc/accessxls_odbc.c): sed 's/ memo / memo text /g' SQLExeApp7_org.sql | sqlite3 SQLExeApp7_org.mdb
 -- ApBar_001 (barcode reads) is BarCodeWriter's own Access DDL (_DpExtDatabase); the ex01 tab's
 -- "テーブル初期化" drops and re-creates it with the same statement.
 PRAGMA user_version = 64;

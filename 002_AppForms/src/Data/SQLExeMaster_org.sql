@@ -1,5 +1,6 @@
 -- SQLExeMaster_org.mdb (DB 8, copied to <work folder>\SQLExeMaster.mdb by SqlMacroRunner when missing).
--- For the Access stand-in an .mdb is an SQLite file: sqlite3 SQLExeMaster_org.mdb < SQLExeMaster_org.sql
+-- For the Access stand-in an .mdb is an SQLite file, its memo columns written `memo text` as the stand-in
+-- writes them (stubs/odbc/accessxls_odbc.c): sed 's/ memo / memo text /g' SQLExeMaster_org.sql | sqlite3 SQLExeMaster_org.mdb
 -- The statements are the code's own Access DDL: KeyValueStore.BuildAccessCreateSql (ST901, input history)
 -- and StatusTableAccess.BuildAccessCreateTableSql (ST902, generic master).
 PRAGMA user_version = 64;

@@ -205,13 +205,21 @@ Public Class ClsAtDGVCSVCom
     ''' 列見出しのマウスダウンを CellMouseDown の処理 pHandler に渡す（行 -1、座標はセル内）。
     ''' Windows の DataGridView は列見出しでも CellMouseDown を出すが、Mono は MouseDown しか出さないため、
     ''' Mono の場合だけ MouseDown から同じ引数で呼ぶ。
+    ''' Mono は右ボタンでも列見出しで並べ替えるため（Windows は左ボタンだけ）、右ボタンを押した列は次のマウスダウンまで自動では並べ替えない。
     ''' </summary>
     Public Shared Sub DGCSV_DGV_見出しCellMouseDown(ByVal dgv As DataGridView, ByVal pHandler As DataGridViewCellMouseEventHandler)
         If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        Dim 右ボタン列 As DataGridViewColumn = Nothing
         AddHandler dgv.MouseDown,
             Sub(sender As Object, e As MouseEventArgs)
+                If 右ボタン列 IsNot Nothing Then 右ボタン列.SortMode = DataGridViewColumnSortMode.Automatic
+                右ボタン列 = Nothing
                 Dim ht As DataGridView.HitTestInfo = dgv.HitTest(e.X, e.Y)
                 If ht.Type <> DataGridViewHitTestType.ColumnHeader Then Exit Sub
+                If e.Button = MouseButtons.Right AndAlso dgv.Columns(ht.ColumnIndex).SortMode = DataGridViewColumnSortMode.Automatic Then
+                    右ボタン列 = dgv.Columns(ht.ColumnIndex)
+                    右ボタン列.SortMode = DataGridViewColumnSortMode.Programmatic
+                End If
                 Dim rc As Rectangle = dgv.GetCellDisplayRectangle(ht.ColumnIndex, -1, False)
                 pHandler(dgv, New DataGridViewCellMouseEventArgs(ht.ColumnIndex, -1, e.X - rc.X, e.Y - rc.Y, e))
             End Sub

@@ -116,7 +116,14 @@ Public Class CompareFormTests
     <Fact>
     Public Sub 比較対象外の列と開始行と行のCSVコピー()
         Using f = ShowCompare(Left(), Right())
-            f._MenuCol = 2
+            ' The right button pressed and let go on the header of 備考, as the window system hands it to the grid.
+            Dim rc = f.dgvL.GetCellDisplayRectangle(2, -1, False)
+            For Each Msg In {&H204, &H205}
+                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(f.dgvL, {Message.Create(f.dgvL.Handle, Msg, New IntPtr(If(Msg = &H204, 2, 0)), New IntPtr((rc.Y + 5) << 16 Or (rc.X + 5)))})
+            Next
+            Assert.Equal(2, f._MenuCol)
+            Assert.Equal({"1", "2", "3", "4"}, f.dgvL.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
             f.mnu列比較対象外.PerformClick()
             Assert.Equal(Color.Wheat, f.dgvL.Columns(2).HeaderCell.Style.BackColor)
             f.btn比較.PerformClick()

@@ -2,7 +2,7 @@
 # Build, test and start the two programs under Mono (see README.md).
 #   ./run.sh test      install what is missing, build everything, run all tests
 #   ./run.sh fcsvcmp   build and start Fcsvcmp (CSV比較)
-#   ./run.sh fsql      build and start Fsql
+#   ./run.sh fsql [args]  build and start Fsql (args, e.g. /UM~path, are handed to it)
 set -euo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD
@@ -116,6 +116,6 @@ case "${1:-}" in
     dotnet build "$ROOT/002_AppForms/src/AppForms.vbproj" -nologo -v q
     exe="$ROOT/002_AppForms/src/bin/Debug/net48/Fsql.exe"
     cd "$(dirname "$exe")"
-    if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe"; else xvfb-run -a mono --debug "$exe"; fi ;;
+    if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe" "${@:2}"; else xvfb-run -a mono --debug "$exe" "${@:2}"; fi ;;
   *) echo "usage: $0 test|fcsvcmp|fsql"; exit 2 ;;
 esac

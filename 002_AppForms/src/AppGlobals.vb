@@ -387,6 +387,7 @@ Module AppGlobals
         frMa = New MainForm
         Splash.Close()
         frMa.ShowDialog()
+        frMa.Dispose() ' disposed here: under Mono its finaliser at exit lays out its owned print preview with freed fonts and ends the process
 
 
         If DeleteWorkMdb = True Then

@@ -29,13 +29,26 @@ Public Class DataFilesTests
         Return dest
     End Function
 
-    Private Shared Sub Exec(cn As OdbcConnection, sql As String, ParamArray values As Object())
-        Using cmd As New OdbcCommand(sql, cn)
-            For Each v In values
-                cmd.Parameters.AddWithValue("@p", v)
+    ''' <summary>
+    ''' CalendarConverter loads once per process into Shared tables, and its constructor sets the masks in place:
+    ''' runs pTest on the instance pNew makes with those tables cleared (and masks of its own), so that it reads its
+    ''' own source, then puts back what was there.
+    ''' </summary>
+    Private Shared Sub OnFreshCalendar(pNew As Func(Of CalendarConverter), pTest As Action(Of CalendarConverter))
+        Dim t = GetType(CalendarConverter)
+        Dim Field = Function(n As String) t.GetField(n, BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim names = {"holidayBits", "alternateBits", "eras", "sourceMasks"}
+        Dim saved = names.Select(Function(n) Field(n).GetValue(Nothing)).ToArray()
+        Try
+            Field("holidayBits").SetValue(Nothing, Nothing)
+            Field("eras").SetValue(Nothing, Array.CreateInstance(Field("eras").FieldType.GetElementType(), 0))
+            Field("sourceMasks").SetValue(Nothing, New Integer() {193, 193, 193})
+            pTest(pNew())
+        Finally
+            For i = 0 To names.Length - 1
+                Field(names(i)).SetValue(Nothing, saved(i))
             Next
-            cmd.ExecuteNonQuery()
-        End Using
+        End Try
     End Sub
 
     <Fact>
@@ -134,35 +147,22 @@ Public Class DataFilesTests
 
     <Fact>
     Public Sub 祝日と元号は同梱の暦ファイルから出る()
-        ' CalendarConverter loads once per process into Shared tables; clear them so this instance reads
-        ' the shipped files, and put back what was there afterwards.
-        Dim t = GetType(CalendarConverter)
-        Dim names = {"holidayBits", "alternateBits", "eras", "sourceMasks"}
-        Dim saved = names.Select(Function(n) t.GetField(n, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)).ToArray()
-        Try
-            t.GetField("holidayBits", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
-            t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Array.CreateInstance(t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).FieldType.GetElementType(), 0))
-            t.GetField("sourceMasks", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New Integer() {193, 193, 193})
-            Dim cal As New CalendarConverter(129, 20000101, 20291231, ShippedDir)
+        OnFreshCalendar(Function() New CalendarConverter(129, 20000101, 20291231, ShippedDir),
+                        Sub(cal)
+                            ' 振替休日, 国民の休日 and an ordinary national holiday; a Tuesday and a Saturday are working days (mask 129).
+                            Assert.Equal({1, 1, 1, 1, 0, 0}, {cal.IsHoliday(20240212), cal.IsHoliday(20260922), cal.IsHoliday(20250224),
+                                                              cal.IsHoliday(20270322), cal.IsHoliday(20240213), cal.IsHoliday(20240217)})
+                            ' The company file adds the year-end days; the base calendar does not have them.
+                            Assert.Equal(1, cal.IsHoliday(20251230, CalendarConverter.SourceKindCompany))
+                            Assert.Equal(0, cal.IsHoliday(20251230))
 
-            ' 振替休日, 国民の休日 and an ordinary national holiday; a Tuesday and a Saturday are working days (mask 129).
-            Assert.Equal({1, 1, 1, 1, 0, 0}, {cal.IsHoliday(20240212), cal.IsHoliday(20260922), cal.IsHoliday(20250224),
-                                              cal.IsHoliday(20270322), cal.IsHoliday(20240213), cal.IsHoliday(20240217)})
-            ' The company file adds the year-end days; the base calendar does not have them.
-            Assert.Equal(1, cal.IsHoliday(20251230, CalendarConverter.SourceKindCompany))
-            Assert.Equal(0, cal.IsHoliday(20251230))
-
-            Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort))
-            Assert.Equal("平成 31年 4月30日", cal.FormatKey(20190430, CalendarConverter.FormatStyleKanjiShort))
-            Assert.Equal("昭和 64年 1月 7日", cal.FormatKey(19890107, CalendarConverter.FormatStyleKanjiShort))
-            Assert.Equal("大正 15年 1月 1日", cal.FormatKey(19260101, CalendarConverter.FormatStyleKanjiShort))
-            Assert.Equal("明治 45年 7月29日", cal.FormatKey(19120729, CalendarConverter.FormatStyleKanjiShort))
-            Assert.Equal("R. 7/02/24", cal.FormatKey(20250224))
-        Finally
-            For i = 0 To names.Length - 1
-                t.GetField(names(i), BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, saved(i))
-            Next
-        End Try
+                            Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort))
+                            Assert.Equal("平成 31年 4月30日", cal.FormatKey(20190430, CalendarConverter.FormatStyleKanjiShort))
+                            Assert.Equal("昭和 64年 1月 7日", cal.FormatKey(19890107, CalendarConverter.FormatStyleKanjiShort))
+                            Assert.Equal("大正 15年 1月 1日", cal.FormatKey(19260101, CalendarConverter.FormatStyleKanjiShort))
+                            Assert.Equal("明治 45年 7月29日", cal.FormatKey(19120729, CalendarConverter.FormatStyleKanjiShort))
+                            Assert.Equal("R. 7/02/24", cal.FormatKey(20250224))
+                        End Sub)
     End Sub
 
     <Fact>
@@ -180,21 +180,12 @@ Public Class DataFilesTests
                 Exec(cn, "INSERT INTO sys0807 VALUES (?, ?, ?, ?)", CInt(f(0)), f(1), f(2), CInt(f(3)))
             Next
         End Using
-        Dim t = GetType(CalendarConverter)
-        Dim names = {"holidayBits", "eras"}
-        Dim saved = names.Select(Function(n) t.GetField(n, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)).ToArray()
-        Try
-            t.GetField("holidayBits", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
-            t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Array.CreateInstance(t.GetField("eras", BindingFlags.NonPublic Or BindingFlags.Static).FieldType.GetElementType(), 0))
-            Dim cal As New CalendarConverter(mdb, 193, 20000101, 20291231, "sys0806", "sys0807")
-            Assert.Equal(1, cal.IsHoliday(20240212))
-            Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort))
-            Assert.Equal("平成 31年 4月30日", cal.FormatKey(20190430, CalendarConverter.FormatStyleKanjiShort))
-        Finally
-            For i = 0 To names.Length - 1
-                t.GetField(names(i), BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, saved(i))
-            Next
-        End Try
+        OnFreshCalendar(Function() New CalendarConverter(mdb, 193, 20000101, 20291231, "sys0806", "sys0807"),
+                        Sub(cal)
+                            Assert.Equal(1, cal.IsHoliday(20240212))
+                            Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort))
+                            Assert.Equal("平成 31年 4月30日", cal.FormatKey(20190430, CalendarConverter.FormatStyleKanjiShort))
+                        End Sub)
     End Sub
 
     <Fact>
@@ -388,15 +379,9 @@ Public Class DataFilesTests
         AppGlobals.PathSettings.CloseAllDbs()
         Assert.Contains("Select InTo 成功", Msg)
         For Each Db In {master, work}
-            Using cn As New OdbcConnection(AccessDriver & Db & ";"), cmd As New OdbcCommand("SELECT name FROM sqlite_master WHERE type = 'table' ORDER BY name", cn)
+            Using cn As New OdbcConnection(AccessDriver & Db & ";")
                 cn.Open()
-                Using rd = cmd.ExecuteReader()
-                    Dim Names As New List(Of String)
-                    While rd.Read()
-                        Names.Add(rd.GetString(0))
-                    End While
-                    Assert.Equal({"ST901", "ST902"}, Names.ToArray())
-                End Using
+                Assert.Equal({"ST901", "ST902"}, ReadRows(cn, "SELECT name FROM sqlite_master WHERE type = 'table' ORDER BY name"))
             End Using
         Next
     End Sub

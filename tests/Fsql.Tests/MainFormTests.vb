@@ -9,15 +9,6 @@ Public Class MainFormTests
     Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_m4_" & Guid.NewGuid().ToString("N"))
     Private Const AccessDriver As String = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
 
-    Private Shared Sub Exec(cn As OdbcConnection, sql As String, ParamArray values As Object())
-        Using cmd As New OdbcCommand(sql, cn)
-            For Each v In values
-                cmd.Parameters.AddWithValue("@p", v)
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     ''' <summary>
     ''' The state AppGlobals.Main builds, through the same code: SqlMacroRunner (folders, DB 8/9), then
     ''' the template folder and DB 8 moved to a temporary work folder.
@@ -97,28 +88,6 @@ Public Class MainFormTests
         Timers.ForEach(Sub(t) t.Stop())
         Timers.Clear()
     End Sub
-
-    ''' <summary>
-    ''' The text that the desktop stand-in (stubs/desktop: xdg-open, Notepad) writes to STUB_OPEN_FILE, which run.sh
-    ''' sets, from pFrom on: the paths the program asked to open. Waits up to 5 s for pExpected, as the stand-in runs
-    ''' as its own process.
-    ''' </summary>
-    Private Shared Function OpenedSince(pFrom As Long, pExpected As String) As String
-        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
-        Assert.False(String.IsNullOrEmpty(Log), "run.sh sets STUB_OPEN_FILE")
-        Dim Seen As String = ""
-        For i = 1 To 100
-            If File.Exists(Log) Then Seen = Text.Encoding.UTF8.GetString(File.ReadAllBytes(Log).Skip(CInt(pFrom)).ToArray())
-            If Seen.Contains(pExpected) Then Exit For
-            Threading.Thread.Sleep(50)
-        Next
-        Return Seen
-    End Function
-
-    Private Shared Function OpenLogLength() As Long
-        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
-        Return If(String.IsNullOrEmpty(Log) OrElse Not File.Exists(Log), 0, New FileInfo(Log).Length)
-    End Function
 
     ''' <summary>Answers each message box with OK up to the one saying pLast, handing each text to pText.</summary>
     Private Shared Sub AnswerUntil(pLast As String, pText As Action(Of String))
@@ -363,16 +332,7 @@ Public Class MainFormTests
                    End Sub)
             f.SortMenuItem.PerformClick()
         End Using
-        Dim Rows As New List(Of String)
-        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand("SELECT コード, 品名 FROM 商品 ORDER BY コード", cn)
-            cn.Open()
-            Using rd = cmd.ExecuteReader()
-                While rd.Read()
-                    Rows.Add(rd(0).ToString() & "|" & rd(1).ToString())
-                End While
-            End Using
-        End Using
-        Return Rows.ToArray()
+        Return QueryDb(8, "SELECT コード, 品名 FROM 商品 ORDER BY コード")
     End Function
 
     <Fact>
@@ -445,19 +405,6 @@ Public Class MainFormTests
         Return f.ThirdLabel2.Text
     End Function
 
-    Private Shared Function Query(sql As String) As String()
-        Dim Rows As New List(Of String)
-        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8)), cmd As New OdbcCommand(sql, cn)
-            cn.Open()
-            Using rd = cmd.ExecuteReader()
-                While rd.Read()
-                    Rows.Add(String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) rd.GetValue(i).ToString())))
-                End While
-            End Using
-        End Using
-        Return Rows.ToArray()
-    End Function
-
     <Fact>
     Public Sub 作業開始の初回で読み始め確認再読込の行は確認で入り取込確認のチェックで一致行に7が付き相違行が出る()
         SetUpWorkFolder()
@@ -469,7 +416,7 @@ Public Class MainFormTests
             f.FirstRadioButton.Checked = True
             Dim Kakunin = ScanLot(f, "A", "B", "X")
             Assert.Equal({Honban & "|本番|3", Kakunin & "|確認|3"},
-                         Query("select LotNo, 確認区分, count(*) from ApBar_001 group by LotNo, 確認区分 order by LotNo"))
+                         QueryDb(8, "select LotNo, 確認区分, count(*) from ApBar_001 group by LotNo, 確認区分 order by LotNo"))
             Dim Shown As String = ""
             Dim Msgs As New List(Of String)
             Dim From = OpenLogLength()
@@ -483,19 +430,13 @@ Public Class MainFormTests
             StopAnswering()
             Assert.Equal(Honban & "/" & Kakunin, Shown)
             Assert.Equal({"A|7", "B|7", "C|0", "A|7", "B|7", "X|0"},
-                         Query("select BarCode01, CheckFG_確認 from ApBar_001 order by LotNo, TickCount"))
+                         QueryDb(8, "select BarCode01, CheckFG_確認 from ApBar_001 order by LotNo, TickCount"))
             ' The differing rows go to a workbook with a Japanese name, which is opened.
             Dim Xls = AppGlobals.PathSettings.OutFolder & "\BarCode読取結果比較_相違データ.xls"
             Assert.Contains("BarCode読取結果比較_相違データ.xls", OpenedSince(From, "相違データ.xls"))
-            Using xl As New OdbcConnection(New ClsAtODBC().Excel接続文字列作成(Xls)), cmd As New OdbcCommand("select BarCode01 from [Sheet1$]", xl)
+            Using xl As New OdbcConnection(New ClsAtODBC().Excel接続文字列作成(Xls))
                 xl.Open()
-                Using rd = cmd.ExecuteReader()
-                    Dim Codes As New List(Of String)
-                    While rd.Read()
-                        Codes.Add(rd.GetString(0))
-                    End While
-                    Assert.Equal({"C", "X"}, Codes.ToArray())
-                End Using
+                Assert.Equal({"C", "X"}, ReadRows(xl, "select BarCode01 from [Sheet1$]"))
             End Using
         End Using
     End Sub
@@ -573,7 +514,7 @@ Public Class MainFormTests
             f.ExcelReadButton.PerformClick()
             f.ExcelReadButton.PerformClick()
             Assert.Contains("件数=3", f.SeventhLabel.Text)
-            Assert.Equal({"1|りんご", "2|みかん", "3|ぶどう"}, Query("select コード, 品名 from 売上XLS order by コード"))
+            Assert.Equal({"1|りんご", "2|みかん", "3|ぶどう"}, QueryDb(8, "select コード, 品名 from 売上XLS order by コード"))
             f.Where01Box.Text = "2"
             Dim Msgs As New List(Of String)
             AnswerEveryMessageBox(Msgs)

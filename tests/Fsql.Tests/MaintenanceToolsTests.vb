@@ -30,19 +30,6 @@ Public Class MaintenanceToolsTests
         AppGlobals.SimpleMenu = False
     End Sub
 
-    Private Function Query(pDb As Integer, pSQL As String) As List(Of String)
-        Dim Rows As New List(Of String)
-        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(pDb)), cmd As New OdbcCommand(pSQL, cn)
-            cn.Open()
-            Using r = cmd.ExecuteReader()
-                While r.Read()
-                    Rows.Add(String.Join(",", Enumerable.Range(0, r.FieldCount).Select(Function(i) CStr(If(r.IsDBNull(i), "", r(i))))))
-                End While
-            End Using
-        End Using
-        Return Rows
-    End Function
-
     Private Shared Function GridRows(pGrid As DataGridView, ParamArray pCols As Integer()) As String()
         Return pGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
             Select(Function(r) String.Join(",", pCols.Select(Function(c) CStr(r.Cells(c).Value)))).ToArray()
@@ -101,7 +88,7 @@ Public Class MaintenanceToolsTests
         Assert.Contains("コードの桁数が違います", Refused(0))
         Assert.Contains("コードに数値以外が含まれています。", Refused(1))
         Assert.Contains("成功!", Saved)
-        Assert.Equal({"001,札幌", "002,仙台", "003,東京"}, Query(8, "SELECT pCode, 名称 FROM ST902 WHERE 使用目的 = 'AREA' ORDER BY pCode").ToArray())
+        Assert.Equal({"001,札幌", "002,仙台", "003,東京"}, QueryDb(8, "SELECT pCode, 名称 FROM ST902 WHERE 使用目的 = 'AREA' ORDER BY pCode", ","))
         ' G6: キャンセル asks before closing.
         OnForm(Of MasterEditForm)(Sub(m)
                                       AnswerMessageBox(DialogResult.Yes, Sub(t) CancelAsked = t)
@@ -153,8 +140,8 @@ Public Class MaintenanceToolsTests
         Assert.DoesNotContain("CREATE", File.ReadAllText(Encrypted))
         Assert.Equal(File.ReadAllText(Script, Text.Encoding.GetEncoding("shift_jis")).TrimEnd(), Decrypted.TrimEnd())
         Assert.Contains("件数=3", Msgs(1))
-        Assert.Equal({"1,りんご"}, Query(8, "SELECT コード, 名称 FROM 保守").ToArray())
-        Assert.Empty(Query(9, "SELECT a FROM 作業"))
+        Assert.Equal({"1,りんご"}, QueryDb(8, "SELECT コード, 名称 FROM 保守", ","))
+        Assert.Empty(QueryDb(9, "SELECT a FROM 作業", ","))
         Assert.Contains("危険なＳＱＬ文の為、処理を中断します。", Msgs(2))
         Assert.Contains("失敗", Msgs(3))
         Assert.Contains("閉じますか?", Msgs(4))

@@ -50,9 +50,7 @@ Public Class SecondaryFormTests
             cn.Open()
             For Each Stmt In {"create table 商品 (コード integer, 品名 varchar(20))", "create table 商品2 (コード integer, 品名 varchar(20))",
                              "insert into 商品 values (1, 'りんご')", "insert into 商品 values (2, 'みかん 愛媛')", "insert into 商品 values (3, 'ぶどう')"}
-                Using cmd As New Data.Odbc.OdbcCommand(Stmt, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
+                Exec(cn, Stmt)
             Next
             Dim Csv As String
             Using x As New ExportForm2 With {._connection = cn, ._connectionString = "select * from 商品 order by コード", ._outFileName = Path.Combine(_Dir, "商品.csv")}
@@ -68,16 +66,7 @@ Public Class SecondaryFormTests
                 AnswerMessageBox(DialogResult.Yes)
                 m.LoadButton.PerformClick()
             End Using
-            Dim Rows = Function(t As String)
-                           Dim r As New List(Of String)
-                           Using cmd As New Data.Odbc.OdbcCommand("select コード, 品名 from " & t & " order by コード", cn), rd = cmd.ExecuteReader()
-                               While rd.Read()
-                                   r.Add(rd(0).ToString() & "|" & rd(1).ToString())
-                               End While
-                           End Using
-                           Return r
-                       End Function
-            Assert.Equal({"1|りんご", "2|みかん 愛媛", "3|ぶどう"}, Rows("商品2"))
+            Assert.Equal({"1|りんご", "2|みかん 愛媛", "3|ぶどう"}, ReadRows(cn, "select コード, 品名 from 商品2 order by コード"))
         End Using
     End Sub
 
@@ -117,9 +106,7 @@ Public Class SecondaryFormTests
         Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "r1.mdb") & ";")
             cn.Open()
             For Each Stmt In {"create table 商品 (コード varchar(10), 品名 varchar(20), 数量 integer)", "create table 仕入 (コード varchar(10), 名称 varchar(20))"}
-                Using cmd As New Data.Odbc.OdbcCommand(Stmt, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
+                Exec(cn, Stmt)
             Next
             Dim Log As String = ""
             Using f As New ContinuousImportForm With {._currentFolder = "インスポート", ._odbcConnection = cn}
@@ -139,17 +126,8 @@ Public Class SecondaryFormTests
                 AnswerMessageBox(DialogResult.Yes)
                 f.Close()
             End Using
-            Dim Rows = Function(q As String)
-                           Dim r As New List(Of String)
-                           Using cmd As New Data.Odbc.OdbcCommand(q, cn), rd = cmd.ExecuteReader()
-                               While rd.Read()
-                                   r.Add(String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) rd(i).ToString())))
-                               End While
-                           End Using
-                           Return r
-                       End Function
-            Assert.Equal({"K1|かき|4", "K2|なし|2"}, Rows("select * from 商品 order by コード"))
-            Assert.Equal({"S1|りんご箱"}, Rows("select * from 仕入"))
+            Assert.Equal({"K1|かき|4", "K2|なし|2"}, ReadRows(cn, "select * from 商品 order by コード"))
+            Assert.Equal({"S1|りんご箱"}, ReadRows(cn, "select * from 仕入"))
             Assert.Contains("成功  件数=2", Log)
             Assert.Contains("成功  件数=1", Log)
         End Using
@@ -164,11 +142,8 @@ Public Class SecondaryFormTests
         File.WriteAllBytes(Path.Combine(_Dir, "y1.mdb"), {})
         Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "y1.mdb") & ";")
             cn.Open()
-            For Each Stmt In {"create table 商品 (コード integer, 品名 varchar(20))", "insert into 商品 values (1, 'りんご')"}
-                Using cmd As New Data.Odbc.OdbcCommand(Stmt, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
+            Exec(cn, "create table 商品 (コード integer, 品名 varchar(20))")
+            Exec(cn, "insert into 商品 values (1, 'りんご')")
             Using f As New ExportForm With {._formTitle = "連続エクスポート", ._odbcConnection = cn, ._outputFolder = _Dir}
                 f.Show()
                 Application.DoEvents()

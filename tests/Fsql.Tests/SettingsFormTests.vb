@@ -76,19 +76,6 @@ Public Class SettingsFormTests
         Next
     End Sub
 
-    ''' <summary>The paths the desktop stand-in (STUB_OPEN_FILE, set by run.sh) was asked to open after pFrom bytes.</summary>
-    Private Shared Function OpenedSince(pFrom As Long) As String
-        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
-        Assert.False(String.IsNullOrEmpty(Log), "run.sh sets STUB_OPEN_FILE")
-        Threading.Thread.Sleep(1500)   ' the stand-in runs as its own process
-        Return If(File.Exists(Log), Text.Encoding.UTF8.GetString(File.ReadAllBytes(Log).Skip(CInt(pFrom)).ToArray()), "")
-    End Function
-
-    Private Shared Function OpenLogLength() As Long
-        Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
-        Return If(String.IsNullOrEmpty(Log) OrElse Not File.Exists(Log), 0, New FileInfo(Log).Length)
-    End Function
-
     ''' <summary>
     ''' The calendar of a new start on pFolder: Sub Main builds it first, and the class loads its files only while its
     ''' shared tables are empty (a later instance keeps what the first one loaded).
@@ -303,7 +290,7 @@ Public Class SettingsFormTests
                                s.ThirdActionButton.PerformClick()    ' 和暦編集
                                s.FifthActionButton.PerformClick()    ' 祝祭日フォルダ開く
                            End Sub)
-        Dim Opened = OpenedSince(From)
+        Dim Opened = OpenedSince(From, _ComDir & "\HolidayCalendar_Base.csv", _ComDir & "\warekiCnv.csv", _ComDir & vbLf)
         Assert.Contains(_ComDir & "\HolidayCalendar_Base.csv", Opened)
         Assert.Contains(_ComDir & "\warekiCnv.csv", Opened)
         Assert.Contains(_ComDir & vbLf, Opened)
@@ -354,7 +341,7 @@ Public Class SettingsFormTests
                                AssertPrinted(Sub() s.BrowseButton.PerformClick())   ' 画面印刷
                                Status = s.TitleLabel.Text
                            End Sub)
-        Dim Opened = OpenedSince(From)
+        Dim Opened = OpenedSince(From, "Log.txt", "calendar.html")
         Assert.Contains(Path.Combine(_Dir, "Log.txt") & vbLf, Opened)
         Assert.Contains(Help & "/calendar.html" & vbLf, Opened)
         Assert.Equal("画面印刷が終了しました。", Status)

@@ -68,6 +68,17 @@ SQL
   flock -u 9
 }
 
+# Stand-in for the help web site (stubs/help/serve.py) on 127.0.0.1:8931, logging to /tmp/stub-help/serve.log, and
+# http_proxy (which Mono's WebClient follows) set to it, so help at the addresses the code names reaches stubs/help.
+# Safe to run again while it runs. Called after the builds, as dotnet would send its package downloads there too.
+start_help() {
+  export http_proxy=http://127.0.0.1:8931
+  (exec 3<>/dev/tcp/127.0.0.1/8931) 2>/dev/null && return
+  mkdir -p /tmp/stub-help && chmod 777 /tmp/stub-help
+  setsid python3 "$ROOT/stubs/help/serve.py" 8931 >>/tmp/stub-help/serve.log 2>&1 </dev/null &
+  for i in 1 2 3 4 5 6 7 8 9 10; do (exec 3<>/dev/tcp/127.0.0.1/8931) 2>/dev/null && return; sleep 0.5; done
+}
+
 build() {
   dotnet build "$ROOT/tests/Fcsvcmp.Tests/Fcsvcmp.Tests.vbproj" -c Debug -nologo -v q
   dotnet build "$ROOT/tests/Fsql.Tests/Fsql.Tests.vbproj" -c Debug -nologo -v q
@@ -105,7 +116,7 @@ PY
 }
 
 case "${1:-}" in
-  test) install_packages; setup_printer; start_servers; build; run_tests ;;
+  test) install_packages; setup_printer; start_servers; build; start_help; run_tests ;;
   fcsvcmp)
     install_packages; setup_printer
     dotnet build "$ROOT/001_Fcsvcmp/src/Fcsvcmp.vbproj" -nologo -v q
@@ -114,6 +125,7 @@ case "${1:-}" in
   fsql)
     install_packages; setup_printer; start_servers
     dotnet build "$ROOT/002_AppForms/src/AppForms.vbproj" -nologo -v q
+    start_help
     exe="$ROOT/002_AppForms/src/bin/Debug/net48/Fsql.exe"
     cd "$(dirname "$exe")"
     if [ -n "${DISPLAY:-}" ]; then mono --debug "$exe" "${@:2}"; else xvfb-run -a mono --debug "$exe" "${@:2}"; fi ;;

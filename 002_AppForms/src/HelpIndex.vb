@@ -365,8 +365,9 @@ Partial Public Class HelpIndex
 
         ris = ""
         For ii = 0 To rss1.Length - 1
-            ' Empty segments are dropped, so doubled separators do not survive.
-            If rss1(ii).Trim <> "" And rss1(ii).Trim <> ".." Then
+            ' Empty segments are dropped, so doubled separators do not survive, except the one after a
+            ' scheme ("http:" + "" keeps "http://").
+            If (rss1(ii).Trim <> "" And rss1(ii).Trim <> "..") Or (ii = 1 And rss1(0).EndsWith(":")) Then
                 ris = ris & rs2 & rss1(ii).Trim
             End If
         Next

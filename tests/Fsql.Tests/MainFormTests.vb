@@ -307,6 +307,22 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub 接続設定のヘルプは既定の設定のままdb_connectのページを開かせる()
+        ' The dialog reads the index from its own address in the code: run.sh serves stubs/help there through http_proxy.
+        Using o As New OdbcConnectionForm
+            o.Show()
+            Application.DoEvents()
+            Dim From = OpenLogLength()
+            Dim Msgs As New List(Of String)
+            AnswerEveryMessageBox(Msgs)
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o.AllHelpLabel, {EventArgs.Empty})
+            StopAnswering()
+            Assert.Empty(Msgs)
+            Assert.Contains("http://www.db-help.example/db_connect/outline.html" & vbLf, OpenedSince(From, "outline.html"))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' DB参照更新 Master opens the table editor (MainForm2) on DB 8 with 商品 read into its grid; there pMenu gives
     ''' the File menu item to run, answered Yes and then OK. Returns the rows of 商品 afterwards as "コード|品名".

@@ -70,12 +70,15 @@ SQL
 
 # Stand-in for the help web site (stubs/help/serve.py) on 127.0.0.1:8931, logging to /tmp/stub-help/serve.log, and
 # http_proxy (which Mono's WebClient follows) set to it, so help at the addresses the code names reaches stubs/help.
-# Safe to run again while it runs. Called after the builds, as dotnet would send its package downloads there too.
+# Safe to run again while it runs; one that another checkout started is replaced, as it serves that checkout's files.
+# Called after the builds, as dotnet would send its package downloads there too.
 start_help() {
   export http_proxy=http://127.0.0.1:8931
-  (exec 3<>/dev/tcp/127.0.0.1/8931) 2>/dev/null && return
   mkdir -p /tmp/stub-help && chmod 777 /tmp/stub-help
+  [ "$(cat /tmp/stub-help/root 2>/dev/null)" = "$ROOT" ] && (exec 3<>/dev/tcp/127.0.0.1/8931) 2>/dev/null && return
+  kill "$(cat /tmp/stub-help/pid 2>/dev/null)" 2>/dev/null && sleep 0.5
   setsid python3 "$ROOT/stubs/help/serve.py" 8931 >>/tmp/stub-help/serve.log 2>&1 </dev/null &
+  echo $! >/tmp/stub-help/pid; echo "$ROOT" >/tmp/stub-help/root
   for i in 1 2 3 4 5 6 7 8 9 10; do (exec 3<>/dev/tcp/127.0.0.1/8931) 2>/dev/null && return; sleep 0.5; done
 }
 

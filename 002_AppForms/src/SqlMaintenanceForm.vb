@@ -25,7 +25,7 @@ Public Class SqlMaintenanceForm
     Public Connections() As System.Data.Odbc.OdbcConnection
     Public SafetyCheckEnabled As Boolean
     Public SafetyCheckStartIndex As Integer
-    ''' <summary>False: every statement but a SELECT is refused (the read-only runner).</summary>
+    ''' <summary>False: every statement but a SELECT is refused, and each SELECT's rows are listed (the read-only runner).</summary>
     Public AllowUpdate As Boolean = True
     Public TitleText As String
     Public ShowEncryptOption As Boolean
@@ -502,6 +502,7 @@ Public Class SqlMaintenanceForm
         Dim wkCnt As Integer = 0
         Dim wkErrCnt As Integer = 0
         Dim wkコマンド As New System.Data.Odbc.OdbcCommand
+        Dim wkDT As DataTable = Nothing
 
         Dim wkアフェクト As Integer = 0
         Dim wkエラー理由 As String = ""
@@ -522,7 +523,7 @@ Public Class SqlMaintenanceForm
 
         For wkInt = 0 To wkSql文群.Length - 1
             一行ずつの処理(wkSql文群(wkInt), wkCn, wkSql文)
-            If _sqlTextHelper.AtSQL_SQL文種別(wkSql文) <> 1 Then              '//貸出ＳＱＬならば実行せずに次へ
+            If _sqlTextHelper.AtSQL_SQL文種別(wkSql文) <> 1 OrElse Not AllowUpdate Then              '//SELECT文は実行せずに次へ（読取専用の時は実行して行を一覧に出す）
 
                 wkNo = wkNo + 1
                 ResultListBox.Items.Add("*********   Cnt=" & wkNo & "    Cn=" & wkCn & "  ************************************")
@@ -544,7 +545,18 @@ Public Class SqlMaintenanceForm
                     End If
                 End If
                 wkコマンド = New System.Data.Odbc.OdbcCommand("", Connections(wkCn))
-                wkアフェクト = _sqlExecutor.SQLExe(wkコマンド, wkSql文, wkエラー理由)
+                If AllowUpdate Then
+                    wkアフェクト = _sqlExecutor.SQLExe(wkコマンド, wkSql文, wkエラー理由)
+                ElseIf New ClsAtODBC_Grid().GetToDT(Connections(wkCn), wkSql文, wkDT) < 0 Then
+                    wkエラー理由 = "SELECT文の実行に失敗しました。" & vbCrLf & "SQL=" & wkSql文
+                Else
+                    ' 読取専用：SELECT の列名と行を一覧に出す（件数は行数）
+                    ResultListBox.Items.Add(String.Join(",", wkDT.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName)))
+                    For Each wkRow As DataRow In wkDT.Rows
+                        ResultListBox.Items.Add(String.Join(",", wkRow.ItemArray))
+                    Next
+                    wkアフェクト = wkDT.Rows.Count
+                End If
                 If wkエラー理由.Trim() <> "" Then
                     wkErrCnt = wkErrCnt + 1
                     If wkコマンド IsNot Nothing Then
@@ -561,7 +573,7 @@ Public Class SqlMaintenanceForm
                     ClsAtFileIO.at関連付け起動(ファイル名)
                     Return -1
                 End If
-                wkCnt = wkCnt + 1
+                wkCnt = wkCnt + If(AllowUpdate, 1, wkアフェクト)
                 ResultListBox.Items.Add(wkCnt & "  成功  rt=" & wkアフェクト)
                 If wkコマンド IsNot Nothing Then
                     wkコマンド.Dispose()

@@ -93,18 +93,23 @@ Public Class DbAnalysisFormTests
     End Sub
 
     <Fact>
-    Public Sub SQL文実行はSELECT以外の文を断り表の行は残る()
+    Public Sub SQL文実行はSELECTの行と件数を一覧に出しUPDATEを断り表の行は残る()
         SetUpDb8()
         Using f As New DbAnalysisForm
             f.Show()
             f.DbNumberComboBox.Text = "M"
-            Dim Refused As String = ""
+            Dim Done As String = "", Refused As String = ""
+            Dim Listed As String() = Nothing
             Dim Runner As SqlMaintenanceForm = Nothing
             OnForm(Of SqlMaintenanceForm)(
                 Sub(r)
                     Runner = r
-                    r.FileNameTextBox.Text = "delete.sql"
-                    r.SqlTextBox.Text = "delete from 商品"
+                    r.FileNameTextBox.Text = "select.sql"
+                    r.SqlTextBox.Text = "select コード, 品名 from 商品 order by コード"
+                    AnswerMessageBox(DialogResult.OK, Sub(t) Done = t)
+                    r.ExecuteButton.PerformClick()
+                    Listed = r.ResultListBox.Items.Cast(Of Object)().Select(Function(i) CStr(i)).ToArray()
+                    r.SqlTextBox.Text = "update 商品 set 品名 = 'x' where コード = 1"
                     AnswerMessageBox(DialogResult.OK, Sub(t)
                                                           Refused = t
                                                           AnswerMessageBox(DialogResult.OK) ' 「失敗」
@@ -115,9 +120,12 @@ Public Class DbAnalysisFormTests
                 End Sub)
             f.RunSqlMenuItem.PerformClick()
             Runner.Dispose() ' the form's default instance (My.Forms), which the program keeps
+            Assert.Equal({"コード,品名", "1,りんご", "2,みかん"}, Listed.SkipWhile(Function(l) l <> "コード,品名").Take(3).ToArray())
+            Assert.Equal("SQL文連続実行完了  成功  件数=2", Listed.Last())
+            Assert.Contains("件数=2", Done)
             Assert.Contains("SELECT文以外は実行できません。", Refused)
-            Using cmd As New OdbcCommand("SELECT COUNT(*) FROM 商品", AppGlobals.PathSettings.GetConnection(8))
-                Assert.Equal(2, CInt(cmd.ExecuteScalar()))
+            Using cmd As New OdbcCommand("SELECT 品名 FROM 商品 WHERE コード = 1", AppGlobals.PathSettings.GetConnection(8))
+                Assert.Equal("りんご", CStr(cmd.ExecuteScalar()))
             End Using
             f.Close()
         End Using

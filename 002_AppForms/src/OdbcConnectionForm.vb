@@ -702,12 +702,11 @@ Partial Public Class OdbcConnectionForm
 
     'クリア
     Private Sub btn設定クリア_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearSettingsButton.Click
-        ResultCode = ResultClearSettings
-
         Dim RtnValue As DialogResult
         RtnValue = MessageBox.Show("DBの接続設定をクリアしますか ？", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If RtnValue <> DialogResult.Yes Then Exit Sub           ' - - - - - - - >>  抜け
+        ResultCode = ResultClearSettings
         ConnectionString = ""
         EncodedSettings = ""
         Me.Close()

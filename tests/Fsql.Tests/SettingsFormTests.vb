@@ -497,6 +497,25 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
+    Public Sub 設定クリアにいいえと答えてキャンセルすると接続設定はそのまま残る()
+        SetUpGlobals(False, True)
+        AppGlobals.PathSettings.SetConnectionString(0, "販売::DSN=SalesDSN;")
+        AppGlobals.PathSettings.SetDbDescription(0, "7^|販売^|SalesDSN^|sa^|pw")
+        OnForm(Of OdbcConnectionForm)(Sub(o)
+                                          AnswerMessageBox(DialogResult.No)    ' DBの接続設定をクリアしますか ？
+                                          o.ClearSettingsButton.PerformClick()
+                                          AnswerMessageBox(DialogResult.Yes)   ' 閉じますか?
+                                          o.CancelMainButton.PerformClick()
+                                      End Sub)
+        Using f = ShowForm()
+            ShowTab(f, f.ExtrasTab)
+            f.RedoButton.PerformClick()   ' 接続設定 DB番号 0
+        End Using
+        Assert.Equal("販売::DSN=SalesDSN;|7^|販売^|SalesDSN^|sa^|pw",
+                     AppGlobals.PathSettings.GetConnectionString(0) & "|" & AppGlobals.PathSettings.GetDbDescription(0))
+    End Sub
+
+    <Fact>
     Public Sub 接続テストはMySQLとSQLServerのタブの接続文字列でサーバーに届き無いmdbでは失敗する()
         ' run.sh starts MariaDB (the MySQL driver name) and PostgreSQL (the SQL Server driver name) on
         ' this machine's default ports, with the database fsqltest and the user fsql.

@@ -532,9 +532,9 @@ Public Class ClsAtODBC_Grid
                 sCmd.Parameters.Clear()
 
                 ' Grid column j is matched to schema column j. The grid's columns must follow the
-                ' table's column order, and the Insert has no column list, so the column count
-                ' must also match the table.
-                For j = 0 To pDGV.ColumnCount - 1 '列数　フィールド数
+                ' table's column order; the loop walks the table's columns, so a column added after
+                ' them (the filter's hidden column) is not written.
+                For j = 0 To AllType.Length - 1 '列数　フィールド数
                     If j > 0 Then
                         sValSQL = sValSQL & ","
                     End If

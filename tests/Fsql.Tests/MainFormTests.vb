@@ -345,6 +345,25 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub 表の編集で絞り込んだ後の保存も全ての行と編集をテーブルに書く()
+        Assert.Equal({"1|りんご", "2|なつみかん", "3|ぶどう"},
+                     InDb8Editor(Function(m)
+                                     ModCSV比較_Main.gAtReg = AppGlobals.Registry   ' as Sub Main sets it for 001's filter screen
+                                     OnForm(Of FrmAtGuridFilterB)(Sub(g)
+                                                                      g.FilterGuridView.CurrentCell = g.FilterGuridView.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "みかん").Cells(0)
+                                                                      g.btnOK.PerformClick()
+                                                                  End Sub)
+                                     ' The right button pressed on the header of 品名, as the window system hands it to the grid.
+                                     Dim rc = m.dgv_main.GetCellDisplayRectangle(1, -1, False)
+                                     GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                         Invoke(m.dgv_main, {Message.Create(m.dgv_main.Handle, &H204, New IntPtr(2), New IntPtr((rc.Y + 5) << 16 Or (rc.X + 5)))})
+                                     Assert.Equal("絞り込み処理終了  件数=1", m.lblStatusBar.Text)
+                                     m.dgv_main(1, 1).Value = "なつみかん"
+                                     Return m.ToolStripMenu保存
+                                 End Function))
+    End Sub
+
+    <Fact>
     Public Sub 表の編集の削除はテーブルの行を全て消す()
         Assert.Empty(InDb8Editor(Function(m) m.ToolStripMenu削除))
     End Sub

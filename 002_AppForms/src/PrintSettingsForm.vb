@@ -85,7 +85,8 @@ Friend Class PrintSettingsForm
         BottomMargin = _numberParser.atCInt(BottomMarginTextBox.Text) * 4 '用紙の下 緩衝スペース
 
         Landscape = LandscapeCheckBox.Checked
-        SelectedPaperSizeIndex = PaperSizeComboBox.SelectedIndex
+        ' The item shown: under Mono, Return in the box's text part leaves SelectedIndex -1 (Windows keeps the item).
+        SelectedPaperSizeIndex = PaperSizeComboBox.FindStringExact(PaperSizeComboBox.Text)
         MaxColumnChars = _numberParser.atCInt(MaxColumnCharsTextBox.Text)
         FontSize = _numberParser.atCInt(FontSizeTextBox.Text)
         DecimalDigits = _numberParser.atCInt(DecimalDigitsTextBox.Text)

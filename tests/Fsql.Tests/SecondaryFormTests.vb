@@ -157,4 +157,24 @@ Public Class SecondaryFormTests
         Assert.Contains("りんご", File.ReadAllText(Path.Combine(_Dir, "商品2.csv"), Sjis))
     End Sub
 
+    ''' <summary>
+    ''' 印刷設定 as TablePrinter opens it: Down and Return in the paper-size box, as the window system hands them to
+    ''' Mono's ComboBox, then OK; the next TablePrinter (MainForm's Load builds one) starts on that paper.
+    ''' </summary>
+    <Fact>
+    Public Sub 印刷設定でキーで選んだ用紙サイズが保存され次のTablePrinterが起動する()
+        OnForm(Of PrintSettingsForm)(
+            Sub(s)
+                For Each Msg In {({&H100, Keys.Down}), ({&H101, Keys.Down}), ({&H100, Keys.Return}), ({&H102, 13}), ({&H101, Keys.Return})}
+                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                        Invoke(s.PaperSizeComboBox, {Message.Create(s.PaperSizeComboBox.Handle, Msg(0), New IntPtr(Msg(1)), IntPtr.Zero)})
+                Next
+                Assert.Equal("A3", s.PaperSizeComboBox.Text)
+                AnswerMessageBox(DialogResult.Yes) ' 「閉じますか?」
+                s.OkButton.PerformClick()
+            End Sub)
+        Call New TablePrinter().RunOptionsDialog()
+        Assert.Equal("A3", New TablePrinter().PaperName)
+    End Sub
+
 End Class

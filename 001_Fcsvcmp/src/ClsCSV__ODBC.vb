@@ -78,7 +78,7 @@ Public Class ClsCSV比較ODBC
 
     Private _NextLineMax As Integer = 10
     Private _NextLineCnt As Integer = 0
-    Private _先頭表示行移動中 As Boolean = False    '_先頭表示行 がグリッドを動かしている間
+    Private _先頭表示行移動中 As Boolean = False    '_先頭表示行, _先頭表示列 がグリッドを動かしている間
 
     Private _cellStyle_Empty As New DataGridViewCellStyle
     Private _cellStyle_Yellow As New DataGridViewCellStyle
@@ -721,6 +721,7 @@ Public Class ClsCSV比較ODBC
             Using reader As New StreamReader(pCSVFileName, _
                        System.Text.Encoding.Default)
 
+                _先頭表示列(dgv) = 0       'Mono の Columns.Clear は表示中の先頭列を残す
                 dgv.Columns.Clear()       'グリッドクリア
                 dgv.SuspendLayout()
                 dgv.AllowUserToAddRows = False
@@ -1127,6 +1128,7 @@ Public Class ClsCSV比較ODBC
         '-----------------------------------------
         Try
 
+            _先頭表示列(dgv) = 0       'Mono の Columns.Clear は表示中の先頭列を残す
             dgv.Columns.Clear()       'グリッドクリア
             dgv.SuspendLayout()
 
@@ -2062,6 +2064,33 @@ Public Class ClsCSV比較ODBC
     End Property
 
     ''' <summary>
+    ''' The first column shown in pDGV. Under Mono, FirstDisplayedScrollingColumnIndex neither follows the
+    ''' view nor moves it, and Columns.Clear keeps the view's first column, which painting fewer columns
+    ''' then reads. A cell made current is scrolled into view, at the left when it is left of the view and
+    ''' at the right when right of it, so the view is first taken a screen past the asked column. Never to
+    ''' the last column: from there Mono scrolls back to the wrong place. A grid without rows has no cell
+    ''' to make current and is left as it is.
+    ''' </summary>
+    Protected Property _先頭表示列(ByVal pDGV As DataGridView) As Integer
+        Get
+            Return pDGV.HitTest(pDGV.RowHeadersWidth + 1, pDGV.ColumnHeadersHeight + 1).ColumnIndex
+        End Get
+        Set(ByVal value As Integer)
+            Dim Row As Integer = _先頭表示行(pDGV)
+            If _先頭表示行移動中 Or Row < 0 Or _先頭表示列(pDGV) = value Then Exit Property
+            Dim Cell As DataGridViewCell = pDGV(value, Row)
+            _先頭表示行移動中 = True
+            Try
+                If value > _先頭表示列(pDGV) Then pDGV.CurrentCell = pDGV(Math.Min(value + pDGV.DisplayedColumnCount(False), pDGV.ColumnCount - 2), Row)
+                pDGV.CurrentCell = Cell
+                pDGV.CurrentCell = Nothing
+            Finally
+                _先頭表示行移動中 = False
+            End Try
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Keeps the other grid aligned with the scrolled one, using the row correspondence from the
     ''' last grid comparison and the first displayed column.
     ''' </summary>
@@ -2084,8 +2113,8 @@ Public Class ClsCSV比較ODBC
                     End If
                 End If
 
-                If _DGVL.FirstDisplayedScrollingColumnIndex > -1 And _DGVR.FirstDisplayedScrollingColumnIndex > -1 Then
-                    _DGVR.FirstDisplayedScrollingColumnIndex = _DGVL.FirstDisplayedScrollingColumnIndex
+                If _先頭表示列(_DGVL) > -1 And _先頭表示列(_DGVR) > -1 Then
+                    _先頭表示列(_DGVR) = _先頭表示列(_DGVL)
                 End If
 
             Else
@@ -2096,8 +2125,8 @@ Public Class ClsCSV比較ODBC
                     End If
                 End If
 
-                If _DGVR.FirstDisplayedScrollingColumnIndex > -1 Then
-                    _DGVL.FirstDisplayedScrollingColumnIndex = _DGVR.FirstDisplayedScrollingColumnIndex
+                If _先頭表示列(_DGVR) > -1 Then
+                    _先頭表示列(_DGVL) = _先頭表示列(_DGVR)
                 End If
 
             End If

@@ -77,6 +77,26 @@ Public Class CompareFormTests
     End Sub
 
     <Fact>
+    Public Sub 横のスクロールに他方が付いて来てその後に列の少ないファイルも読み込める()
+        Dim Wide = Function(pName As String) WriteCsv(_Dir, pName, Enumerable.Range(1, 5).Select(Function(r) String.Join(",", Enumerable.Range(1, 30).Select(Function(c) r & "_" & c))).ToArray())
+        Using f = ShowCompare(Wide("L.csv"), Wide("R.csv"))
+            Dim 先頭列 = Function(g As DataGridView) g.HitTest(g.RowHeadersWidth + 1, g.ColumnHeadersHeight + 1).ColumnIndex
+            f.dgvL.CurrentCell = f.dgvL(20, 0)
+            Assert.NotEqual(0, 先頭列(f.dgvL))
+            Assert.Equal(先頭列(f.dgvL), 先頭列(f.dgvR))
+            f.txtFileL.Text = WriteCsv(_Dir, "N.csv", "a,b,c,d,e", "1,2,3,4,5")
+            Dim Said As String = Nothing
+            AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+            f.ファイル読込(ClsCSV比較ODBC.cDGVL)
+            Pump()
+            Dim Failure = Said
+            If Said Is Nothing Then MessageBox.Show("") ' takes the answer the load did not need
+            Assert.Null(Failure)
+            Assert.Equal(0, 先頭列(f.dgvL))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 中止ボタンは確認の後で比較を止める()
         Dim L = Enumerable.Range(1, 400).Select(Function(i) i & ",左" & i).ToArray()
         Dim R = Enumerable.Range(1, 400).Select(Function(i) i & ",右" & (i * 7)).ToArray()

@@ -19,11 +19,25 @@ Public Module ModCSV比較_Main
 
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+        AddHandler Application.ThreadException, AddressOf 例外ダイアログ表示
 
         ライセンス確認()
 
         Application.Run(New CompareForm)
 
+    End Sub
+
+    ''' <summary>
+    ''' 画面の処理で起きた例外を Windows と同じく例外ダイアログで知らせ、「Abort」の時だけ終了します（Mono はこの処理が
+    ''' ないと例外を出力して画面を閉じます。Application.Exit だけでは入れ子のモーダル ループが終わらないため End で終えます）。
+    ''' </summary>
+    Public Sub 例外ダイアログ表示(sender As Object, e As System.Threading.ThreadExceptionEventArgs)
+        Using dlg As New ThreadExceptionDialog(e.Exception)
+            If dlg.ShowDialog() = DialogResult.Abort Then
+                Application.Exit()
+                End
+            End If
+        End Using
     End Sub
 
     ''' <summary>

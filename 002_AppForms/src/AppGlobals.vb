@@ -107,6 +107,7 @@ Module AppGlobals
             acons(i) = ""
         Next i
 
+        AddHandler Application.ThreadException, AddressOf ModCSV比較_Main.例外ダイアログ表示 '画面の処理の例外は Windows と同じく例外ダイアログで
         ModCSV比較_Main.gAtReg = Registry   '001 の一覧選択・絞り込み画面が画面位置の保存に使う
         objArgs = System.Environment.GetCommandLineArgs 'オプション文字列取得
 

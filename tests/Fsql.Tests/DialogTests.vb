@@ -144,6 +144,34 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub 画面の処理の例外は例外ダイアログで続けると画面を閉じない()
+        ' Close sends WM_CLOSE through the window procedure, as a click of the user does, so the exception of
+        ' FormClosing goes to Application.ThreadException (one from PerformClick on the test's timer would not).
+        AddHandler Application.ThreadException, AddressOf ModCSV比較_Main.例外ダイアログ表示
+        Try
+            Using f As New Form
+                Dim Thrown = False, Survived = False
+                AddHandler f.FormClosing, Sub()
+                                              If Thrown Then Exit Sub
+                                              Thrown = True
+                                              Throw New ArgumentException("パスの形式が無効です。")
+                                          End Sub
+                OnForm(Of ThreadExceptionDialog)(Sub(d) AllControls(d).OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.Ignore).PerformClick())
+                OnForm(Function(x) x Is f, Sub(x)
+                                               x.Close()
+                                               Survived = x.Visible
+                                               x.Close()
+                                           End Sub)
+                f.ShowDialog()
+                Assert.True(Thrown)
+                Assert.True(Survived, "the form closed on the exception")
+            End Using
+        Finally
+            RemoveHandler Application.ThreadException, AddressOf ModCSV比較_Main.例外ダイアログ表示
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub マスタ一覧選択は選んだ行のコードと名称を返し1キャンセルはマイナス1()
         Dim Dir = NewTempDir()
         Dim Db As New ClsAtODBC

@@ -135,7 +135,6 @@ Partial Public Class MainForm
         Sql = ""
 
         Dim Frm As BarcodeCheckForm
-        Frm = New BarcodeCheckForm
         ' The lot dialog may open only while SecondButton2 shows this caption, trailing space
         ' included. Any other caption makes this return before the form is shown.
         If SecondButton2.Text <> "取込開始 " Then
@@ -146,6 +145,7 @@ Partial Public Class MainForm
             Return
         End If
 
+        Frm = New BarcodeCheckForm
         Frm._productionLotNo = ThirdLabel2.Text
         Frm._workType = Me._environmentCode
         Frm._checkType = Me._environmentName

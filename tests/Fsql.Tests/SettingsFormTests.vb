@@ -323,6 +323,27 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
+    Public Sub 汎用テーブル編集は開いていないDBでは知らせた後に詳細設定を閉じメイン画面に戻る()
+        SetUpGlobals(False, True)   ' behind the licence check
+        AppGlobals.EnvironmentText = ""
+        AppGlobals.PathSettings.SetConnectionString(7, "")
+        Dim Msg = ""
+        Using m As New MainForm
+            m.Show()
+            Pump()
+            OnForm(Of SettingsForm)(Sub(s)
+                                        ShowTab(s, s.ExtrasTab)
+                                        s.ModeComboBox3.Text = "7"
+                                        AnswerMessageBox(DialogResult.OK, Sub(t) Msg = t)
+                                        s.ThirdReloadButton.PerformClick()   ' 汎用テーブル編集: hides 詳細設定
+                                    End Sub)
+            m.CheckMenuItem.PerformClick()
+            Assert.Contains("ＤＢは、準備、又は、オープンされていません。", Msg)
+            Assert.True(m.Enabled, "the main window stayed disabled")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ログ表示とヘルプと画面印刷()
         SetUpGlobals(True, False)
         AppGlobals.Log = New ClsAtLapTime(Path.Combine(_Dir, "Log.txt"), 0)

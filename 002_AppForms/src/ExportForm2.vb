@@ -651,7 +651,7 @@ Public Class ExportForm2
             ElseIf EncodeTypeCombo.Text = "shift_jis" Then
                 ClsAtFileIO.at関連付け起動(OutFileName)              '関連付けされたソフトで起動
             Else
-                Process.Start("Notepad", OutFileName)     'メモ帳で起動
+                Process.Start("Notepad", Chr(34) & OutFileName & Chr(34))     'メモ帳で起動
 
             End If
         End If

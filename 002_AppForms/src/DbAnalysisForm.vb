@@ -1124,6 +1124,7 @@ Public Class DbAnalysisForm
         ' Statements run read-only even for DB numbers 6 and above.
         My.Forms.SqlMaintenanceForm.AllowUpdate = False
         My.Forms.SqlMaintenanceForm.ShowDialog()
+        My.Forms.SqlMaintenanceForm.Dispose()
 
     End Sub
 

@@ -119,7 +119,7 @@ Public Class DbAnalysisFormTests
                     r.Close()
                 End Sub)
             f.RunSqlMenuItem.PerformClick()
-            Runner.Dispose() ' the form's default instance (My.Forms), which the program keeps
+            Assert.True(Runner.IsDisposed) ' left undisposed it owned the closing question's message box, and its finaliser at exit ended the process
             Assert.Equal({"コード,品名", "1,りんご", "2,みかん"}, Listed.SkipWhile(Function(l) l <> "コード,品名").Take(3).ToArray())
             Assert.Equal("SQL文連続実行完了  成功  件数=2", Listed.Last())
             Assert.Contains("件数=2", Done)

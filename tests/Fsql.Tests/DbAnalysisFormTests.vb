@@ -79,10 +79,7 @@ Public Class DbAnalysisFormTests
                     g.FilterGuridView.CurrentCell = g.FilterGuridView.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "みかん").Cells(0)
                     g.btnOK.PerformClick()
                 End Sub)
-            ' The right button pressed on the header of 品名, as the window system hands it to the grid.
-            Dim rc = f.DataGridView.GetCellDisplayRectangle(1, -1, False)
-            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                Invoke(f.DataGridView, {Message.Create(f.DataGridView.Handle, &H204, New IntPtr(2), New IntPtr((rc.Y + 5) << 16 Or (rc.X + 5)))})
+            RightClickHeader(f.DataGridView, 1) ' 品名
 
             Assert.Equal({"みかん", "りんご"}, Values)
             Assert.Equal({"みかん"}, f.DataGridView.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible AndAlso Not r.IsNewRow).

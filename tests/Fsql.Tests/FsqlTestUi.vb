@@ -56,4 +56,16 @@ Friend Module FsqlTestUi
         Return Seen
     End Function
 
+    ''' <summary>The message pMsg handed to pControl as the window system hands it.</summary>
+    Sub SendWindowMessage(pControl As Control, pMsg As Integer, pWParam As Integer, pLParam As Integer)
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(pControl, {Message.Create(pControl.Handle, pMsg, New IntPtr(pWParam), New IntPtr(pLParam))})
+    End Sub
+
+    ''' <summary>The right button pressed on the header of column pColumn of pGrid.</summary>
+    Sub RightClickHeader(pGrid As DataGridView, pColumn As Integer)
+        Dim rc = pGrid.GetCellDisplayRectangle(pColumn, -1, False)
+        SendWindowMessage(pGrid, &H204, 2, (rc.Y + 5) << 16 Or (rc.X + 5))
+    End Sub
+
 End Module

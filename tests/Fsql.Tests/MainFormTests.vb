@@ -369,10 +369,7 @@ Public Class MainFormTests
                                                                       g.FilterGuridView.CurrentCell = g.FilterGuridView.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "みかん").Cells(0)
                                                                       g.btnOK.PerformClick()
                                                                   End Sub)
-                                     ' The right button pressed on the header of 品名, as the window system hands it to the grid.
-                                     Dim rc = m.dgv_main.GetCellDisplayRectangle(1, -1, False)
-                                     GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                                         Invoke(m.dgv_main, {Message.Create(m.dgv_main.Handle, &H204, New IntPtr(2), New IntPtr((rc.Y + 5) << 16 Or (rc.X + 5)))})
+                                     RightClickHeader(m.dgv_main, 1) ' 品名
                                      Assert.Equal("絞り込み処理終了  件数=1", m.lblStatusBar.Text)
                                      m.dgv_main(1, 1).Value = "なつみかん"
                                      Return m.ToolStripMenu保存

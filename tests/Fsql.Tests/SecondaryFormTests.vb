@@ -166,8 +166,7 @@ Public Class SecondaryFormTests
         OnForm(Of PrintSettingsForm)(
             Sub(s)
                 For Each Msg In {({&H100, Keys.Down}), ({&H101, Keys.Down}), ({&H100, Keys.Return}), ({&H102, 13}), ({&H101, Keys.Return})}
-                    GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                        Invoke(s.PaperSizeComboBox, {Message.Create(s.PaperSizeComboBox.Handle, Msg(0), New IntPtr(Msg(1)), IntPtr.Zero)})
+                    SendWindowMessage(s.PaperSizeComboBox, Msg(0), Msg(1), 0)
                 Next
                 Assert.Equal("A3", s.PaperSizeComboBox.Text)
                 AnswerMessageBox(DialogResult.Yes) ' 「閉じますか?」

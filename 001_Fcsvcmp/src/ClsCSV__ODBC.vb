@@ -2053,13 +2053,7 @@ Public Class ClsCSV比較ODBC
             Dim Top As Integer = _先頭表示行(pDGV)
             If Top = value Then Exit Property
             If value > Top Then value = Math.Min(value + pDGV.DisplayedRowCount(False) - 1, pDGV.RowCount - 2)
-            _先頭表示行移動中 = True
-            Try
-                pDGV.CurrentCell = pDGV(Math.Max(pDGV.HitTest(pDGV.RowHeadersWidth + 1, pDGV.ColumnHeadersHeight + 1).ColumnIndex, 0), value)
-                pDGV.CurrentCell = Nothing
-            Finally
-                _先頭表示行移動中 = False
-            End Try
+            _セル経由表示移動(pDGV, pDGV(Math.Max(_先頭表示列(pDGV), 0), value))
         End Set
     End Property
 
@@ -2077,18 +2071,31 @@ Public Class ClsCSV比較ODBC
         End Get
         Set(ByVal value As Integer)
             Dim Row As Integer = _先頭表示行(pDGV)
-            If _先頭表示行移動中 Or Row < 0 Or _先頭表示列(pDGV) = value Then Exit Property
-            Dim Cell As DataGridViewCell = pDGV(value, Row)
-            _先頭表示行移動中 = True
-            Try
-                If value > _先頭表示列(pDGV) Then pDGV.CurrentCell = pDGV(Math.Min(value + pDGV.DisplayedColumnCount(False), pDGV.ColumnCount - 2), Row)
-                pDGV.CurrentCell = Cell
-                pDGV.CurrentCell = Nothing
-            Finally
-                _先頭表示行移動中 = False
-            End Try
+            Dim FirstColumn As Integer = _先頭表示列(pDGV)
+            If _先頭表示行移動中 Or Row < 0 Or FirstColumn = value Then Exit Property
+            If value > FirstColumn Then
+                _セル経由表示移動(pDGV, pDGV(Math.Min(value + pDGV.DisplayedColumnCount(False), pDGV.ColumnCount - 2), Row), pDGV(value, Row))
+            Else
+                _セル経由表示移動(pDGV, pDGV(value, Row))
+            End If
         End Set
     End Property
+
+    ''' <summary>
+    ''' Makes each of pCells the current cell in turn, which scrolls it into view, and then none. The grid's
+    ''' Scroll events meanwhile are let pass (_先頭表示行移動中), so the other grid is not set while this one moves.
+    ''' </summary>
+    Private Sub _セル経由表示移動(ByVal pDGV As DataGridView, ByVal ParamArray pCells() As DataGridViewCell)
+        _先頭表示行移動中 = True
+        Try
+            For Each Cell As DataGridViewCell In pCells
+                pDGV.CurrentCell = Cell
+            Next
+            pDGV.CurrentCell = Nothing
+        Finally
+            _先頭表示行移動中 = False
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Keeps the other grid aligned with the scrolled one, using the row correspondence from the

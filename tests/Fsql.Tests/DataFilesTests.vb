@@ -30,6 +30,20 @@ Public Class DataFilesTests
     End Function
 
     ''' <summary>
+    ''' Runs pRunner's parsed template to the screen (a grid on a form), as 実行 does, and returns the grid's rows
+    ''' (GridRows).
+    ''' </summary>
+    Private Shared Function RunToScreen(pRunner As SqlMacroRunner) As String()
+        Using grid As New DataGridView, host As New Form
+            host.Controls.Add(grid)
+            Dim err As Object = ""
+            Dim target As DataGridView = grid
+            Assert.True(pRunner.ExecuteWithInputs(True, SqlMacroRunner.ScreenTarget, target, Nothing, Nothing, err) >= 0, CStr(err))
+            Return GridRows(grid)
+        End Using
+    End Function
+
+    ''' <summary>
     ''' CalendarConverter loads once per process into Shared tables, and its constructor sets the masks in place:
     ''' runs pTest on the instance pNew makes with those tables cleared (and masks of its own), so that it reads its
     ''' own source, then puts back what was there.
@@ -236,18 +250,8 @@ Public Class DataFilesTests
         Assert.Equal(0, runner.ParseInputMacros())
         Assert.Equal("$(KUBUN)", runner.InputDefinitions(0).VariableName)
         runner.InputDefinitions(0).InputData = "25"
-        Using grid As New DataGridView
-            Using host As New Form
-                host.Controls.Add(grid)
-                Dim err As Object = ""
-                Dim target As DataGridView = grid
-                Assert.True(runner.ExecuteWithInputs(True, SqlMacroRunner.ScreenTarget, target, Nothing, Nothing, err) >= 0, CStr(err))
-                Dim today = DateTime.Now.ToString("yyyyMMdd")
-                Assert.Equal({"A01,りんご," & today, "A02,みかん," & today},
-                             grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
-                             Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).ToArray())
-            End Using
-        End Using
+        Dim today = DateTime.Now.ToString("yyyyMMdd")
+        Assert.Equal({"A01,りんご," & today, "A02,みかん," & today}, RunToScreen(runner))
     End Sub
 
     <Fact>
@@ -329,14 +333,7 @@ Public Class DataFilesTests
         Try
             Assert.True(runner.LoadSqlFile(template) > 0)
             runner.ParseSqlStatements()
-            Using grid As New DataGridView
-                Using host As New Form
-                    host.Controls.Add(grid)
-                    Dim err As Object = ""
-                    Dim target As DataGridView = grid
-                    Assert.True(runner.ExecuteWithInputs(True, SqlMacroRunner.ScreenTarget, target, Nothing, Nothing, err) >= 0, CStr(err))
-                End Using
-            End Using
+            RunToScreen(runner)
         Finally
             runner.CloseAllDbs()
         End Try

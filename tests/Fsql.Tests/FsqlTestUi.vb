@@ -34,6 +34,12 @@ Friend Module FsqlTestUi
         End Using
     End Function
 
+    ''' <summary>The rows of g (the new row left out), the cells of each as shown, joined by ",".</summary>
+    Function GridRows(g As DataGridView) As String()
+        Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
+            Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.FormattedValue)))).ToArray()
+    End Function
+
     Function OpenLogLength() As Long
         Dim Log = Environment.GetEnvironmentVariable("STUB_OPEN_FILE")
         Return If(String.IsNullOrEmpty(Log) OrElse Not File.Exists(Log), 0, New FileInfo(Log).Length)

@@ -89,6 +89,15 @@ Public Class MainFormTests
         Timers.Clear()
     End Sub
 
+    ''' <summary>Runs pAction with every message box answered OK, and returns their texts.</summary>
+    Private Shared Function MessagesOf(pAction As Action) As List(Of String)
+        Dim Msgs As New List(Of String)
+        AnswerEveryMessageBox(Msgs)
+        pAction()
+        StopAnswering()
+        Return Msgs
+    End Function
+
     ''' <summary>Answers each message box with OK up to the one saying pLast, handing each text to pText.</summary>
     Private Shared Sub AnswerUntil(pLast As String, pText As Action(Of String))
         AnswerMessageBox(Sub(t)
@@ -275,12 +284,8 @@ Public Class MainFormTests
             f.SelectorCombo.Text = "商品一覧.sql"
             f.ThirteenthButton.PerformClick()
             f.SeventhEntryBox.Text = "2"
-            Dim Msgs As New List(Of String)
             Dim From = OpenLogLength()
-            AnswerEveryMessageBox(Msgs)
-            f.SettingsMenuItem.PerformClick()
-            StopAnswering()
-            Assert.Equal({"成功しました。"}, Msgs)
+            Assert.Equal({"成功しました。"}, MessagesOf(AddressOf f.SettingsMenuItem.PerformClick))
             Dim Csv = AppGlobals.PathSettings.OutFolder & "\商品一覧.csv"
             Assert.Equal({"コード,品名", "2,""みかん""", "3,""ぶどう"""}, File.ReadAllLines(Csv, Text.Encoding.GetEncoding("shift_jis")))
             Assert.Contains(Csv & vbLf, OpenedSince(From, Csv))
@@ -298,11 +303,7 @@ Public Class MainFormTests
             f.Show()
             Application.DoEvents()
             Dim From = OpenLogLength()
-            Dim Msgs As New List(Of String)
-            AnswerEveryMessageBox(Msgs)
-            f.QaMenuItem.PerformClick()
-            StopAnswering()
-            Assert.Empty(Msgs)
+            Assert.Empty(MessagesOf(AddressOf f.QaMenuItem.PerformClick))
             Assert.Contains(Help & "/qa.html" & vbLf, OpenedSince(From, "qa.html"))
         End Using
     End Sub
@@ -314,11 +315,7 @@ Public Class MainFormTests
             o.Show()
             Application.DoEvents()
             Dim From = OpenLogLength()
-            Dim Msgs As New List(Of String)
-            AnswerEveryMessageBox(Msgs)
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o.AllHelpLabel, {EventArgs.Empty})
-            StopAnswering()
-            Assert.Empty(Msgs)
+            Assert.Empty(MessagesOf(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o.AllHelpLabel, {EventArgs.Empty})))
             Assert.Contains("http://www.db-help.example/db_connect/outline.html" & vbLf, OpenedSince(From, "outline.html"))
         End Using
     End Sub
@@ -403,11 +400,6 @@ Public Class MainFormTests
             Assert.Equal(0, f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         End Using
     End Sub
-
-    Private Shared Function GridRows(g As DataGridView) As String()
-        Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
-            Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.FormattedValue)))).ToArray()
-    End Function
 
     ''' <summary>The barcode panel (B1) with ApBar_001 made anew in DB 8 by テーブル初期化 (B12), answered Yes.</summary>
     Private Shared Sub OpenBarcodePanel(f As MainForm)
@@ -548,11 +540,7 @@ Public Class MainFormTests
             Assert.Contains("件数=3", f.SeventhLabel.Text)
             Assert.Equal({"1|りんご", "2|みかん", "3|ぶどう"}, QueryDb(8, "select コード, 品名 from 売上XLS order by コード"))
             f.Where01Box.Text = "2"
-            Dim Msgs As New List(Of String)
-            AnswerEveryMessageBox(Msgs)
-            f.AfterReadButton.PerformClick()
-            StopAnswering()
-            Assert.Empty(Msgs)
+            Assert.Empty(MessagesOf(AddressOf f.AfterReadButton.PerformClick))
             Assert.Equal({"2,みかん", "3,ぶどう"}, GridRows(f.ResultGrid))
         End Using
     End Sub

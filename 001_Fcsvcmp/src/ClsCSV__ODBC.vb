@@ -2063,7 +2063,7 @@ Public Class ClsCSV比較ODBC
     ''' then reads. A cell made current is scrolled into view, at the left when it is left of the view and
     ''' at the right when right of it, so the view is first taken a screen past the asked column. Never to
     ''' the last column: from there Mono scrolls back to the wrong place. A grid without rows has no cell
-    ''' to make current and is left as it is.
+    ''' to make current: its table lends it a row for the move.
     ''' </summary>
     Protected Property _先頭表示列(ByVal pDGV As DataGridView) As Integer
         Get
@@ -2072,6 +2072,11 @@ Public Class ClsCSV比較ODBC
         Set(ByVal value As Integer)
             Dim Row As Integer = _先頭表示行(pDGV)
             Dim FirstColumn As Integer = _先頭表示列(pDGV)
+            If Row < 0 AndAlso Not _先頭表示行移動中 AndAlso TypeOf pDGV.DataSource Is DataTable Then
+                Dim Lent As DataRow = DirectCast(pDGV.DataSource, DataTable).Rows.Add()
+                _先頭表示列(pDGV) = value
+                Lent.Table.Rows.Remove(Lent)
+            End If
             If _先頭表示行移動中 Or Row < 0 Or FirstColumn = value Then Exit Property
             If value > FirstColumn Then
                 _セル経由表示移動(pDGV, pDGV(Math.Min(value + pDGV.DisplayedColumnCount(False), pDGV.ColumnCount - 2), Row), pDGV(value, Row))
@@ -2677,8 +2682,8 @@ Public Class ClsCSV比較ODBC
         c = dgv.ColumnCount
         E = dgv.RowCount
 
-        ' A row number above RowCount returns "".
-        If E < pLno Then
+        ' A row number from RowCount up returns "".
+        If E <= pLno Then
             Return ""
         End If
 

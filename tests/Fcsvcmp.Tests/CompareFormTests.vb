@@ -93,6 +93,27 @@ Public Class CompareFormTests
             If Said Is Nothing Then MessageBox.Show("") ' takes the answer the load did not need
             Assert.Null(Failure)
             Assert.Equal(0, 先頭列(f.dgvL))
+
+            ' A header-only wide file scrolled sideways by its scroll bar (a press on the bar's right track).
+            f.txtFileL.Text = WriteCsv(_Dir, "H.csv", String.Join(",", Enumerable.Range(1, 30).Select(Function(c) "h" & c)))
+            f.ファイル読込(ClsCSV比較ODBC.cDGVL)
+            Dim Bar = f.dgvL.Controls.OfType(Of HScrollBar)().First()
+            For Each Msg In {&H201, &H202}
+                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(Bar, {Message.Create(Bar.Handle, Msg, New IntPtr(If(Msg = &H201, 1, 0)), New IntPtr(5 << 16 Or (Bar.Width - 30)))})
+            Next
+            Assert.NotEqual(0, Bar.Value)
+            f.txtFileL.Text = WriteCsv(_Dir, "N.csv", "a,b,c,d,e", "1,2,3,4,5")
+            Said = Nothing
+            AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+            f.ファイル読込(ClsCSV比較ODBC.cDGVL)
+            Pump()
+            Failure = Said
+            If Said Is Nothing Then MessageBox.Show("")
+            Assert.Null(Failure)
+            Assert.Equal(0, 先頭列(f.dgvL))
+            f.btn比較.PerformClick()
+            Assert.StartsWith("部分一致=0  左のみ=1  右のみ=4", f.lbl結果.Text)
         End Using
     End Sub
 
@@ -162,6 +183,11 @@ Public Class CompareFormTests
             f._MenuDGVNo = ClsCSV比較ODBC.cDGVR : f._MenuRow = 1
             f.mnuCSVコピー.PerformClick()
             Assert.Equal("2,みかん,静岡,", f.lblStatusBar.Text)
+            ' The row number of the row count (a row below the last one) copies nothing.
+            f._MenuRow = f.dgvR.RowCount
+            f.mnuCSVコピー.PerformClick()
+            Assert.Equal("", f.lblStatusBar.Text)
+            Assert.Equal("2,みかん,静岡,", Clipboard.GetText())
         End Using
     End Sub
 

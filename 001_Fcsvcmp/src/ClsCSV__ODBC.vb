@@ -2070,14 +2070,15 @@ Public Class ClsCSV比較ODBC
             Return pDGV.HitTest(pDGV.RowHeadersWidth + 1, pDGV.ColumnHeadersHeight + 1).ColumnIndex
         End Get
         Set(ByVal value As Integer)
+            If _先頭表示行移動中 Then Exit Property
             Dim Row As Integer = _先頭表示行(pDGV)
             Dim FirstColumn As Integer = _先頭表示列(pDGV)
-            If Row < 0 AndAlso Not _先頭表示行移動中 AndAlso TypeOf pDGV.DataSource Is DataTable Then
+            If Row < 0 AndAlso TypeOf pDGV.DataSource Is DataTable Then
                 Dim Lent As DataRow = DirectCast(pDGV.DataSource, DataTable).Rows.Add()
                 _先頭表示列(pDGV) = value
                 Lent.Table.Rows.Remove(Lent)
             End If
-            If _先頭表示行移動中 Or Row < 0 Or FirstColumn = value Then Exit Property
+            If Row < 0 Or FirstColumn = value Then Exit Property
             If value > FirstColumn Then
                 _セル経由表示移動(pDGV, pDGV(Math.Min(value + pDGV.DisplayedColumnCount(False), pDGV.ColumnCount - 2), Row), pDGV(value, Row))
             Else

@@ -84,33 +84,28 @@ Public Class CompareFormTests
             f.dgvL.CurrentCell = f.dgvL(20, 0)
             Assert.NotEqual(0, 先頭列(f.dgvL))
             Assert.Equal(先頭列(f.dgvL), 先頭列(f.dgvR))
-            f.txtFileL.Text = WriteCsv(_Dir, "N.csv", "a,b,c,d,e", "1,2,3,4,5")
-            Dim Said As String = Nothing
-            AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
-            f.ファイル読込(ClsCSV比較ODBC.cDGVL)
-            Pump()
-            Dim Failure = Said
-            If Said Is Nothing Then MessageBox.Show("") ' takes the answer the load did not need
-            Assert.Null(Failure)
+            ' Loads pPath on the left and returns the message the load showed, if any.
+            Dim LoadLeft = Function(pPath As String) As String
+                               f.txtFileL.Text = pPath
+                               Dim Said As String = Nothing
+                               AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
+                               f.ファイル読込(ClsCSV比較ODBC.cDGVL)
+                               Pump()
+                               Dim Failure = Said
+                               If Said Is Nothing Then MessageBox.Show("") ' takes the answer the load did not need
+                               Return Failure
+                           End Function
+            Dim Narrow = WriteCsv(_Dir, "N.csv", "a,b,c,d,e", "1,2,3,4,5")
+            Assert.Null(LoadLeft(Narrow))
             Assert.Equal(0, 先頭列(f.dgvL))
 
             ' A header-only wide file scrolled sideways by its scroll bar (a press on the bar's right track).
             f.txtFileL.Text = WriteCsv(_Dir, "H.csv", String.Join(",", Enumerable.Range(1, 30).Select(Function(c) "h" & c)))
             f.ファイル読込(ClsCSV比較ODBC.cDGVL)
             Dim Bar = f.dgvL.Controls.OfType(Of HScrollBar)().First()
-            For Each Msg In {&H201, &H202}
-                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                    Invoke(Bar, {Message.Create(Bar.Handle, Msg, New IntPtr(If(Msg = &H201, 1, 0)), New IntPtr(5 << 16 Or (Bar.Width - 30)))})
-            Next
+            PressMouse(Bar, MouseButtons.Left, New Point(Bar.Width - 30, 5))
             Assert.NotEqual(0, Bar.Value)
-            f.txtFileL.Text = WriteCsv(_Dir, "N.csv", "a,b,c,d,e", "1,2,3,4,5")
-            Said = Nothing
-            AnswerMessageBox(DialogResult.OK, Sub(t) Said = t)
-            f.ファイル読込(ClsCSV比較ODBC.cDGVL)
-            Pump()
-            Failure = Said
-            If Said Is Nothing Then MessageBox.Show("")
-            Assert.Null(Failure)
+            Assert.Null(LoadLeft(Narrow))
             Assert.Equal(0, 先頭列(f.dgvL))
             f.btn比較.PerformClick()
             Assert.StartsWith("部分一致=0  左のみ=1  右のみ=4", f.lbl結果.Text)
@@ -159,10 +154,7 @@ Public Class CompareFormTests
         Using f = ShowCompare(Left(), Right())
             ' The right button pressed and let go on the header of 備考, as the window system hands it to the grid.
             Dim rc = f.dgvL.GetCellDisplayRectangle(2, -1, False)
-            For Each Msg In {&H204, &H205}
-                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                    Invoke(f.dgvL, {Message.Create(f.dgvL.Handle, Msg, New IntPtr(If(Msg = &H204, 2, 0)), New IntPtr((rc.Y + 5) << 16 Or (rc.X + 5)))})
-            Next
+            PressMouse(f.dgvL, MouseButtons.Right, New Point(rc.X + 5, rc.Y + 5))
             Assert.Equal(2, f._MenuCol)
             Assert.Equal({"1", "2", "3", "4"}, f.dgvL.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
             f.mnu列比較対象外.PerformClick()

@@ -74,6 +74,17 @@ Friend Module TestUi
         Assert.True(File.Exists(Out) AndAlso New FileInfo(Out).Length > 0, "no print job reached the printer")
     End Sub
 
+    ''' <summary>
+    ''' Presses and lets go pButton (Left or Right) at pAt on pControl, as the window system hands it to the control.
+    ''' </summary>
+    Sub PressMouse(pControl As Control, pButton As MouseButtons, pAt As Drawing.Point)
+        Dim Down = If(pButton = MouseButtons.Left, &H201, &H204)
+        For Each Msg In {Down, Down + 1}
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                Invoke(pControl, {Message.Create(pControl.Handle, Msg, New IntPtr(If(Msg = Down, If(pButton = MouseButtons.Left, 1, 2), 0)), New IntPtr(pAt.Y << 16 Or pAt.X))})
+        Next
+    End Sub
+
     Sub Pump(Optional pTimes As Integer = 5)
         For i = 1 To pTimes
             Application.DoEvents()

@@ -409,7 +409,7 @@ Partial Public Class ClsAtCom
         For i = 0 To wStrs.Length - 1
             If wStrs(i).Trim <> "" Then
                 wVal = atCInt(wStrs(i))
-                If wVal >= 0 And wVal < (wRTN.Length - 1) Then
+                If wVal >= 0 And wVal < wRTN.Length Then
                     wRTN(wVal) = 1
                 End If
             End If
@@ -459,7 +459,7 @@ Partial Public Class ClsAtCom
                     ReDim Preserve wRTNStr(wCNT)
                     wRTNStr(wCNT) = pStr(i).Trim
                     wCNT = wCNT + 1
-                    If pMax > 0 And pMax <= (wCNT - 1) Then
+                    If pMax > 0 And pMax <= If(pAddStr <> "", wCNT + 1, wCNT) Then
                         Exit For
                     End If
                 End If
@@ -486,7 +486,7 @@ Partial Public Class ClsAtCom
         End If
         pDelStr = pDelStr.Trim
         wCNT = 0
-        ReDim wRTNStr(0)
+        ReDim wRTNStr(-1)
         For i = 0 To pStr.Length - 1
             If (pDelStr <> pStr(i).Trim) And (pStr(i).Trim <> "") Then
                 ReDim Preserve wRTNStr(wCNT)
@@ -515,7 +515,7 @@ Partial Public Class ClsAtCom
         End If
         pDelStr = pDelStr.Trim
         wCNT = 0
-        ReDim wRTNStr(0)
+        ReDim wRTNStr(-1)
         For i = 0 To pStr.Length - 1
             If (pDelStr <> pStr(i).Trim) And (pStr(i).Trim <> "") Then
                 ReDim Preserve wRTNStr(wCNT)
@@ -542,7 +542,7 @@ Partial Public Class ClsAtCom
         Dim wCNT As Integer = 0
         Dim i As Integer
         wCNT = 0
-        ReDim wRTNStr(0)
+        ReDim wRTNStr(-1)
         For i = 0 To pStr.Length - 1
             If pIndex <> i Then
                 ReDim Preserve wRTNStr(wCNT)
@@ -733,7 +733,7 @@ Partial Public Class ClsAtCom
                 End If
             End If
             i = pCmb.Items.Count - 1
-            Do While i >= 1
+            Do While i >= 0
                 If pCmb.GetItemText(pCmb.Items(i)) = p項目 Then
                     Exit Sub
                 End If

@@ -271,7 +271,7 @@ Partial Public Class ClsAtCom
 
         ' Copies screen pixels at the form's desktop position, so any window covering the form is
         ' captured too. The image is then scaled into the page margins.
-        g.CopyFromScreen(pvHardCopyFormWk.DesktopLocation, New Point(0, 0), bmp.Size)
+        g.CopyFromScreen(pvHardCopyFormWk.Location, New Point(0, 0), bmp.Size)
         e.Graphics.DrawImage(bmp, e.MarginBounds)
         '先頭ページのみ印刷する設定にする
         e.HasMorePages = False
@@ -320,7 +320,7 @@ Partial Public Class ClsAtCom
                 ColLen(ColIdx) = 0
             Next
 
-            For RowIdx = 1 To pDt.Rows.Count - 1
+            For RowIdx = 0 To pDt.Rows.Count - 1
 
                 For ColIdx = 0 To ColLen.Length - 1
 
@@ -348,7 +348,7 @@ Partial Public Class ClsAtCom
 
         pOSStr = My.Computer.Info.OSFullName
 
-        Return CInt(My.Computer.Info.OSVersion)
+        Return CInt(My.Computer.Info.OSVersion.Split("."c)(0))
 
     End Function
 

@@ -128,15 +128,15 @@ Partial Public Class ClsAtCom
     ''' <summary>
     ''' cIsOnlyChar_LowerCase : 半角小英字
     ''' </summary>
-    Public Const cIsOnlyChar_LowerCase As String = "0-9a-b"
+    Public Const cIsOnlyChar_LowerCase As String = "0-9a-z"
     ''' <summary>
     ''' cIsOnlyChar_UpperCase : 半角大英字
     ''' </summary>
-    Public Const cIsOnlyChar_UpperCase As String = "0-9a-bA-Z"
+    Public Const cIsOnlyChar_UpperCase As String = "0-9a-zA-Z"
     ''' <summary>
     ''' cIsOnlyChar_UnderBar : 半角アンダーバー付き英数字
     ''' </summary>
-    Public Const cIsOnlyChar_UnderBar As String = "0-9a-bA-Z_"
+    Public Const cIsOnlyChar_UnderBar As String = "0-9a-zA-Z_"
     ''' <summary>
     ''' cIsOnlyChar_Symbol : 記号なし
     ''' </summary>
@@ -841,8 +841,9 @@ Partial Public Class ClsAtCom
         Dim i_i As Integer = 0
         Dim MByte(pLen - 1) As Byte
 
-        Dim ObjRn As New System.Security.Cryptography.RNGCryptoServiceProvider()
-        ObjRn.GetBytes(MByte)
+        Using ObjRn As New System.Security.Cryptography.RNGCryptoServiceProvider()
+            ObjRn.GetBytes(MByte)
+        End Using
 
 
         If Not pMachineAdd Then
@@ -878,9 +879,9 @@ Partial Public Class ClsAtCom
         Dim b(3) As Byte
         Dim i As Long
 
-        Dim ObjRn As New System.Security.Cryptography.RNGCryptoServiceProvider()
-
-        ObjRn.GetBytes(b)
+        Using ObjRn As New System.Security.Cryptography.RNGCryptoServiceProvider()
+            ObjRn.GetBytes(b)
+        End Using
 
         ' The four bytes form a big-endian unsigned value from 0 to 4294967295 held in a Long, so
         ' it is never negative before the Mod.
@@ -978,8 +979,8 @@ Partial Public Class ClsAtCom
             Dim cut_text As String = atCutString(pSrcStr, _
                                                  iByteLength - (iByteLength_half * 2), after)
             Dim set_text As String
-            set_text = atCutString(cut_text, iByteLength_half - 3) & "......."
-            set_text = atCutString(set_text, mMaxLength_int - atGetLengthSJis(after)) & after
+            set_text = atCutString(cut_text, Math.Max(0, iByteLength_half - 3)) & "......."
+            set_text = atCutString(set_text, Math.Max(0, mMaxLength_int - atGetLengthSJis(after))) & after
             pObj.Text = set_text
         End If
         pObj.Refresh()
@@ -1113,7 +1114,7 @@ Partial Public Class ClsAtCom
 
             If IsNothing(pObj) Then
                 Return 0
-            ElseIf pObj = "" Then
+            ElseIf pObj.ToString = "" Then
                 Return 0
             End If
 
@@ -1171,7 +1172,7 @@ Partial Public Class ClsAtCom
             If IsNothing(pObj) Then
                 ' As in the String overload, Nothing here returns 0D.
                 Return Nothing
-            ElseIf pObj = "" Then
+            ElseIf pObj.ToString = "" Then
                 Return Nothing
             End If
 

@@ -193,8 +193,8 @@ Public Class ClsAtFileIO
             sMatchArr = MaskToRegexArr(pMatchMaskList, pToLowerFG)
         End If
 
-        ' Always passes True, so the array overload lowercases the name whatever pToLowerFG was.
-        Return (FileMaskCheck(pFileName, sExclusionArr, sMatchArr, True))
+        ' Passes pToLowerFG on, so the name and the masks are lowercased together or not at all.
+        Return (FileMaskCheck(pFileName, sExclusionArr, sMatchArr, pToLowerFG))
 
     End Function
 
@@ -209,14 +209,14 @@ Public Class ClsAtFileIO
         End If
 
         ' Exclusions are tested first, and any hit returns False. With no match list the name is
-        ' accepted. Each mask passes through MakeMask before matching.
+        ' accepted. Each mask is used as a regular expression as given.
         Try
             If pExclusionMaskListArr IsNot Nothing AndAlso pExclusionMaskListArr IsNot Nothing Then
                 For iPt As Integer = 0 To pExclusionMaskListArr.Length - 1
                     ' Trimmed masks are written back into the caller's array.
                     pExclusionMaskListArr(iPt) = pExclusionMaskListArr(iPt).Trim
                     If pExclusionMaskListArr(iPt) <> "" Then
-                        sMask = MakeMask(pExclusionMaskListArr(iPt))
+                        sMask = pExclusionMaskListArr(iPt)
                         If Regex.IsMatch(pFileName, sMask) Then
                             Return (False)
                         End If
@@ -228,17 +228,19 @@ Public Class ClsAtFileIO
                 Return (True)
             End If
 
+            Dim bMatchMask As Boolean = False
             For iPt As Integer = 0 To pMatchMaskListArr.Length - 1
                 pMatchMaskListArr(iPt) = pMatchMaskListArr(iPt).Trim
                 If pMatchMaskListArr(iPt) <> "" Then
-                    sMask = MakeMask(pMatchMaskListArr(iPt))
+                    bMatchMask = True
+                    sMask = pMatchMaskListArr(iPt)
                     If Regex.IsMatch(pFileName, sMask) Then
                         Return (True)
                     End If
                 End If
             Next
 
-            Return (True)
+            Return (Not bMatchMask)
 
         Catch ex As Exception
             MessageBox.Show("Error on FileMaskCheck" & vbCrLf & vbCrLf & _
@@ -1785,7 +1787,7 @@ d_at整列:
 
             ' Clears the slot VerNo and up to 20 slots above it. This frees the target of the
             ' first rename and removes generations left over from a call with a larger VerNo.
-            For ip = VerNo + 20 To VerNo Step (-1)
+            For ip = Math.Min(VerNo + 20, 999) To VerNo Step (-1)
                 BK2 = sDir & "\" & stmp1 & "_" & pfile連番作成(ip) & sExtension
                 If System.IO.File.Exists(BK2) Then
                     System.IO.File.Delete(BK2)
@@ -1901,6 +1903,11 @@ d_at整列:
             Try
                 System.IO.File.Move(BK1, BK2)
             Catch ex As Exception
+                System.Windows.Forms.MessageBox.Show("atファイル履歴戻し 失敗" & vbCrLf & vbCrLf & _
+                                            "履歴ファイルの戻しに失敗しました。" & vbCrLf & vbCrLf & _
+                                            "File=" & BK1 & vbCrLf & ex.Message, _
+                                            "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return (-1)
             End Try
 
         End If
@@ -1914,6 +1921,11 @@ d_at整列:
                 Try
                     System.IO.File.Move(BK2, BK1)
                 Catch ex As Exception
+                    System.Windows.Forms.MessageBox.Show("atファイル履歴戻し 失敗" & vbCrLf & vbCrLf & _
+                                                "履歴ファイルの戻しに失敗しました。" & vbCrLf & vbCrLf & _
+                                                "File=" & BK2 & vbCrLf & ex.Message, _
+                                                "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return (-1)
                 End Try
             End If
         Next
@@ -1978,7 +1990,7 @@ d_at整列:
 
         Try
 
-            For ip = VerNo + 20 To VerNo Step (-1)
+            For ip = Math.Min(VerNo + 20, 999) To VerNo Step (-1)
                 BK2 = sDir & "\" & stmp1 & sExtension & "_" & pfile連番作成(ip)
                 If System.IO.File.Exists(BK2) Then
                     System.IO.File.Delete(BK2)
@@ -2451,7 +2463,7 @@ L0:
         sMatchMaskListArr = MaskToRegexArr(pMatchMaskList)
 
 
-        Return GetFolderSize(folderInfo, pFileCnt, sExclusionMaskListArr, sMatchMaskListArr, Nothing)
+        Return GetFolderSize(folderInfo, pFileCnt, sExclusionMaskListArr, sMatchMaskListArr, pStatusBar)
     End Function
 
     Public Function GetFolderSize(ByVal pFolderInfo As System.IO.DirectoryInfo, ByRef pFileCnt As Integer, _
@@ -2562,9 +2574,9 @@ L0:
                 End If
 
                 ret = System.IO.Directory.GetFiles(pInList(ifLoop), "*.*", System.IO.SearchOption.AllDirectories)
-                ' pMatchMaskListArr is not passed on, so files found inside a folder are filtered
-                ' by the exclusion masks only.
-                iBuf = GetFileList(ret, pFileList, FolderName, pExclusionMask)
+                ' Both mask lists are passed on, so files found inside a folder are filtered
+                ' the same way as listed files.
+                iBuf = GetFileList(ret, pFileList, FolderName, pExclusionMask, pMatchMaskListArr)
                 ifMask = ifMask + iBuf
 
             Next
@@ -2612,7 +2624,7 @@ L0:
         sFiles = Nothing
         sMaskList = Split(pMaskList, ",")
 
-        If sMaskList.Length = 0 Then
+        If sMaskList.Length = 0 OrElse Trim(pMaskList) = "" Then
             '' ----; すべての maskを求める
             ReDim sMaskList(0)
             sMaskList(0) = "*"
@@ -2866,8 +2878,9 @@ End_atファイルリスト作成with更新日:
             ' so the exact extension is compared again.
             If sExtension = "" Or "." & sExtension = UCase(ExtensionStr) Then
                 sCopyFile = BaseFolder & "\" & SearchFile & ExtensionStr
-                ' Files already directly in the base are left alone.
-                If UCase(sResult(iFLoop).ToUpper) <> UCase(sCopyFile.ToUpper) Then
+                ' Files already directly in the base are left alone, and a file whose name is
+                ' already taken in the base stays where it is.
+                If UCase(sResult(iFLoop).ToUpper) <> UCase(sCopyFile.ToUpper) AndAlso Not IO.File.Exists(sCopyFile) Then
                     IO.File.Copy(sResult(iFLoop), sCopyFile, True)
                     Kill(sResult(iFLoop))
                 End If

@@ -154,7 +154,7 @@ Public Class FileManager
             includeMasks = WildcardListToRegex(includeList, ignoreCase)
         End If
 
-        Return MatchesFileMask(fileName, excludeMasks, includeMasks)
+        Return MatchesFileMask(fileName, excludeMasks, includeMasks, ignoreCase)
 
     End Function
 
@@ -186,7 +186,7 @@ Public Class FileManager
                     For excludePos = 0 To excludeMasks.Length - 1
                         excludeMasks(excludePos) = excludeMasks(excludePos).Trim
                         If excludeMasks(excludePos) <> "" Then
-                            pattern = MaskToPattern(excludeMasks(excludePos))
+                            pattern = excludeMasks(excludePos)
 
                             If System.Text.RegularExpressions.Regex.IsMatch(fileName, pattern) Then
                                 Return False    ' 対象外
@@ -202,17 +202,19 @@ Public Class FileManager
                 Return True     '対象指定がないので、対象
             End If
 
+            Dim hasInclude As Boolean = False
             For includePos = 0 To includeMasks.Length - 1
                 includeMasks(includePos) = includeMasks(includePos).Trim
                 If includeMasks(includePos) <> "" Then
-                    pattern = MaskToPattern(includeMasks(includePos))
+                    hasInclude = True
+                    pattern = includeMasks(includePos)
                     If System.Text.RegularExpressions.Regex.IsMatch(fileName, pattern) Then
                         Return True
                     End If
                 End If
             Next
 
-            Return True
+            Return Not hasInclude
 
         Catch ex As Exception
             ' On a regex error the message is shown and the name is taken, so a bad mask does not
@@ -1910,7 +1912,7 @@ Public Class FileManager
             ' Deleting runs first, from the keep limit up to 20 past it. This clears stale
             ' generations left by a larger earlier setting and frees the slot the shift below
             ' moves into. Files numbered more than 20 past the limit are left alone.
-            For pw1 = generations + 20 To generations Step -1
+            For pw1 = Math.Min(generations + 20, 999) To generations Step -1
                 ' History files carry the number before the extension: "log.txt" rotates to
                 ' "log_001.txt".
                 awk2 = fs1 & "\" & fs2 & "_" & FormatIndex(pw1) & fs3
@@ -2029,11 +2031,12 @@ Public Class FileManager
         pp1 = dirName & "\" & baseName & "_" & FormatIndex(1) & extName
         If File.Exists(pp1) Then
             Try
-                ' Move failures here and in the loop below are ignored, so one missing or locked
-                ' generation does not stop the others from moving down.
                 File.Move(pp1, pp2)
             Catch ex As Exception
                 'エラーが発生した時の処理
+                MessageBox.Show("atファイル履歴戻し 失敗" & vbNewLine & vbNewLine & "履歴ファイルの戻しに失敗しました。" _
+                                & vbNewLine & vbNewLine & "File=" & pp1 & vbNewLine & ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return -1
             End Try
         End If
 
@@ -2048,6 +2051,9 @@ Public Class FileManager
                     File.Move(pp1, pp2)
                 Catch ex As Exception
                     'エラーが発生した時の処理
+                    MessageBox.Show("atファイル履歴戻し 失敗" & vbNewLine & vbNewLine & "履歴ファイルの戻しに失敗しました。" _
+                                    & vbNewLine & vbNewLine & "File=" & pp1 & vbNewLine & ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return -1
                 End Try
             End If
         Next pa1
@@ -2106,7 +2112,7 @@ Public Class FileManager
             '-----------------------------------------------------
             '  保管世代数 より　古いファイルを削除
             '-----------------------------------------------------
-            For pawkInt = generations + 20 To generations Step -1
+            For pawkInt = Math.Min(generations + 20, 999) To generations Step -1
                 ' Here the number goes after the extension ("data.xlsx_001"), so these generations
                 ' are separate from those of RotateFileHistory and RestoreFileHistory. generations
                 ' must be 1 to 999; zero is not accepted.
@@ -2581,7 +2587,7 @@ L0:
         Dim includeMasks() As String
         includeMasks = Me.WildcardListToRegex(includeList)
 
-        Return Me.GetFolderSize(pn, fileCount, excludeMasks, includeMasks)
+        Return Me.GetFolderSize(pn, fileCount, excludeMasks, includeMasks, messageLabel)
 
     End Function
 
@@ -2711,7 +2717,7 @@ L0:
 
                         Dim arr() As String = System.IO.Directory.GetFiles(paths(wk1), "*.*", System.IO.SearchOption.AllDirectories)
 
-                        pathType = Me.CollectFileList(arr, entries, pPreFolder, excludeMasks)
+                        pathType = Me.CollectFileList(arr, entries, pPreFolder, excludeMasks, includeMasks)
 
                         hitFile = hitFile + pathType
 
@@ -2760,7 +2766,7 @@ L0:
         Dim wk99() As String
         wk99 = Split(masks, ",")
 
-        If wk99.Length = 0 Then
+        If wk99.Length = 0 OrElse Trim(masks) = "" Then
             ReDim wk99(0)
             wk99(0) = "*"
         End If
@@ -3027,9 +3033,9 @@ L0:
             If (extUpper = "") Or ("." & extUpper = UCase(wkextname)) Then      '拡張子の指定
 
                 destPath = wkFolder & "\" & wkpathfile & wkextname
-                ' Files already in the target folder are skipped. Files with the same name from
-                ' different subfolders overwrite each other, and the last one listed wins.
-                If UCase(filelist1(pw).ToUpper) <> UCase(destPath.ToUpper) Then
+                ' Files already in the target folder are skipped, and a file whose name is
+                ' already taken there stays where it is.
+                If UCase(filelist1(pw).ToUpper) <> UCase(destPath.ToUpper) AndAlso Not System.IO.File.Exists(destPath) Then
 
                     System.IO.File.Copy(filelist1(pw), destPath, True)
 

@@ -100,7 +100,7 @@ Public Class ClsAtLapTime
                          , ByVal p履歴数 As Integer)
 
 
-        _LogFileName = _拡張子txt化(pLogFileName)
+        If pLogFileName.Trim <> "" Then _LogFileName = _拡張子txt化(pLogFileName)
 
         If pBuffSize > _cBuffSize Then
             _sbNml = New System.Text.StringBuilder(pBuffSize)
@@ -219,7 +219,7 @@ Public Class ClsAtLapTime
         Dim str As String = ""
         SystemVersion = My.Application.Info.Version
 
-        AsmUpdate = File.GetLastWriteTime(My.Application.Info.AssemblyName & ".exe")
+        AsmUpdate = File.GetLastWriteTime(Application.StartupPath & "\" & My.Application.Info.AssemblyName & ".exe")
         Dim LogS As String
         LogS = "凡例：○>正常 ●>注意 ◆>警告 ★★>重大  "
         _Add(LogS)
@@ -475,7 +475,7 @@ Public Class ClsAtLapTime
 
         _sbNml.Append("記号     Lap       経過     タイトル    起動日時= " _
                 & Date.Now.ToString("yyyy/MM/dd HH:mm:ss") _
-                & "     Exe作成日時=" & File.GetLastWriteTime(My.Application.Info.AssemblyName & ".exe").ToString() & ControlChars.NewLine)
+                & "     Exe作成日時=" & File.GetLastWriteTime(Application.StartupPath & "\" & My.Application.Info.AssemblyName & ".exe").ToString() & ControlChars.NewLine)
         _LineSP("*", _sbNml)
         AddSysInfo()
         _Write(_sbNml)
@@ -495,7 +495,7 @@ Public Class ClsAtLapTime
     ''' </summary>
     Protected Function _拡張子txt化(ByVal pLogFile As String) As String
 
-        Dim directory As String = System.IO.Path.GetDirectoryName(pLogFile)
+        Dim directory As String = System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(pLogFile))
         Dim filename As String = System.IO.Path.GetFileNameWithoutExtension(pLogFile)
         Dim extension As String = System.IO.Path.GetExtension(pLogFile)
 
@@ -690,7 +690,7 @@ Public Class ClsAtLapTime
                 Using rd As Global.System.IO.StreamReader = New Global.System.IO.StreamReader(svFileName, Global.System.Text.Encoding.GetEncoding("shift_jis"))
                     Do
                         str = rd.ReadLine
-                        sw.Write(str & ControlChars.NewLine)
+                        If str IsNot Nothing Then sw.Write(str & ControlChars.NewLine)
                     Loop Until str Is Nothing
                     rd.Close()
                 End Using
@@ -732,7 +732,7 @@ Public Class ClsAtLapTime
 
         ' Removes copies numbered from the kept count up to 20 above it, so copies left over from
         ' an earlier, larger history count do not survive the shift.
-        For I = (VerNo + 20) To VerNo Step -1
+        For I = Math.Min(VerNo + 20, 999) To VerNo Step -1
 
             curFName = directory & "\" & filename & "_" & _file連番作成(I) & extension
 
@@ -797,7 +797,7 @@ Public Class ClsAtLapTime
 
         ' Matches only when the last occurrence ends the string. The comparison ignores case
         ' because both sides are upper-cased.
-        If (pSrc.Length - Idx) = pDls.Length Then
+        If Idx >= 0 AndAlso (pSrc.Length - Idx) = pDls.Length Then
             Return _atStrLeft(pSrc, Idx)
         End If
         Return (pSrc)

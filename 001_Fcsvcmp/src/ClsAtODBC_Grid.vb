@@ -237,6 +237,12 @@ Public Class ClsAtODBC_Grid
             End If
 
         Catch oExcept As Exception
+            If Rd IsNot Nothing AndAlso Not Rd.IsClosed Then
+                Rd.Close()
+            End If
+            If Not Cmd Is Nothing Then
+                Cmd.Dispose()
+            End If
             ' The SQL is formatted through the helper before it goes into the message.
             Dim AMsg As String = "データグリッドへの出力に失敗しました。 on ODBCx_WriteToDGV" & vbCrLf & "SQL=" & _AtCom.AtSQL_接続文字列表示整形(pSQL) & vbCrLf & oExcept.Message
             If pBatFg = False Then
@@ -644,7 +650,12 @@ Public Class ClsAtODBC_Grid
             DGVToDB = Rowcnt
 
         Catch ex As Exception
-            CTr.Rollback()  '失敗したらロールバック
+            If Not CTr Is Nothing Then
+                Try
+                    CTr.Rollback()  '失敗したらロールバック
+                Catch
+                End Try
+            End If
             MsgBox("グリッドからのデータの追加に失敗しました。 on ODBCx_DGVToDB" & vbCrLf & vbCrLf & ex.Message)
             If Not sCmd Is Nothing Then
                 sCmd.Dispose()
@@ -803,7 +814,7 @@ Public Class ClsAtODBC_Grid
 
                             Select Case CSVTypeList(j)
                                 Case "S"
-                                    If IsDBNull(pDGV(j, i).Value) Then
+                                    If IsDBNull(pDGV(j, i).Value) OrElse pDGV(j, i).Value Is Nothing Then
                                         wStr = ""
                                     Else
                                         ' The text is cut to 250 characters before escaping, to
@@ -813,7 +824,7 @@ Public Class ClsAtODBC_Grid
                                     End If
                                     sInstval = sInstval & "'" & wStr & "'"
                                 Case "L"
-                                    If IsDBNull(pDGV(j, i).Value) Then
+                                    If IsDBNull(pDGV(j, i).Value) OrElse pDGV(j, i).Value Is Nothing Then
                                         ' NULL numbers are written as 0, and NULL dates as the
                                         ' text '0'.
                                         wStr = "0"
@@ -826,28 +837,28 @@ Public Class ClsAtODBC_Grid
                                     End If
                                     sInstval = sInstval & wStr
                                 Case "C"
-                                    If IsDBNull(pDGV(j, i).Value) Then
+                                    If IsDBNull(pDGV(j, i).Value) OrElse pDGV(j, i).Value Is Nothing Then
                                         wStr = "0"
                                     Else
                                         wStr = Str(pDGV(j, i).Value)
                                     End If
                                     sInstval = sInstval & wStr
                                 Case "R"
-                                    If IsDBNull(pDGV(j, i).Value) Then
+                                    If IsDBNull(pDGV(j, i).Value) OrElse pDGV(j, i).Value Is Nothing Then
                                         wStr = "0"
                                     Else
                                         wStr = Str(pDGV(j, i).Value)
                                     End If
                                     sInstval = sInstval & wStr
                                 Case "D"
-                                    If IsDBNull(pDGV(j, i).Value) Then
+                                    If IsDBNull(pDGV(j, i).Value) OrElse pDGV(j, i).Value Is Nothing Then
                                         wStr = "0"
                                     Else
                                         wStr = _AtCom.atEscape変換SQL(pDGV(j, i).Value.ToString(), False)
                                     End If
                                     sInstval = sInstval & "'" & wStr & "'"
                                 Case Else
-                                    If IsDBNull(pDGV(j, i).Value) Then
+                                    If IsDBNull(pDGV(j, i).Value) OrElse pDGV(j, i).Value Is Nothing Then
                                         wStr = ""
                                     Else
                                         wStr = _AtCom.atEscape変換SQL(pDGV(j, i).Value.ToString(), False)
@@ -871,7 +882,7 @@ Public Class ClsAtODBC_Grid
                 If Not pStatusBar Is Nothing Then
                     pStatusBar.Text = CStr(Rowcnt) & " " & LabelText & " -> " & pXlsFname
                     pStatusBar.Refresh()
-                    If j Mod 100 = 0 Then
+                    If i Mod 100 = 0 Then
                         Application.DoEvents()
                     End If
                 End If
@@ -892,6 +903,13 @@ Public Class ClsAtODBC_Grid
             ErrMsg = "エクセル出力に失敗しました。 on ODBCx_DGVToXls" & vbCrLf & vbCrLf & ex.Message
             MsgBox(ErrMsg)
             Return -1
+        Finally
+            If Not sCmd Is Nothing Then
+                sCmd.Dispose()
+            End If
+            If Not sCcn Is Nothing Then
+                sCcn.Dispose()
+            End If
         End Try
 
         Return Rowcnt

@@ -112,8 +112,11 @@ Public Class ClsAtRegistry
             ' to exist first. SetValue picks the registry value kind from the runtime type of
             ' plocation, for example String or Integer.
             Dim rkey As RegistryKey = Registry.CurrentUser.CreateSubKey(FullKeyName, RegistryKeyPermissionCheck.ReadWriteSubTree) ':レジストリキーを開く
-            rkey.SetValue(pSetValueName, plocation)     ':レジストリキーに値を書き込む
-            rkey.Close()    ':開いたキーを閉じる
+            Try
+                rkey.SetValue(pSetValueName, plocation)     ':レジストリキーに値を書き込む
+            Finally
+                rkey.Close()    ':開いたキーを閉じる
+            End Try
             ' Returns 1 on success and -1 on any exception. Callers test for a result below zero.
             Return 1
         Catch e As Exception
@@ -338,6 +341,7 @@ Public Class ClsAtRegistry
         Else
             会社部門コード = cRegistryKeySoft & pCompanyKey.Trim & "\"
         End If
+        If pFullKeyName.Trim = "" Then Exit Sub
         pFullKeyName = 会社部門コード & pFullKeyName
         pFullKeyName = _AtCom.atStrRightIsDell(pFullKeyName, "\")
         Dim W既存 As String = _AtCom.atStrSpritLeftLast(pFullKeyName, "\")
@@ -359,7 +363,7 @@ Public Class ClsAtRegistry
     '' * "App1\ 配下を全削除される
     '' *************************************************
     Public Sub AtRegistryDeleteApp(ByVal pAppName As String)
-        Dim 既存 As String = _CompanyKey & pAppName
+        Dim 既存 As String = _CompanyKey
         Try
             Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey(既存, True)
             rk.DeleteSubKeyTree(pAppName) : rk.Close() 'レジストリ削除
@@ -367,10 +371,14 @@ Public Class ClsAtRegistry
         End Try
     End Sub
     Public Sub AtRegistryDeleteMod(ByVal pAppName As String, ByVal pModName As String)
-        Dim 既存 As String = _CompanyKey & pAppName & "\" & pModName.Trim
+        Dim 既存 As String = _CompanyKey & pAppName
         Try
             Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey(既存, True)
-            rk.DeleteSubKeyTree(pModName) : rk.Close() 'レジストリ削除
+            Try
+                rk.DeleteSubKeyTree(pModName.Trim) 'レジストリ削除
+            Finally
+                rk.Close()
+            End Try
         Catch e As Exception
         End Try
     End Sub

@@ -135,9 +135,9 @@ Public Class ClsHttpHelpIndex
     Private Function _GetTextFile(pSrcURL As String, pLocalFile As String, ByRef pErrMsg As String) As Integer
 
         Try
-            Dim c As New System.Net.WebClient
-            c.DownloadFile(pSrcURL, pLocalFile)
-            c.Dispose()
+            Using c As New System.Net.WebClient
+                c.DownloadFile(pSrcURL, pLocalFile)
+            End Using
             _GetTextFile = 1
         Catch ex As Exception
             pErrMsg = ex.Message
@@ -206,8 +206,8 @@ Public Class ClsHttpHelpIndex
             Return 0
         End If
 
-        'UNCの時は " で括る。
-        If pSTR.IndexOf("\") >= 0 Then
+        'UNCの時は " で括る。（# 付きは除く）
+        If pSTR.IndexOf("\") >= 0 AndAlso pSTR.IndexOf("#") < 0 Then
             pSTR = Chr(34) + pSTR + Chr(34)
         End If
 
@@ -444,6 +444,7 @@ Public Class ClsHttpHelpIndex
         Dim wStr() As String
 
         wStr = Split(pUrl, pSep)
+        Dim wKeep As Boolean = wStr.Length > 1 AndAlso wStr(1).Trim = "" AndAlso (wStr(0).Trim = "" OrElse wStr(0).Trim.EndsWith(":"))
 
         _hosei = ""
         '----------------------------
@@ -471,7 +472,9 @@ Public Class ClsHttpHelpIndex
         '----------------------------
         _hosei = ""
         For i = 0 To wStr.Length - 1
-            If Not (wStr(i).Trim = "") And Not (wStr(i).Trim = "..") Then
+            If i = 1 AndAlso wKeep Then
+                _hosei = _hosei + pSep
+            ElseIf Not (wStr(i).Trim = "") And Not (wStr(i).Trim = "..") Then
                 _hosei = _hosei + pSep + wStr(i).Trim
             End If
         Next

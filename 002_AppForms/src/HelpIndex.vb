@@ -177,7 +177,7 @@ Partial Public Class HelpIndex
                 clsHt.atStatusBar("", rsende)
                 Return 0
             End If
-            If rsTmpURL.IndexOf("\") >= 0 Then rsTmpURL = """" & rsTmpURL & """"
+            If rsTmpURL.IndexOf("\") >= 0 AndAlso rsTmpURL.IndexOf("#") < 0 Then rsTmpURL = """" & rsTmpURL & """"
 
             Try
                 clsHt.atStatusBar("ヘルプ 表示中。Process.Start", rsende)
@@ -350,6 +350,7 @@ Partial Public Class HelpIndex
         ' Example: "/gj/sub/../ActionList.htm" gives "/gj/ActionList.htm". A ".." removes the
         ' nearest earlier non-empty segment, and a ".." with nothing before it is simply dropped.
         Dim rss1() As String = Split(rs, rs2)
+        Dim bUnc As Boolean = rss1.Length > 1 AndAlso rss1(0) = "" AndAlso rss1(1) = ""
         Dim ris As String
         ris = ""
         For ii = 0 To rss1.Length - 1
@@ -366,8 +367,8 @@ Partial Public Class HelpIndex
         ris = ""
         For ii = 0 To rss1.Length - 1
             ' Empty segments are dropped, so doubled separators do not survive, except the one after a
-            ' scheme ("http:" + "" keeps "http://").
-            If (rss1(ii).Trim <> "" And rss1(ii).Trim <> "..") Or (ii = 1 And rss1(0).EndsWith(":")) Then
+            ' scheme ("http:" + "" keeps "http://") and the leading pair of a shared folder ("\\srv").
+            If (rss1(ii).Trim <> "" And rss1(ii).Trim <> "..") Or (ii = 1 And (rss1(0).EndsWith(":") Or bUnc)) Then
                 ris = ris & rs2 & rss1(ii).Trim
             End If
         Next

@@ -262,7 +262,7 @@ Public Class FrmCSV設定ODBC
         Dim g As Graphics = Graphics.FromImage(cap)
         ' CopyFromScreen copies screen pixels at the form's position, so any window overlapping
         ' the form is printed too.
-        g.CopyFromScreen(pvHardCopyFormWk.DesktopLocation, New Point(0, 0), cap.Size)
+        g.CopyFromScreen(pvHardCopyFormWk.Location, New Point(0, 0), cap.Size)
         e.Graphics.DrawImage(cap, e.MarginBounds)
 
         e.HasMorePages = False

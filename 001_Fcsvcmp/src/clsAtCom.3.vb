@@ -946,7 +946,7 @@ Partial Public Class ClsAtCom
         End If
 
         ' Removes exactly one enclosing pair of double quotes; inner quotes stay.
-        If atStrLeft(pStr, 1) = """" And atStrRight(pStr, 1) = """" Then
+        If pStr.Length > 1 And atStrLeft(pStr, 1) = """" And atStrRight(pStr, 1) = """" Then
             Return pStr.Substring(1, pStr.Length - 2)
         Else
             Return pStr

@@ -184,9 +184,8 @@ Module AccessDbTools
                 ' ボケ防止
                 adb = New DaoDbEngine
                 adb.CompactDatabase(src, pthSrc, _
-                                    ";LANGID=0x0411;CP=932;COUNTRY=0", _
-                                    DatabaseFlags.dbVersion40, _
-                                    "MS Access;PWD=" & pwd & ";")
+                                    ";LANGID=0x0411;CP=932;COUNTRY=0;pwd=" & pwd, _
+                                    DatabaseFlags.dbVersion40)
                 adb = Nothing
 
             Else
@@ -200,9 +199,8 @@ Module AccessDbTools
                 ' ボケ防止
                 adb = New DaoDbEngine
                 adb.CompactDatabase(src, pthSrc, _
-                                    ";LANGID=0x0411;CP=932;COUNTRY=0", _
-                                    DatabaseFlags.dbVersion120, _
-                                    "MS Access;PWD=" & pwd & ";")
+                                    ";LANGID=0x0411;CP=932;COUNTRY=0;pwd=" & pwd, _
+                                    DatabaseFlags.dbVersion120)
                 adb = Nothing
 
             End If
@@ -305,9 +303,9 @@ Module AccessDbTools
         Dim fn As String = Path.GetFileNameWithoutExtension(fln)
         Dim ext As String = Path.GetExtension(fln)
 
-        ' Deletes slots ls through ls+20. This removes copies left over from an earlier, larger ls
-        ' and frees slot ls for the shift below.
-        For cnt = ls + 20 To ls Step -1
+        ' Deletes slots ls through ls+20, stopping at 999. This removes copies left over from an
+        ' earlier, larger ls and frees slot ls for the shift below.
+        For cnt = Math.Min(ls + 20, 999) To ls Step -1
             now = pth + "\" + fn + "_" + atFormatCount(cnt) + ext
             If File.Exists(now) Then
                 File.Delete(now)

@@ -34,7 +34,7 @@ Public Class BarCodeWriter
     '
     Protected ME_cmCMND As System.Data.Odbc.OdbcCommand = Nothing             'DBコマンドオブジェクト（読み込み用）
     ''' <summary>
-    ''' Shared by all writes, lookups and counts, and the only command enlisted in a transaction.
+    ''' Shared by all writes, lookups and counts, and enlisted in the transaction by _Start.
     ''' </summary>
     Protected ME_cmCMNDwt As System.Data.Odbc.OdbcCommand = Nothing           'DBコマンドオブジェクト（書き込み用）
     ''' <summary>
@@ -125,7 +125,11 @@ Public Class BarCodeWriter
 
             ' A transaction still open at dispose time is committed, not rolled back.
             If ME_b_WaitTran Then
-                Call Tran_End()
+                Try
+                    Call Tran_End()
+                Catch l_ex As Exception
+                    MsgBox("コミットに失敗しました on Dispose Table=ApBar_001  " & vbCrLf & l_ex.ToString())
+                End Try
             End If
             'Close ME_drList
             If (ME_drList Is Nothing) = False Then
@@ -442,7 +446,7 @@ Public Class BarCodeWriter
 
     Public Function DeleteData() As Integer
         '
-        Return DeleteData()
+        Return Delete()
         '
     End Function
 
@@ -570,7 +574,7 @@ Public Class BarCodeWriter
     ''指定レコードのアップデート(UPDATE 文)
     Public Function UpdateSQL(ByRef App_ns__rs_Dat As BarCodeRecord) As Integer
         '
-        If IsNothing(ME_u_NewRec) Then
+        If _KeyMissing(ME_u_NewRec) Then
             MessageBox.Show("アップデート前に、データをゲットして下さい。 on ApBar_001.UpdateSQL", "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return -1
         End If
@@ -764,6 +768,9 @@ Public Class BarCodeWriter
             l_i_Ret = _drClose()
             ME_c_Sql = ME_fn_Com.AtSQL_Select文補完(App_ns__c_Sql, ME_c_Tab)
             ME_cmCMND = New System.Data.Odbc.OdbcCommand(ME_c_Sql, ME_cnPRIRELIA)
+            If ME_b_WaitTran Then
+                ME_cmCMND.Transaction = ME_trAct
+            End If
             ' The reader command is new for each sequence and is disposed by _drClose.
             ME_drList = ME_cmCMND.ExecuteReader()
         Catch l_ex As Exception
@@ -792,7 +799,7 @@ Public Class BarCodeWriter
         '
         Dim l_i_Ret As Integer = 0
         '
-        If ME_drList.IsClosed Then
+        If ME_drList Is Nothing OrElse ME_drList.IsClosed Then
             ' Returns -1 when the sequence has already ended or been closed. _SequenceNext must
             ' follow a _Sequence that returned 1.
             Return -1
@@ -867,8 +874,8 @@ Public Class BarCodeWriter
             ' A second _Start while one is open returns 0 without starting a new transaction. The
             ' first _Close or _Rollback then ends all work since the outer _Start.
             ME_trAct = ME_cnPRIRELIA.BeginTransaction()
-            ' Only the write command is enlisted. ME_cmCMND, created in _drOpen, is not given this
-            ' transaction.
+            ' The write command is enlisted here. ME_cmCMND is given this transaction in _drOpen
+            ' when a sequence starts.
             ME_cmCMNDwt.Transaction = ME_trAct
             Me.ME_b_WaitTran = True
             Return 1
@@ -1187,11 +1194,12 @@ Exit_Sb:
         '
         ReDim App_ns__rs_Dat(0)
         '
+        Dim l_ns_dr As System.Data.Odbc.OdbcDataReader = Nothing
         Try
             '
             ME_cmCMNDwt.CommandText = App_ns__c_Sql
             '
-            Dim l_ns_dr As System.Data.Odbc.OdbcDataReader = ME_cmCMNDwt.ExecuteReader
+            l_ns_dr = ME_cmCMNDwt.ExecuteReader
             'Close DataReader
             If Not l_ns_dr.HasRows Then
                 ' No rows: returns 0 with the one-element array from the ReDim above.
@@ -1218,6 +1226,7 @@ Exit_Sb:
             Return l_i_Idx
 
         Catch l_ex As Exception
+            If l_ns_dr IsNot Nothing AndAlso Not l_ns_dr.IsClosed Then l_ns_dr.Close()
             '
             MsgBox("データを構造体配列に読み込むのに失敗しました。 on _GetArrSQL" & vbCrLf & _
                    App_ns__c_Sql & vbCrLf & _
@@ -1958,6 +1967,10 @@ Exit_Sb:
             Case 1
                 ' Existence is tested on App_ns__rs_Dat's key, while the update is matched on
                 ' App_ns__rs_KyDat's key.
+                If _KeyMissing(App_ns__rs_KyDat) Then
+                    MessageBox.Show("アップデート前に、データをゲットして下さい。 on ApBar_001.UpdateOrInsertSQL", "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                    Return -1
+                End If
                 Return _UpdateSQL(App_ns__rs_Dat, App_ns__rs_KyDat)
             Case Else
                 Return -1
@@ -2190,6 +2203,13 @@ Exit_Sb:
         '
     End Function
 
+    'キー構造体のキー項目が未設定か判定する。
+    Private Function _KeyMissing(ByRef App_ns__rs_KyDat As BarCodeRecord) As Boolean
+        '
+        Return IsNothing(App_ns__rs_KyDat.LotNo) OrElse IsNothing(App_ns__rs_KyDat.作業種別) OrElse IsNothing(App_ns__rs_KyDat.CNAME)
+        '
+    End Function
+
     '書き込み用コマンドのパラメータをクリアする。
     Private Sub _ClearPrm()
         '
@@ -2202,12 +2222,13 @@ Exit_Sb:
     '
     Protected Function _DpSelectSQL(ByVal App_ns__c_Sql As String, ByRef App_ns__rs_Dat As BarCodeRecord) As Integer
         '
+        Dim l_d_dr As System.Data.Odbc.OdbcDataReader = Nothing
         Try
             ' Runs with whatever parameters the caller added. GetData and Read add three and clear
             ' them afterward.
             ME_cmCMNDwt.CommandText = App_ns__c_Sql
             '
-            Dim l_d_dr As System.Data.Odbc.OdbcDataReader = ME_cmCMNDwt.ExecuteReader()
+            l_d_dr = ME_cmCMNDwt.ExecuteReader()
             '
             If Not l_d_dr.HasRows Then
                 l_d_dr.Close()
@@ -2229,6 +2250,7 @@ Exit_Sb:
             Return 1
 
         Catch l_ex As Exception
+            If l_d_dr IsNot Nothing AndAlso Not l_d_dr.IsClosed Then l_d_dr.Close()
             '
             MsgBox("_GetDataSQL の実行に失敗しました。 on _GetDataSQL" & vbCrLf & App_ns__c_Sql & vbCrLf & l_ex.ToString)
             '

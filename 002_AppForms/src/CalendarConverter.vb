@@ -316,8 +316,8 @@ Partial Public Class CalendarConverter
         ' argument here, including the folder, so their dataFolder stays at the startup path.
         If holidayBits Is Nothing = True Then
             '追加フォルダ指定
-            If source = "" = False Then
-                ' A non-empty source replaces dataFolder for the instance that loads.
+            If source = "" = False And loadMode = LoadModeCsv Then
+                ' A non-empty folder replaces dataFolder for the instance that loads from files.
                 dataFolder = source
             End If
             If holidayMask > &H0 Then
@@ -371,11 +371,12 @@ Partial Public Class CalendarConverter
             ' These entries are used when neither the file nor the database supplied eras.
             ' They are in ascending start order, as FormatWarekiText requires.
             If eras.Length < &H1 = True Then
-                ReDim eras(&H4 - &H1)
+                ReDim eras(&H5 - &H1)
                 eras(&H0).Assign(&H1, "M", "明治", 18680910)
                 eras(&H1).Assign(&H2, "T", "大正", 19120730)
                 eras(&H2).Assign(&H3, "S", "昭和", 19261225)
                 eras(&H3).Assign(&H4, "H", "平成", 19890108)
+                eras(&H4).Assign(&H5, "R", "令和", 20190501)
             End If
         End If
 
@@ -712,6 +713,7 @@ Partial Public Class CalendarConverter
                     ' Val reads a leading number and gives 0 for text, which SetDayBit
                     ' rejects.
                     dateKey = CInt(Val(fields(&H0)))
+                    isHoliday = True
                     If fields.Length >= &H2 = True Then
                         '祝日か振替可能日か
                         flagText = fields(&H1).ToUpper.Trim
@@ -756,13 +758,13 @@ Partial Public Class CalendarConverter
             Return &H0
         End If
         ' The file may hold at most maxEraCount data rows. The table is replaced only when the
-        ' file exists; otherwise the current one stays.
-        ReDim eras(maxEraCount - &H1)
+        ' file exists and can be read; otherwise the current one stays.
         Try
             Using reader As System.IO.StreamReader = New System.IO.StreamReader(path, System.Text.Encoding.GetEncoding("Shift_JIS"))
                 text = reader.ReadToEnd
                 reader.Close()
             End Using
+            ReDim eras(maxEraCount - &H1)
         Catch ex As Exception
             MsgBox("ファイルの読み込みに失敗しました。 on   _HolidayFileRead" & vbCrLf & path & vbCrLf & ex.Message)
             status = -1

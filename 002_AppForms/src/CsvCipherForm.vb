@@ -52,7 +52,7 @@ Public Class CsvCipherForm
 
     Private Sub FileNameTextBox_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles FileNameTextBox.DragEnter
         'ドラッグ中の効果を設定
-        e.Effect = DragDropEffects.Copy
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Copy Else e.Effect = DragDropEffects.None
     End Sub
 
 
@@ -88,7 +88,7 @@ Public Class CsvCipherForm
             Exit Function
         End If
 
-        フォルダ名 = Path.GetDirectoryName(scFileName)
+        フォルダ名 = Path.GetDirectoryName(Path.GetFullPath(scFileName))
 
         ファイル名 = Path.GetFileNameWithoutExtension(scFileName)
         ファイル拡張子 = Path.GetExtension(scFileName)

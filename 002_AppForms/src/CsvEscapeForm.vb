@@ -99,7 +99,7 @@ Public Class CsvEscapeForm
 
         formHelper.atStatusBar("変換開始", Me.StatusBarLabel)
 
-        str_Dir = Path.GetDirectoryName(str_CsvFolder)
+        str_Dir = Path.GetDirectoryName(Path.GetFullPath(str_CsvFolder))
         str_Fname = Path.GetFileNameWithoutExtension(str_CsvFolder)
         str_ExtName = Path.GetExtension(str_CsvFolder)
 

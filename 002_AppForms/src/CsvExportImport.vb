@@ -111,7 +111,7 @@ Module CsvExportImport
 
         ' lc becomes the return value. The temporary CSV is deleted whether ImportCsv succeeds or
         ' fails.
-        lc = csv.ImportCsv(conn, tableName.Trim(), csvPath, columns, False, startRow, maxRows, mode, "", msg, lbl, clearTable, cancelled)
+        lc = csv.ImportCsv(conn, tableName.Trim(), csvPath, columns, hasHeader, startRow, maxRows, mode, "", msg, lbl, clearTable, cancelled)
         If lc < 0 Then
             Try
                 File.Delete(csvPath)

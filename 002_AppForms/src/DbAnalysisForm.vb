@@ -716,11 +716,13 @@ Public Class DbAnalysisForm
         '-----------------------------------------------
         '   機能　：　雛型SQL文フォルダを開く
         '-----------------------------------------------
-        Dim u As MainForm = New MainForm
+        Dim u As MainForm = TryCast(Me.Owner, MainForm)
         Dim fi As String
         ' 出力ファイルのTextBox　に表示。
         fi = Me.FileTool.SelectFileDialog(AppGlobals.PathSettings.SqlTemplateFolder, "ファイル(*.csv;*.txt)|*.csv;*.txt|すべてのファイル(*.*)|*.*", "雛型ＳＱＬ文参照", True)
-        u.RefreshFileList()
+        If u IsNot Nothing Then
+            u.RefreshFileList()
+        End If
     End Sub
 
     Private Sub OtherTableButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OtherTableButton.Click
@@ -903,6 +905,8 @@ Public Class DbAnalysisForm
 
         Catch ex As System.Exception
 
+            MsgBox("項目の値の調査に失敗しました。" + vbCrLf + ex.Message)
+            Me.StatusBarLabel.Text = ""
 
         End Try
     End Sub
@@ -952,6 +956,8 @@ Public Class DbAnalysisForm
 
         Catch ex As System.Exception
 
+            MsgBox("Min,Max の調査に失敗しました。" + vbCrLf + ex.Message)
+            Me.StatusBarLabel.Text = ""
 
         End Try
 
@@ -1010,6 +1016,9 @@ Public Class DbAnalysisForm
             Me.StatusBarLabel.Text = "Min,Max、調査  終了。"
 
         Catch ex As System.Exception
+
+            MsgBox("Min,Max の一括調査に失敗しました。" + vbCrLf + ex.Message)
+            Me.StatusBarLabel.Text = ""
 
         End Try
 

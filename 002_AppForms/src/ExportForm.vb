@@ -280,14 +280,15 @@ Public Class ExportForm
     End Sub
 
     Private Sub btn参照_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
-        Dim wkDlg As New OpenFileDialog
-        '
-        wkDlg.InitialDirectory = Path.GetDirectoryName(Me.OutputFileTextBox.Text)
-        '
-        If wkDlg.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Exit Sub
-        '
-        Me.OutputFileTextBox.Text = Path.GetDirectoryName(wkDlg.FileName)
-        '
+        Using wkDlg As New OpenFileDialog
+            '
+            wkDlg.InitialDirectory = Path.GetDirectoryName(Me.OutputFileTextBox.Text)
+            '
+            If wkDlg.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+            '
+            Me.OutputFileTextBox.Text = Path.GetDirectoryName(wkDlg.FileName)
+            '
+        End Using
     End Sub
 
     Private Sub btn出力先_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OutputFolderButton.Click

@@ -546,7 +546,7 @@ Public Class ExportForm2
     ''' <summary>ドラドロップ ドラッグエンター処理</summary>
     Private Sub OutFileTextBox_DragEnter(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles OutFileTextBox.DragEnter
         'ドロップされたときファイルをコピーしたことにする
-        e.Effect = DragDropEffects.Copy
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Copy Else e.Effect = DragDropEffects.None
     End Sub
 
 
@@ -572,6 +572,7 @@ Public Class ExportForm2
             '出力ファイルをデフォルト設定
             ExportOutFile(FileDialog1.FileName)
         End If
+        FileDialog1.Dispose()
 
     End Sub
 

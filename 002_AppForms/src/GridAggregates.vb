@@ -199,9 +199,9 @@ Module GridAggregates
                 Case GridAggregates.SumUpper
                     fields = GridAggregates.SumLabel & "(" & p_field(I).FieldName & ")"
 
-                ' The AVERAGE key emits the Ave label, not AVERAGE.
+                ' The AVERAGE key emits the SQL function Avg, not AVERAGE.
                 Case GridAggregates.AverageUpper
-                    fields = GridAggregates.AveLabel & "(" & p_field(I).FieldName & ")"
+                    fields = "Avg" & "(" & p_field(I).FieldName & ")"
 
                 Case GridAggregates.CountUpper
                     fields = GridAggregates.CountLabel & "(" & p_field(I).FieldName & ")"

@@ -104,7 +104,11 @@ Friend Module ImportHelpers
             If xxx.[Operator].ToUpper = "IN" Then
                 str検索式条件txt += xxx.FilterValue.Trim
             Else
-                str検索式条件txt += xxx.ValueQuote.Trim + xxx.FilterValue.Trim + xxx.ValueQuote.Trim
+                If xxx.ValueQuote.Trim <> "" Then
+                    str検索式条件txt += xxx.ValueQuote.Trim + xxx.FilterValue.Trim.Replace(xxx.ValueQuote.Trim, xxx.ValueQuote.Trim + xxx.ValueQuote.Trim) + xxx.ValueQuote.Trim
+                Else
+                    str検索式条件txt += xxx.ValueQuote.Trim + xxx.FilterValue.Trim + xxx.ValueQuote.Trim
+                End If
             End If
 
             str伝票IdxTxt = ""

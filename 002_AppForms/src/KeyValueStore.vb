@@ -123,7 +123,11 @@ Public Class KeyValueStore
                 ' DBオープン時、トランザクション行っていれば
                 ' 自動コミットする為。
                 If InTransaction Then
-                    CommitTransaction2()
+                    Try
+                        CommitTransaction2()
+                    Catch ex As Exception
+                        Call MsgBox("コミットに失敗しました on Close Table=ST901  " & vbCrLf & ex.ToString)
+                    End Try
                 End If
 
                 '   データリーダーのクローズ　を行う。
@@ -381,7 +385,7 @@ Public Class KeyValueStore
     End Function
 
     Public Function UpdateFromSaved(ByRef aData As KeyValueRecord) As Integer
-        If IsNothing(Saved) Then
+        If Saved.Purpose Is Nothing OrElse Saved.InputItemId Is Nothing OrElse Saved.KeyName Is Nothing Then
             Call MessageBox.Show("アップデート前に、データをゲットして下さい。 on ST901.UpdateSQL", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
         End If
@@ -510,6 +514,7 @@ Public Class KeyValueStore
             iRet = CloseReaderSafely()
             LastSql = Builder.AtSQL_Select文補完(asSQL, Table)
             ReadCommand = New OdbcCommand(LastSql, Connection)
+            If InTransaction AndAlso Connection Is WriteConnection Then ReadCommand.Transaction = Transaction
             Reader = ReadCommand.ExecuteReader()
         Catch ex As Exception
             '   データリーダーのクローズ を行う。
@@ -536,7 +541,7 @@ Public Class KeyValueStore
 
         Dim iRet As Integer = 0
 
-        If Reader.IsClosed = True Then
+        If Reader Is Nothing OrElse Reader.IsClosed = True Then
             Return -1
         End If
 
@@ -1037,10 +1042,11 @@ ErrorHandler:
             asErr = ""
         End If
 
+        Dim dr As OdbcDataReader = Nothing
         Try
             WriteCommand.CommandText = asSQL
 
-            Dim dr As OdbcDataReader = WriteCommand.ExecuteReader()
+            dr = WriteCommand.ExecuteReader()
 
             If dr.HasRows = False Then
                 dr.Close()
@@ -1057,6 +1063,7 @@ ErrorHandler:
             Return cntData
 
         Catch ex As Exception
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
             If Not IsNothing(asErr) Then
                 asErr = "データを構造体配列に読み込むのに失敗しました。 on _GetArrSQL" & vbCrLf & asSQL & vbCrLf & ex.ToString
             Else
@@ -1279,7 +1286,7 @@ ErrorHandler:
         Dim iRet As Integer = 0
         Dim strMsg As String = ""
 
-        If IsNothing(dm2) Then
+        If dm2.Purpose Is Nothing OrElse dm2.InputItemId Is Nothing OrElse dm2.KeyName Is Nothing Then
             Call MessageBox.Show("アップデート前に、データをゲットして下さい。 on test01._UpdateSQL", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
         End If
@@ -1604,9 +1611,10 @@ ErrorHandler:
     End Function
 
     Protected Function QuerySingle(ByVal asSQL As String, ByRef aData As KeyValueRecord) As Integer
+        Dim dr As OdbcDataReader = Nothing
         Try
             WriteCommand.CommandText = asSQL
-            Dim dr As OdbcDataReader = WriteCommand.ExecuteReader()
+            dr = WriteCommand.ExecuteReader()
             If Not dr.HasRows Then
                 dr.Close()
                 Return 0
@@ -1621,6 +1629,7 @@ ErrorHandler:
             dr.Close()
             Return 1
         Catch ex As Exception
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
             Call MsgBox("_GetDataSQL の実行に失敗しました。 on _GetDataSQL" & vbCrLf & asSQL & vbCrLf & ex.ToString)
             Return -1
         End Try

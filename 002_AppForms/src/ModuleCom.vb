@@ -359,7 +359,7 @@ Module AccessDatabaseHelper
 
         password = password.Trim
         If password <> "" Then
-            result = result & "MS Access;PWD=" & password & ";"
+            result = result & "Jet OLEDB:Database Password=" & password & ";"
         End If
 
         result = result & "Data Source=" & path.Trim & ";"
@@ -380,7 +380,7 @@ Module AccessDatabaseHelper
         Dim folder As String = IO.Path.GetDirectoryName(path)
         name = IO.Path.GetFileNameWithoutExtension(path)
         extension = IO.Path.GetExtension(path)
-        For i = generations + 20 To generations Step -1
+        For i = Math.Min(generations + 20, 999) To generations Step -1
             targetPath = folder & "\" & name & "_" & FormatGeneration(i) & extension
 
             If IO.File.Exists(targetPath) Then

@@ -68,7 +68,7 @@ Partial Public Class PagedLookupCache
         ' this instance.
         mSaveJoken2 = vSaveKeta1
         mSaveJoken3 = vSaveKeta2
-        Lookup = sGetInpText(vShiyou, False, False)
+        Lookup = sGetInpText(vShiyou, vInpID, False, False)
     End Function
 #End Region
 

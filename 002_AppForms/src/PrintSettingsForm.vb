@@ -70,6 +70,7 @@ Friend Class PrintSettingsForm
         ' the form open.
         If MessageBox.Show("閉じますか?", "確認", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
             e.Cancel = True
+            ResultCode = 0
         Else
             ' DialogResult.Yes
             Me.Hide()

@@ -163,20 +163,26 @@ Partial Public Class StatusTableAccess
     Public Overridable Sub ReleaseResources(Optional ByVal _isReleaseMem As Boolean = False)
         Try
             If Disposed = False Then
-                If TransactionOpen Then
-                    ' A transaction still open at release is committed, not rolled back.
-                    CommitOpenTransaction()
-                End If
-                If Not Reader Is Nothing AndAlso Reader.IsClosed = False Then
-                    Reader.Close()
-                End If
-                If Not ReadCommand Is Nothing Then
-                    ReadCommand.Dispose()
-                End If
-                If Not WriteCommand Is Nothing Then
-                    WriteCommand.Dispose()
-                End If
-                CloseConnections()
+                Try
+                    If TransactionOpen Then
+                        ' A transaction still open at release is committed, not rolled back.
+                        CommitOpenTransaction()
+                    End If
+                Finally
+                    Try
+                        If Not Reader Is Nothing AndAlso Reader.IsClosed = False Then
+                            Reader.Close()
+                        End If
+                    Finally
+                        If Not ReadCommand Is Nothing Then
+                            ReadCommand.Dispose()
+                        End If
+                        If Not WriteCommand Is Nothing Then
+                            WriteCommand.Dispose()
+                        End If
+                        CloseConnections()
+                    End Try
+                End Try
             End If
             ' Once a release has completed, later calls do nothing. If an exception is thrown
             ' part way, the object is not marked released and every error is swallowed.
@@ -449,7 +455,7 @@ Partial Public Class StatusTableAccess
     End Function
 
     Public Function UpdateFromBaseline(ByRef record As StatusRecord) As Integer
-        If IsNothing(UpdateBaseline) Then
+        If IsNothing(UpdateBaseline.UsagePurpose) OrElse IsNothing(UpdateBaseline.Code) Then
             MessageBox.Show("アップデート前に、データをゲットして下さい。 on ST902.UpdateSQL", "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return -1
         End If
@@ -561,6 +567,7 @@ Partial Public Class StatusTableAccess
             ' result is kept in LastSql for error messages.
             LastSql = Builder.AtSQL_Select文補完(sql, TableName)
             ReadCommand = New OdbcCommand(LastSql, Connection)
+            If TransactionOpen AndAlso Connection Is SecondaryConnection Then ReadCommand.Transaction = Transaction
             Reader = ReadCommand.ExecuteReader()
         Catch ex As Exception
             result = CloseReaderSafely()
@@ -583,7 +590,7 @@ Partial Public Class StatusTableAccess
         Dim result As Integer = 0
         ' Returns -1 once the reader is closed, including after the end of the rows or an
         ' OpenReader that returned 0.
-        If Reader.IsClosed Then
+        If Reader Is Nothing OrElse Reader.IsClosed Then
             Return -1
         End If
         Try
@@ -958,9 +965,10 @@ ErrorHandler:
         If Not IsNothing(errMsg) Then
             errMsg = ""
         End If
+        Dim rd As OdbcDataReader = Nothing
         Try
             WriteCommand.CommandText = sql
-            Dim rd As OdbcDataReader = WriteCommand.ExecuteReader()
+            rd = WriteCommand.ExecuteReader()
             If Not rd.HasRows Then
                 rd.Close()
                 Return 0
@@ -974,6 +982,7 @@ ErrorHandler:
             rd.Close()
             result = count
         Catch ex As Exception
+            If rd IsNot Nothing AndAlso Not rd.IsClosed Then rd.Close()
             If Not IsNothing(errMsg) Then
                 errMsg = "データを構造体配列に読み込むのに失敗しました。 on _GetArrSQL" & vbCrLf & sql & vbCrLf & ex.ToString()
             Else
@@ -1151,7 +1160,7 @@ ErrorHandler:
         sql = ""
         result = 0
         Dim errMsg As String = ""
-        If IsNothing(baseline) Then
+        If IsNothing(baseline.UsagePurpose) OrElse IsNothing(baseline.Code) Then
             MessageBox.Show("アップデート前に、データをゲットして下さい。 on test01._UpdateSQL", "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return -1
         End If
@@ -1411,9 +1420,10 @@ ErrorHandler:
 
     Protected Function LoadRecordBySql(ByVal sql As String, ByRef record As StatusRecord) As Integer
         Dim result As Integer
+        Dim rd As OdbcDataReader = Nothing
         Try
             WriteCommand.CommandText = sql
-            Dim rd As OdbcDataReader = WriteCommand.ExecuteReader()
+            rd = WriteCommand.ExecuteReader()
             ' When no row matches, record and UpdateBaseline are left unchanged and 0 is
             ' returned.
             If Not rd.HasRows Then
@@ -1434,6 +1444,7 @@ ErrorHandler:
             rd.Close()
             result = 1
         Catch ex As Exception
+            If rd IsNot Nothing AndAlso Not rd.IsClosed Then rd.Close()
             MsgBox("_GetDataSQL の実行に失敗しました。 on _GetDataSQL" & vbCrLf & sql & vbCrLf & ex.ToString(), MsgBoxStyle.OkOnly)
             result = -1
         End Try

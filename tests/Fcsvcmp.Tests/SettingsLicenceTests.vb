@@ -13,13 +13,17 @@ Public Class SettingsLicenceTests
                 f.Show()
                 f.btn読込L.PerformClick()
                 Dim Shown As String = ""
+                Dim Offset As Drawing.Size
                 Dim s = OpenSettings(f, Sub(x)
+                                            ' How far the screen is from the middle of the working area (it is centred through atCInt).
+                                            Offset = New Drawing.Size(x.Left - (SystemInformation.WorkingArea.Width - x.Width) \ 2, x.Top - (SystemInformation.WorkingArea.Height - x.Height) \ 2)
                                             Shown = x.txt閾値.Text & "|" & x.chkCSVType.Checked & "|" & x.lbl左行数.Text & "|" & x.lbl左列数.Text
                                             x.txt閾値.Text = "80"
                                             x.chkCSVType.Checked = True
                                             x.btn設定保存.PerformClick()
                                         End Sub)
                 Assert.Equal("70|False|1|4", Shown)
+                Assert.True(Math.Abs(Offset.Width) <= 1 AndAlso Math.Abs(Offset.Height) <= 1, Offset.ToString())
             End Using
             Using f As New CompareForm With {.SQLText = p}
                 f.Show()

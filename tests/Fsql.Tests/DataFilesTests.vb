@@ -177,6 +177,9 @@ Public Class DataFilesTests
                             Assert.Equal("明治 45年 7月29日", cal.FormatKey(19120729, CalendarConverter.FormatStyleKanjiShort))
                             Assert.Equal("R. 7/02/24", cal.FormatKey(20250224))
                         End Sub)
+        ' A folder without the era file: the built-in eras.
+        OnFreshCalendar(Function() New CalendarConverter(129, 20000101, 20291231, _Dir),
+                        Sub(cal) Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort)))
     End Sub
 
     <Fact>
@@ -199,6 +202,8 @@ Public Class DataFilesTests
                             Assert.Equal(1, cal.IsHoliday(20240212))
                             Assert.Equal("令和  6年 5月 1日", cal.FormatKey(20240501, CalendarConverter.FormatStyleKanjiShort))
                             Assert.Equal("平成 31年 4月30日", cal.FormatKey(20190430, CalendarConverter.FormatStyleKanjiShort))
+                            ' The calendar files that 詳細設定 opens stay in the program's folder, not inside the mdb.
+                            Assert.StartsWith(Application.StartupPath & "\", cal.GetWarekiFilePath())
                         End Sub)
     End Sub
 

@@ -148,6 +148,29 @@ Public Class DbAccessTests
     End Sub
 
     <Fact>
+    Public Sub 空の数値を含む検索結果もエクセルに書ける()
+        ' As the main screen's Excel output: the grid filled by WriteToDGV (a NULL cell holds Nothing), each
+        ' column's type guessed by DGVToXls.
+        _Db.SQLExe(_Cn, "insert into 商品 (コード, 品名) values (4, 'なし')", "")
+        Dim f = Path.Combine(_Dir, "null.xls")
+        Dim Msg As String = "", Done As Boolean = False
+        Using grid As New DataGridView With {.AllowUserToAddRows = False}
+            Call New ClsAtODBC_Grid().WriteToDGV(_Cn, "select コード, 単価 from 商品 where コード >= 2 order by コード", grid, True, Nothing, Nothing, 9, True)
+            ' An error box, if any, is answered; once the export is done no later test's box is taken.
+            OnForm(Function(b) Not Done AndAlso b.GetType().Name = "MessageBoxForm", Sub(b)
+                                                                                        Msg = b.Text
+                                                                                        b.DialogResult = DialogResult.OK
+                                                                                    End Sub)
+            Dim Written = New ClsAtODBC_Grid().DGVToXls(grid, f, Nothing, False, True, True)
+            Done = True
+            Assert.Equal(3, Written)
+        End Using
+        Assert.Equal("", Msg)
+        Assert.Equal(3, _Db.XlsToDB(_Cn, "取込", f, "Sheet1$", 8, True, 4, False, ""))
+        Assert.Equal({"2|80", "3|300", "4|0"}, Rows(_Cn, "select コード, 単価 from 取込 order by コード").ToArray())
+    End Sub
+
+    <Fact>
     Public Sub 大きさの無い文字列の列はCSV取込で切られない()
         ' As the shipped ST901/ST902: memo and text columns declared without a size.
         _Db.SQLExe(_Cn, "create table メモ (コード integer, 本文 memo, 備考 text)", "")

@@ -110,6 +110,15 @@ Public Class DialogTests
             d.ShowDialog()
             Assert.Equal(0, d.Result)
             Assert.Equal("単価", d.Filter.FieldName)
+
+            OnForm(Of WhereConditionEditor)(Sub(f)
+                                                f.FieldCombo.SelectedIndex = 0
+                                                f.OperatorCombo.Text = "="
+                                                f.ValueBox.Text = "O'Brien"
+                                                f.OkButton.PerformClick()
+                                            End Sub)
+            d.ShowDialog()
+            Assert.Equal("品名 = 'O''Brien'", d.Filter.InClause)
         End Using
     End Sub
 

@@ -99,6 +99,7 @@ Public Class SettingsFormTests
         AppGlobals.PathSettings.SetConnectionString(0, "")
         AppGlobals.PathSettings.SetDbDescription(0, "")
         Dim Reopened As String = ""
+        Dim Drivers As Integer
         OnSettingsFromMenu(Sub(s)
                                ShowTab(s, s.ExtrasTab)
                                OnForm(Of OdbcConnectionForm)(Sub(o)
@@ -112,12 +113,15 @@ Public Class SettingsFormTests
                                s.RedoButton.PerformClick()   ' 接続設定 DB番号 0
                                OnForm(Of OdbcConnectionForm)(Sub(o)
                                                                  Reopened = String.Join("|", o.MySqlServerNameBox.Text, o.MySqlDatabaseNameBox.Text, o.MySqlUserIdBox.Text, o.MySqlPasswordBox.Text)
+                                                                 ' The SQL Server driver history saved at the first close holds the built-in driver once.
+                                                                 Drivers = o.SqlServerProviderComboBox.Items.Cast(Of Object)().Count(Function(i) o.SqlServerProviderComboBox.GetItemText(i) = "Driver={SQL Server}")
                                                                  AnswerMessageBox(DialogResult.Yes)
                                                                  o.CancelMainButton.PerformClick()
                                                              End Sub)
                                s.RedoButton.PerformClick()
                            End Sub)
         Assert.Equal("127.0.0.1|fsqltest|fsql|fsql", Reopened)
+        Assert.Equal(1, Drivers)
         Assert.StartsWith("5^|", AppGlobals.PathSettings.GetDbDescription(0))
         Assert.Contains("Driver={mySQL ODBC 5.1 Driver};Server=127.0.0.1;Database=fsqltest;", AppGlobals.PathSettings.GetConnectionString(0))
     End Sub

@@ -79,12 +79,12 @@ Module CsvExportImport
     ''' <returns>0以上=正常終了  負=エラー</returns>
     Public Function ImportFromCsv(ByRef conn As OdbcConnection, ByVal tableName As String, _
                                   ByVal srcPath As String, ByRef columns() As OdbcCsvService.ColumnSpec, _
-                                  ByVal hasHeader As Boolean, ByVal startRow As Integer, _
-                                  ByVal maxRows As Integer, ByVal mode As Integer, _
+                                  ByVal deleteFirst As Boolean, ByVal quoteType As Integer, _
+                                  ByVal headerMode As Integer, ByVal escapeType As Integer, _
                                   ByVal password As String, ByRef msg As String, _
                                   Optional ByRef lbl As Label = Nothing, _
-                                  Optional ByVal clearTable As Boolean = False, _
-                                  Optional ByRef cancelled As Boolean = False) As Integer
+                                  Optional ByVal convertDates As Boolean = False, _
+                                  Optional ByRef trimTrailingSpaces As Boolean = False) As Integer
 
         Dim rtc, lc As Integer
         Dim workDir As String
@@ -111,7 +111,7 @@ Module CsvExportImport
 
         ' lc becomes the return value. The temporary CSV is deleted whether ImportCsv succeeds or
         ' fails.
-        lc = csv.ImportCsv(conn, tableName.Trim(), csvPath, columns, hasHeader, startRow, maxRows, mode, "", msg, lbl, clearTable, cancelled)
+        lc = csv.ImportCsv(conn, tableName.Trim(), csvPath, columns, deleteFirst, quoteType, headerMode, escapeType, "", msg, lbl, convertDates, trimTrailingSpaces)
         If lc < 0 Then
             Try
                 File.Delete(csvPath)

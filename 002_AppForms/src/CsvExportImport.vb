@@ -16,10 +16,10 @@ Module CsvExportImport
     ''' </summary>
     ''' <param name="filePath">(in/out)出力ファイル名 戻り=圧縮ファイル名</param>
     ''' <returns>0以上=正常終了  負=エラー</returns>
-    Public Function ExportToCompressedCsv(ByRef conn As OdbcConnection, ByVal tableName As String, _
-                                          ByRef filePath As String, ByVal fields As String, _
-                                          ByVal condition As String, ByVal sortOrder As String, _
-                                          ByVal withHeader As Boolean, ByVal mode As Integer, _
+    Public Function ExportToCompressedCsv(ByRef conn As OdbcConnection, ByVal sql As String, _
+                                          ByRef filePath As String, ByVal separator As String, _
+                                          ByVal quote As String, ByVal otherQuote As String, _
+                                          ByVal withHeader As Boolean, ByVal escapeType As Integer, _
                                           ByVal password As String, ByRef msg As Object, _
                                           Optional ByRef lbl As Label = Nothing, _
                                           Optional ByRef encoding As String = "shift_jis") As Integer
@@ -47,7 +47,7 @@ Module CsvExportImport
         Catch ex As Exception
         End Try
 
-        rtc = csv.ExportCsv(conn, tableName, csvPath, fields, condition, sortOrder, withHeader, mode, "", msg, lbl, encoding)
+        rtc = csv.ExportCsv(conn, sql, csvPath, separator, quote, otherQuote, withHeader, escapeType, "", msg, lbl, encoding)
         ' A negative export code is passed back unchanged. After this, ArchiveFile handles the
         ' existing .Fgz before ConvertFile writes the new one at the same path.
         If rtc < 0 Then

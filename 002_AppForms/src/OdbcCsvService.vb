@@ -34,29 +34,29 @@ Public Class OdbcCsvService
     ''' </summary>
     Public Function ExportCsv(ByVal connectionString As String, ByVal sql As String, ByVal filePath As String, ByRef message As Object, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
         Dim key As String
-        Dim quoteMode As Integer
+        Dim escapeType As Integer
         Dim withHeader As Boolean
         Dim separator As String = ","
         Dim quote As String = """"
         Dim otherQuote As String = ""
         withHeader = True
-        quoteMode = 2
+        escapeType = 2
         key = ""
-        Return ExportCsv(connectionString, sql, filePath, separator, quote, otherQuote, withHeader, quoteMode, key, message, statusLabel)
+        Return ExportCsv(connectionString, sql, filePath, separator, quote, otherQuote, withHeader, escapeType, key, message, statusLabel)
     End Function
 
     ''' <summary>
     ''' Exports the result of a query to an encrypted CSV file.
     ''' </summary>
     Public Function ExportCsv(ByVal connectionString As String, ByVal sql As String, ByVal filePath As String, ByVal key As String, ByRef message As Object, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
-        Dim quoteMode As Integer
+        Dim escapeType As Integer
         Dim withHeader As Boolean
         Dim separator As String = ","
         Dim quote As String = """"
         Dim otherQuote As String = ""
         withHeader = True
-        quoteMode = 2
-        Return ExportCsv(connectionString, sql, filePath, separator, quote, otherQuote, withHeader, quoteMode, key, message, statusLabel)
+        escapeType = 2
+        Return ExportCsv(connectionString, sql, filePath, separator, quote, otherQuote, withHeader, escapeType, key, message, statusLabel)
     End Function
 
     ''' <summary>
@@ -64,42 +64,42 @@ Public Class OdbcCsvService
     ''' </summary>
     Public Function ExportCsv(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal sql As String, ByVal filePath As String, ByRef message As Object, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
         Dim key As String
-        Dim quoteMode As Integer
+        Dim escapeType As Integer
         Dim withHeader As Boolean
         Dim separator As String = ","
         Dim quote As String = """"
         Dim otherQuote As String = ""
         withHeader = True
-        quoteMode = 2
+        escapeType = 2
         key = ""
-        Return ExportCsv(connection, sql, filePath, separator, quote, otherQuote, withHeader, quoteMode, key, message, statusLabel)
+        Return ExportCsv(connection, sql, filePath, separator, quote, otherQuote, withHeader, escapeType, key, message, statusLabel)
     End Function
 
     ''' <summary>
     ''' Exports the result of a query to an encrypted CSV file over an open connection.
     ''' </summary>
     Public Function ExportCsv(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal sql As String, ByVal filePath As String, ByVal key As String, ByRef message As Object, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
-        Dim quoteMode As Integer
+        Dim escapeType As Integer
         Dim withHeader As Boolean
         Dim separator As String = ","
         Dim quote As String = """"
         Dim otherQuote As String = ""
         withHeader = True
-        quoteMode = 2
-        Return ExportCsv(connection, sql, filePath, separator, quote, otherQuote, withHeader, quoteMode, key, message, statusLabel)
+        escapeType = 2
+        Return ExportCsv(connection, sql, filePath, separator, quote, otherQuote, withHeader, escapeType, key, message, statusLabel)
     End Function
 
     ''' <summary>
-    ''' Exports the result of a query to a CSV file with the given quote mode.
+    ''' Exports the result of a query to a CSV file with the given escape type.
     ''' </summary>
-    Public Function ExportCsv(ByVal connectionString As String, ByVal sql As String, ByVal filePath As String, ByVal quoteMode As Integer, ByVal key As String, ByRef message As Object, ByRef statusLabel As System.Windows.Forms.Label) As Integer
-        Return ExportCsv(connectionString, sql, filePath, ",", """", "", True, quoteMode, key, message, statusLabel)
+    Public Function ExportCsv(ByVal connectionString As String, ByVal sql As String, ByVal filePath As String, ByVal escapeType As Integer, ByVal key As String, ByRef message As Object, ByRef statusLabel As System.Windows.Forms.Label) As Integer
+        Return ExportCsv(connectionString, sql, filePath, ",", """", "", True, escapeType, key, message, statusLabel)
     End Function
 
     ''' <summary>
     ''' Opens a connection and exports the result of a query to a CSV file.
     ''' </summary>
-    Public Function ExportCsv(ByVal connectionString As String, ByVal sql As String, ByVal filePath As String, ByVal separator As String, ByVal quote As String, ByVal otherQuote As String, ByVal withHeader As Boolean, ByVal quoteMode As Integer, ByVal key As String _
+    Public Function ExportCsv(ByVal connectionString As String, ByVal sql As String, ByVal filePath As String, ByVal separator As String, ByVal quote As String, ByVal otherQuote As String, ByVal withHeader As Boolean, ByVal escapeType As Integer, ByVal key As String _
                                     , ByRef message As Object, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
@@ -108,7 +108,7 @@ Public Class OdbcCsvService
         If ret < 1 Then
             Return -1
         End If
-        ret = ExportCsv(connection, sql, filePath, separator, quote, otherQuote, withHeader, quoteMode, key, message, statusLabel)
+        ret = ExportCsv(connection, sql, filePath, separator, quote, otherQuote, withHeader, escapeType, key, message, statusLabel)
         If connection.State <> ConnectionState.Closed Then
             connection.Close()
         End If
@@ -120,7 +120,7 @@ Public Class OdbcCsvService
     ''' Writes the result of a query to a CSV file.
     ''' </summary>
     ''' <returns>The number of rows written, 0 when there are none, -1 on error.</returns>
-    Public Function ExportCsv(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal sql As String, ByVal filePath As String, ByVal separator As String, ByVal quote As String, ByVal otherQuote As String, ByVal withHeader As Boolean, ByVal quoteMode As Integer, ByVal key As String _
+    Public Function ExportCsv(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal sql As String, ByVal filePath As String, ByVal separator As String, ByVal quote As String, ByVal otherQuote As String, ByVal withHeader As Boolean, ByVal escapeType As Integer, ByVal key As String _
                                           , ByRef message As Object, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing, Optional ByRef encodingName As String = "shift_jis") As Integer
         Dim cmd As System.Data.Odbc.OdbcCommand
         Dim i As Integer
@@ -207,7 +207,7 @@ Public Class OdbcCsvService
                         Else
                             value = reader.GetValue(i)
                         End If
-                        value = builder.atEscape変換(value, quoteMode)
+                        value = builder.atEscape変換(value, escapeType)
                         If i > 0 Then line += separator
                         line = line & quote & value & quote
 
@@ -339,9 +339,9 @@ Public Class OdbcCsvService
         Dim key As String
         Dim deleteFirst As Boolean = True
         Dim headerMode As Integer
-        Dim splitMode As Integer = 1
+        Dim quoteType As Integer = 1
         headerMode = 1
-        Dim quoteMode As Integer = 2
+        Dim escapeType As Integer = 2
         key = ""
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
@@ -351,7 +351,7 @@ Public Class OdbcCsvService
             Return -1
         End If
 
-        ret = ImportCsv(connection, tableName, csvPath, specs, deleteFirst, splitMode, headerMode, quoteMode, key, message, statusLabel)
+        ret = ImportCsv(connection, tableName, csvPath, specs, deleteFirst, quoteType, headerMode, escapeType, key, message, statusLabel)
         If connection.State <> ConnectionState.Closed Then
             connection.Close()
         End If
@@ -365,9 +365,9 @@ Public Class OdbcCsvService
     Public Function ImportCsv(ByVal connectionString As String, ByVal tableName As String, ByVal csvPath As String, ByRef specs() As OdbcCsvService.ColumnSpec, ByVal key As String, ByRef message As String, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
         Dim deleteFirst As Boolean = True
         Dim headerMode As Integer
-        Dim splitMode As Integer = 1
+        Dim quoteType As Integer = 1
         headerMode = 1
-        Dim quoteMode As Integer = 2
+        Dim escapeType As Integer = 2
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
         ret = 0
@@ -375,7 +375,7 @@ Public Class OdbcCsvService
         If ret < 1 Then
             Return -1
         End If
-        ret = ImportCsv(connection, tableName, csvPath, specs, deleteFirst, splitMode, headerMode, quoteMode, key, message, statusLabel)
+        ret = ImportCsv(connection, tableName, csvPath, specs, deleteFirst, quoteType, headerMode, escapeType, key, message, statusLabel)
         If connection.State <> ConnectionState.Closed Then
             connection.Close()
         End If
@@ -390,11 +390,11 @@ Public Class OdbcCsvService
         Dim key As String
         Dim deleteFirst As Boolean = True
         Dim headerMode As Integer
-        Dim splitMode As Integer = 1
+        Dim quoteType As Integer = 1
         headerMode = 1
-        Dim quoteMode As Integer = 2
+        Dim escapeType As Integer = 2
         key = ""
-        Return ImportCsv(connection, tableName, csvPath, specs, deleteFirst, splitMode, headerMode, quoteMode, key, message, statusLabel)
+        Return ImportCsv(connection, tableName, csvPath, specs, deleteFirst, quoteType, headerMode, escapeType, key, message, statusLabel)
     End Function
 
     ''' <summary>
@@ -403,16 +403,16 @@ Public Class OdbcCsvService
     Public Function ImportCsv(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal tableName As String, ByVal csvPath As String, ByRef specs() As OdbcCsvService.ColumnSpec, ByVal key As String, ByRef message As String, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
         Dim deleteFirst As Boolean = True
         Dim headerMode As Integer
-        Dim splitMode As Integer = 1
+        Dim quoteType As Integer = 1
         headerMode = 1
-        Dim quoteMode As Integer = 2
-        Return ImportCsv(connection, tableName, csvPath, specs, deleteFirst, splitMode, headerMode, quoteMode, key, message, statusLabel)
+        Dim escapeType As Integer = 2
+        Return ImportCsv(connection, tableName, csvPath, specs, deleteFirst, quoteType, headerMode, escapeType, key, message, statusLabel)
     End Function
 
     ''' <summary>
     ''' Opens a connection and imports a CSV file into a table with the given options.
     ''' </summary>
-    Public Function ImportCsv(ByVal connectionString As String, ByVal tableName As String, ByVal csvPath As String, ByRef specs() As OdbcCsvService.ColumnSpec, ByVal deleteFirst As Boolean, ByVal splitMode As Integer, ByVal headerMode As Integer, ByVal quoteMode As Integer, ByVal key As String _
+    Public Function ImportCsv(ByVal connectionString As String, ByVal tableName As String, ByVal csvPath As String, ByRef specs() As OdbcCsvService.ColumnSpec, ByVal deleteFirst As Boolean, ByVal quoteType As Integer, ByVal headerMode As Integer, ByVal escapeType As Integer, ByVal key As String _
                                         , ByRef message As String, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
         Dim ret As Integer
         Dim connection As New System.Data.Odbc.OdbcConnection
@@ -421,7 +421,7 @@ Public Class OdbcCsvService
         If ret < 1 Then
             Return -1
         End If
-        ret = ImportCsv(connection, tableName, csvPath, specs, deleteFirst, splitMode, headerMode, quoteMode, key, message, statusLabel)
+        ret = ImportCsv(connection, tableName, csvPath, specs, deleteFirst, quoteType, headerMode, escapeType, key, message, statusLabel)
         If connection.State <> ConnectionState.Closed Then
             connection.Close()
         End If
@@ -433,8 +433,8 @@ Public Class OdbcCsvService
     ''' Reads a CSV file and inserts its rows into a table inside one transaction.
     ''' </summary>
     ''' <returns>The number of lines read, -1 on error.</returns>
-    Public Function ImportCsv(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal tableName As String, ByVal csvPath As String, ByRef specs() As OdbcCsvService.ColumnSpec, ByVal deleteFirst As Boolean, ByVal splitMode As Integer, ByVal headerMode As Integer, ByVal quoteMode As Integer, ByVal key As String _
-                                        , ByRef message As String, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing, Optional ByVal convertDates As Boolean = False, Optional ByRef normalize As Boolean = False) As Integer
+    Public Function ImportCsv(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal tableName As String, ByVal csvPath As String, ByRef specs() As OdbcCsvService.ColumnSpec, ByVal deleteFirst As Boolean, ByVal quoteType As Integer, ByVal headerMode As Integer, ByVal escapeType As Integer, ByVal key As String _
+                                        , ByRef message As String, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing, Optional ByVal convertDates As Boolean = False, Optional ByRef trimTrailingSpaces As Boolean = False) As Integer
         Dim readCount, fieldCount As Integer
         Dim columnList As String
         Dim elapsed As Integer
@@ -540,7 +540,7 @@ Public Class OdbcCsvService
                             If key <> "" Then
                                 line = cipher.DecryptWithKeyBytes(line, keyBytes, seed.NextValue(), True)
                             End If
-                            readCount = builder.atCSV分解(line, fields, splitMode, quoteMode, ",")
+                            readCount = builder.atCSV分解(line, fields, quoteType, escapeType, ",")
                             ReDim rowValues(-1)
                             If specs Is Nothing = True Then
                                 ReDim rowValues(fields.Length)
@@ -548,7 +548,7 @@ Public Class OdbcCsvService
                                     rowValues(col) = fields(col)
                                 Next
 
-                            ElseIf ApplyColumnSpecs(fields, rowValues, specs, convertDates, normalize) = False Then
+                            ElseIf ApplyColumnSpecs(fields, rowValues, specs, convertDates, trimTrailingSpaces) = False Then
                                 transaction.Rollback()
                                 Return -1
                             End If
@@ -569,7 +569,7 @@ Public Class OdbcCsvService
                                 If col > 0 Then values += ","
                                 typeName = typeNames(col)
                                 If typeName = "STRING" OrElse typeName = "CHAR" Then
-                                    If normalize = True Then
+                                    If trimTrailingSpaces = True Then
                                         values = values & "'" & builder.atCutStringSQL(builder.AtKTrimR(rowValues(col)), columns(col).COLUMN_SIZE, False) & "'"
                                     Else
                                         values = values & "'" & builder.atCutStringSQL(rowValues(col), columns(col).COLUMN_SIZE, False) & "'"
@@ -646,7 +646,7 @@ Public Class OdbcCsvService
 
     End Function
 
-    Private Function ApplyColumnSpecs(ByRef source() As String, ByRef result() As String, ByRef specs() As ColumnSpec, ByVal convertDates As Boolean, ByVal normalize As Boolean) As Boolean
+    Private Function ApplyColumnSpecs(ByRef source() As String, ByRef result() As String, ByRef specs() As ColumnSpec, ByVal convertDates As Boolean, ByVal trimTrailingSpaces As Boolean) As Boolean
         Dim srcIndex As Integer
         Dim values(specs.Length - 1) As String
         srcIndex = 0
@@ -661,7 +661,7 @@ Public Class OdbcCsvService
                 Else
                     values(i) = builder.atStrRight("000000000000000" & source(srcIndex), specs(i).PadLength)
                 End If
-                If normalize = True Then
+                If trimTrailingSpaces = True Then
                     values(i) = builder.AtKTrimR(values(i))
                 End If
                 srcIndex += 1
@@ -688,7 +688,7 @@ Public Class OdbcCsvService
     ''' Inserts the lines of CSV text into a table, updating rows that cannot be inserted.
     ''' </summary>
     ''' <returns>The number of lines processed, -1 on error.</returns>
-    Public Function ImportCsvSync(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal tableName As String, ByVal csvText As String, ByVal deleteFirst As Boolean, ByVal splitMode As Integer, ByVal headerMode As Integer, ByVal quoteMode As Integer, ByVal key As String _
+    Public Function ImportCsvSync(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal tableName As String, ByVal csvText As String, ByVal deleteFirst As Boolean, ByVal quoteType As Integer, ByVal headerMode As Integer, ByVal escapeType As Integer, ByVal key As String _
                                                , ByRef message As String, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
         Dim readCount, fieldCount As Integer
         Dim columnList As String
@@ -788,7 +788,7 @@ Public Class OdbcCsvService
                             line = cipher.DecryptWithKeyBytes(line, keyBytes, seed.NextValue(), True)
                         End If
 
-                        readCount = builder.atCSV分解(line, fields, splitMode, quoteMode, ",")
+                        readCount = builder.atCSV分解(line, fields, quoteType, escapeType, ",")
 
                         If readCount <> fieldCount Then
                             MsgBox("書き込み先テーブルの項目数と、ＣＳＶの項目数が一致しません  " & vbCrLf & _

@@ -451,9 +451,9 @@ Public Class ContinuousImportForm
         Dim CSVファイル名 As String = ""
         Dim SYUBETU As String = ""
         Dim Angouka As String = ""
-        Dim EscapeType As Integer
+        Dim QuoteType As Integer
         Dim WAngou暗号化 As String
-        Dim Encode As Integer
+        Dim EscapeType As Integer
         Dim 日付整数化 As Boolean
         Dim 後ろ空白削除 As Boolean
         Dim i As Integer
@@ -484,23 +484,23 @@ Public Class ContinuousImportForm
 
         Select Case _cmbEscapeType.Text
             Case "なし"
-                Encode = 0
+                EscapeType = 0
             Case "標準"
-                Encode = 1
+                EscapeType = 1
             Case "旧VB6"
-                Encode = 2
+                EscapeType = 2
             Case Else
-                Encode = 2
+                EscapeType = 2
         End Select
 
         If RdB囲まない.Checked Then
-            EscapeType = 0
+            QuoteType = 0
         ElseIf RdBダブルダブルクォーテーションで囲む.Checked Then
-            EscapeType = 1
+            QuoteType = 1
         ElseIf RdBシングルダブルクォーテーションで囲む.Checked Then
-            EscapeType = 2
+            QuoteType = 2
         Else
-            EscapeType = 0
+            QuoteType = 0
         End If
 
         If chk日付文字整数化.Checked Then
@@ -545,7 +545,7 @@ Public Class ContinuousImportForm
                 Lbx結果.Items.Add("****   No " & 件数 & "  *************************  " & Winp(0) & "     " & CSV区切文字)
 
                 If (Cmb暗号化.SelectedIndex < 2) Then
-                    WRet = Me.CSV_Touroku(_odbcConnection, SYUBETU, CSVファイル名, chkインポート前にテーブルを削除する.Checked, EscapeType, CSVタイトルの行数, Encode, WAngou暗号化, WError, _lblStatusBar, 日付整数化, 後ろ空白削除)
+                    WRet = Me.CSV_Touroku(_odbcConnection, SYUBETU, CSVファイル名, chkインポート前にテーブルを削除する.Checked, QuoteType, CSVタイトルの行数, EscapeType, WAngou暗号化, WError, _lblStatusBar, 日付整数化, 後ろ空白削除)
 
                     If WRet < 0 Then
                         Lbx結果.Items.Add("失敗 ! ")
@@ -559,7 +559,7 @@ Public Class ContinuousImportForm
                     Lbx結果.Items.Add("成功  件数=" & WRet)
 
                 Else
-                    WRet = CsvExportImport.ImportFromCsv(_odbcConnection, _txtTableName.Text.Trim, _txtInFileName.Text, Nothing, chkインポート前にテーブルを削除する.Checked, EscapeType, CSVタイトルの行数, Encode, WAngou暗号化, WError, _lblStatusBar, 日付整数化, 後ろ空白削除)
+                    WRet = CsvExportImport.ImportFromCsv(_odbcConnection, _txtTableName.Text.Trim, _txtInFileName.Text, Nothing, chkインポート前にテーブルを削除する.Checked, QuoteType, CSVタイトルの行数, EscapeType, WAngou暗号化, WError, _lblStatusBar, 日付整数化, 後ろ空白削除)
 
                     If WRet < 0 Then
                         Lbx結果.Items.Add("失敗 ! ")
@@ -614,9 +614,9 @@ Public Class ContinuousImportForm
                             , ByVal テーブル名 As String _
                             , ByVal CSVファイル名 As String _
                             , ByVal Inport時にテーブルを削除する As Boolean _
-                            , ByVal EscapeType As Integer _
+                            , ByVal QuoteType As Integer _
                             , ByVal CSVタイトルの行数 As Integer _
-                            , ByVal Encode As Integer _
+                            , ByVal EscapeType As Integer _
                             , ByVal Angougata As String _
                             , ByRef egout_str As String _
                             , ByRef Refhyouji3 As System.Windows.Forms.Label _
@@ -628,7 +628,7 @@ Public Class ContinuousImportForm
         Dim strSQL As String = ""
         Dim i As Integer = 0
         Dim strSQL2 As String = ""
-        Dim wcou2 As Integer = 0
+        Dim col As Integer = 0
         Dim RetShori As Integer
         Dim iret As Integer = 0
         Dim strSQL削除 As String = ""
@@ -723,7 +723,7 @@ Public Class ContinuousImportForm
                                 Readstr = YesNOEncode.DecryptWithKeyBytes(Readstr, 鍵Bytes, 鍵Seed.NextValue(), True)
                             End If
 
-                            dblHenkan = Log標準.atCSV分解(Readstr, item_tence, EscapeType, Encode, ",")
+                            dblHenkan = Log標準.atCSV分解(Readstr, item_tence, QuoteType, EscapeType, ",")
                             If item_tence.Length <> インポートテーブル属性 Then
                                 MsgBox("書き込み先テーブルの項目数と、ＣＳＶの項目数が一致しません  " & vbCrLf & _
                                 "ＤＢ項目数=" & インポートテーブル属性 & "   テーブル名=" & テーブル名 & vbCrLf & "CSV 項目数=" & dblHenkan & "   行の内容=" & Readstr)
@@ -739,20 +739,20 @@ Public Class ContinuousImportForm
                             strSQL2 = " Insert Into " & テーブル名 & " " & strSQL & " Values ("
 
                             vareable = ""
-                            For wcou2 = 0 To インポートテーブル属性 - 1
-                                If wcou2 > 0 Then
+                            For col = 0 To インポートテーブル属性 - 1
+                                If col > 0 Then
                                     vareable = vareable & ","
                                 End If
-                                If Read列属性(wcou2).TYPE_GROUP = 1 Then
-                                    vareable = vareable & "'" & Log標準.atCutStringSQL(item_tence(wcou2), Read列属性(wcou2).COLUMN_SIZE, False) & "'"
-                                ElseIf Read列属性(wcou2).DATA_TYPE = 93 Then
+                                If Read列属性(col).TYPE_GROUP = 1 Then
+                                    vareable = vareable & "'" & Log標準.atCutStringSQL(item_tence(col), Read列属性(col).COLUMN_SIZE, False) & "'"
+                                ElseIf Read列属性(col).DATA_TYPE = 93 Then
                                     If CheckDate Then
-                                        vareable = vareable & Log標準.AtSQL_日付値(item_tence(wcou2))
+                                        vareable = vareable & Log標準.AtSQL_日付値(item_tence(col))
                                     Else
-                                        vareable = vareable & item_tence(wcou2)
+                                        vareable = vareable & item_tence(col)
                                     End If
                                 Else
-                                    vareable = vareable & item_tence(wcou2)
+                                    vareable = vareable & item_tence(col)
                                 End If
                             Next
 

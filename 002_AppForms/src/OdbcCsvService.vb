@@ -650,7 +650,6 @@ Public Class OdbcCsvService
         Dim srcIndex As Integer
         Dim values(specs.Length - 1) As String
         srcIndex = 0
-        srcIndex = 0
         Dim i As Integer
         For i = 0 To specs.Length - 1
             If specs(i).IsLiteral = True Then

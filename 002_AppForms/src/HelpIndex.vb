@@ -70,61 +70,61 @@ Partial Public Class HelpIndex
         End Get
     End Property
 
-    Public Sub New(Optional ByVal rs As String = "")
-        If rs.Trim <> "" Then
-            Dim rrn As Integer = SetHelpFolder(rs)
+    Public Sub New(Optional ByVal baseFolder As String = "")
+        If baseFolder.Trim <> "" Then
+            Dim result As Integer = SetHelpFolder(baseFolder)
         End If
     End Sub
 
     ''' <summary>
     ''' ヘルプファイルの'_http'以前のパスをセット
     ''' </summary>
-    ''' <param name="rs"></param>
+    ''' <param name="baseFolder"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function SetHelpFolder(ByVal rs As String) As Integer
-        ' Cleared on every call, even when rs is blank, so the next ShowHelp reloads the index.
+    Public Function SetHelpFolder(ByVal baseFolder As String) As Integer
+        ' Cleared on every call, even when baseFolder is blank, so the next ShowHelp reloads the index.
         mbIndexInit = False
         ' A blank argument keeps the current help folder.
-        If rs.Trim <> "" Then msHelpPath = rs.Trim
+        If baseFolder.Trim <> "" Then msHelpPath = baseFolder.Trim
         Return 1
     End Function
 
     ''' <summary>
     ''' HttpToText+
     ''' </summary>
-    ''' <param name="rs"></param>
-    ''' <param name="rb"></param>
+    ''' <param name="srcUrl"></param>
+    ''' <param name="localFile"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetTextFileWithRetry(ByVal rs As String, ByVal rb As String) As Integer
-        Dim rsEr As String = ""
+    Public Function GetTextFileWithRetry(ByVal srcUrl As String, ByVal localFile As String) As Integer
+        Dim errMsg As String = ""
         ' A result of 0 or more ends the loop at once. A negative result counts as a failure, so
         ' at most 3 attempts are made.
         For ii = 0 To miBaiCNT - 1
-            Dim ires As Integer = GetTextFile(rs, rb, rsEr)
-            If ires >= 0 Then
-                Return ires
+            Dim result As Integer = GetTextFile(srcUrl, localFile, errMsg)
+            If result >= 0 Then
+                Return result
             Else
                 clsHt.AtSleep(miWAIT)
             End If
         Next
         ' Shown only after all miBaiCNT attempts have failed.
-        MessageBox.Show("Error on ClsHttpUpDown.GetTextFile" & vbCrLf & vbCrLf & rsEr, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Error on ClsHttpUpDown.GetTextFile" & vbCrLf & vbCrLf & errMsg, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Return -1
     End Function
 
     ''' <summary>
-    ''' One download of rs to the local file rb: 1 on success, -1 with the message in rsEr.
+    ''' One download of srcUrl to the local file localFile: 1 on success, -1 with the message in errMsg.
     ''' </summary>
-    Private Function GetTextFile(ByVal rs As String, ByVal rb As String, ByRef rsEr As String) As Integer
+    Private Function GetTextFile(ByVal srcUrl As String, ByVal localFile As String, ByRef errMsg As String) As Integer
         Try
             Using client As New System.Net.WebClient
-                client.DownloadFile(rs, rb)
+                client.DownloadFile(srcUrl, localFile)
             End Using
             Return 1
         Catch ex As Exception
-            rsEr = ex.Message
+            errMsg = ex.Message
             Return -1
         End Try
     End Function
@@ -132,11 +132,11 @@ Partial Public Class HelpIndex
     ''' <summary>
     ''' ヘルプ・インデックスを表示する
     ''' </summary>
-    ''' <param name="rs">rs=key。key-> "TeibetuSkumi|SKUM01.htm"</param>
-    ''' <param name="rsende"></param>
+    ''' <param name="key">key-> "TeibetuSkumi|SKUM01.htm"</param>
+    ''' <param name="statusLabel"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ShowHelp(ByVal rs As String, Optional ByRef rsende As System.Windows.Forms.Label = Nothing) As Integer
+    Public Function ShowHelp(ByVal key As String, Optional ByRef statusLabel As System.Windows.Forms.Label = Nothing) As Integer
 
         ' mbFlg is also set to False when the index fails to load, so help stays off until Online
         ' is set to "True" again.
@@ -146,48 +146,48 @@ Partial Public Class HelpIndex
         End If
 
         With clsHt
-            .atStatusBar("ヘルプ 表示中。。", rsende)
+            .atStatusBar("ヘルプ 表示中。。", statusLabel)
 
             Dim riRes As Integer = 0
             ' The index is loaded once and kept until SetHelpFolder resets mbIndexInit. A load
             ' that yields 0 entries counts as a failure.
             If mbIndexInit = False Then
-                clsHt.atStatusBar("ヘルプ 初期化中", rsende)
+                clsHt.atStatusBar("ヘルプ 初期化中", statusLabel)
                 riRes = InitHelpIndex(msHelpPath)
                 If riRes > 0 Then
                     mbIndexInit = True
                 Else
                     mbIndexInit = False
                     mbFlg = False
-                    clsHt.atStatusBar("ヘルプ 初期化失敗", rsende)
+                    clsHt.atStatusBar("ヘルプ 初期化失敗", statusLabel)
                     Return -1
                 End If
             End If
 
-            clsHt.atStatusBar("ヘルプ URL準備", rsende)
+            clsHt.atStatusBar("ヘルプ URL準備", statusLabel)
 
             ' BuildHelpUrl returns "" when help is off, the folder is blank, the key is not in the
             ' index, or the URL scheme differs from the folder's.
-            Dim rsTmpURL As String = BuildHelpUrl(rs)
+            Dim rsTmpURL As String = BuildHelpUrl(key)
             If rsTmpURL.Trim = "" Then
                 MessageBox.Show("現在、ヘルプは表示できません。" & vbCrLf & vbCrLf & _
-                                "Kye= " & rs & vbCrLf & _
+                                "Kye= " & key & vbCrLf & _
                                 "URL= " & rsTmpURL _
                                 , "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                clsHt.atStatusBar("", rsende)
+                clsHt.atStatusBar("", statusLabel)
                 Return 0
             End If
             If rsTmpURL.IndexOf("\") >= 0 AndAlso rsTmpURL.IndexOf("#") < 0 Then rsTmpURL = """" & rsTmpURL & """"
 
             Try
-                clsHt.atStatusBar("ヘルプ 表示中。Process.Start", rsende)
+                clsHt.atStatusBar("ヘルプ 表示中。Process.Start", statusLabel)
                 rsTmpURL = rsTmpURL.Trim
                 ' A URL with "#" is split, and the part after it is passed as the argument. A file
                 ' name passed to Process.Start has to name the page alone, without the anchor.
                 If rsTmpURL.IndexOf("#") >= 0 Then
-                    Dim ris As String = clsHt.atStrSpritLeft(rsTmpURL, "#")
-                    Dim ris2 As String = clsHt.atStrSpritRight(rsTmpURL, "#")
-                    ClsAtFileIO.at関連付け起動(ris, "#" & ris2)
+                    Dim pageUrl As String = clsHt.atStrSpritLeft(rsTmpURL, "#")
+                    Dim anchor As String = clsHt.atStrSpritRight(rsTmpURL, "#")
+                    ClsAtFileIO.at関連付け起動(pageUrl, "#" & anchor)
                 Else
                     ClsAtFileIO.at関連付け起動(rsTmpURL.Trim)
                 End If
@@ -196,7 +196,7 @@ Partial Public Class HelpIndex
                 MessageBox.Show("Error on ClsHttpUpDown.DispHelpIndex" & vbCrLf & vbCrLf & _
                                 ex.Message _
                                 , "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                clsHt.atStatusBar("", rsende)
+                clsHt.atStatusBar("", statusLabel)
                 riRes = -1
             End Try
             Return riRes
@@ -206,78 +206,78 @@ Partial Public Class HelpIndex
     ''' <summary>
     ''' ヘルプインデックスのWeb用バージョンの取得
     ''' </summary>
-    ''' <param name="rs">代入）サーバのヘルプインデックスファイルのURL</param>
+    ''' <param name="srcUrl">代入）サーバのヘルプインデックスファイルのURL</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function DownloadHelpIndex(ByVal rs As String) As Integer
+    Public Function DownloadHelpIndex(ByVal srcUrl As String) As Integer
         ' Every download overwrites the same file in the "Ft" subfolder under the assembly's
         ' app-data folder.
-        Dim rrsTmpPath As String = clsFl.CreateAppDataSubFolder(My.Application.Info.AssemblyName, "Ft")
-        msTmpPath = rrsTmpPath & "\_tmpHttpUpDown.txt"
+        Dim tmpFolder As String = clsFl.CreateAppDataSubFolder(My.Application.Info.AssemblyName, "Ft")
+        msTmpPath = tmpFolder & "\_tmpHttpUpDown.txt"
 
-        Dim ri As Integer = 0
-        ri = GetTextFileWithRetry(rs, msTmpPath)
-        If ri < 0 Then Return ri
+        Dim result As Integer = 0
+        result = GetTextFileWithRetry(srcUrl, msTmpPath)
+        If result < 0 Then Return result
 
-        ri = ReadHelpIndexFile(msTmpPath, Entries)
-        If ri < 0 Then Return ri
-        Return ri
+        result = ReadHelpIndexFile(msTmpPath, Entries)
+        If result < 0 Then Return result
+        Return result
     End Function
 
     ''' <summary>
     ''' ヘルプインデックスのローカル用バージョンの取得
     ''' </summary>
-    ''' <param name="rs">代入）ヘルプインデックスファイルパス</param>
+    ''' <param name="srcFile">代入）ヘルプインデックスファイルパス</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overloads Function LoadIndexFromFile(ByVal rs As String) As Integer
-        Dim ri As Integer = 0
-        ri = ReadHelpIndexFile(rs, Entries)
-        If ri < 0 Then Return ri
+    Public Overloads Function LoadIndexFromFile(ByVal srcFile As String) As Integer
+        Dim result As Integer = 0
+        result = ReadHelpIndexFile(srcFile, Entries)
+        If result < 0 Then Return result
 
-        Return ri
+        Return result
     End Function
 
     ''' <summary>
     ''' ヘルプindexの取得
     ''' </summary>
-    ''' <param name="rs">代入）インデックスのテキスト</param>
+    ''' <param name="text">代入）インデックスのテキスト</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ParseIndexText(ByVal rs As String) As Integer
-        Dim rs1() As String = New String() {}
-        rs1 = Split(rs, vbCrLf)
-        Dim ri As Integer = 0
-        For ii = 0 To rs1.Length - 1
-            Dim ris2 As String = clsHt.atStrSpritLeft(rs1(ii), "'")
-            Dim rs2() As String = Split(ris2, "=")
-            If rs2.Length >= 2 Then
+    Public Function ParseIndexText(ByVal text As String) As Integer
+        Dim lines() As String = New String() {}
+        lines = Split(text, vbCrLf)
+        Dim count As Integer = 0
+        For ii = 0 To lines.Length - 1
+            Dim lineText As String = clsHt.atStrSpritLeft(lines(ii), "'")
+            Dim fields() As String = Split(lineText, "=")
+            If fields.Length >= 2 Then
                 ' Each line of the form key=url[=note] adds one entry, and lines without "=" are
                 ' skipped. If no line matches, Entries keeps its earlier contents.
-                ReDim Preserve Entries(ri)
-                Entries(ri).Key = rs2(0).Trim
-                Entries(ri).Url = rs2(1).Trim
-                If rs2.Length >= 3 Then
-                    Entries(ri).Note = rs2(2).Trim
+                ReDim Preserve Entries(count)
+                Entries(count).Key = fields(0).Trim
+                Entries(count).Url = fields(1).Trim
+                If fields.Length >= 3 Then
+                    Entries(count).Note = fields(2).Trim
                 Else
-                    Entries(ri).Note = ""
+                    Entries(count).Note = ""
                 End If
-                ri = ri + 1
+                count = count + 1
             End If
         Next
 
-        Return ri
+        Return count
     End Function
 
 #Region "略"
-    Public Overloads Function FindUrl(ByVal rs As String) As String
+    Public Overloads Function FindUrl(ByVal key As String) As String
         If mbFlg = False Then Return ""
-        Dim ris As String = ""
+        Dim url As String = ""
 
         For ii = 0 To Entries.Length - 1
             ' The match ignores case and surrounding spaces, and the first match wins, so a later
             ' duplicate key is never used.
-            If Entries(ii).Key.ToLower.Trim = rs.ToLower.Trim Then
+            If Entries(ii).Key.ToLower.Trim = key.ToLower.Trim Then
                 Return Entries(ii).Url
             End If
         Next
@@ -289,40 +289,40 @@ Partial Public Class HelpIndex
     ''' Return "Http://~~~/htmlファイル名"
     ''' keyからURLを返す
     ''' </summary>
-    ''' <param name="rsBig"></param>
+    ''' <param name="key"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overloads Function BuildHelpUrl(ByVal rsBig As String) As String
+    Public Overloads Function BuildHelpUrl(ByVal key As String) As String
         If mbFlg = False Then Return ""
-        Dim rs As String
-        Dim ris As String
-        Dim msUlidsp As String
+        Dim pageUrl As String
+        Dim url As String
+        Dim separator As String
 
         Dim bUl As Boolean = True
-        msUlidsp = "/"
+        separator = "/"
         If msHelpPath.Trim = "" Then Return ""
         ' A backslash anywhere in the folder selects local-path mode: "\" separators and no scheme
         ' check.
-        If msHelpPath.IndexOf("\") >= 0 Then bUl = False : msUlidsp = "\"
+        If msHelpPath.IndexOf("\") >= 0 Then bUl = False : separator = "\"
 
-        rs = FindUrl(rsBig)
-        If rs = "" Then Return ""
+        pageUrl = FindUrl(key)
+        If pageUrl = "" Then Return ""
         ' This writes back to the field, so HelpFolder returns the adjusted value afterwards.
-        msHelpPath = clsHt.atStrRightIsDell(msHelpPath, msUlidsp)
-        rs = clsHt.atStrLeftIsAdd(rs, msUlidsp)  '/gj/ActionList.htm#Ctl-TbTekiyoCD
+        msHelpPath = clsHt.atStrRightIsDell(msHelpPath, separator)
+        pageUrl = clsHt.atStrLeftIsAdd(pageUrl, separator)  '/gj/ActionList.htm#Ctl-TbTekiyoCD
 
-        ris = msHelpPath & rs
+        url = msHelpPath & pageUrl
         If bUl = True Then
-            ris = ris.Replace("\", "/")
-            ris = RemoveDotDirs(ris)
+            url = url.Replace("\", "/")
+            url = RemoveDotDirs(url)
             ' The scheme check runs only in URL mode. A mismatch returns "", which ShowHelp
             ' reports as help not available.
-            If Not HasSameScheme(ris, msHelpPath) Then Return ""
+            If Not HasSameScheme(url, msHelpPath) Then Return ""
         Else
-            ris = ris.Replace("/", "\")
-            ris = RemoveDotDirs(ris, "\")
+            url = url.Replace("/", "\")
+            url = RemoveDotDirs(url, "\")
         End If
-        Return ris
+        Return url
     End Function
 
     ''' <summary>
@@ -343,103 +343,103 @@ Partial Public Class HelpIndex
     ''' <summary>
     ''' ".." による階層を除去する。
     ''' </summary>
-    ''' <param name="rs"></param>
+    ''' <param name="url"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function RemoveDotDirs(ByVal rs As String, Optional ByVal rs2 As String = "/") As String
+    Private Function RemoveDotDirs(ByVal url As String, Optional ByVal separator As String = "/") As String
         ' Example: "/gj/sub/../ActionList.htm" gives "/gj/ActionList.htm". A ".." removes the
         ' nearest earlier non-empty segment, and a ".." with nothing before it is simply dropped.
-        Dim rss1() As String = Split(rs, rs2)
-        Dim bUnc As Boolean = rss1.Length > 1 AndAlso rss1(0) = "" AndAlso rss1(1) = ""
-        Dim ris As String
-        ris = ""
-        For ii = 0 To rss1.Length - 1
-            If rss1(ii).Trim = ".." Then
+        Dim segments() As String = Split(url, separator)
+        Dim bUnc As Boolean = segments.Length > 1 AndAlso segments(0) = "" AndAlso segments(1) = ""
+        Dim result As String
+        result = ""
+        For ii = 0 To segments.Length - 1
+            If segments(ii).Trim = ".." Then
                 For jj = ii - 1 To 0 Step -1
-                    If rss1(jj).Trim <> "" And rss1(jj).Trim <> ".." Then
-                        rss1(ii) = "" : rss1(jj) = ""
+                    If segments(jj).Trim <> "" And segments(jj).Trim <> ".." Then
+                        segments(ii) = "" : segments(jj) = ""
                         Exit For
                     End If
                 Next
             End If
         Next
 
-        ris = ""
-        For ii = 0 To rss1.Length - 1
+        result = ""
+        For ii = 0 To segments.Length - 1
             ' Empty segments are dropped, so doubled separators do not survive, except the one after a
             ' scheme ("http:" + "" keeps "http://") and the leading pair of a shared folder ("\\srv").
-            If (rss1(ii).Trim <> "" And rss1(ii).Trim <> "..") Or (ii = 1 And (rss1(0).EndsWith(":") Or bUnc)) Then
-                ris = ris & rs2 & rss1(ii).Trim
+            If (segments(ii).Trim <> "" And segments(ii).Trim <> "..") Or (ii = 1 And (segments(0).EndsWith(":") Or bUnc)) Then
+                result = result & separator & segments(ii).Trim
             End If
         Next
 
-        If clsHt.atStrLeft(rs, 1) <> rs2 Then
-            ris = clsHt.atStrLeftIsDell(ris, rs2)
+        If clsHt.atStrLeft(url, 1) <> separator Then
+            result = clsHt.atStrLeftIsDell(result, separator)
         End If
 
-        Return ris
+        Return result
     End Function
 #End Region
 
     ''' <summary>
     ''' ヘルプインデックスを初期化する
     ''' </summary>
-    ''' <param name="rs"></param>
+    ''' <param name="baseFolder"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function InitHelpIndex(ByVal rs As String) As Integer
+    Private Function InitHelpIndex(ByVal baseFolder As String) As Integer
         If mbFlg = False Then Return 0
-        Dim ris As String = ""
-        Dim ri As Integer = 0
+        Dim indexPath As String = ""
+        Dim result As Integer = 0
         ' The same backslash test as BuildHelpUrl decides whether helpindex.txt is read locally or
         ' downloaded.
         If msHelpPath.IndexOf("\") >= 0 Then
-            ris = clsHt.atStrRightIsDell(msHelpPath, "\") & HELP_INX_FILE_KEY1
-            ris = ris.Replace("/", "\")
-            ri = LoadIndexFromFile(ris)
+            indexPath = clsHt.atStrRightIsDell(msHelpPath, "\") & HELP_INX_FILE_KEY1
+            indexPath = indexPath.Replace("/", "\")
+            result = LoadIndexFromFile(indexPath)
         Else
-            ris = clsHt.atStrRightIsDell(msHelpPath, "/") & HELP_INX_FILE_KEY1
-            ris = ris.Replace("\", "/")
-            ri = DownloadHelpIndex(ris)
+            indexPath = clsHt.atStrRightIsDell(msHelpPath, "/") & HELP_INX_FILE_KEY1
+            indexPath = indexPath.Replace("\", "/")
+            result = DownloadHelpIndex(indexPath)
         End If
-        Return ri
+        Return result
     End Function
 
 
-    Private Function ReadHelpIndexFile(ByVal rs As String, ByRef rs1() As HelpEntry) As Integer
+    Private Function ReadHelpIndexFile(ByVal localFile As String, ByRef list() As HelpEntry) As Integer
 
-        Dim rsTmp() As String = New String() {}
-        Dim ris As String = ""
-        ris = clsFl.ReadSjisText(rs, "utf-8")
+        Dim lines() As String = New String() {}
+        Dim text As String = ""
+        text = clsFl.ReadSjisText(localFile, "utf-8")
         ' An empty or blank file returns -1, which ShowHelp treats as a failed initialisation.
-        If ris.Trim = "" Then Return -1
+        If text.Trim = "" Then Return -1
         ' CRLF is tried first, then LF. Text with neither becomes a single line.
-        If ris.IndexOf(vbCrLf) >= 0 Then
-            rsTmp = Split(ris, vbCrLf)
-        ElseIf ris.IndexOf(vbLf) >= 0 Then
-            rsTmp = Split(ris, vbLf)
+        If text.IndexOf(vbCrLf) >= 0 Then
+            lines = Split(text, vbCrLf)
+        ElseIf text.IndexOf(vbLf) >= 0 Then
+            lines = Split(text, vbLf)
         Else
-            rsTmp = Split(ris, vbCrLf)
+            lines = Split(text, vbCrLf)
         End If
 
-        Dim ri As Integer = 0
-        For ii = 0 To rsTmp.Length - 1
-            Dim ris2 As String = clsHt.atStrSpritLeft(rsTmp(ii), "'")
-            Dim rsTmp2() As String = Split(ris2, "=")
-            If rsTmp2.Length >= 2 Then
-                ReDim Preserve rs1(ri)
-                rs1(ri).Key = rsTmp2(0).Trim
-                rs1(ri).Url = rsTmp2(1).Trim
-                If rsTmp2.Length >= 3 Then
-                    Entries(ri).Note = rsTmp2(2).Trim
+        Dim count As Integer = 0
+        For ii = 0 To lines.Length - 1
+            Dim lineText As String = clsHt.atStrSpritLeft(lines(ii), "'")
+            Dim fields() As String = Split(lineText, "=")
+            If fields.Length >= 2 Then
+                ReDim Preserve list(count)
+                list(count).Key = fields(0).Trim
+                list(count).Url = fields(1).Trim
+                If fields.Length >= 3 Then
+                    Entries(count).Note = fields(2).Trim
                 Else
-                    Entries(ri).Note = ""
+                    Entries(count).Note = ""
                 End If
-                ri = ri + 1
+                count = count + 1
             End If
         Next
 
-        Return ri
+        Return count
     End Function
 
 End Class

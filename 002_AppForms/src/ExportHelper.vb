@@ -13,191 +13,191 @@ Module ExportHelper
     ''' <summary>
     ''' すべてのフィールドを取得する（DataGridViewに表示）
     ''' </summary>
-    ''' <param name="rs"></param>
-    ''' <param name="rb"></param>
-    ''' <param name="dtg"></param>
-    ''' <param name="rud"></param>
+    ''' <param name="connectionString"></param>
+    ''' <param name="tableName"></param>
+    ''' <param name="grid"></param>
+    ''' <param name="columns"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function FillGrid(ByRef rs As String, rb As String, ByRef dtg As System.Windows.Forms.DataGridView, ByRef rud() As ClsAtODBC.atODBCSchemaColumnType) As Integer
+    Public Function FillGrid(ByRef connectionString As String, tableName As String, ByRef grid As System.Windows.Forms.DataGridView, ByRef columns() As ClsAtODBC.atODBCSchemaColumnType) As Integer
 
-        Dim ris As String = ""
-        Dim rsck As String = ""
+        Dim errMsg As String = ""
+        Dim keyMark As String = ""
 
 
-        rud = New ClsAtODBC.atODBCSchemaColumnType() {}
-        Dim ri As Integer
+        columns = New ClsAtODBC.atODBCSchemaColumnType() {}
+        Dim result As Integer
         ' On failure, the grid is left as it was, because Rows.Clear runs only after this check.
-        ri = clsSq.GetSchemaColumn(rs, rb, rud, ris, True, False)
-        If ri <= 0 Then
+        result = clsSq.GetSchemaColumn(connectionString, tableName, columns, errMsg, True, False)
+        If result <= 0 Then
             MessageBox.Show("テーブル列情報の取得に失敗しました。" & vbCrLf & _
-                            ris, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            errMsg, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
         End If
 
-        dtg.Rows.Clear()
+        grid.Rows.Clear()
 
-        For ii = 0 To rud.Length - 1
-            ' hpx = 1 marks a key column, the same flag BuildKeyColumnList uses for the primary
+        For ii = 0 To columns.Length - 1
+            ' Pkey = 1 marks a key column, the same flag BuildKeyColumnList uses for the primary
             ' key.
-            If rud(ii).Pkey = 1 Then
-                rsck = "○"
+            If columns(ii).Pkey = 1 Then
+                keyMark = "○"
             Else
-                rsck = ""
+                keyMark = ""
             End If
             ' The grid needs at least six columns in this order.
-            dtg.Rows.Add(New Object() {rud(ii).COLUMN_NAME, rud(ii).DATA_TYPE, rud(ii).TYPE_NAME, _
-                                       clsSq.DatatypeName(rud(ii).DATA_TYPE), rsck, _
-                                       rud(ii).COLUMN_SIZE})
+            grid.Rows.Add(New Object() {columns(ii).COLUMN_NAME, columns(ii).DATA_TYPE, columns(ii).TYPE_NAME, _
+                                       clsSq.DatatypeName(columns(ii).DATA_TYPE), keyMark, _
+                                       columns(ii).COLUMN_SIZE})
         Next
-        dtg.Columns(0).Width = 140
-        dtg.AlternatingRowsDefaultCellStyle.BackColor = Color.AliceBlue
-        dtg.AutoResizeColumns()
-        dtg.Refresh()
-        dtg.AllowUserToResizeColumns = True
+        grid.Columns(0).Width = 140
+        grid.AlternatingRowsDefaultCellStyle.BackColor = Color.AliceBlue
+        grid.AutoResizeColumns()
+        grid.Refresh()
+        grid.AllowUserToResizeColumns = True
         Return 1
     End Function
 
-    Public Function ExportExcel(ByRef clsSql As SqlMacroRunner, ByVal ri As Integer, rs1 As String, ByRef rsende As Label) As Integer
-        Dim ris As String
-        Dim ro As Object
-        Dim rs2 As String
+    Public Function ExportExcel(ByRef clsSql As SqlMacroRunner, ByVal dbNo As Integer, tableName As String, ByRef statusLabel As Label) As Integer
+        Dim outPath As String
+        Dim errMsg As Object
+        Dim sql As String
         Const csXLS As String = ".xls"
-        Dim ri2 As Integer = 0
+        Dim count As Integer = 0
 
-        rs2 = "select * from " & rs1
-        ris = clsSql.OutFolder & "\" & rs1 & csXLS
-        ro = ""
+        sql = "select * from " & tableName
+        outPath = clsSql.OutFolder & "\" & tableName & csXLS
+        errMsg = ""
         ' Any existing file of the same name goes through ArchiveFileSilently before the export
         ' writes it.
-        clsFl.ArchiveFileSilently(ris, 10)
-        ri2 = clsSq.SQLToXls(clsSql.GetConnection(ri), rs2, ris, ro, rsende)
-        If ri2 < 0 Then
-            rsende.Text = "エクセル出力失敗 " & ro
-            MessageBox.Show("Error On OutXlsAll" & vbCrLf & ro & vbCrLf & "", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return ri2
+        clsFl.ArchiveFileSilently(outPath, 10)
+        count = clsSq.SQLToXls(clsSql.GetConnection(dbNo), sql, outPath, errMsg, statusLabel)
+        If count < 0 Then
+            statusLabel.Text = "エクセル出力失敗 " & errMsg
+            MessageBox.Show("Error On OutXlsAll" & vbCrLf & errMsg & vbCrLf & "", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return count
         End If
 
-        Dim rssheetname As String = IO.Path.GetFileNameWithoutExtension(ris)
-        Dim ress As Integer = clsXL.WriteExcelFile(ris, rssheetname, "", "", "", clsHt.atGetNow日時文字列(), rsende, False, 14, True, 1, 1)
+        Dim sheetName As String = IO.Path.GetFileNameWithoutExtension(outPath)
+        clsXL.WriteExcelFile(outPath, sheetName, "", "", "", clsHt.atGetNow日時文字列(), statusLabel, False, 14, True, 1, 1)
 
-        ClsAtFileIO.at関連付け起動(ris)
-        rsende.Text = "エクセル出力成功 件数= " & CStr(ri2)
+        ClsAtFileIO.at関連付け起動(outPath)
+        statusLabel.Text = "エクセル出力成功 件数= " & CStr(count)
 
-        Return ri2
+        Return count
     End Function
 
-    Public Function ExportCsv(ByRef clsSql As SqlMacroRunner, ByVal ri As Integer, rs1 As String, ByRef rsende As Label) As Integer
-        Dim ris As String
-        Dim ro As Object
-        Dim rs2 As String
-        Dim ri2 As Integer = 0
+    Public Function ExportCsv(ByRef clsSql As SqlMacroRunner, ByVal dbNo As Integer, tableName As String, ByRef statusLabel As Label) As Integer
+        Dim outPath As String
+        Dim errMsg As Object
+        Dim sql As String
+        Dim count As Integer = 0
         Const csXLS As String = ".txt"
 
-        rs2 = "select * from " & rs1
-        ris = clsSql.OutFolder & "\" & rs1 & csXLS
-        ro = ""
-        clsFl.ArchiveFileSilently(ris, 10)
-        ri2 = clsSq.SQLToCsv(clsSql.GetConnection(ri), rs2, ris, ro, rsende)
-        If ri2 < 0 Then
-            rsende.Text = "CSV出力失敗 " & ro
-            MessageBox.Show("Error On OutCSVAll" & vbCrLf & ro & vbCrLf & "", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return ri2
+        sql = "select * from " & tableName
+        outPath = clsSql.OutFolder & "\" & tableName & csXLS
+        errMsg = ""
+        clsFl.ArchiveFileSilently(outPath, 10)
+        count = clsSq.SQLToCsv(clsSql.GetConnection(dbNo), sql, outPath, errMsg, statusLabel)
+        If count < 0 Then
+            statusLabel.Text = "CSV出力失敗 " & errMsg
+            MessageBox.Show("Error On OutCSVAll" & vbCrLf & errMsg & vbCrLf & "", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return count
         End If
 
         ' Outputs of 100000 rows or more are not opened automatically. Only the path is shown.
-        If ri2 < 100000 Then
-            ClsAtFileIO.at関連付け起動(ris)
+        If count < 100000 Then
+            ClsAtFileIO.at関連付け起動(outPath)
         Else
-            System.Windows.Forms.MessageBox.Show("CSV出力終了" & vbCrLf & vbCrLf & "ファイル名= " & ris & vbCrLf & vbCrLf, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            System.Windows.Forms.MessageBox.Show("CSV出力終了" & vbCrLf & vbCrLf & "ファイル名= " & outPath & vbCrLf & vbCrLf, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        rsende.Text = "CSV出力成功 件数= " & CStr(ri2)
-        Return ri2
+        statusLabel.Text = "CSV出力成功 件数= " & CStr(count)
+        Return count
 
     End Function
 
-    Public Function CopyTableToNew(ByRef clsSql As SqlMacroRunner, ByVal ri As Integer, rs1 As String, ByRef ro As Object, ByRef rsende As Label, Optional rbase As String = "9") As Integer
-        Dim rud() As ClsAtODBC.atODBCSchemaColumnType = New ClsAtODBC.atODBCSchemaColumnType() {}
-        Dim rsCol As String = ""
-        Dim bcar(0) As SqlMacroRunner.SystemVariable
-        Dim ri2 As Integer = 0
-        bcar(0).Name = ""
-        bcar(0).Value = ""
-        ' Column info is read from the source connection ri before copying. SELECT INTO does not
+    Public Function CopyTableToNew(ByRef clsSql As SqlMacroRunner, ByVal dbNo As Integer, tableName As String, ByRef errMsg As Object, ByRef statusLabel As Label, Optional targetDbNo As String = "9") As Integer
+        Dim columns() As ClsAtODBC.atODBCSchemaColumnType = New ClsAtODBC.atODBCSchemaColumnType() {}
+        Dim dropSql As String = ""
+        Dim sysVars(0) As SqlMacroRunner.SystemVariable
+        Dim result As Integer = 0
+        sysVars(0).Name = ""
+        sysVars(0).Value = ""
+        ' Column info is read from the source connection dbNo before copying. SELECT INTO does not
         ' carry the primary key, so these flags are needed to restore it.
-        ri2 = clsSq.GetSchemaColumn(clsSql.GetConnectionString(CInt(Val(ri))), rs1, rud, ro, True, False)
-        clsHt.atStatusBar(rs1 & " テーブル削除中。", rsende)
-        rsCol = " DROP Table " & rs1
+        result = clsSq.GetSchemaColumn(clsSql.GetConnectionString(CInt(Val(dbNo))), tableName, columns, errMsg, True, False)
+        clsHt.atStatusBar(tableName & " テーブル削除中。", statusLabel)
+        dropSql = " DROP Table " & tableName
         ' Errors are ignored, so a target table that does not exist yet does not stop the copy.
         Try
             Dim rsTmp As Object = ""
-            ri2 = clsSq.SQLExe(clsSql.GetConnection(CInt(Val(rbase))), rsCol, rsTmp)
+            result = clsSq.SQLExe(clsSql.GetConnection(CInt(Val(targetDbNo))), dropSql, rsTmp)
         Catch ex As Exception
 
         End Try
 
-        clsHt.atStatusBar(rs1 & " データ抽出中。", rsende)
+        clsHt.atStatusBar(tableName & " データ抽出中。", statusLabel)
 
-        Dim rscar(0) As String
-        ' The new table is created under rbase, the connection the DROP used, and is filled from
-        ' rs1 on connection ri.
-        rscar(0) = "$(" & rbase & ")" & "select * into " & rs1 & " from " & "$(" & ri.ToString & ")." & rs1.Trim
-        ri2 = clsSql.ExecuteStatements(rscar, bcar, 2, Nothing, Nothing, "", rsende, ro)
-        clsHt.atStatusBar("", rsende)
+        Dim statements(0) As String
+        ' The new table is created under targetDbNo, the connection the DROP used, and is filled from
+        ' tableName on connection dbNo.
+        statements(0) = "$(" & targetDbNo & ")" & "select * into " & tableName & " from " & "$(" & dbNo.ToString & ")." & tableName.Trim
+        result = clsSql.ExecuteStatements(statements, sysVars, 2, Nothing, Nothing, "", statusLabel, errMsg)
+        clsHt.atStatusBar("", statusLabel)
 
-        If ri2 < 0 Then
-            Return ri2
+        If result < 0 Then
+            Return result
         End If
 
-        clsHt.atStatusBar(rs1 & " プライマリーキーセット中。", rsende)
+        clsHt.atStatusBar(tableName & " プライマリーキーセット中。", statusLabel)
         ' The key result does not change the return value. The copy counts as successful even if
         ' the key cannot be set.
-        Dim riKey As Integer = SetPrimaryKey(clsSql, rud, rs1, rbase)
-        clsHt.atStatusBar("", rsende)
+        SetPrimaryKey(clsSql, columns, tableName, targetDbNo)
+        clsHt.atStatusBar("", statusLabel)
 
-        Return ri2
+        Return result
     End Function
 
-    Private Function SetPrimaryKey(ByRef clsSql As SqlMacroRunner, ByRef rud As ClsAtODBC.atODBCSchemaColumnType(), ByVal rs1 As String, Optional rbase As String = "9") As Integer
-        Dim rs As String = ""
-        Dim ro As Object = ""
-        Dim ri As Integer = 0
+    Private Function SetPrimaryKey(ByRef clsSql As SqlMacroRunner, ByRef columns As ClsAtODBC.atODBCSchemaColumnType(), ByVal tableName As String, Optional targetDbNo As String = "9") As Integer
+        Dim keyColumns As String = ""
+        Dim errMsg As Object = ""
+        Dim result As Integer = 0
 
-        ro = ""
-        ri = BuildKeyColumnList(rud, rs)
+        errMsg = ""
+        result = BuildKeyColumnList(columns, keyColumns)
         ' With no key columns, no ALTER is issued.
-        If ri < 1 Then
+        If result < 1 Then
             'エラー
             Return 0
         End If
-        rs1 = rs1.Trim
+        tableName = tableName.Trim
 
         ' Example: table "T1" with keys A and B gives "ALTER TABLE T1 ADD  CONSTRAINT pkey_T1
         ' PRIMARY KEY (A,B  )".
-        Dim rsSql As String = "ALTER TABLE " & rs1 & " ADD " & _
-                                             " CONSTRAINT pkey_" & rs1 & _
-                                             " PRIMARY KEY (" & rs & "  )"
+        Dim rsSql As String = "ALTER TABLE " & tableName & " ADD " & _
+                                             " CONSTRAINT pkey_" & tableName & _
+                                             " PRIMARY KEY (" & keyColumns & "  )"
 
         Try
-            ri = clsSq.SQLExe(clsSql.GetConnection(CInt(Val(rbase))), rsSql, ro)
+            result = clsSq.SQLExe(clsSql.GetConnection(CInt(Val(targetDbNo))), rsSql, errMsg)
         Catch ex As Exception
 
         End Try
-        Return ri
+        Return result
     End Function
-    Private Function BuildKeyColumnList(ByRef rud As ClsAtODBC.atODBCSchemaColumnType(), ByRef rs As String) As Integer
-        Dim ri2 As Integer = 0
+    Private Function BuildKeyColumnList(ByRef columns As ClsAtODBC.atODBCSchemaColumnType(), ByRef keyColumns As String) As Integer
+        Dim count As Integer = 0
 
-        rs = ""
-        For ii = 0 To rud.Length - 1
-            If rud(ii).Pkey = 1 Then
+        keyColumns = ""
+        For ii = 0 To columns.Length - 1
+            If columns(ii).Pkey = 1 Then
                 ' Key columns are comma-separated in column order.
-                If ri2 > 0 Then rs = rs & ","
-                rs = rs & rud(ii).COLUMN_NAME
-                ri2 = ri2 + 1
+                If count > 0 Then keyColumns = keyColumns & ","
+                keyColumns = keyColumns & columns(ii).COLUMN_NAME
+                count = count + 1
             End If
         Next
-        Return ri2
+        Return count
     End Function
 
 End Module

@@ -100,8 +100,8 @@ Public Class DbAnalysisForm
             Me.OrderByCheck.Visible = True
             Me.InputFormatCheck.Visible = True
             Me.InputFormatCheck.Checked = False
-            Me.TitleLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-            Me.TitleBackLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+            Me.TitleLabel.BackColor = System.Drawing.Color.FromArgb(255, 255, 192)
+            Me.TitleBackLabel.BackColor = System.Drawing.Color.FromArgb(255, 255, 192)
             Me.OtherTableButton.Visible = True
         Else
             Me.SelectRadio.Visible = False
@@ -113,8 +113,8 @@ Public Class DbAnalysisForm
             Me.OrderByCheck.Visible = False
             Me.InputFormatCheck.Visible = False
             Me.TitleLabel.Text = "追加テーブル参照"
-            Me.TitleLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
-            Me.TitleBackLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
+            Me.TitleLabel.BackColor = System.Drawing.Color.FromArgb(255, 224, 192)
+            Me.TitleBackLabel.BackColor = System.Drawing.Color.FromArgb(255, 224, 192)
             Me.OtherTableButton.Visible = False
         End If
 
@@ -262,39 +262,36 @@ Public Class DbAnalysisForm
 
     ''' <summary>
     ''' The ODBC connection opened here is only tested and then closed. FillGrid receives the
-    ''' connection string pp, not oda. Returns -1 when the test open fails.
+    ''' connection string itself, not testConnection. Returns -1 when the test open fails.
     ''' </summary>
-    Private Function ShowColumnInfo(ByRef pp As String, ByVal qq As String) As Integer
+    Private Function ShowColumnInfo(ByRef connectionString As String, ByVal tableName As String) As Integer
         '--------------------------------------------------------
         '   機能　：　構造情報Grid に表示
-        '     引数　；  byRef pp as string     ... 接続文字列
-        '               byVal qq as string      ... テーブル名称
+        '     引数　；  byRef connectionString as string     ... 接続文字列
+        '               byVal tableName as string      ... テーブル名称
         '--------------------------------------------------------
-        Dim oda As System.Data.Odbc.OdbcConnection
+        Dim testConnection As System.Data.Odbc.OdbcConnection
         Dim u As Integer
-        Dim t As String
-        oda = New System.Data.Odbc.OdbcConnection ' データベースコネクションオブジェクト
+        testConnection = New System.Data.Odbc.OdbcConnection ' データベースコネクションオブジェクト
 
-        t = pp
-
-        u = Me.DbTool.Open(oda, t, Nothing)
+        u = Me.DbTool.Open(testConnection, connectionString, Nothing)
         If u < 1 Then
             Return -1
         End If
 
-        u = ExportHelper.FillGrid(pp, qq, Me.ColumnGridView, Me.ColumnInfos)
+        u = ExportHelper.FillGrid(connectionString, tableName, Me.ColumnGridView, Me.ColumnInfos)
 
-        If oda.State <> 0 Then ' 0 = closed
-            oda.Close()
+        If testConnection.State <> 0 Then ' 0 = closed
+            testConnection.Close()
         End If
-        If oda Is Nothing = False Then
-            oda.Dispose()
+        If testConnection Is Nothing = False Then
+            testConnection.Dispose()
         End If
         Return u
 
     End Function
 
-    Private Function LoadTableData(ByRef pp As System.Data.Odbc.OdbcConnection, ByVal qq As String) As Integer
+    Private Function LoadTableData(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal tableName As String) As Integer
         '-----------------------------------------------------
         '   機能　：　指定件数のレコードを取得して表示します
         '             数千万件のデータの場合、分割する必要あります。
@@ -315,8 +312,8 @@ Public Class DbAnalysisForm
         '----------------------------------
         '   2 レコード数取得 ループ
         '-----------------------------------
-        ' qq is a table name; BuildPagedSelects limits a SELECT statement.
-        t = Me.DbTool.BuildPagedSelects("Select * From " & qq, s)
+        ' BuildPagedSelects limits a SELECT statement on the table tableName.
+        t = Me.DbTool.BuildPagedSelects("Select * From " & tableName, s)
         ' The first statement that loads (v >= 0) ends the loop. For example, if the first fails
         ' and the second loads, the result is 2. It is 0 when none loads.
         For u = 0 To t.Length - 1
@@ -326,7 +323,7 @@ Public Class DbAnalysisForm
             '---------------------------------------------
             '   3 抽出用dgv にシリアルアクセスでレコード数　取得 。
             '---------------------------------------------
-            v = Me.DataTool.WriteToDGV(pp, t(u), Me.DataGridView, True, Me.StatusBarLabel, Nothing, ImportHelpers.MaxRetryCount, True)
+            v = Me.DataTool.WriteToDGV(connection, t(u), Me.DataGridView, True, Me.StatusBarLabel, Nothing, ImportHelpers.MaxRetryCount, True)
 
             If v >= 0 Then
                 ' AutoResizeColumns measures every row, so it is skipped once the grid holds 1000
@@ -759,7 +756,7 @@ Public Class DbAnalysisForm
         '   機能　：　総件数調査 サブロジック
         '------------------------------------------------------------------------------------------
         Dim sch1 As String
-        Dim sic1 As Integer
+        Dim count As Integer
         Dim j As Integer
 
         '---------------------------------------
@@ -771,7 +768,7 @@ Public Class DbAnalysisForm
         End If
 
         sch1 = "Select count(*) as n件数 from " & Me.TableNameTextBox.Text
-        sic1 = 0
+        count = 0
         j = ImportHelpers.ParseDbNumber(Me.DbNumberComboBox.Text)
 
 
@@ -779,10 +776,10 @@ Public Class DbAnalysisForm
         Me.StatusBarLabel.Text = "件数調査中。。。しばらくお待ち下さい。"
         Me.StatusBarLabel.Refresh()
 
-        sic1 = Me.DbTool.GetValue(AppGlobals.PathSettings.GetConnection(j), sch1, Nothing)
-        If sic1 >= 0 Then
-            Me.TotalCountLabel.Text = "件数= " & CStr(sic1)
-            MessageBox.Show("件数=" & CStr(sic1), "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        count = Me.DbTool.GetValue(AppGlobals.PathSettings.GetConnection(j), sch1, Nothing)
+        If count >= 0 Then
+            Me.TotalCountLabel.Text = "件数= " & CStr(count)
+            MessageBox.Show("件数=" & CStr(count), "", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             Me.TotalCountLabel.Text = ""
             MessageBox.Show("Error", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -871,10 +868,10 @@ Public Class DbAnalysisForm
     Private Sub SurveyValueDistribution()
 
         Dim sch1 As String
-        Dim sic1 As Integer
+        Dim count As Integer
 
         sch1 = ""
-        sic1 = 0
+        count = 0
 
         If Me.ColumnGridView.RowCount < 1 Then
             Exit Sub
@@ -898,7 +895,7 @@ Public Class DbAnalysisForm
             fnm = AppGlobals.PathSettings.OutFolder & "\項目値分布_" & k & ".csv"
 
             Me.FileTool.ArchiveFile(fnm, 2)
-            sic1 = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
+            count = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
 
             ClsAtFileIO.at関連付け起動(fnm)
             Me.StatusBarLabel.Text = ""
@@ -922,9 +919,9 @@ Public Class DbAnalysisForm
     Private Sub SurveyMinMax()
 
         Dim sch1 As String
-        Dim sic1 As Integer
+        Dim count As Integer
         sch1 = ""
-        sic1 = 0
+        count = 0
 
         If Me.ColumnGridView.RowCount < 1 Then
             Exit Sub
@@ -949,7 +946,7 @@ Public Class DbAnalysisForm
             fnm = AppGlobals.PathSettings.OutFolder & "\最少最大調査_" & k & ".txt"
 
             Me.FileTool.ArchiveFile(fnm, 2)
-            sic1 = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
+            count = Me.CsvTool.ExportCsv(AppGlobals.PathSettings.GetConnection(js), sch, fnm, ",", """", "", True, 0, "", sch1, Me.StatusBarLabel, "shift_jis")
 
             ClsAtFileIO.at関連付け起動(fnm)
             Me.StatusBarLabel.Text = ""
@@ -969,12 +966,12 @@ Public Class DbAnalysisForm
     ''' </summary>
     Private Sub SurveyAllMinMax()
         Dim sch1 As String
-        Dim sic1 As Integer
+        Dim count As Integer
         Dim dt1 As DataTable
         Dim minValue As Object
         Dim maxValue As Object
         sch1 = ""
-        sic1 = 0
+        count = 0
         dt1 = Nothing
 
         If Me.ColumnGridView.RowCount < 1 Then
@@ -997,8 +994,8 @@ Public Class DbAnalysisForm
                 Me.StatusBarLabel.Refresh()
                 sch = "select  min(" & k & ") as 最少値, Max(" & k & ") as 最大値 from " & Me.TableNameTextBox.Text.Trim
                 ' A result above 0 means row 0 holds min in item 0 and max in item 1.
-                sic1 = Me.DataTool.GetToDT(AppGlobals.PathSettings.GetConnection(js), sch, dt1)
-                If sic1 > 0 Then
+                count = Me.DataTool.GetToDT(AppGlobals.PathSettings.GetConnection(js), sch, dt1)
+                If count > 0 Then
                     minValue = dt1.Rows(0).Item(0)
                     maxValue = dt1.Rows(0).Item(1)
                     Me.ColumnGridView.Item(6, i).Value = minValue
@@ -1317,14 +1314,14 @@ Public Class DbAnalysisForm
     ''' Select Into mode always counts as true. Otherwise IsSelectable decides, and the result is
     ''' passed to the editor as IsTable.
     ''' </summary>
-    Private Function CanQueryTable(ByRef pp As System.Data.Odbc.OdbcConnection, ByVal qq As String) As Boolean
+    Private Function CanQueryTable(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal tableName As String) As Boolean
 
 
         If Me.SelectIntoRadio.Checked = True Then
             Return True
         End If
 
-        Return Me.DbTool.IsSelectable(pp, qq)
+        Return Me.DbTool.IsSelectable(connection, tableName)
 
     End Function
 
@@ -1333,17 +1330,17 @@ Public Class DbAnalysisForm
     ''' "txtWhere説明n") on tab page 1. Renaming a control or moving the Where tab away from index 1
     ''' makes the lookup return Nothing, and the caller then fails on .Text.
     ''' </summary>
-    Private Function GetCreateButton(ByVal sct As Integer) As Button
-        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("btn作成" & sct.ToString), System.Windows.Forms.Button)
+    Private Function GetCreateButton(ByVal conditionNo As Integer) As Button
+        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("btn作成" & conditionNo.ToString), System.Windows.Forms.Button)
     End Function
-    Private Function GetWhereTextBox(ByVal scc As Integer) As TextBox
-        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("txtWhere" & scc.ToString), System.Windows.Forms.TextBox)
+    Private Function GetWhereTextBox(ByVal conditionNo As Integer) As TextBox
+        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("txtWhere" & conditionNo.ToString), System.Windows.Forms.TextBox)
     End Function
-    Private Function GetWhereItem(ByVal sct As Integer) As TextBox
-        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("txtWhere項目" & sct.ToString), System.Windows.Forms.TextBox)
+    Private Function GetWhereItem(ByVal conditionNo As Integer) As TextBox
+        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("txtWhere項目" & conditionNo.ToString), System.Windows.Forms.TextBox)
     End Function
-    Private Function GetWhereDescription(ByVal sct As Integer) As TextBox
-        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("txtWhere説明" & sct.ToString), System.Windows.Forms.TextBox)
+    Private Function GetWhereDescription(ByVal conditionNo As Integer) As TextBox
+        Return CType(Me.ReferenceTabs.TabPages.Item(1).Controls("txtWhere説明" & conditionNo.ToString), System.Windows.Forms.TextBox)
     End Function
 
 
@@ -1381,25 +1378,25 @@ Public Class DbAnalysisForm
         '-----------------------------------------------------------
         '   機能　：　作成ボタンクリック　共通
         '-----------------------------------------------------------
-        Dim scc As Integer
+        Dim conditionNo As Integer
         Dim str As String
         Dim u As Integer
         str = CType(sender, System.Windows.Forms.Button).Name
         ' The slot number comes from the button's Name, not its Text. For example, "btn作成7" gives
         ' 7, which maps to WhereFilters(6).
-        scc = CInt(str.Substring("btn作成".Length, str.Length - "btn作成".Length))
+        conditionNo = CInt(str.Substring("btn作成".Length, str.Length - "btn作成".Length))
         u = ImportHelpers.ParseDbNumber(Me.DbNumberComboBox.Text)
 
 
-        My.Forms.WhereConditionEditor.ConditionNumber = scc
+        My.Forms.WhereConditionEditor.ConditionNumber = conditionNo
         My.Forms.WhereConditionEditor.ColumnInfos = Me.ColumnInfos
         ' The editor gets the current filter. It is stored back only on Result 1, so cancelling
         ' leaves the slot unchanged.
-        My.Forms.WhereConditionEditor.Filter = Me.WhereFilters(scc - 1)
+        My.Forms.WhereConditionEditor.Filter = Me.WhereFilters(conditionNo - 1)
         My.Forms.WhereConditionEditor.IsTable = Me.CanQueryTable(AppGlobals.PathSettings.GetConnection(u), Me.TableNameTextBox.Text.Trim)
         My.Forms.WhereConditionEditor.ShowDialog()
         If My.Forms.WhereConditionEditor.Result = 1 Then
-            Me.WhereFilters(scc - 1) = My.Forms.WhereConditionEditor.Filter
+            Me.WhereFilters(conditionNo - 1) = My.Forms.WhereConditionEditor.Filter
             Me.ShowWhereConditions()
         End If
         My.Forms.WhereConditionEditor.Dispose()

@@ -37,35 +37,35 @@ Friend Module ImportHelpers
     ''' <summary>
     ''' 抽出パラメータの初期化
     ''' </summary>
-    Public Sub ResetFilter(ByRef xxx As ColumnFilter)
-        xxx.FieldName = ""
-        xxx.FieldIndex = 0
-        xxx.FieldAlias = ""
-        xxx.FieldKind = ""
-        xxx.[Operator] = ""
-        xxx.FilterValue = ""
-        xxx.ValueQuote = ""
-        xxx.IsRawExpression = False
-        xxx.ParameterName = ""
-        xxx.ParameterType = ""
-        xxx.UseCustomFormat = False
-        xxx.ClosingText = ""
-        xxx.DefaultFormat = ""
-        xxx.OpeningText = ""
-        xxx.SuffixText = ""
-        xxx.FormatText = ""
-        xxx.InClause = ""
-        xxx.ConditionSql = ""
+    Public Sub ResetFilter(ByRef filter As ColumnFilter)
+        filter.FieldName = ""
+        filter.FieldIndex = 0
+        filter.FieldAlias = ""
+        filter.FieldKind = ""
+        filter.[Operator] = ""
+        filter.FilterValue = ""
+        filter.ValueQuote = ""
+        filter.IsRawExpression = False
+        filter.ParameterName = ""
+        filter.ParameterType = ""
+        filter.UseCustomFormat = False
+        filter.ClosingText = ""
+        filter.DefaultFormat = ""
+        filter.OpeningText = ""
+        filter.SuffixText = ""
+        filter.FormatText = ""
+        filter.InClause = ""
+        filter.ConditionSql = ""
     End Sub
 
-    Public Sub ResetFilters(ByRef xxx() As ColumnFilter)
+    Public Sub ResetFilters(ByRef filters() As ColumnFilter)
         Dim isc As Integer
-        For isc = 0 To xxx.Length - 1
-            ResetFilter(xxx(isc))
+        For isc = 0 To filters.Length - 1
+            ResetFilter(filters(isc))
         Next
     End Sub
 
-    Public Sub BuildCondition(ByRef xxx As ColumnFilter, ByVal isc As Integer)
+    Public Sub BuildCondition(ByRef filter As ColumnFilter, ByVal isc As Integer)
         Dim s4 As String
         Dim str伝票IdxTxt As String
         Dim str検索式条件txt As String
@@ -78,7 +78,7 @@ Friend Module ImportHelpers
         str伝票IdxTxt = ""
         s4 = ""
         s5 = "S"
-        Select Case xxx.FieldKind
+        Select Case filter.FieldKind
             Case "文字"
                 s5 = "S"
             Case "数値"
@@ -90,24 +90,24 @@ Friend Module ImportHelpers
         End Select
 
 
-        If xxx.FormatText.Trim = "" Then
+        If filter.FormatText.Trim = "" Then
             s4 = ""
         Else
-            s4 = "$(" + xxx.FormatText.Trim + ")"
+            s4 = "$(" + filter.FormatText.Trim + ")"
         End If
 
-        If xxx.IsRawExpression = False Then
-            If xxx.FilterValue.IndexOf("F(") >= 0 Then
-                xxx.FilterValue = ""
+        If filter.IsRawExpression = False Then
+            If filter.FilterValue.IndexOf("F(") >= 0 Then
+                filter.FilterValue = ""
             End If
-            str検索式条件txt = str検索式条件txt + xxx.FieldName + " " + xxx.[Operator] + " "
-            If xxx.[Operator].ToUpper = "IN" Then
-                str検索式条件txt += xxx.FilterValue.Trim
+            str検索式条件txt = str検索式条件txt + filter.FieldName + " " + filter.[Operator] + " "
+            If filter.[Operator].ToUpper = "IN" Then
+                str検索式条件txt += filter.FilterValue.Trim
             Else
-                If xxx.ValueQuote.Trim <> "" Then
-                    str検索式条件txt += xxx.ValueQuote.Trim + xxx.FilterValue.Trim.Replace(xxx.ValueQuote.Trim, xxx.ValueQuote.Trim + xxx.ValueQuote.Trim) + xxx.ValueQuote.Trim
+                If filter.ValueQuote.Trim <> "" Then
+                    str検索式条件txt += filter.ValueQuote.Trim + filter.FilterValue.Trim.Replace(filter.ValueQuote.Trim, filter.ValueQuote.Trim + filter.ValueQuote.Trim) + filter.ValueQuote.Trim
                 Else
-                    str検索式条件txt += xxx.ValueQuote.Trim + xxx.FilterValue.Trim + xxx.ValueQuote.Trim
+                    str検索式条件txt += filter.ValueQuote.Trim + filter.FilterValue.Trim + filter.ValueQuote.Trim
                 End If
             End If
 
@@ -115,34 +115,34 @@ Friend Module ImportHelpers
 
         Else
 
-            str検索式条件txt = str検索式条件txt + xxx.FieldName + " " + xxx.[Operator] + " "
-            If xxx.[Operator].ToUpper = "IN" Then
-                str検索式条件txt += xxx.FilterValue.Trim
+            str検索式条件txt = str検索式条件txt + filter.FieldName + " " + filter.[Operator] + " "
+            If filter.[Operator].ToUpper = "IN" Then
+                str検索式条件txt += filter.FilterValue.Trim
             Else
-                str検索式条件txt += xxx.ValueQuote.Trim + s2 + xxx.ValueQuote.Trim
+                str検索式条件txt += filter.ValueQuote.Trim + s2 + filter.ValueQuote.Trim
             End If
             str伝票IdxTxt = str伝票IdxTxt + s2 + "=<$" _
-                  + xxx.ParameterName.Trim + ";" _
+                  + filter.ParameterName.Trim + ";" _
                   + isc.ToString + s5 + ";"
 
-            str伝票IdxTxt = str伝票IdxTxt + xxx.FilterValue.Trim + ";" + xxx.ParameterType.Trim + ";"
-            If xxx.UseCustomFormat Then
+            str伝票IdxTxt = str伝票IdxTxt + filter.FilterValue.Trim + ";" + filter.ParameterType.Trim + ";"
+            If filter.UseCustomFormat Then
                 str伝票IdxTxt = str伝票IdxTxt + "C;"
             Else
-                str伝票IdxTxt = str伝票IdxTxt + xxx.DefaultFormat.Trim + ";"
+                str伝票IdxTxt = str伝票IdxTxt + filter.DefaultFormat.Trim + ";"
             End If
 
-            If xxx.SuffixText.Trim <> "" Then
-                str伝票IdxTxt = str伝票IdxTxt + xxx.OpeningText.Trim + ";" + s4 + xxx.ClosingText.Trim _
+            If filter.SuffixText.Trim <> "" Then
+                str伝票IdxTxt = str伝票IdxTxt + filter.OpeningText.Trim + ";" + s4 + filter.ClosingText.Trim _
                + ";1$>"
             Else
-                str伝票IdxTxt = str伝票IdxTxt + xxx.OpeningText.Trim + ";" + s4 + xxx.ClosingText.Trim _
+                str伝票IdxTxt = str伝票IdxTxt + filter.OpeningText.Trim + ";" + s4 + filter.ClosingText.Trim _
                + ";$>"
             End If
         End If
 
-        xxx.InClause = str検索式条件txt
-        xxx.ConditionSql = str伝票IdxTxt
+        filter.InClause = str検索式条件txt
+        filter.ConditionSql = str伝票IdxTxt
 
     End Sub
 

@@ -268,9 +268,9 @@ Partial Public Class ClsAtODBC
 
     ''' <summary>
     ''' Appends " order by &lt;primary key columns&gt;" to pSQL when it has no ORDER BY and the
-    ''' table named in it has a primary key; otherwise returns pSQL as it is. pX / pY are not used.
+    ''' table named in it has a primary key; otherwise returns pSQL as it is. pAddPKey / pAddCRLF are not used.
     ''' </summary>
-    Public Function SQLAddPrimaryKeyOrder(ByVal pCn As OdbcConnection, ByVal pSQL As String, ByVal pX As Integer, ByVal pY As Integer) As String
+    Public Function SQLAddPrimaryKeyOrder(ByVal pCn As OdbcConnection, ByVal pSQL As String, ByVal pAddPKey As Integer, ByVal pAddCRLF As Integer) As String
         If System.Text.RegularExpressions.Regex.IsMatch(pSQL, "\border\s+by\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Return pSQL
         End If

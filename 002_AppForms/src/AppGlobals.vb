@@ -79,10 +79,10 @@ Module AppGlobals
     Private cipher As New TextCipher '暗号変換クラス
     Private fileTool As New FileManager
     Private dbTool As New ClsAtODBC
-    Public UnusedCounterOne As Integer = 0
-    Public UnusedCounterTwo As Integer = 0
-    Public UnusedCounterThree As Integer = 0
-    Public StartIndex As Integer = 1
+    Public AutoCompareStart As Integer = 0
+    Public AddPrimaryKeyOrder As Integer = 0
+    Public AddCrLf As Integer = 0
+    Public OrderByPrimaryKey As Integer = 1
 
     Public Sub Main()
 

@@ -99,7 +99,7 @@ Public Class ExportForm2
         End If
 
         '自動比較スタート 設定
-        If AppGlobals.UnusedCounterOne = 1 Then
+        If AppGlobals.AutoCompareStart = 1 Then
             AutoCompareCheck.Checked = True
         Else
             AutoCompareCheck.Checked = False
@@ -135,9 +135,9 @@ Public Class ExportForm2
 
 
         If Me.AutoCompareCheck.Checked = True Then
-            AppGlobals.UnusedCounterOne = 1
+            AppGlobals.AutoCompareStart = 1
         Else
-            AppGlobals.UnusedCounterOne = 0
+            AppGlobals.AutoCompareStart = 0
         End If
 
 

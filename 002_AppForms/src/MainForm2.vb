@@ -135,10 +135,10 @@ Public Class MainForm2
 
         ImportHelpers.DefaultIntValue = CInt(Val(AppGlobals.MainIni.Read("InExport", "Xls_AddLine", "0")))
 
-        AppGlobals.UnusedCounterOne = CInt(Val(AppGlobals.MainIni.Read("sys", "AutoCmpFG", "0")))
-        AppGlobals.UnusedCounterTwo = CInt(Val(AppGlobals.MainIni.Read("sys", "AddPKey", "0")))
-        AppGlobals.UnusedCounterThree = CInt(Val(AppGlobals.MainIni.Read("sys", "AddCRLF", "1")))
-        AppGlobals.StartIndex = CInt(Val(AppGlobals.MainIni.Read("sys", "OrderByFG", "1")))
+        AppGlobals.AutoCompareStart = CInt(Val(AppGlobals.MainIni.Read("sys", "AutoCmpFG", "0")))
+        AppGlobals.AddPrimaryKeyOrder = CInt(Val(AppGlobals.MainIni.Read("sys", "AddPKey", "0")))
+        AppGlobals.AddCrLf = CInt(Val(AppGlobals.MainIni.Read("sys", "AddCRLF", "1")))
+        AppGlobals.OrderByPrimaryKey = CInt(Val(AppGlobals.MainIni.Read("sys", "OrderByFG", "1")))
     End Sub
 
     Private Sub Me_formSaveIni()
@@ -172,10 +172,10 @@ Public Class MainForm2
 
         RtCd = AppGlobals.MainIni.Write("InExport", "Xls_AddLine", CStr(ImportHelpers.DefaultIntValue), "")
 
-        RtCd = AppGlobals.MainIni.Write("sys", "AutoCmpFG", AppGlobals.UnusedCounterOne.ToString, "")
-        RtCd = AppGlobals.MainIni.Write("sys", "AddPKey", AppGlobals.UnusedCounterTwo.ToString, "")
-        RtCd = AppGlobals.MainIni.Write("sys", "AddCRLF", AppGlobals.UnusedCounterThree.ToString, "")
-        RtCd = AppGlobals.MainIni.Write("sys", "OrderByFG", AppGlobals.StartIndex.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "AutoCmpFG", AppGlobals.AutoCompareStart.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "AddPKey", AppGlobals.AddPrimaryKeyOrder.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "AddCRLF", AppGlobals.AddCrLf.ToString, "")
+        RtCd = AppGlobals.MainIni.Write("sys", "OrderByFG", AppGlobals.OrderByPrimaryKey.ToString, "")
     End Sub
 
     Private Sub FrmDGV_ViewerODBC_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
@@ -467,7 +467,7 @@ Public Class MainForm2
         If TableDlg.Result = 1 Then
             Dim PKey As String = ot_2Cobs_PrimaryKeyGet(TableDlg.SelectedValues(0).trim)
             If PKey.Trim <> "" Then
-                If AppGlobals.StartIndex = 1 Then
+                If AppGlobals.OrderByPrimaryKey = 1 Then
                     OrderStr = " order by " & PKey
                 Else
                     OrderStr = ""
@@ -488,7 +488,7 @@ Public Class MainForm2
                 Me.CmbSQL.Text = "select * from " & TableDlg.SelectedValues(0) & " " & OrderStr
             End If
 
-            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.UnusedCounterTwo, AppGlobals.UnusedCounterThree)
+            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.AddPrimaryKeyOrder, AppGlobals.AddCrLf)
             Dim RtCd As Integer = mODBCget()
             If RtCd < 0 Then
                 System.Windows.Forms.MessageBox.Show("データベースの読みに失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "ＳＱＬ=" & Me.CmbSQL.Text, "ＤＢ読込", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
@@ -496,7 +496,7 @@ Public Class MainForm2
         ElseIf TableDlg.Result = 2 Then
             Dim PKey As String = ot_2Cobs_PrimaryKeyGet(TableDlg.SelectedValues(0).trim)
             If PKey.Trim <> "" Then
-                If AppGlobals.StartIndex = 1 Then
+                If AppGlobals.OrderByPrimaryKey = 1 Then
                     OrderStr = " order by " & PKey
                 Else
                     OrderStr = ""
@@ -511,7 +511,7 @@ Public Class MainForm2
                 Me.CmbSQL.Text = "select * from " & TableDlg.SelectedValues(0) & " " & OrderStr
             End If
             Me.dgv_main.Columns.Clear()
-            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.UnusedCounterTwo, AppGlobals.UnusedCounterThree)
+            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.AddPrimaryKeyOrder, AppGlobals.AddCrLf)
         End If
         TableDlg.Dispose()
     End Sub

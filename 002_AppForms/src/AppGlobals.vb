@@ -87,24 +87,24 @@ Module AppGlobals
     Public Sub Main()
 
 
-        Dim ida As String = My.Application.Info.AssemblyName
+        Dim appName As String = My.Application.Info.AssemblyName
         Dim rc As Integer = 0
 
-        Dim itami As String
+        Dim computerName As String
         Dim ReKey As String
         Dim strMsg As String
-        Dim acons As String()
-        Dim ahensu As String() = {"", "", "", "", "", "", "", "", "", ""}
+        Dim argConnections As String()
+        Dim argEnvValues As String() = {"", "", "", "", "", "", "", "", "", ""}
         Dim i As Integer, I1 As Integer
         Dim objArgs() As String, ArgsS() As String
         Dim AppG As String = ""
         Dim PcG As String = ""
         Dim C_ As String
-        Dim all_eco As String
-        acons = New String(7) {}
-        all_eco = ""
+        Dim argCalendarDb As String
+        argConnections = New String(7) {}
+        argCalendarDb = ""
         For i = 0 To 7
-            acons(i) = ""
+            argConnections(i) = ""
         Next i
 
         AddHandler Application.ThreadException, AddressOf ModCSV比較_Main.例外ダイアログ表示 '画面の処理の例外は Windows と同じく例外ダイアログで
@@ -144,43 +144,43 @@ Module AppGlobals
                         End If
 
                     Case "/C0"
-                        acons(0) = ArgsS(1).Trim
+                        argConnections(0) = ArgsS(1).Trim
                     Case "/C1"
-                        acons(1) = ArgsS(1).Trim
+                        argConnections(1) = ArgsS(1).Trim
                     Case "/C2"
-                        acons(2) = ArgsS(1).Trim
+                        argConnections(2) = ArgsS(1).Trim
                     Case "/C3"
-                        acons(3) = ArgsS(1).Trim
+                        argConnections(3) = ArgsS(1).Trim
                     Case "/C4"
-                        acons(4) = ArgsS(1).Trim
+                        argConnections(4) = ArgsS(1).Trim
                     Case "/C5"
-                        acons(5) = ArgsS(1).Trim
+                        argConnections(5) = ArgsS(1).Trim
                     Case "/C6"
-                        acons(6) = ArgsS(1).Trim
+                        argConnections(6) = ArgsS(1).Trim
                     Case "/C7"
-                        acons(7) = ArgsS(1).Trim
+                        argConnections(7) = ArgsS(1).Trim
                     Case "/E0"
-                        ahensu(0) = ArgsS(1).Trim
+                        argEnvValues(0) = ArgsS(1).Trim
                     Case "/E1"
-                        ahensu(1) = ArgsS(1).Trim
+                        argEnvValues(1) = ArgsS(1).Trim
                     Case "/E2"
-                        ahensu(2) = ArgsS(1).Trim
+                        argEnvValues(2) = ArgsS(1).Trim
                     Case "/E3"
-                        ahensu(3) = ArgsS(1).Trim
+                        argEnvValues(3) = ArgsS(1).Trim
                     Case "/E4"
-                        ahensu(4) = ArgsS(1).Trim
+                        argEnvValues(4) = ArgsS(1).Trim
                     Case "/E5"
-                        ahensu(5) = ArgsS(1).Trim
+                        argEnvValues(5) = ArgsS(1).Trim
                     Case "/E6"
-                        ahensu(6) = ArgsS(1).Trim
+                        argEnvValues(6) = ArgsS(1).Trim
                     Case "/E7"
-                        ahensu(7) = ArgsS(1).Trim
+                        argEnvValues(7) = ArgsS(1).Trim
                     Case "/E8"
-                        ahensu(8) = ArgsS(1).Trim
+                        argEnvValues(8) = ArgsS(1).Trim
                     Case "/E9"
-                        ahensu(9) = ArgsS(1).Trim
+                        argEnvValues(9) = ArgsS(1).Trim
                     Case "/UM"
-                        all_eco = ArgsS(1).Trim
+                        argCalendarDb = ArgsS(1).Trim
                     Case "/SF"
                         SaveFolder = ArgsS(1).Trim
 
@@ -204,19 +204,19 @@ Module AppGlobals
         Splash = New SplashForm
         Splash.Show()
         Application.DoEvents()
-        itami = System.Windows.Forms.SystemInformation.ComputerName
+        computerName = System.Windows.Forms.SystemInformation.ComputerName
         ComputerKey = ModDC.DcGetMachineID("")
 
         PathSettings = New SqlMacroRunner
-        Dim dmpGoF As String = PathSettings.BaseWorkFolder
+        Dim workFolder As String = PathSettings.BaseWorkFolder
 
-        rc = Registry.RegInstallFolderSet(dmpGoF, "")
+        rc = Registry.RegInstallFolderSet(workFolder, "")
 
-        Dim aid As String = dmpGoF & "\Fsql_initial.xml"
-        Dim aid2 As String = dmpGoF & "\Fsql_iniApp.xml"
+        Dim aid As String = workFolder & "\Fsql_initial.xml"
+        Dim aid2 As String = workFolder & "\Fsql_iniApp.xml"
         MainIni = New ClsAtINIFileIO(aid)
         AppIni = New ClsAtINIFileIO(aid2)
-        Log = New ClsAtLapTime(dmpGoF & "\Log.txt", 0)
+        Log = New ClsAtLapTime(workFolder & "\Log.txt", 0)
 
         Log.Lap(0, "開始", "処理開始")
 
@@ -292,7 +292,7 @@ Module AppGlobals
         '環境変数を設定
         If HasCommandLineDb = True Then
             For I1 = 0 To 9
-                PathSettings.SetEnvironmentValue(I1, ahensu(I1))
+                PathSettings.SetEnvironmentValue(I1, argEnvValues(I1))
             Next
 
             For I1 = 0 To 7
@@ -300,12 +300,12 @@ Module AppGlobals
                 '環境1の時だけparamの値を入れる
                 If ImportHelpers.EnableFlag = True Then
                     If I1 = 0 Then
-                        PathSettings.SetConnectionString(I1, acons(I1))
+                        PathSettings.SetConnectionString(I1, argConnections(I1))
                     Else
                         PathSettings.SetConnectionString(I1, "")
                     End If
                 Else
-                    PathSettings.SetConnectionString(I1, acons(I1))
+                    PathSettings.SetConnectionString(I1, argConnections(I1))
                 End If
             Next
 
@@ -342,10 +342,10 @@ Module AppGlobals
 
         End If
 
-        all_eco = all_eco.Trim
+        argCalendarDb = argCalendarDb.Trim
 
-        If all_eco <> "" Then
-            Calendar = New CalendarConverter(all_eco, 193, 20000101, 20291231, "sys0806", "sys0807")
+        If argCalendarDb <> "" Then
+            Calendar = New CalendarConverter(argCalendarDb, 193, 20000101, 20291231, "sys0806", "sys0807")
         ElseIf CalendarWorkFlag = True Then
             Calendar = New CalendarConverter(HolidayPattern, 20000101, 20291231, PathSettings.ComWorkFolder)
         Else
@@ -356,13 +356,13 @@ Module AppGlobals
 
         PathSettings.OpenAllDbs(False)
 
-        Dim hako As String
+        Dim desktopIconFlag As String
 
-        hako = Registry.AtRegistryRead(ida, "DeskTopIco", "")
-        If hako.Trim = "1" Then
+        desktopIconFlag = Registry.AtRegistryRead(appName, "DeskTopIco", "")
+        If desktopIconFlag.Trim = "1" Then
         Else
             fileTool.CreateShortcut(Application.ExecutablePath, "Fsql.lnk", 1, "", "", "")
-            rc = Registry.AtRegistrySet(ida, "DeskTopIco", "1")
+            rc = Registry.AtRegistrySet(appName, "DeskTopIco", "1")
         End If
 
         fileTool.CreateShortcut(Application.ExecutablePath, "Fsql.lnk", 5, "", "", "")
@@ -550,15 +550,15 @@ Module AppGlobals
     End Sub
 
     Public Function PrepareWorkFolder(ByVal dirF As String) As Integer
-        Dim aGyou As String = dirF
-        Dim bDir As String = fileTool.CollapseDoubleBackslash(aGyou & PathSettings.SqlTemplateSubfolder)
-        Dim hodu5 As String = fileTool.CollapseDoubleBackslash(aGyou & "\" & IO.Path.GetFileNameWithoutExtension(PathSettings.MasterDbPath) & IO.Path.GetExtension(PathSettings.MasterDbPath))
+        Dim folder As String = dirF
+        Dim bDir As String = fileTool.CollapseDoubleBackslash(folder & PathSettings.SqlTemplateSubfolder)
+        Dim masterDbPath As String = fileTool.CollapseDoubleBackslash(folder & "\" & IO.Path.GetFileNameWithoutExtension(PathSettings.MasterDbPath) & IO.Path.GetExtension(PathSettings.MasterDbPath))
         Dim rc As Integer = 0
 
         Try
-            System.IO.Directory.CreateDirectory(aGyou)
+            System.IO.Directory.CreateDirectory(folder)
         Catch ex As Exception
-            MessageBox.Show("フォルダの作成に失敗しました。" + vbCrLf + vbCrLf + aGyou + vbCrLf + ex.Message, "エラーメッセージ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("フォルダの作成に失敗しました。" + vbCrLf + vbCrLf + folder + vbCrLf + ex.Message, "エラーメッセージ", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
         End Try
 
@@ -567,18 +567,18 @@ Module AppGlobals
             rc = MainIni.Write("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
             rc = MainIni.Write("CnStr", "入力画面情報7", "", "")
         Else
-            Dim DBGGGG As String = fileTool.CollapseDoubleBackslash(Application.StartupPath & "\SQLExeApp7_org.mdb")
-            Dim DB222 As String = fileTool.CollapseDoubleBackslash(aGyou & "\SQLExeApp7.mdb")
+            Dim app7Source As String = fileTool.CollapseDoubleBackslash(Application.StartupPath & "\SQLExeApp7_org.mdb")
+            Dim app7Path As String = fileTool.CollapseDoubleBackslash(folder & "\SQLExeApp7.mdb")
 
-            If IO.File.Exists(DB222) Then
+            If IO.File.Exists(app7Path) Then
             Else
                 Try
-                    System.IO.File.Copy(DBGGGG, DB222)
+                    System.IO.File.Copy(app7Source, app7Path)
                 Catch ex As Exception
                 End Try
             End If
 
-            PathSettings.SetConnectionString(7, dbTool.Access接続文字列作成(DB222))
+            PathSettings.SetConnectionString(7, dbTool.Access接続文字列作成(app7Path))
             rc = MainIni.Write("CnStr", "CnStr7", cipher.EncryptWithKeyBytes(PathSettings.GetConnectionString(7), cipher.GetKeyBytes(""), 0, False), "")
             rc = MainIni.Write("CnStr", "入力画面情報7", "", "")
         End If
@@ -594,7 +594,7 @@ Module AppGlobals
             Return -1
         End Try
 
-        rc = CopyCalendarFiles(aGyou)
+        rc = CopyCalendarFiles(folder)
 
         Return 1
 
@@ -602,28 +602,28 @@ Module AppGlobals
 
     Public Function CopyCalendarFiles(ByVal dirF As String) As Integer
 
-        Dim kara As Integer = 0
+        Dim rc As Integer = 0
         Dim SX1 As String = ""
         Dim K1 As Integer = 0
         Dim filename As String = ""
         Dim ex As String = ""
-        Dim movf As String = ""
+        Dim destPath As String = ""
         K1 = 0
 
         CalendarWorkFlag = True
-        kara = CommonIni.Write("sys", "CalendarWorkFG", CalendarWorkFlag, "")
+        rc = CommonIni.Write("sys", "CalendarWorkFG", CalendarWorkFlag, "")
 
         SX1 = Calendar.GetDataFilePath(K1)
 
         filename = IO.Path.GetFileNameWithoutExtension(SX1)
         ex = IO.Path.GetExtension(SX1)
 
-        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+        destPath = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
 
         Try
-            If System.IO.File.Exists(movf) Then
+            If System.IO.File.Exists(destPath) Then
             Else
-                System.IO.File.Copy(SX1, movf)
+                System.IO.File.Copy(SX1, destPath)
             End If
         Catch ex2 As Exception
         End Try
@@ -635,11 +635,11 @@ Module AppGlobals
         filename = IO.Path.GetFileNameWithoutExtension(SX1)
         ex = IO.Path.GetExtension(SX1)
 
-        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+        destPath = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
         Try
-            If System.IO.File.Exists(movf) Then
+            If System.IO.File.Exists(destPath) Then
             Else
-                System.IO.File.Copy(SX1, movf)
+                System.IO.File.Copy(SX1, destPath)
             End If
         Catch ex2 As Exception
         End Try
@@ -651,11 +651,11 @@ Module AppGlobals
         filename = IO.Path.GetFileNameWithoutExtension(SX1)
         ex = IO.Path.GetExtension(SX1)
 
-        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+        destPath = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
         Try
-            If System.IO.File.Exists(movf) Then
+            If System.IO.File.Exists(destPath) Then
             Else
-                System.IO.File.Copy(SX1, movf)
+                System.IO.File.Copy(SX1, destPath)
             End If
         Catch ex2 As Exception
         End Try
@@ -666,11 +666,11 @@ Module AppGlobals
         filename = IO.Path.GetFileNameWithoutExtension(SX1)
         ex = IO.Path.GetExtension(SX1)
 
-        movf = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
+        destPath = fileTool.CollapseDoubleBackslash(dirF & "\" & filename & ex)
         Try
-            If System.IO.File.Exists(movf) Then
+            If System.IO.File.Exists(destPath) Then
             Else
-                System.IO.File.Copy(SX1, movf)
+                System.IO.File.Copy(SX1, destPath)
             End If
         Catch ex2 As Exception
         End Try

@@ -36,7 +36,7 @@ Public Class BarcodeCheckForm
     Dim O1_KakuninKubunShimeiTxt As String = ""
 
     Dim cFREC As New SettingsStore
-    Dim bb As New ClsAtODBC
+    Dim _odbc As New ClsAtODBC
 #End Region
 
 #Region " Form 開始時 ★1 "
@@ -198,8 +198,8 @@ Public Class BarcodeCheckForm
         sqlH = "Select count(*) as 件数 from ApBar_001 Where LotNo ='" & SqlText(strLotNo) & "'"
         sqlK = "Select count(*) as 件数 from ApBar_001 Where LotNo ='" & SqlText(strK_LotNo) & "'"
 
-        CountH = CInt(bb.GetValue(cn, sqlH, Nothing))
-        CountK = CInt(bb.GetValue(cn, sqlK, Nothing))
+        CountH = CInt(_odbc.GetValue(cn, sqlH, Nothing))
+        CountK = CInt(_odbc.GetValue(cn, sqlK, Nothing))
 
         ' A count mismatch only warns. Matching still runs so the differing rows can be exported.
         If CountH <> CountK Then
@@ -225,8 +225,8 @@ Public Class BarcodeCheckForm
         sqlK = "Select count(*) as 件数 from ApBar_001 Where LotNo ='" & SqlText(strK_LotNo) & "' and CheckFG_確認 <> " & CheckFG_消込.ToString & " "
         ' 件数調査 HONBAN,KAKUNIN
 
-        CountH = CInt(bb.GetValue(cn, sqlH, Nothing))
-        CountK = CInt(bb.GetValue(cn, sqlK, Nothing))
+        CountH = CInt(_odbc.GetValue(cn, sqlH, Nothing))
+        CountK = CInt(_odbc.GetValue(cn, sqlK, Nothing))
 
         ' 件数に差がない場合
         If (CountH = 0) And (CountK = 0) Then
@@ -248,7 +248,7 @@ Public Class BarcodeCheckForm
 
             Path = AppGlobals.PathSettings.OutFolder & "\BarCode読取結果比較_相違データ.xls"
 
-            n = bb.SQLToXls(cn, sql, Path, Ret, Nothing)
+            n = _odbc.SQLToXls(cn, sql, Path, Ret, Nothing)
 
 
             If n > 0 Then
@@ -309,7 +309,7 @@ Public Class BarcodeCheckForm
 
         ' The reset must come before the marking, or flags left by an earlier run would count as
         ' matches. It only touches the target lot, so the source lot's flags are untouched.
-        bb.SQLExe(cn, SqlUpdate, Nothing)
+        _odbc.SQLExe(cn, SqlUpdate, Nothing)
 
 
         ' Every source row is read, in scan order.
@@ -339,7 +339,7 @@ Public Class BarcodeCheckForm
                 sql = sql & "   and BarCode02='" & SqlText(BarCode02.Trim) & "' "
                 sql = sql & "   and BarCode03='" & SqlText(BarCode03.Trim) & "' "
                 sql = sql & "   and BarCode04='" & SqlText(BarCode04.Trim) & "' "
-                bb.SQLExe(cn, sql, Nothing)
+                _odbc.SQLExe(cn, sql, Nothing)
 
             Loop
             NaiyoHON._SequenceClose()

@@ -53,14 +53,14 @@ Public Class MainForm2
 
     Private FM_CopyBuff() As Object = {} ' 行コピー時の待避データ
     Dim mODBC_SQL_SelectFG As Boolean = True ' SQL の 　　.Select 部　実行用
-    Dim mbg As ClsAtCom = New ClsAtCom
-    Dim mbn As ClsAtODBC = New ClsAtODBC
-    Dim mbo As ClsAtODBC_Grid = New ClsAtODBC_Grid
+    Dim _com As ClsAtCom = New ClsAtCom
+    Dim _odbc As ClsAtODBC = New ClsAtODBC
+    Dim _grid As ClsAtODBC_Grid = New ClsAtODBC_Grid
     Protected _gridHelper As ClsAtDGVCSVCom = New ClsAtDGVCSVCom
-    Private mbp As New FileManager
+    Private _files As New FileManager
 
     Private Sub FrmDGV_ViewerODBC_Load(sender As Object, e As System.EventArgs) Handles Me.Load
-        mbg.atフォームタイトル表示(Me, _projectFilePath, True, "")
+        _com.atフォームタイトル表示(Me, _projectFilePath, True, "")
         AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, _appName, CVB_DGV_IOP, 1000, 700, 0, 0)
         If _outputFolderSetting.Trim <> "" Then
             CsvImportDefFolder = _outputFolderSetting
@@ -157,7 +157,7 @@ Public Class MainForm2
 
         '   コンボボックスから SELECT文の選択保存
         If openCnString.Trim <> "" Then
-            ret = mbg.AtSQL_接続文字列表示整形(openCnString)
+            ret = _com.AtSQL_接続文字列表示整形(openCnString)
             If ret.Trim <> "" Then
                 RtCd = AppGlobals.MainIni.WriteCmb(CVB_DGV_SQL_ID, ret.Trim, Me.CmbSQL, "")
             End If
@@ -245,7 +245,7 @@ Public Class MainForm2
             Return -1
         End If
 
-        If mbg.AtSQL_Select文判定(Me.CmbSQL.Text.Trim, DbKey) = 0 Then
+        If _com.AtSQL_Select文判定(Me.CmbSQL.Text.Trim, DbKey) = 0 Then
             MessageBox.Show("Select文でないので、実行できません。", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return 0
         End If
@@ -255,7 +255,7 @@ Public Class MainForm2
         lblStatusBar.Text = "データ読み込み中。。。" : Me.lblStatusBar.Refresh()
 
         If mOdbcCn.State = ConnectionState.Closed Then
-            RtCd = mbn.Open(mOdbcCn, openCnString, Nothing)
+            RtCd = _odbc.Open(mOdbcCn, openCnString, Nothing)
             If RtCd < 1 Then
                 Return -1
             End If
@@ -264,7 +264,7 @@ Public Class MainForm2
 
         Me.dgv_main.Visible = False
         Me.dgv_main.Columns.Clear()
-        RtCd = mbo.WriteToDGV(mOdbcCn, mbg.atCmb_項目追加(Me.CmbSQL), Me.dgv_main, True, Nothing, Nothing, _rowFetchLimit, True)
+        RtCd = _grid.WriteToDGV(mOdbcCn, _com.atCmb_項目追加(Me.CmbSQL), Me.dgv_main, True, Nothing, Nothing, _rowFetchLimit, True)
 
         _gridHelper.DGCSV_DGV_値比較ソート設定(Me.dgv_main)
 
@@ -316,7 +316,7 @@ Public Class MainForm2
     End Sub
     '削除
     Private Sub btn削除_Click(sender As System.Object, e As System.EventArgs) Handles btn削除.Click
-        mbg.atCmb_項目削除(Me.CmbSQL, Me.CmbSQL.Text)
+        _com.atCmb_項目削除(Me.CmbSQL, Me.CmbSQL.Text)
         Me.CmbSQL.Text = ""
     End Sub
     Private Sub dgv_main_CellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgv_main.CellMouseDown
@@ -366,34 +366,34 @@ Public Class MainForm2
         End If
 
         If openCnString.Trim <> "" Then
-            DB定義 = mbg.AtSQL_接続文字列表示整形(openCnString)
+            DB定義 = _com.AtSQL_接続文字列表示整形(openCnString)
             If DB定義.Trim <> "" Then
                 RtCd = AppGlobals.MainIni.WriteCmb(CVB_DGV_SQL_ID, DB定義.Trim, Me.CmbSQL, "")
             End If
             openCnString = ""
         End If
 
-        RtCd = mbn.Open(mOdbcCn, mbg.AtSQL_接続文字列取出(ConStr), Nothing)
+        RtCd = _odbc.Open(mOdbcCn, _com.AtSQL_接続文字列取出(ConStr), Nothing)
         If RtCd < 1 Then
             Return -1
         End If
-        mODBC_SQL_SelectFG = mbn.IsBracketQuote(ConStr)
+        mODBC_SQL_SelectFG = _odbc.IsBracketQuote(ConStr)
 
         openCnString = ConStr
 
-        CnString = mbg.atArrAdd(CnString, ConStr, 30, True)
-        CnStr要素 = mbg.atArrAdd(CnStr要素, FromID, 30, True)
+        CnString = _com.atArrAdd(CnString, ConStr, 30, True)
+        CnStr要素 = _com.atArrAdd(CnStr要素, FromID, 30, True)
 
         mFM_MODBC_ArrData = New ClsAtODBC.atODBCSchemaTableType() {}
-        RtCd = mbn.GetTableList(mOdbcCn, mFM_MODBC_ArrData, "", Nothing, False)
+        RtCd = _odbc.GetTableList(mOdbcCn, mFM_MODBC_ArrData, "", Nothing, False)
 
         Me.dgv_main.Columns.Clear()
         Me_formLoadADO()
 
-        DB定義 = mbg.AtSQL_接続文字列表示整形(openCnString)
+        DB定義 = _com.AtSQL_接続文字列表示整形(openCnString)
 
         AppGlobals.MainIni.ReadCmb(CVB_DGV_SQL_ID, DB定義, Me.CmbSQL)
-        mbg.atフォームタイトル表示(Me, _projectFilePath, True, DB定義)
+        _com.atフォームタイトル表示(Me, _projectFilePath, True, DB定義)
         Me.txt絞込履歴.Text = ""
         Me.lblStatusBar.Text = "データベース  オープン成功  " & DB定義
         Return 1
@@ -414,7 +414,7 @@ Public Class MainForm2
         Me.ToolStripCombo接続先選択.Items.Clear()
 
         For JJ As Integer = 0 To CnString.Length - 1
-            Me.ToolStripCombo接続先選択.Items.Add(mbg.AtSQL_接続文字列表示整形(CnString(JJ)))
+            Me.ToolStripCombo接続先選択.Items.Add(_com.AtSQL_接続文字列表示整形(CnString(JJ)))
         Next
         Me.ToolStripCombo接続先選択.Text = Me.ToolStripCombo接続先選択.Items(0).ToString
     End Sub
@@ -458,7 +458,7 @@ Public Class MainForm2
 
         OrderStr = ""
         TableDlg = New TableSelectDialog
-        TableDlg.ListText = mbn.JoinTableNames(mFM_MODBC_ArrData, 2, ",", False)
+        TableDlg.ListText = _odbc.JoinTableNames(mFM_MODBC_ArrData, 2, ",", False)
         TableDlg.SelectMode = 1
         TableDlg.DialogWidth = 350
         TableDlg.DialogHeight = 500
@@ -477,9 +477,9 @@ Public Class MainForm2
             End If
 
             If mODBC_SQL_SelectFG Then
-                If mbn.GetDbKind(mOdbcCn) = 8 Then
+                If _odbc.GetDbKind(mOdbcCn) = 8 Then
                     TableName = TableDlg.SelectedValues(0).trim
-                    TableName = mbg.atStrRightIsDell(TableName, "$")
+                    TableName = _com.atStrRightIsDell(TableName, "$")
                     Me.CmbSQL.Text = "select * from [" & TableName & "$]"
                 Else
                     Me.CmbSQL.Text = "select * from [" & TableDlg.SelectedValues(0) & "]" & OrderStr
@@ -488,7 +488,7 @@ Public Class MainForm2
                 Me.CmbSQL.Text = "select * from " & TableDlg.SelectedValues(0) & " " & OrderStr
             End If
 
-            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.AddPrimaryKeyOrder, AppGlobals.AddCrLf)
+            Me.CmbSQL.Text = _odbc.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.AddPrimaryKeyOrder, AppGlobals.AddCrLf)
             Dim RtCd As Integer = mODBCget()
             If RtCd < 0 Then
                 System.Windows.Forms.MessageBox.Show("データベースの読みに失敗しました。" & vbCrLf & vbCrLf & vbCrLf & "ＳＱＬ=" & Me.CmbSQL.Text, "ＤＢ読込", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
@@ -511,7 +511,7 @@ Public Class MainForm2
                 Me.CmbSQL.Text = "select * from " & TableDlg.SelectedValues(0) & " " & OrderStr
             End If
             Me.dgv_main.Columns.Clear()
-            Me.CmbSQL.Text = mbn.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.AddPrimaryKeyOrder, AppGlobals.AddCrLf)
+            Me.CmbSQL.Text = _odbc.SQLAddPrimaryKeyOrder(mOdbcCn, Me.CmbSQL.Text, AppGlobals.AddPrimaryKeyOrder, AppGlobals.AddCrLf)
         End If
         TableDlg.Dispose()
     End Sub
@@ -519,13 +519,13 @@ Public Class MainForm2
     Private Sub ToolStripMenuフィールド一覧_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuフィールド一覧.Click
         Dim RtCd As Integer
         Dim FM_FldLis As ClsAtODBC.atODBCSchemaColumnType() = New ClsAtODBC.atODBCSchemaColumnType() {}
-        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
+        Dim SQL_String As String = _com.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim ListFrm As SqlEditorDialog
         Dim ListText As String
 
-        RtCd = mbn.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
+        RtCd = _odbc.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
         If RtCd > 0 Then
-            ListText = mbn.JoinColumnNames(FM_FldLis, 1, vbTab, 0, False)
+            ListText = _odbc.JoinColumnNames(FM_FldLis, 1, vbTab, 0, False)
             ListFrm = New SqlEditorDialog
             ListFrm.ShowText(ListText, "", 400, 300)
         End If
@@ -596,7 +596,7 @@ Public Class MainForm2
         For ItemC = 0 To dgv_main.ColumnCount - 1
             kouho = _gridHelper.DGCSV_DGV_列データ型推定取得(Me.dgv_main)(ItemC)
             TypeStr = _gridHelper.DGCSV_データ型名称(kouho)
-            databuff = databuff & (ItemC + 1) & " " & kouho & "：" & mbg.atPadright(TypeStr, 8) & dgv_main.Columns.Item(ItemC).HeaderText & vbCrLf
+            databuff = databuff & (ItemC + 1) & " " & kouho & "：" & _com.atPadright(TypeStr, 8) & dgv_main.Columns.Item(ItemC).HeaderText & vbCrLf
         Next
 
         With New SqlEditorDialog
@@ -679,10 +679,10 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu保存_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu保存.Click
-        Dim FM_TableName As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text, "ACCESS")
+        Dim FM_TableName As String = _com.AtSQL_テーブル名取出(Me.CmbSQL.Text, "ACCESS")
         Dim ret As Integer
         Dim RtCd As Integer
-        Dim SqlString As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
+        Dim SqlString As String = _com.AtSQL_テーブル名取出(Me.CmbSQL.Text)
 
         RtCd = 0
         ret = System.Windows.Forms.MessageBox.Show("実行しますか？", _
@@ -693,7 +693,7 @@ Public Class MainForm2
             Exit Sub
         End If
         ' The table is emptied and the grid written into it, in one transaction.
-        RtCd = mbo.DGVToDB(mOdbcCn, SqlString, Me.dgv_main, "Delete From " & FM_TableName, _
+        RtCd = _grid.DGVToDB(mOdbcCn, SqlString, Me.dgv_main, "Delete From " & FM_TableName, _
                                           Me.lblStatusBar)
         If RtCd >= 0 Then
             Me.lblStatusBar.Text = "追加成功"
@@ -705,7 +705,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu削除_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu削除.Click
-        Dim FM_TableName As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text, "ACCESS")
+        Dim FM_TableName As String = _com.AtSQL_テーブル名取出(Me.CmbSQL.Text, "ACCESS")
         Dim ret As Integer
         ret = System.Windows.Forms.MessageBox.Show("実行しますか？", _
               "更新", MessageBoxButtons.YesNo, _
@@ -715,7 +715,7 @@ Public Class MainForm2
             Exit Sub
         End If
         Dim RtCd As Integer
-        RtCd = mbn.SQLExe(mOdbcCn, "Delete From " & FM_TableName, Nothing)
+        RtCd = _odbc.SQLExe(mOdbcCn, "Delete From " & FM_TableName, Nothing)
         If RtCd < 0 Then
             Me.lblStatusBar.Text = "削除失敗"
             MessageBox.Show("削除に失敗しました。", _
@@ -744,13 +744,13 @@ Public Class MainForm2
         Dim FM_FldLis As ClsAtODBC.atODBCSchemaColumnType() = New ClsAtODBC.atODBCSchemaColumnType() {}
         Dim ListText As String
         Dim PKeyMark As String
-        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
+        Dim SQL_String As String = _com.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim ColIdx As Integer
 
         ListText = ""
         RetArr = New Object() {}
         PKeyMark = ""
-        RtCd = mbn.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
+        RtCd = _odbc.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
         ListText = "列名,DATA_TYPE,TYPE_NAME,型判定,Pkey,サイズ" & vbCrLf
         For ColIdx = 0 To FM_FldLis.Length - 1
             If FM_FldLis(ColIdx).Pkey = 1 Then
@@ -759,7 +759,7 @@ Public Class MainForm2
                 PKeyMark = ""
             End If
             ListText = ListText & FM_FldLis(ColIdx).COLUMN_NAME & "," & FM_FldLis(ColIdx).DATA_TYPE & "," & FM_FldLis(ColIdx).TYPE_NAME & "," & _
-                mbn.DatatypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
+                _odbc.DatatypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
         Next
         RtCd = New Frm一覧選択CSVODBC().表示選択(ListText, RetArr, "", 0, 600, 500)
     End Sub
@@ -791,14 +791,14 @@ Public Class MainForm2
         Dim ListText As String
         Dim PKeyMark As String
         Dim FM_Dic As String
-        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
+        Dim SQL_String As String = _com.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim ColIdx As Integer
 
         ListText = ""
         RetArr = New Object() {}
         PKeyMark = ""
         FM_Dic = CsvImportDefFolder & "\DB定義_" & SQL_String & ".csv"
-        RtCd = mbn.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
+        RtCd = _odbc.GetSchemaColumn(mOdbcCn, SQL_String, FM_FldLis, Nothing, True, False)
         ListText = "列名,DATA_TYPE,TYPE_NAME,型判定,Pkey,サイズ" & vbCrLf
         For ColIdx = 0 To FM_FldLis.Length - 1
             If FM_FldLis(ColIdx).Pkey = 1 Then
@@ -807,10 +807,10 @@ Public Class MainForm2
                 PKeyMark = ""
             End If
             ListText = ListText & FM_FldLis(ColIdx).COLUMN_NAME & "," & FM_FldLis(ColIdx).DATA_TYPE & "," & FM_FldLis(ColIdx).TYPE_NAME & "," & _
-                mbn.DatatypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
+                _odbc.DatatypeName(FM_FldLis(ColIdx).DATA_TYPE) & "," & PKeyMark & "," & FM_FldLis(ColIdx).COLUMN_SIZE & vbCrLf
         Next
-        mbp.ArchiveFile(FM_Dic, 3)
-        mbp.WriteLog(FM_Dic, ListText, True, False, "shift_jis")
+        _files.ArchiveFile(FM_Dic, 3)
+        _files.WriteLog(FM_Dic, ListText, True, False, "shift_jis")
         ClsAtFileIO.at関連付け起動(FM_Dic)
     End Sub
 
@@ -820,7 +820,7 @@ Public Class MainForm2
         Dim Ret2 As Boolean
 
         If Ret.Trim <> "" Then
-            Ret2 = mbn.ReservedWordCheck(Ret)
+            Ret2 = _odbc.ReservedWordCheck(Ret)
             If Ret2 = False Then
                 MessageBox.Show("予約語ではありません。" & vbCrLf & vbCrLf & "調査単語=" & Ret, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
@@ -832,17 +832,17 @@ Public Class MainForm2
         Dim CmpFGerr As Boolean
         Dim RetCod As Integer
         Dim aFM_FldLis As ClsAtODBC.atODBCSchemaColumnType() = New ClsAtODBC.atODBCSchemaColumnType() {}
-        Dim SQL_String As String = mbg.AtSQL_テーブル名取出(Me.CmbSQL.Text)
+        Dim SQL_String As String = _com.AtSQL_テーブル名取出(Me.CmbSQL.Text)
         Dim IdxC As Integer
 
         Find_RetCod = False
         CmpFGerr = False
-        RetCod = mbn.GetSchemaColumn(mOdbcCn, SQL_String, aFM_FldLis, Nothing, True, False)
+        RetCod = _odbc.GetSchemaColumn(mOdbcCn, SQL_String, aFM_FldLis, Nothing, True, False)
 
         If RetCod > 0 Then
             For IdxC = 0 To aFM_FldLis.Length - 1
 
-                Find_RetCod = mbn.ReservedWordCheck(aFM_FldLis(IdxC).COLUMN_NAME)
+                Find_RetCod = _odbc.ReservedWordCheck(aFM_FldLis(IdxC).COLUMN_NAME)
                 If Find_RetCod = True Then
                     CmpFGerr = True
                 End If
@@ -864,7 +864,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu画面印刷_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu画面印刷.Click
-        mbg.AtFormHardCopy(Me)
+        _com.AtFormHardCopy(Me)
         lblStatusBar.Text = "画面印刷が終了しました。"
     End Sub
 
@@ -901,7 +901,7 @@ Public Class MainForm2
                     CMD_PrgBar_Label.Refresh()
                 End If
                 '-----------------------------------------------------------------------------------
-                RtCnt = mbn.GetValue(mOdbcCn, FM_SqlString, Nothing)
+                RtCnt = _odbc.GetValue(mOdbcCn, FM_SqlString, Nothing)
                 LInCntF &= aFM_ARRY_TablesDef(rIdx).TableName & "," & RtCnt & vbCrLf
 
             End If
@@ -912,8 +912,8 @@ Public Class MainForm2
             CMD_PrgBar_Label.Refresh()
         End If
 
-        mbp.ArchiveFile(FM_Dic, 20)
-        mbp.WriteLog(FM_Dic, LInCntF, True, False, "shift_jis")
+        _files.ArchiveFile(FM_Dic, 20)
+        _files.WriteLog(FM_Dic, LInCntF, True, False, "shift_jis")
         ClsAtFileIO.at関連付け起動(FM_Dic)
         Return LInCntF
     End Function
@@ -987,7 +987,7 @@ Public Class MainForm2
                     CMD_PrgBar_Label.Refresh()
                 End If
                 '-----------------------------------------------------------------------------------
-                FMcnt2 = mbn.GetSchemaColumn(mOdbcCn, aFM_ARRY_TablesDef(rIdx).TableName, aFM_序数型, Nothing, True, False)
+                FMcnt2 = _odbc.GetSchemaColumn(mOdbcCn, aFM_ARRY_TablesDef(rIdx).TableName, aFM_序数型, Nothing, True, False)
 
                 For RimIdx = 0 To aFM_序数型.Length - 1
                     If aFM_序数型(RimIdx).Pkey = 1 Then
@@ -998,7 +998,7 @@ Public Class MainForm2
                     LInCntF = LInCntF & aFM_ARRY_TablesDef(rIdx).TableName & "," & aFM_ARRY_TablesDef(rIdx).TableName & "," & _
                         aFM_ARRY_TablesDef(rIdx).TableName & "," & aFM_ARRY_TablesDef(rIdx).TableName & ","
                     LInCntF = LInCntF & aFM_序数型(RimIdx).COLUMN_NAME & "," & aFM_序数型(RimIdx).DATA_TYPE & "," & aFM_序数型(RimIdx).TYPE_NAME & ","
-                    LInCntF = LInCntF & mbn.DatatypeName(aFM_序数型(RimIdx).DATA_TYPE) & "," & FM_PKey & "," & aFM_序数型(RimIdx).COLUMN_SIZE & vbCrLf
+                    LInCntF = LInCntF & _odbc.DatatypeName(aFM_序数型(RimIdx).DATA_TYPE) & "," & FM_PKey & "," & aFM_序数型(RimIdx).COLUMN_SIZE & vbCrLf
                 Next
             End If
         Next
@@ -1009,8 +1009,8 @@ Public Class MainForm2
             CMD_PrgBar_Label.Refresh()
         End If
 
-        mbp.ArchiveFile(FM_Dic, 20)
-        mbp.WriteLog(FM_Dic, LInCntF, True, False, "shift_jis")
+        _files.ArchiveFile(FM_Dic, 20)
+        _files.WriteLog(FM_Dic, LInCntF, True, False, "shift_jis")
         ClsAtFileIO.at関連付け起動(FM_Dic)
 
         Return aFM_ARRY_TablesDef.Length
@@ -1024,7 +1024,7 @@ Public Class MainForm2
         Dim Kyaku_Primary_Key() As String = Nothing
         Dim ItemC As Integer
 
-        Kyaku_Primary_Key = mbn.GetPrimaryKey(mOdbcCn, Kyaku_Sql, Cntx)
+        Kyaku_Primary_Key = _odbc.GetPrimaryKey(mOdbcCn, Kyaku_Sql, Cntx)
 
         If Kyaku_Primary_Key Is Nothing Then
             MessageBox.Show("Error on  _GetPrimaryKey" & vbCrLf & vbCrLf & Cntx, "", MessageBoxButtons.OK, MessageBoxIcon.Error)

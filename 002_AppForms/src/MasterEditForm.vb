@@ -58,7 +58,7 @@ Partial Public Class MasterEditForm
 
     Private m_Table_Base As String = ""
 
-    Dim gts As New ClsAtCom
+    Dim _com As New ClsAtCom
     Dim gCk As New ClsAtDGVCSVCom
     Dim gDb As New ClsAtODBC
     Dim EdDb As New ClsAtODBC_Grid
@@ -82,7 +82,7 @@ Partial Public Class MasterEditForm
 
         Dim fix_sql1 As String
 
-        gts.atフォームタイトル表示(Me, SettingsKey, True, "")
+        _com.atフォームタイトル表示(Me, SettingsKey, True, "")
 
         AppGlobals.Registry.AtRegistry画面表示位置読込_表示(Me, AppName, "_汎用微小マスタ" & m_Table_Base, FormWidth, FormHeight, 0, 0)
 
@@ -322,7 +322,7 @@ Partial Public Class MasterEditForm
                 ' check at save.
                 If fixStr.Length >= 1 Then idx桁数 = CInt(Val(fixStr(0)))
                 If fixStr.Length >= 2 Then idx文字種 = CInt(Val(fixStr(1)))
-                CodeCheckMenuItem.Text = "桁数=" & idx桁数 & "  文字種=" & gts.CodeCk文字種言葉(idx文字種)
+                CodeCheckMenuItem.Text = "桁数=" & idx桁数 & "  文字種=" & _com.CodeCk文字種言葉(idx文字種)
             End If
             If UI.Option05.Trim <> "" Then
                 ' Option05 is a comma list naming columns 5 to 13 in order. For example "A,B"
@@ -669,7 +669,7 @@ Partial Public Class MasterEditForm
 
             ' Each row is stamped with the current tag string before validation. Any failed check
             ' still leaves the grid modified.
-            MainGrid.Item(C14_TagString, rr).Value = gts.atGetNowYYMMDDHHMMSS()
+            MainGrid.Item(C14_TagString, rr).Value = _com.atGetNowYYMMDDHHMMSS()
             If MainGrid.Item(C1_名称_CODE, rr).Value Is Nothing OrElse Trim(MainGrid.Item(C1_名称_CODE, rr).Value) = "" Then
                 MessageBox.Show("コード欄が未入力です。 " + vbCrLf + vbCrLf + "行数=" + (rr + 1).ToString, "マスタ編集", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 r = -1

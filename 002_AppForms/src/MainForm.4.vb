@@ -143,21 +143,21 @@ Partial Public Class MainForm
     Private Sub OnOpenDataMaintenanceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NineteenthMenuItem.Click
         '
         Me.Hide()
-        Dim obj01 As SqlMaintenanceForm
-        obj01 = New SqlMaintenanceForm
+        Dim maintForm As SqlMaintenanceForm
+        maintForm = New SqlMaintenanceForm
         ' The maintenance form receives all ten connections, numbers 0 to 9. Its dialog result is
         ' not used.
         For i As Integer = 0 To 9
-            obj01.Connections(i) = AppGlobals.PathSettings.GetConnection(i)
+            maintForm.Connections(i) = AppGlobals.PathSettings.GetConnection(i)
         Next
-        obj01.TitleText = "データメンテナンス"
-        obj01.ShowEncryptOption = AppGlobals.SqlMaintenanceAdmin
-        obj01.TempFolder = AppGlobals.PathSettings.BaseWorkFolder
-        obj01.SafetyCheckEnabled = True
-        obj01.SafetyCheckStartIndex = 5
+        maintForm.TitleText = "データメンテナンス"
+        maintForm.ShowEncryptOption = AppGlobals.SqlMaintenanceAdmin
+        maintForm.TempFolder = AppGlobals.PathSettings.BaseWorkFolder
+        maintForm.SafetyCheckEnabled = True
+        maintForm.SafetyCheckStartIndex = 5
         Dim iRet As Integer
-        iRet = obj01.ShowDialog()
-        obj01.Dispose()
+        iRet = maintForm.ShowDialog()
+        maintForm.Dispose()
 
         Me.Show()
         '
@@ -186,13 +186,13 @@ Partial Public Class MainForm
         s_Passwd_Input = ""
         '
         If AppGlobals.EnvironmentText.Trim() <> "" Then
-            Dim obj52 As Frm_パスワード = New Frm_パスワード
-            obj52.ShowDialog()
-            obj52.Dispose()
+            Dim pwdForm As Frm_パスワード = New Frm_パスワード
+            pwdForm.ShowDialog()
+            pwdForm.Dispose()
             ' A pRt of zero or less means the dialog was left without a password.
-            If obj52.pRt <= 0 Then Return
+            If pwdForm.pRt <= 0 Then Return
 
-            s_Passwd_Input = obj52.pPWD.Trim().ToUpper()
+            s_Passwd_Input = pwdForm.pPWD.Trim().ToUpper()
             If s_Passwd_Input <> AppGlobals.EnvironmentText.Trim().ToUpper() Then
                 MessageBox.Show("パスワードが違います！", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return

@@ -238,63 +238,63 @@ Public Class CalendarForm
     ' 日付欄描画
     Private Function カレンダー履行(ByVal intIndex As Integer, ByVal 開始日付 As Integer, ByVal 選択方向 As String) As Integer
         Dim r As Integer
-        Dim uhy As Integer
-        Dim pdg As Integer
-        Dim ptt As Integer
-        Dim sdg As Integer  ' 出し始め日数
+        Dim col As Integer
+        Dim prevMonth As Integer
+        Dim nextMonth As Integer
+        Dim startCol As Integer  ' 出し始め日数
         Dim eday As Integer ' 最終日
 
         Dim gdt As DataGridView = dgvCalendar取得(intIndex)
 
         開始日付 = Int(開始日付 / 100) * 100 + 1   'YYYYMM01 に設定
-        pdg = 日付加算(開始日付, -1)    ' 前月
-        ptt = 日付加算(開始日付, 1)     ' 翌月
+        prevMonth = 日付加算(開始日付, -1)    ' 前月
+        nextMonth = 日付加算(開始日付, 1)     ' 翌月
         ' One month on, then one day back, gives the last day: 20240201 → 20240301 → 20240229.
         eday = 日付加算日数(日付加算(開始日付, 1), -1)
 
         ' 週落位置取得
-        Dim spd As Integer = getDayOfWeek(開始日付)
+        Dim firstWeekday As Integer = getDayOfWeek(開始日付)
 
         r = 0
-        uhy = 0
+        col = 0
         Dim 休日種別 As Integer = 0
 
         '//////////////////////////////////////////////////////////////////////////////////////////////
-        If spd = 1 Then
+        If firstWeekday = 1 Then
             ' Weekday counts Sunday=1 to Saturday=7, but column 0 is Monday. So Sunday maps to
-            ' column 6 and the rest to spd-2; e.g. a month starting on Wednesday (4) fills from
+            ' column 6 and the rest to firstWeekday-2; e.g. a month starting on Wednesday (4) fills from
             ' column 2.
-            sdg = 6 ' 月曜日に若番
+            startCol = 6 ' 月曜日に若番
         Else
-            sdg = spd - 2  ' 月曜日に若番
+            startCol = firstWeekday - 2  ' 月曜日に若番
         End If
 
         r = 0
-        ' uhy is the column and r the week row. The day loop below steps the YYYYMMDD integer
+        ' col is the column and r the week row. The day loop below steps the YYYYMMDD integer
         ' directly, which works because both ends lie in the same month.
-        uhy = sdg
+        col = startCol
 
         ' 当月分追加
         For i As Integer = 開始日付 To eday
-            If uhy > 6 Then
+            If col > 6 Then
                 r = r + 1
-                uhy = 0
+                col = 0
             End If
             休日種別 = 休日チェック(i)
             ' Str puts a leading space before a positive number; Trim drops it, so the cell holds
             ' e.g. "7".
-            gdt(uhy, r).Value = Str(i Mod 100).Trim
+            gdt(col, r).Value = Str(i Mod 100).Trim
 
             Select Case 休日種別
                 Case 2, 3
-                    gdt(uhy, r).Style.ForeColor = Color.Red
+                    gdt(col, r).Style.ForeColor = Color.Red
                 Case 1
-                    gdt(uhy, r).Style.ForeColor = Color.Green
+                    gdt(col, r).Style.ForeColor = Color.Green
                 Case Else
-                    gdt(uhy, r).Style.ForeColor = Color.Black
+                    gdt(col, r).Style.ForeColor = Color.Black
             End Select
 
-            uhy = uhy + 1
+            col = col + 1
         Next
 
         '//////////////////////////////////////////////////////////////////////////////////////////////
@@ -318,17 +318,17 @@ Public Class CalendarForm
         Dim wc As Integer = pnlWidth / 7 '週行幅計算
         Dim rh As Integer = pnlHeight / 7 'マス目身長
 
-        Dim faa(6) As String
-        faa(0) = ""
-        faa(1) = ""
-        faa(2) = ""
-        faa(3) = ""
-        faa(4) = ""
-        faa(5) = ""
-        faa(6) = ""
+        Dim emptyRow(6) As String
+        emptyRow(0) = ""
+        emptyRow(1) = ""
+        emptyRow(2) = ""
+        emptyRow(3) = ""
+        emptyRow(4) = ""
+        emptyRow(5) = ""
+        emptyRow(6) = ""
 
         For i = 0 To 5 ' MAX 6週
-            gdt.Rows.Add(faa) ' 配置行列数を FORで反復
+            gdt.Rows.Add(emptyRow) ' 配置行列数を FORで反復
         Next
 
         For r As Integer = 0 To gdt.RowCount - 1 Step 1

@@ -6,7 +6,7 @@ Imports System.IO
 Public Class ExportForm2
     Public _defaultTitle As String = ""                       '＊　呼出し元フォーム
     Public _connection As OdbcConnection = Nothing
-    Public _connectionString As String = ""                   '検索条件
+    Public _sqlText As String = ""                   '検索条件
     Public _outFileName As String = ""                        '出力ファイル名
     Public _baseDirectory As String = ""                      '実行Path
     Public _exportFlag As Integer = 0                         '＊　区切り方式  1:タブ
@@ -41,7 +41,7 @@ Public Class ExportForm2
         GamenIniRead()
 
         '検索条件を設定する。
-        SqlTextBox.Text = _connectionString
+        SqlTextBox.Text = _sqlText
 
         '出力ファイル名設定
 
@@ -753,7 +753,7 @@ Public Class ExportForm2
         ' this split.
         If EncryptCombo.SelectedIndex < 2 Then
             'title:暗号キー
-            CsvOneFG = Dlt.ExportCsv(_connection, _connectionString, OutFileName, CenterChar, Escape1, Escape2, InsF, CenterFG, title, CsvErrtext, StatusLabel, Encode)
+            CsvOneFG = Dlt.ExportCsv(_connection, _sqlText, OutFileName, CenterChar, Escape1, Escape2, InsF, CenterFG, title, CsvErrtext, StatusLabel, Encode)
             If CsvOneFG < 0 Then
                 MsgBox(CsvErrtext)
                 Return CsvOneFG
@@ -766,7 +766,7 @@ Public Class ExportForm2
         Else
 
 
-            CsvOneFG = CsvExportImport.ExportToCompressedCsv(_connection, _connectionString, OutFileName, CenterChar, Escape1, Escape2, InsF, CenterFG, title, CsvErrtext, StatusLabel, Encode)
+            CsvOneFG = CsvExportImport.ExportToCompressedCsv(_connection, _sqlText, OutFileName, CenterChar, Escape1, Escape2, InsF, CenterFG, title, CsvErrtext, StatusLabel, Encode)
 
             If CsvOneFG < 0 Then
                 MsgBox(CsvErrtext)
@@ -791,7 +791,7 @@ Public Class ExportForm2
         Dim CsvOneFG As Integer = 0
         Dim CsvErrtext As String = ""
 
-        CsvOneFG = Odb.SQLToXls(_connection, _connectionString, OutFileName, CsvErrtext, StatusLabel)
+        CsvOneFG = Odb.SQLToXls(_connection, _sqlText, OutFileName, CsvErrtext, StatusLabel)
         If CsvOneFG < 0 Then
             MsgBox(CsvErrtext)
             Return CsvOneFG
@@ -832,7 +832,7 @@ Public Class ExportForm2
         End If
 
 
-        CsvOneFG = Odb.SQLToInsertText(_connection, _connectionString, OutFileName, "1", SqlLineFG, CsvErrtext, StatusLabel, Encode)
+        CsvOneFG = Odb.SQLToInsertText(_connection, _sqlText, OutFileName, "1", SqlLineFG, CsvErrtext, StatusLabel, Encode)
 
         If CsvOneFG < 0 Then
             MsgBox(CsvErrtext)

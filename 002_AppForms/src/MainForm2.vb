@@ -535,7 +535,7 @@ Public Class MainForm2
         With New ExportForm2
             ._defaultTitle = "エクスポート"
             ._connection = mOdbcCn
-            ._connectionString = Me.CmbSQL.Text
+            ._sqlText = Me.CmbSQL.Text
             ._outFileName = CsvXlsExpFName
             ._baseDirectory = CsvImportDefFolder
 

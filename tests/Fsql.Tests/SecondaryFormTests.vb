@@ -53,7 +53,7 @@ Public Class SecondaryFormTests
                 Exec(cn, Stmt)
             Next
             Dim Csv As String
-            Using x As New ExportForm2 With {._connection = cn, ._connectionString = "select * from 商品 order by コード", ._outFileName = Path.Combine(_Dir, "商品.csv")}
+            Using x As New ExportForm2 With {._connection = cn, ._sqlText = "select * from 商品 order by コード", ._outFileName = Path.Combine(_Dir, "商品.csv")}
                 x.Show()
                 Application.DoEvents()
                 x.OutputButton.PerformClick()

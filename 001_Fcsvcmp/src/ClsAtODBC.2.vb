@@ -95,7 +95,7 @@ Partial Public Class ClsAtODBC
     ''' 4 PostgreSQL, 5 Oracle, 6 SQLite, 7 text files, 8 Excel, 0 anything else (a DSN included).
     ''' </summary>
     Public Function GetDbKind(ByVal pCnString As String) As Integer
-        Dim s As String = CStr(pCnString).ToUpper
+        Dim s As String = pCnString.ToUpper
         If s.Contains("MICROSOFT ACCESS DRIVER") OrElse s.Contains("MICROSOFT.JET.OLEDB") OrElse s.Contains("MICROSOFT.ACE.OLEDB") Then Return 1
         If s.Contains("MICROSOFT EXCEL DRIVER") Then Return 8
         If s.Contains("SQL SERVER") OrElse s.Contains("SQLSERVER") OrElse s.Contains("SQLNCLI") Then Return 2
@@ -258,8 +258,7 @@ Partial Public Class ClsAtODBC
                 pErrMsg = Err
                 Return Nothing
             End If
-            Dim Keys = (From c In Cols Where c.KeyOrder > 0 Order By c.KeyOrder Select c.COLUMN_NAME).ToArray()
-            Return Keys
+            Return (From c In Cols Where c.KeyOrder > 0 Order By c.KeyOrder Select c.COLUMN_NAME).ToArray()
         Catch ex As Exception
             pErrMsg = ex.Message
             Return Nothing

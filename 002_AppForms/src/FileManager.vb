@@ -2526,9 +2526,7 @@ L0:
     Public Function GetFileSize(ByVal filePath As String) As Long
         Try
             Dim fiTrg As New System.IO.FileInfo(filePath)
-            Dim awk1 As Long
-            awk1 = fiTrg.Length
-            Return awk1
+            Return fiTrg.Length
         Catch ex As Exception
             ' 0 also stands for a missing or unreadable file, the same as an empty one.
             Return 0
@@ -2763,12 +2761,12 @@ L0:
         returnList = Nothing
         pos_r = 0
         retstr = Nothing
-        Dim wk99() As String
-        wk99 = Split(masks, ",")
+        Dim maskList() As String
+        maskList = Split(masks, ",")
 
-        If wk99.Length = 0 OrElse Trim(masks) = "" Then
-            ReDim wk99(0)
-            wk99(0) = "*"
+        If maskList.Length = 0 OrElse Trim(masks) = "" Then
+            ReDim maskList(0)
+            maskList(0) = "*"
         End If
 
         Dim cmp01 As StringComparer
@@ -2776,14 +2774,14 @@ L0:
         Try
             pos_r = -1
             Dim pos1, pos2 As Integer
-            For pos1 = 0 To wk99.Length - 1
-                _helper.atStatusBar("ファイルリスト取得中。。Mask=" & wk99(pos1) & " ：" & folder, messageLabel)
+            For pos1 = 0 To maskList.Length - 1
+                _helper.atStatusBar("ファイルリスト取得中。。Mask=" & maskList(pos1) & " ：" & folder, messageLabel)
 
                 If topOnly = True Then
-                    retstr = System.IO.Directory.GetFiles(folder, wk99(pos1) _
+                    retstr = System.IO.Directory.GetFiles(folder, maskList(pos1) _
                                         , System.IO.SearchOption.TopDirectoryOnly)
                 Else
-                    retstr = System.IO.Directory.GetFiles(folder, wk99(pos1) _
+                    retstr = System.IO.Directory.GetFiles(folder, maskList(pos1) _
                                         , System.IO.SearchOption.AllDirectories)
                 End If
 

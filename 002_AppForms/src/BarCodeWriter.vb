@@ -2266,7 +2266,7 @@ Exit_Sb:
         Dim l_c_errSQL As String = ""
         '
         If ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = 1 Then
-            ' A gfa result of 1 runs the Access DDL and 2 the SQL Server DDL. Any other value
+            ' An AtSQL_DB区分取得 result of 1 runs the Access DDL and 2 the SQL Server DDL. Any other value
             ' creates nothing.
             l_i_rtn = _SQLExe(_GetCreateTabAccess(), l_c_errSQL)
         ElseIf ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = 2 Then

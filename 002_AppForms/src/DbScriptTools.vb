@@ -16,7 +16,7 @@ Module DbScriptTools
     Public Function ExecuteSqlBatch(ByRef connection As Data.Odbc.OdbcConnection, ByVal sqlText As String, ByRef resultLog As String, ByRef errorLog As String, ByRef errorCount As Integer, Optional ByVal stopOnError As Boolean = False, Optional ByVal useTransaction As Boolean = False) As Integer
 
         ' Runs each ';'-separated statement from sqlText through one command and returns how many
-        ' succeeded. Returns 0 when gfg finds no statements, and -1 when stopOnError is set and a
+        ' succeeded. Returns 0 when AtSQL_分割 finds no statements, and -1 when stopOnError is set and a
         ' statement fails. resultLog, errorLog and errorCount are cleared on entry. A return of 0
         ' or more does not mean every statement succeeded; errorCount holds the failures.
         Dim wko_Com As OdbcCommand
@@ -44,7 +44,7 @@ Module DbScriptTools
         errorLog = ""
         errorCount = 0
 
-        ' gfg gets ';' as the separator and fills both strSql and sqlCount. sqlCount is used only
+        ' AtSQL_分割 gets ';' as the separator and fills both strSql and sqlCount. sqlCount is used only
         ' for this empty check; the loop runs over strSql.Length.
         builder.AtSQL_分割(sqlText, ";", strSql, sqlCount)
         ' Leaves before any command or transaction exists. errorLog gets a copy of resultLog,
@@ -71,7 +71,7 @@ Module DbScriptTools
         For CntCol = 0 To strSql.Length - 1
             ' ☆ SQL文は、半角ブランクを消去 ＆ 全大文字に変換
             sqlLine = builder.AtSQL_CommentCutCR(strSql(CntCol))
-            ' Entries for which gfh returns 1 are skipped without a number, so lineNo counts only
+            ' Entries for which AtSQL_SQL文種別 returns 1 are skipped without a number, so lineNo counts only
             ' statements that were run.
             If builder.AtSQL_SQL文種別(sqlLine) <> 1 Then
                 '★★非空白★★
@@ -148,7 +148,7 @@ Module DbScriptTools
 
         ' Builds VB source text for a structure named structName.Trim plus 'Type'. It holds one
         ' field per column and a ValSet sub that assigns every field from a parameter named 'p'
-        ' plus the field name. Example: structName 'Item' with CODE (hps 12) and QTY (hps 4) gives
+        ' plus the field name. Example: structName 'Item' with CODE (DATA_TYPE 12) and QTY (DATA_TYPE 4) gives
         ' 'Public Structure ItemType', fields 'Dim CODE As String' and 'Dim QTY As integer', and
         ' assignments 'CODE = pCODE' and 'QTY = pQTY'.
         Dim fieldCount As Integer
@@ -205,7 +205,7 @@ Module DbScriptTools
                     bw_Like = bw_Like & indent2 & columns(cnt).COLUMN_NAME.Trim & " = p" & columns(cnt).COLUMN_NAME.Trim & vbCrLf
                 Case Else
 
-                    ' Any hps value not listed above gets 'Error' as its type word. The field,
+                    ' Any DATA_TYPE value not listed above gets 'Error' as its type word. The field,
                     ' parameter and assignment are still written, so every column yields exactly
                     ' one of each.
                     by_Out = by_Out & indent & declareWord & " " & columns(cnt).COLUMN_NAME.Trim & " As Error" & vbCrLf
@@ -236,7 +236,7 @@ Module DbScriptTools
     '
     Public Function CreateTableScriptFromConnectionString(ByRef connectionString As String, ByVal sourceTable As String, ByVal targetTable As String, Optional ByVal dropTable As Boolean = False) As String
         ' Opens a connection of its own for this one script. Returns an empty string, with no
-        ' message, when hcl gives a value below 1.
+        ' message, when Open gives a value below 1.
         Dim ct As New OdbcConnection
 
         ' データベースに接続する
@@ -259,7 +259,7 @@ Module DbScriptTools
 
     ''' <summary>
     ''' Always produces the Access form, whatever database the connection points at. Metadata comes
-    ''' from sourceTable and the script names targetTable. When hdf gives 0 or less, it shows a
+    ''' from sourceTable and the script names targetTable. When GetSchemaColumn gives 0 or less, it shows a
     ''' message box with sf and returns an empty string.
     ''' </summary>
     Public Function CreateTableScriptFromConnection(ByRef connection As OdbcConnection, ByVal sourceTable As String, ByVal targetTable As String, Optional ByVal dropTable As Boolean = False) As String
@@ -280,7 +280,7 @@ Module DbScriptTools
     End Function
 
     ''' <summary>
-    ''' Builds an Access CREATE TABLE script from the column list. Types follow hps. hpx = 1 marks a
+    ''' Builds an Access CREATE TABLE script from the column list. Types follow DATA_TYPE. Pkey = 1 marks a
     ''' key column: it becomes Not Null and joins the PRIMARY KEY, while every other column is
     ''' written Null. prefix goes before the DROP and CREATE lines only, never before column lines.
     ''' </summary>
@@ -306,8 +306,8 @@ Module DbScriptTools
 
         ' 主キー項目の取得
         pkCount = 0
-        ' Key columns are listed in column order using hpr exactly as stored, without Trim or hed.
-        ' The column lines below use the trimmed name after hed.
+        ' Key columns are listed in column order using COLUMN_NAME exactly as stored, without Trim or ReservedWordQuote.
+        ' The column lines below use the trimmed name after ReservedWordQuote.
         For cnt = 0 To columns.Length - 1
             If columns(cnt).Pkey = 1 Then
                 If pkCount > 0 Then pkList = pkList & ","
@@ -348,9 +348,9 @@ Module DbScriptTools
             ' データ型情報種類毎処理分岐
             Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
-                    ' Example: hpu 255 gives text(255); hpu 256 gives memo.
+                    ' Example: COLUMN_SIZE 255 gives text(255); COLUMN_SIZE 256 gives memo.
                     If columns(cnt).COLUMN_SIZE < 256 Then
-                        ' The same gch arguments, 15 for the name and 45 for the line, are used by
+                        ' The same atPadright arguments, 15 for the name and 45 for the line, are used by
                         ' every branch of every dialect below.
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " text(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
@@ -387,7 +387,7 @@ Module DbScriptTools
                     script = script & builder.atPadright(columnLine, 45) & nullClause & vbCrLf
 
                 Case Else
-                    ' The raw hpt text becomes the type. The line always ends ' NULL,' even for a
+                    ' The raw TYPE_NAME text becomes the type. The line always ends ' NULL,' even for a
                     ' key column, followed by a SQL comment asking for manual correction.
                     columnLine = "    " & builder.atPadright(escapedColumn, 15) & " " & columns(cnt).TYPE_NAME
 
@@ -396,7 +396,7 @@ Module DbScriptTools
         Next
         ' With key columns the constraint line comes last and has no comma, so the comma after the
         ' final column line is correct as is. Without keys that final line still ends with ',',
-        ' and gai gets the trimmed script. Trim also drops the final line break, so '  );' lands
+        ' and atStrRightIsDell gets the trimmed script. Trim also drops the final line break, so '  );' lands
         ' on the same line as the last column.
         If pkList.Trim <> "" Then
             ' The constraint name is the escaped table name with 'index' appended.
@@ -422,7 +422,7 @@ Module DbScriptTools
     Public Function CreateSqlServerTableScript(ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByVal tableName As String, Optional ByVal dropTable As Boolean = False) As String
 
         ' Same layout as Access, differing in type words, the 'dbo.' schema on DROP and CREATE,
-        ' and an unnamed PRIMARY KEY. hps -5 alone becomes bigint; 4 and the small-integer group
+        ' and an unnamed PRIMARY KEY. DATA_TYPE -5 alone becomes bigint; 4 and the small-integer group
         ' become int.
         Dim pkCount As Integer
         Dim columnLine, nullClause, pkList As String
@@ -479,7 +479,7 @@ Module DbScriptTools
             ' データ型情報種類毎処理分岐
             Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
-                    ' Example: hpu 4999 gives varchar(4999); hpu 5000 gives text.
+                    ' Example: COLUMN_SIZE 4999 gives varchar(4999); COLUMN_SIZE 5000 gives text.
                     If columns(cnt).COLUMN_SIZE < 5000 Then
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
@@ -599,7 +599,7 @@ Module DbScriptTools
             ' データ型情報種類毎処理分岐
             Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
-                    ' Example: hpu 255 gives char(255); hpu 256 gives text.
+                    ' Example: COLUMN_SIZE 255 gives char(255); COLUMN_SIZE 256 gives text.
                     If columns(cnt).COLUMN_SIZE < 256 Then
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " char(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
@@ -856,7 +856,7 @@ Module DbScriptTools
             ' データ型情報種類毎処理分岐
             Select Case columns(cnt).DATA_TYPE
                 Case -9, -8, 1, 12
-                    ' Example: hpu 4095 gives varchar(4095); hpu 4096 gives text.
+                    ' Example: COLUMN_SIZE 4095 gives varchar(4095); COLUMN_SIZE 4096 gives text.
                     If columns(cnt).COLUMN_SIZE < 4096 Then
                         columnLine = "    " & builder.atPadright(escapedColumn, 15) & " varchar(" & columns(cnt).COLUMN_SIZE.ToString & ")"
                     Else
@@ -1047,7 +1047,7 @@ Module DbScriptTools
                                         Optional ByVal updateExisting As Boolean = False, Optional ByRef statusLabel As Label = Nothing, Optional ByRef message As Object = Nothing, _
                                                                                                      Optional ByVal zeroPad As Integer = 9) As Integer
         ' Opens source and target from their connection strings, copies with CopyTableRows and
-        ' closes both. Returns -1 when either hcl result is below 1, otherwise whatever
+        ' closes both. Returns -1 when either Open result is below 1, otherwise whatever
         ' CopyTableRows returns.
         Dim mo_Ku As New OdbcConnection
         Dim mo_Su As New OdbcConnection
@@ -1123,7 +1123,7 @@ Module DbScriptTools
         Dim mo_Data_Real As OdbcDataReader
 
         ' Metadata is read from the target table only when the caller passes none. Here only a
-        ' negative hdf result counts as failure.
+        ' negative GetSchemaColumn result counts as failure.
         If columns Is Nothing Then
             rt = db.GetSchemaColumn(targetConn, tableName, columns, Nothing, True, False)
             If rt < 0 Then
@@ -1152,7 +1152,7 @@ Module DbScriptTools
             End If
         Next
 
-        ' hcv picks the mark used around group 2 values in the literal text: '#' when it returns
+        ' IsSelectable picks the mark used around group 2 values in the literal text: '#' when it returns
         ' True, otherwise a single quote.
         If db.IsSelectable(targetConn, tableName) = True Then
             mg_Han = "#"
@@ -1240,15 +1240,15 @@ Module DbScriptTools
                     For CntCom = 0 To mo_Data_Real.FieldCount - 1 Step 1
                         data(CntCom) = mo_Data_Real.Item(CntCom)
 
-                        ' hqb is used as a Boolean here, so any non-zero value turns padding on
-                        ' for a column where hdh returns 1. And evaluates both operands.
+                        ' CodeSize is used as a Boolean here, so any non-zero value turns padding on
+                        ' for a column where DatatypeGroup returns 1. And evaluates both operands.
                         If (db.DatatypeGroup(columns(CntCom).DATA_TYPE) = 1 And columns(CntCom).CodeSize) Then
                             padValue = CStr(data(CntCom))
                             padValue = padValue.Trim
-                            ' Only values no longer than hqb are padded. A run of zeros goes in
-                            ' front and fzt is given hqb. Example: '123' with hqb 5 reaches fzt as
+                            ' Only values no longer than CodeSize are padded. A run of zeros goes in
+                            ' front and atStrRight is given CodeSize. Example: '123' with CodeSize 5 reaches atStrRight as
                             ' the zeros followed by '123', together with 5. A 6-character value
-                            ' with hqb 5 is kept as read.
+                            ' with CodeSize 5 is kept as read.
                             If padValue.Length <= columns(CntCom).CodeSize Then
                                 data(CntCom) = builder.atStrRight("0000000000000000000000000000000000" & padValue.Trim, columns(CntCom).CodeSize)
                             End If
@@ -1369,8 +1369,8 @@ Module DbScriptTools
                                             Optional ByVal zeroPad As Integer = 9) As String
 
         ' Renders one row as literal Insert text with no column list, so data must be in the
-        ' table's column order. Values are formatted by hdh group. Group 0 and unlisted groups use
-        ' plain ToString. Group 1 goes through fyt, ggr and gbn between mp_MarkZen marks. Group 2
+        ' table's column order. Values are formatted by their DatatypeGroup. Group 0 and unlisted groups use
+        ' plain ToString. Group 1 goes through atCutStringSQL, atEscape戻し and atEscape変換SQL between mp_MarkZen marks. Group 2
         ' is trimmed and placed between mp_MarkHan marks. Any exception, such as a Nothing in
         ' data, yields an empty string.
         Dim wk_SQL As String
@@ -1428,10 +1428,10 @@ Module DbScriptTools
                                             Optional ByVal mp_MarkHan As String = "#") As String
         ' Renders one row as literal Update text. Every column, key columns included, goes into
         ' SET; key columns also build the WHERE list joined with ' and '. Group 1 passes through
-        ' fyt only, without the ggr and gbn steps used for inserts. Returns an empty string when
-        ' no column has hpx = 1, so an Update without WHERE is never produced. Example: ID (key,
+        ' atCutStringSQL only, without the atEscape戻し and atEscape変換SQL steps used for inserts. Returns an empty string when
+        ' no column has Pkey = 1, so an Update without WHERE is never produced. Example: ID (key,
         ' group 0) = 5 and QTY (group 0) = 2 on table T build 'Update T set ID=5,QTY=2' and key
-        ' text 'ID=5' before gai.
+        ' text 'ID=5' before atStrRightIsDell.
         Dim wf_SQL_data, wf_SQL_PK As String
         Dim CntCom, rd_PkNum As Integer
 
@@ -1498,7 +1498,7 @@ Module DbScriptTools
 
         ' Counts rows in mp_TableName whose key columns equal this row's values. The values go in
         ' as positional '?' parameters in column order; mp_MarkZen and mp_MarkHan take no part.
-        ' The WHERE text is empty when no column has hpx = 1, so call this only with at least one
+        ' The WHERE text is empty when no column has Pkey = 1, so call this only with at least one
         ' key; CopyTableRows skips it when pkCount is 0. On an exception it shows a message box
         ' and returns False, and CopyTableRows then inserts the row.
         Dim wf_SQL As String = ""
@@ -1570,7 +1570,7 @@ Module DbScriptTools
     Private Function GetTableName(ByVal mp_Str As String) As String
 
         ' Entries have the form 'table' or 'table:excluded columns'. GenerateUpdateScript passes
-        ' the same ':' to gae for the part after it, so both calls must use the same separator.
+        ' the same ':' to atStrSpritRight for the part after it, so both calls must use the same separator.
         Return builder.atStrSpritLeft(mp_Str, ":")
 
     End Function
@@ -1591,7 +1591,7 @@ Module DbScriptTools
 
     ''' <summary>
     ''' Inserts one row with one '?' per column and no column list, so data must be in table column
-    ''' order. Group 1 is cut and unescaped (ggr) as in BuildInsertStatement, but not quoted for SQL; other
+    ''' order. Group 1 is cut and unescaped (atEscape戻し) as in BuildInsertStatement, but not quoted for SQL; other
     ''' groups go through RowParameterValue. Returns rows affected, or -1 with errorText set.
     ''' errorText is cleared on entry because the caller judges failure from it.
     ''' </summary>
@@ -1624,7 +1624,7 @@ Module DbScriptTools
     ''' <summary>
     ''' Updates one row by key with positional parameters and returns rows affected, or -1 with
     ''' errorText set. Every column, key columns included, goes into the SET list. Key columns are
-    ''' also repeated in the WHERE list. With no hpx = 1 column the WHERE text would be empty;
+    ''' also repeated in the WHERE list. With no Pkey = 1 column the WHERE text would be empty;
     ''' CopyTableRows only reaches this when pkCount is above zero and the key already exists.
     ''' </summary>
     Private Function ExecuteUpdateRow(ByRef connection As OdbcConnection, ByRef columns() As ClsAtODBC.atODBCSchemaColumnType, ByRef data() As Object, _
@@ -1738,7 +1738,7 @@ Module DbScriptTools
                                                        Optional ByRef statusLabel As Label = Nothing) As Integer
 
         ' Opens the new connection and, unless replaceAll is set, the old one, then runs
-        ' SyncTableData. Here only a negative hcl result stops the run; the other
+        ' SyncTableData. Here only a negative Open result stops the run; the other
         ' connection-string helpers stop below 1. The connection strings are passed on as newInfo
         ' and oldInfo and are written as '-- 参考新：' and '-- 参考旧：' comment lines at the top of the
         ' output files.
@@ -1754,7 +1754,7 @@ Module DbScriptTools
         End If
 
         ' In replaceAll mode the old database is never read. oldConn stays Nothing and is passed
-        ' on to SyncTableData and hcm as Nothing.
+        ' on to SyncTableData and Close as Nothing.
         If replaceAll Then
             oldConn = Nothing
         Else
@@ -1917,7 +1917,7 @@ Module DbScriptTools
                                                               Optional ByRef statusLabel As Label = Nothing) As Integer
 
         ' Opens both databases, runs GenerateUpdateScript and closes both. Returns -1 when either
-        ' hcl result is below 1.
+        ' Open result is below 1.
         Dim rt As Integer
         Dim newConn As New OdbcConnection
         Dim oldConn As New OdbcConnection
@@ -2427,7 +2427,7 @@ Module DbScriptTools
         ' Builds a literal Insert from the reader's current row. The name list is always built;
         ' includeColumnNames only picks which form is returned. Group 0 is unquoted, so a DBNull
         ' there leaves an empty slot between commas. Group 2 gets '#' marks when isAccess is set,
-        ' and quotes after gbn otherwise. Group 1 and unlisted groups are quoted after ggt.
+        ' and quotes after atEscape変換SQL otherwise. Group 1 and unlisted groups are quoted after atEscape変換標準.
         Dim idx As Integer
         Dim valueList As String = ""
         Dim nameList As String = ""
@@ -2475,7 +2475,7 @@ Module DbScriptTools
                                      Optional ByVal isAccess As Boolean = False) As String
 
         ' Uses the same per-group formatting as BuildInsertValues, so a Delete matches the key
-        ' values of the Insert written beside it. Only hpx = 1 columns take part; with none the
+        ' values of the Insert written beside it. Only Pkey = 1 columns take part; with none the
         ' result is empty.
         Dim pkCount As Integer
         Dim whereText As String = ""

@@ -92,7 +92,7 @@ Partial Public Class ExcelExporter
         Dim conn As New Odbc.OdbcConnection
         Dim result As Integer
 
-        ' Any result below 1 from hcl ends here with -1; hcm runs only after hcl succeeded,
+        ' Any result below 1 from Open ends here with -1; Close runs only after Open succeeded,
         ' whatever the export returned.
         result = mDbAccess.Open(conn, iConnString, Nothing)
         If result < 1 Then

@@ -610,7 +610,7 @@ Partial Public Class OdbcConnectionForm
 
     Private Sub Folder_Match()
         ' The file type comes from the path in OtherFileLabel, not from the box text: .XLSX and
-        ' .XLS go through hco, .CSV and .TXT through hcr, and anything else keeps the typed
+        ' .XLS go through Excel接続文字列作成, .CSV and .TXT through Text接続文字列作成, and anything else keeps the typed
         ' string. While that label holds such a path, every validation rebuilds the string and
         ' overwrites edits made in the box.
         Dim st_ext As String = System.IO.Path.GetExtension(OtherFileLabel.Text.Trim).ToUpper()
@@ -686,7 +686,7 @@ Partial Public Class OdbcConnectionForm
         con = New OdbcConnection
         rtn = 0
         rtn = P_Q_D.Open(con, st_CnStr, Nothing)
-        ' A positive return from hcl means success. Zero or negative is reported together with the
+        ' A positive return from Open means success. Zero or negative is reported together with the
         ' string that was tried.
         If rtn > 0 Then
             MessageBox.Show("接続テスト に、成功しました。", "ＤＢ接続テスト", MessageBoxButtons.OK, MessageBoxIcon.Information)

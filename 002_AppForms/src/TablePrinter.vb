@@ -342,7 +342,7 @@ Public Class TablePrinter
     End Property
 
     ''' <summary>
-    ''' Upper width, in fyu units, for non-barcode columns.
+    ''' Upper width, in atGetLengthSJis units, for non-barcode columns.
     ''' </summary>
     Public Property MaxCharsPerColumn() As Integer
         Get
@@ -418,7 +418,7 @@ Public Class TablePrinter
     End Property
 
     ''' <summary>
-    ''' -1 detects quoting per line, while 0 to 2 are passed to ggl. It applies to data lines
+    ''' -1 detects quoting per line, while 0 to 2 are passed to atCSV分解. It applies to data lines
     ''' only.
     ''' </summary>
     Public Property SplitMode() As Integer
@@ -1245,9 +1245,9 @@ Public Class TablePrinter
     End Sub
 
     ''' <summary>
-    ''' Modes 0, 1 and 2 go straight to ggl. Any other mode, such as the default -1, uses 1 when
+    ''' Modes 0, 1 and 2 go straight to atCSV分解. Any other mode, such as the default -1, uses 1 when
     ''' the line starts with a double quote and 0 otherwise, then also passes each item through
-    ''' ggn.
+    ''' atTrimDC.
     ''' </summary>
     Private Function SplitLine(ByVal line As String, Optional ByVal mode As Integer = -1) As String()
         Dim count As Integer
@@ -1352,7 +1352,7 @@ Public Class TablePrinter
         _printHeight = pageHeight - (_topEdge + _bottomEdge) - _hardMarginY * 2
 
         _textHeight = CInt(_dataFont.GetHeight(e.Graphics))
-        ' One width unit, as counted by fyu, is taken as half the font height. Every column
+        ' One width unit, as counted by atGetLengthSJis, is taken as half the font height. Every column
         ' width is multiplied by it.
         _charWidth = CInt(_textHeight / 2)
 
@@ -1655,7 +1655,7 @@ Public Class TablePrinter
     End Function
 
     ''' <summary>
-    ''' Widths and padding are in fyu units. With width 10 and text 5, right alignment pads 5
+    ''' Widths and padding are in atGetLengthSJis units. With width 10 and text 5, right alignment pads 5
     ''' spaces and centring pads CInt(2.5) = 2.
     ''' </summary>
     Private Function FitCell(ByVal value As String, ByVal width As Integer, ByVal alignment As Integer) As Object

@@ -360,7 +360,7 @@ Public Class DataFilesTests
     End Sub
 
     ''' <summary>
-    ''' I2 on the shipped databases: Master holds ST901 and ST902, Work none. Each table is dropped in Work, then
+    ''' データコンバート (SelectIntoForm) on the shipped databases: Master holds ST901 and ST902, Work none. Each table is dropped in Work, then
     ''' copied from Master, which the Access stand-in attaches to Work's connection for the copy.
     ''' </summary>
     <Fact>

@@ -131,7 +131,7 @@ Public Class DbAccessTests
     <Fact>
     Public Sub グリッドをエクセルに書くと末尾ドルのシート名で一覧され行が読み戻せる()
         ' ClsAtODBC_Grid.DGVToXls makes the sheet with "Create Table Sheet1" and fills "[Sheet1$]";
-        ' N2 (OdbcImportForm) lists the sheets and copies the one it picks into a table.
+        ' the import screen (OdbcImportForm) lists the sheets and copies the one it picks into a table.
         Dim f = Path.Combine(_Dir, "grid.xls")
         Using grid As New DataGridView With {.AllowUserToAddRows = False}
             grid.Columns.Add("コード", "コード")

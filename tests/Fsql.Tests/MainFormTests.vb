@@ -1,7 +1,7 @@
 Imports System.Data.Odbc
 
 ''' <summary>
-''' Job M4 on the real MainForm: a template of the template folder is chosen, its inputs filled, and
+''' Running a template on the real MainForm: a template of the template folder is chosen, its inputs filled, and
 ''' 「画面表示(実行)」 shows the rows of DB 8 (the Access stand-in, stubs/odbc).
 ''' </summary>
 Public Class MainFormTests
@@ -163,7 +163,7 @@ Public Class MainFormTests
                              f.ResultGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).
                              Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))).ToArray())
             Next
-            ' DB参照のみ 0 (M29) opens the same slot in the table viewer.
+            ' DB参照のみ 0 opens the same slot in the table viewer.
             AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
             Dim Boxes As New List(Of String), Status As String = ""
             AnswerUntil("閉じますか?", AddressOf Boxes.Add)
@@ -190,10 +190,10 @@ Public Class MainFormTests
             Using f As New MainForm
                 f.Show()
                 Application.DoEvents()
-                ' M20 解析結果表示, M24 DB解析, M25 データ一括抽出, M26 エクセル DB取込, DB参照 1-7.
+                ' 解析結果表示, DB解析, データ一括抽出, エクセル DB取込, DB参照 1-7.
                 Assert.All({f.ToolsMenuItem, f.FourthMenuItem, f.BulkExtractMenuItem, f.SixteenthMenuItem, f.UpdateMenuItem, f.FilterMenuItem},
                            Sub(m) Assert.True(m.Available, m.Text))
-                ' M15 SQL文テキスト参照, M27 汎用テーブル編集, M28 メンテナンス用SQL実行.
+                ' SQL文テキスト参照, 汎用テーブル編集, メンテナンス用SQL実行.
                 Assert.All({f.ThirdMenuItem, f.FifteenthMenuItem, f.NineteenthMenuItem}, Sub(m) Assert.False(m.Available, m.Text))
             End Using
             ' Behind the licence check: the full edition with the simple menu off.
@@ -205,18 +205,18 @@ Public Class MainFormTests
                 Assert.All({f.ThirdMenuItem, f.FifteenthMenuItem, f.NineteenthMenuItem}, Sub(m) Assert.True(m.Available, m.Text))
                 Dim Opened As New List(Of String)
                 OnForm(Of MasterEditForm)(Sub(m)
-                                              Opened.Add("M27")
+                                              Opened.Add("MasterEditForm")
                                               TestUi.AnswerMessageBox(DialogResult.Yes) ' 閉じますか?
                                               m.Close()
                                           End Sub)
                 f.FifteenthMenuItem.PerformClick()
                 OnForm(Of SqlMaintenanceForm)(Sub(m)
-                                                  Opened.Add("M28")
+                                                  Opened.Add("SqlMaintenanceForm")
                                                   TestUi.AnswerMessageBox(DialogResult.Yes)
                                                   m.Close()
                                               End Sub)
                 f.NineteenthMenuItem.PerformClick()
-                Assert.Equal({"M27", "M28"}, Opened.ToArray())
+                Assert.Equal({"MasterEditForm", "SqlMaintenanceForm"}, Opened.ToArray())
             End Using
         Finally
             ImportHelpers.EnableFlag = Saved(0)
@@ -401,7 +401,7 @@ Public Class MainFormTests
         End Using
     End Sub
 
-    ''' <summary>The barcode panel (B1) with ApBar_001 made anew in DB 8 by テーブル初期化 (B12), answered Yes.</summary>
+    ''' <summary>The barcode panel with ApBar_001 made anew in DB 8 by テーブル初期化, answered Yes.</summary>
     Private Shared Sub OpenBarcodePanel(f As MainForm)
         f.EighthMenuItem.PerformClick()
         Dim Done As String = ""

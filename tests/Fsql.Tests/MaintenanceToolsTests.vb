@@ -1,8 +1,8 @@
 Imports System.Data.Odbc
 
 ''' <summary>
-''' The full menu's tools, opened as a user opens them from MainForm's 設定 編集 menu: 汎用テーブル編集 (M27,
-''' MasterEditForm on ST902 of DB 8, jobs G1-G6) and メンテナンス用SQL実行 (M28, SqlMaintenanceForm, jobs Q1-Q4).
+''' The full menu's tools, opened as a user opens them from MainForm's 設定 編集 menu: 汎用テーブル編集
+''' (MasterEditForm on ST902 of DB 8) and メンテナンス用SQL実行 (SqlMaintenanceForm).
 ''' Both are full-edition menus: each test begins behind the licence check (the full-edition state set here).
 ''' </summary>
 Public Class MaintenanceToolsTests
@@ -66,14 +66,14 @@ Public Class MaintenanceToolsTests
         OnForm(Function(f) TypeOf f Is MasterEditForm AndAlso CType(f, MasterEditForm).StatusLabel.Text.StartsWith("読み込み終了"),
             Sub(f)
                 Dim m = CType(f, MasterEditForm)
-                Purposes = GridRows(m.MainGrid, 1, 2)   ' G1: the list of purposes
+                Purposes = GridRows(m.MainGrid, 1, 2)   ' the list of purposes
                 m.MainGrid.CurrentCell = m.MainGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "AREA").Cells(1)
-                m.LoadButton.PerformClick()             ' G3: 読込 → the rows of AREA
+                m.LoadButton.PerformClick()             ' 読込 → the rows of AREA
                 Rows = GridRows(m.MainGrid, 1, 2)
-                m.AppendBlankRowMenuItem.PerformClick() ' G4: 末尾空行挿入
+                m.AppendBlankRowMenuItem.PerformClick() ' 末尾空行挿入
                 Dim NewRow = m.MainGrid.Rows.Cast(Of DataGridViewRow)().Last(Function(r) Not r.IsNewRow)
                 NewRow.Cells(2).Value = "東京"
-                For Each Code In {"03", "0A3"}          ' G5: the code's rules refuse a short and a non-numeric code
+                For Each Code In {"03", "0A3"}          ' the code's rules refuse a short and a non-numeric code
                     NewRow.Cells(1).Value = Code
                     AnswerMessageBox(DialogResult.OK, AddressOf Refused.Add)
                     m.SaveButton.PerformClick()
@@ -89,7 +89,7 @@ Public Class MaintenanceToolsTests
         Assert.Contains("コードに数値以外が含まれています。", Refused(1))
         Assert.Contains("成功!", Saved)
         Assert.Equal({"001,札幌", "002,仙台", "003,東京"}, QueryDb(8, "SELECT pCode, 名称 FROM ST902 WHERE 使用目的 = 'AREA' ORDER BY pCode", ","))
-        ' G6: キャンセル asks before closing.
+        ' キャンセル asks before closing.
         OnForm(Of MasterEditForm)(Sub(m)
                                       AnswerMessageBox(DialogResult.Yes, Sub(t) CancelAsked = t)
                                       m.btnキャンセル.PerformClick()
@@ -110,12 +110,12 @@ Public Class MaintenanceToolsTests
         Dim Msgs As New List(Of String), Decrypted As String = "", LogFrom As Long = 0
         OnForm(Of SqlMaintenanceForm)(
             Sub(q)
-                ' Q2: with 暗号化モード the dropped script is read as it is, and F2 writes it encrypted beside it.
+                ' With 暗号化モード the dropped script is read as it is, and F2 writes it encrypted beside it.
                 q.EncryptModeCheckBox.Checked = True
                 Drop(q.FileNameTextBox, Script)
                 AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
                 q.ExecuteButton.PerformClick()
-                ' Q1: the encrypted script dropped is decrypted line by line, and F2 runs each statement on its DB.
+                ' The encrypted script dropped is decrypted line by line, and F2 runs each statement on its DB.
                 q.EncryptModeCheckBox.Checked = False
                 Drop(q.FileNameTextBox, Encrypted)
                 Decrypted = q.SqlTextBox.Text
@@ -128,10 +128,10 @@ Public Class MaintenanceToolsTests
                                                       AnswerMessageBox(DialogResult.OK, AddressOf Msgs.Add)
                                                   End Sub)
                 q.ExecuteButton.PerformClick()
-                ' Q3: the result list is saved to Log.txt in the temporary folder and opened.
+                ' The result list is saved to Log.txt in the temporary folder and opened.
                 LogFrom = If(File.Exists(Environment.GetEnvironmentVariable("STUB_OPEN_FILE")), New FileInfo(Environment.GetEnvironmentVariable("STUB_OPEN_FILE")).Length, 0)
                 q.LogFileButton.PerformClick()
-                ' Q4: ｷｬﾝｾﾙ closes after asking.
+                ' ｷｬﾝｾﾙ closes after asking.
                 AnswerMessageBox(DialogResult.Yes, AddressOf Msgs.Add)
                 q.F8Button.PerformClick()
             End Sub)

@@ -38,7 +38,7 @@ Public Class SecondaryFormTests
     End Sub
 
     ''' <summary>
-    ''' N1 after X1 with the defaults of both screens: the export writes Shift_JIS and the import reads
+    ''' The CSV import (OdbcImportForm) after the CSV export (ExportForm2) with the defaults of both screens: the export writes Shift_JIS and the import reads
     ''' Encoding.Default, which is Shift_JIS only under the ja_JP.SJIS locale that run.sh sets, as on a Japanese
     ''' Windows.
     ''' </summary>
@@ -93,7 +93,7 @@ Public Class SecondaryFormTests
     End Sub
 
     ''' <summary>
-    ''' R1 and R4 on the form as MainForm2 opens it, after 「Inport」 saved its smaller size under the same
+    ''' 連続Inport on the form as MainForm2 opens it, after 「Inport」 saved its smaller size under the same
     ''' registry key: two CSV files of the read folder fill their tables, text columns quoted, and 「Log 表示」 shows
     ''' the result list in the editor window.
     ''' </summary>
@@ -134,7 +134,7 @@ Public Class SecondaryFormTests
     End Sub
 
     ''' <summary>
-    ''' Y1 as MainForm2 opens it: a list typed on two lines (LF under Mono) gives one CSV per line in the output folder.
+    ''' 連続エクスポート as MainForm2 opens it: a list typed on two lines (LF under Mono) gives one CSV per line in the output folder.
     ''' </summary>
     <Fact>
     Public Sub 連続Exportは一覧の各行を出力フォルダのCSVに書く()

@@ -1,7 +1,7 @@
 Imports System.Data.Odbc
 
 ''' <summary>
-''' SettingsForm (詳細設定, jobs S1, S6, S17): what its Load shows and locks, and what 「登録」 saves.
+''' SettingsForm (詳細設定): what its Load shows and locks, and what 「登録」 saves.
 ''' The form reads AppGlobals, so each test sets up the part of it that Sub Main sets up, with the real
 ''' classes and a temporary work folder.
 ''' </summary>

@@ -436,12 +436,9 @@ Partial Public Class ClsAtCom
         s(12) = "(有）"
         s(13) = "㈲"
         s(14) = "有）"
-        ' The constants used as indexes here equal 15, 16, 28, 30 and 32, which keeps the table
-        ' contiguous. If any of them changes, a slot stays Nothing, which compares equal to "" and
-        ' ends the removal loop early.
-        s(c項目Max) = "有)"
+        s(15) = "有)"
 
-        s(Is休日木曜日) = "（財）"
+        s(16) = "（財）"
         s(17) = "(財)"
         s(18) = "財）"
         s(19) = "財)"
@@ -456,12 +453,12 @@ Partial Public Class ClsAtCom
         s(26) = "合）"
         s(27) = "合)"
 
-        s(cAt締め月末判断) = "（学）"
+        s(28) = "（学）"
         s(29) = "(学)"
-        s(cCmb項目max) = "学）"
+        s(30) = "学）"
         s(31) = "学)"
 
-        s(Is休日金曜日) = "（医）"
+        s(32) = "（医）"
         s(33) = "(医)"
         s(34) = "医）"
         s(35) = "医)"

@@ -1335,14 +1335,14 @@ Partial Public Class ClsAtCom
     ''' </summary>
     Public Sub at曜日パターン展開(ByVal pPattern As Integer, ByRef p日 As Boolean, ByRef p月 As Boolean, ByRef p火 As Boolean, ByRef p水 As Boolean, _
                                  ByRef p木 As Boolean, ByRef p金 As Boolean, ByRef p土 As Boolean, ByRef p祝 As Boolean)
-        p日 = (pPattern And 1) <> 0
-        p月 = (pPattern And 2) <> 0
-        p火 = (pPattern And 4) <> 0
-        p水 = (pPattern And 8) <> 0
-        p木 = (pPattern And 16) <> 0
-        p金 = (pPattern And 32) <> 0
-        p土 = (pPattern And 64) <> 0
-        p祝 = (pPattern And 128) <> 0
+        p日 = (pPattern And Is休日日曜日) <> 0
+        p月 = (pPattern And Is休日月曜日) <> 0
+        p火 = (pPattern And Is休日火曜日) <> 0
+        p水 = (pPattern And Is休日水曜日) <> 0
+        p木 = (pPattern And Is休日木曜日) <> 0
+        p金 = (pPattern And Is休日金曜日) <> 0
+        p土 = (pPattern And Is休日土曜日) <> 0
+        p祝 = (pPattern And Is休日祝祭日) <> 0
     End Sub
 
     ''' <summary>
@@ -1351,14 +1351,14 @@ Partial Public Class ClsAtCom
     Public Sub at曜日パターン作成(ByRef pPattern As Integer, ByVal p日 As Boolean, ByVal p月 As Boolean, ByVal p火 As Boolean, ByVal p水 As Boolean, _
                                  ByVal p木 As Boolean, ByVal p金 As Boolean, ByVal p土 As Boolean, ByVal p祝 As Boolean)
         pPattern = 0
-        If p日 Then pPattern = pPattern Or 1
-        If p月 Then pPattern = pPattern Or 2
-        If p火 Then pPattern = pPattern Or 4
-        If p水 Then pPattern = pPattern Or 8
-        If p木 Then pPattern = pPattern Or 16
-        If p金 Then pPattern = pPattern Or 32
-        If p土 Then pPattern = pPattern Or 64
-        If p祝 Then pPattern = pPattern Or 128
+        If p日 Then pPattern = pPattern Or Is休日日曜日
+        If p月 Then pPattern = pPattern Or Is休日月曜日
+        If p火 Then pPattern = pPattern Or Is休日火曜日
+        If p水 Then pPattern = pPattern Or Is休日水曜日
+        If p木 Then pPattern = pPattern Or Is休日木曜日
+        If p金 Then pPattern = pPattern Or Is休日金曜日
+        If p土 Then pPattern = pPattern Or Is休日土曜日
+        If p祝 Then pPattern = pPattern Or Is休日祝祭日
     End Sub
 
 

@@ -2265,11 +2265,11 @@ Exit_Sb:
         Dim l_i_rtn As Integer
         Dim l_c_errSQL As String = ""
         '
-        If ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = 1 Then
+        If ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = ClsAtCom.cDBtype_Access Then
             ' An AtSQL_DB区分取得 result of 1 runs the Access DDL and 2 the SQL Server DDL. Any other value
             ' creates nothing.
             l_i_rtn = _SQLExe(_GetCreateTabAccess(), l_c_errSQL)
-        ElseIf ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = 2 Then
+        ElseIf ME_fn_Com.AtSQL_DB区分取得(Me.ME_cnPRIRELIA.ConnectionString) = ClsAtCom.cDBtype_SQLServer Then
             l_i_rtn = _SQLExe(_GetCreateTabSQLServer(), l_c_errSQL)
         Else
             Return "DB が、SQLServer でも Access でもない。"

@@ -1639,9 +1639,9 @@ ErrorHandler:
         Dim iRet As Integer
         Dim strMsg As String = ""
 
-        If Builder.AtSQL_DB区分取得(WriteConnection.ConnectionString) = 1 Then
+        If Builder.AtSQL_DB区分取得(WriteConnection.ConnectionString) = ClsAtCom.cDBtype_Access Then
             iRet = ExecuteNonQuery(BuildAccessCreateSql(), strMsg)
-        ElseIf Builder.AtSQL_DB区分取得(WriteConnection.ConnectionString) = 2 Then
+        ElseIf Builder.AtSQL_DB区分取得(WriteConnection.ConnectionString) = ClsAtCom.cDBtype_SQLServer Then
             iRet = ExecuteNonQuery(BuildSqlServerCreateSql(), strMsg)
         Else
             Return "DB が、SQLServer でも Access でもない。"

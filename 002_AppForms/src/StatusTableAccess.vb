@@ -1457,9 +1457,9 @@ ErrorHandler:
         ' Builder.AtSQL_DB区分取得 of the write connection's string chooses the dialect: 1 selects the
         ' Access DDL and 2 selects the SQL Server DDL. Any other value returns a message
         ' without running anything.
-        If Builder.AtSQL_DB区分取得(SecondaryConnection.ConnectionString) = 1 Then
+        If Builder.AtSQL_DB区分取得(SecondaryConnection.ConnectionString) = ClsAtCom.cDBtype_Access Then
             result = ExecuteNonQuerySql(BuildAccessCreateTableSql(), errMsg)
-        ElseIf Builder.AtSQL_DB区分取得(SecondaryConnection.ConnectionString) = 2 Then
+        ElseIf Builder.AtSQL_DB区分取得(SecondaryConnection.ConnectionString) = ClsAtCom.cDBtype_SQLServer Then
             result = ExecuteNonQuerySql(BuildSqlServerCreateTableSql(), errMsg)
         Else
             ' The result is "" on success. Any other text is a message for the caller.

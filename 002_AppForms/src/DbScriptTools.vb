@@ -73,7 +73,7 @@ Module DbScriptTools
             sqlLine = builder.AtSQL_CommentCutCR(strSql(CntCol))
             ' Entries for which AtSQL_SQL文種別 returns 1 are skipped without a number, so lineNo counts only
             ' statements that were run.
-            If builder.AtSQL_SQL文種別(sqlLine) <> 1 Then
+            If builder.AtSQL_SQL文種別(sqlLine) <> ClsAtCom.cSQL文種別Select Then
                 '★★非空白★★
                 '実行すべき、SQL文があった場合
 

@@ -523,7 +523,7 @@ Public Class SqlMaintenanceForm
 
         For wkInt = 0 To wkSql文群.Length - 1
             一行ずつの処理(wkSql文群(wkInt), wkCn, wkSql文)
-            If _sqlTextHelper.AtSQL_SQL文種別(wkSql文) <> 1 OrElse Not AllowUpdate Then              '//SELECT文は実行せずに次へ（読取専用の時は実行して行を一覧に出す）
+            If _sqlTextHelper.AtSQL_SQL文種別(wkSql文) <> ClsAtCom.cSQL文種別Select OrElse Not AllowUpdate Then              '//SELECT文は実行せずに次へ（読取専用の時は実行して行を一覧に出す）
 
                 wkNo = wkNo + 1
                 ResultListBox.Items.Add("*********   Cnt=" & wkNo & "    Cn=" & wkCn & "  ************************************")

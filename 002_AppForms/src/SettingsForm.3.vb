@@ -17,16 +17,16 @@ Partial Public Class SettingsForm
         ' e.Modifiers.
         If e.KeyCode = Keys.S And (Control.ModifierKeys And Keys.Alt) = Keys.Alt And _
             (Control.ModifierKeys And Keys.Control) = Keys.Control Then
-            NameLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(0))
-            TimeoutLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(1))
-            UserLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(2))
-            HostLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(3))
-            AuthorLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(4))
-            ModifiedLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(5))
-            OwnerLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(6))
-            SizeLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(7))
-            ColorLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(8))
-            ThemeLabel.Text = AppGlobals.PathSettings.GetConnectionString(CInt(9))
+            NameLabel.Text = AppGlobals.PathSettings.GetConnectionString(0)
+            TimeoutLabel.Text = AppGlobals.PathSettings.GetConnectionString(1)
+            UserLabel.Text = AppGlobals.PathSettings.GetConnectionString(2)
+            HostLabel.Text = AppGlobals.PathSettings.GetConnectionString(3)
+            AuthorLabel.Text = AppGlobals.PathSettings.GetConnectionString(4)
+            ModifiedLabel.Text = AppGlobals.PathSettings.GetConnectionString(5)
+            OwnerLabel.Text = AppGlobals.PathSettings.GetConnectionString(6)
+            SizeLabel.Text = AppGlobals.PathSettings.GetConnectionString(7)
+            ColorLabel.Text = AppGlobals.PathSettings.GetConnectionString(8)
+            ThemeLabel.Text = AppGlobals.PathSettings.GetConnectionString(9)
         End If
 
     End Sub
@@ -210,28 +210,28 @@ Partial Public Class SettingsForm
     ''' Each label's digit is the slot number it edits. These handlers cover slots 0 to 7 only.
     ''' </summary>
     Private Sub EditSlot0Click(ByVal sender As Object, ByVal e As EventArgs) Handles PathLabel.Click, RedoButton.Click
-        EditSlot(CInt(0))
+        EditSlot(0)
     End Sub
     Private Sub EditSlot1Click(ByVal sender As Object, ByVal e As EventArgs) Handles RetriesLabel.Click, UndoButton.Click
-        EditSlot(CInt(1))
+        EditSlot(1)
     End Sub
     Private Sub EditSlot2Click(ByVal sender As Object, ByVal e As EventArgs) Handles PasswordLabel.Click, BtnConnectDb2.Click
-        EditSlot(CInt(2))
+        EditSlot(2)
     End Sub
     Private Sub EditSlot3Click(ByVal sender As Object, ByVal e As EventArgs) Handles PortLabel.Click, TestButton.Click
-        EditSlot(CInt(3))
+        EditSlot(3)
     End Sub
     Private Sub EditSlot4Click(ByVal sender As Object, ByVal e As EventArgs) Handles LicenseLabel.Click, ImportButton.Click
-        EditSlot(CInt(4))
+        EditSlot(4)
     End Sub
     Private Sub EditSlot5Click(ByVal sender As Object, ByVal e As EventArgs) Handles VersionLabel.Click, ExportButton.Click
-        EditSlot(CInt(5))
+        EditSlot(5)
     End Sub
     Private Sub EditSlot6Click(ByVal sender As Object, ByVal e As EventArgs) Handles DateLabel.Click, ResetButton.Click
-        EditSlot(CInt(6))
+        EditSlot(6)
     End Sub
     Private Sub EditSlot7Click(ByVal sender As Object, ByVal e As EventArgs) Handles TypeLabel.Click, RunButton.Click
-        EditSlot(CInt(7))
+        EditSlot(7)
     End Sub
 
     'V030000_新データベース追加

@@ -27,7 +27,7 @@ Partial Public Class MainForm
         '   記録準備
         _barCodeWriter.ClearData(_currentRecord)
         '   ＳＱＬ文（テーブル記録）生成
-        _queryCount = System.Environment.TickCount And &H7FFFFFFF  '' VBにおける現在の連続実行ティック数を取得
+        _queryCount = System.Environment.TickCount And Integer.MaxValue  '' VBにおける現在の連続実行ティック数を取得
         Dim i As Integer
         ' This copies the four barcode boxes into _barCodes(0..3), so _barCodes needs at least
         ' four elements. BarCode05 is always stored empty.
@@ -263,7 +263,7 @@ Partial Public Class MainForm
         Dim st As Integer
         ' Both readings are masked the same way, so the difference is the elapsed time. For
         ' example, 1500 - 1200 gives 300 ms.
-        st = System.Environment.TickCount And &H7FFFFFFF
+        st = System.Environment.TickCount And Integer.MaxValue
         ''     主処理
         Cd = AppGlobals.PathSettings.ExecuteStatements(Sql, DtOrderBy, Mode, ResultGrid, file, "BarCode ProofList", SeventhLabel, ZMsg)
 
@@ -274,7 +274,7 @@ Partial Public Class MainForm
                                                 System.Windows.Forms.MessageBoxButtons.OK, _
                                                 System.Windows.Forms.MessageBoxIcon.Error)
         Else
-            SeventhLabel.Text = SeventhLabel.Text + "   処理時間= " + CStr((System.Environment.TickCount And &H7FFFFFFF) - st) + "ms"
+            SeventhLabel.Text = SeventhLabel.Text + "   処理時間= " + CStr((System.Environment.TickCount And Integer.MaxValue) - st) + "ms"
             ' Only screen mode swaps NoteBox for the grid. File and print modes leave the display
             ' as it was.
             If Mode = 1 Then
@@ -464,7 +464,7 @@ Partial Public Class MainForm
         Prm(rdt + 8).Name = "$(ex01_003)"
         Prm(rdt + 8).Value = NinthTextBox.Text.Trim
 
-        st = System.Environment.TickCount And &H7FFFFFFF
+        st = System.Environment.TickCount And Integer.MaxValue
 
         ' 読込後処理  $Sqlをデータグリッドビューに表示
         Cd = AppGlobals.PathSettings.ExecuteStatements(Sql, Prm, ismode, ResultGrid, isfile, "BarCode Read", SeventhLabel, ZMsg)
@@ -478,7 +478,7 @@ Partial Public Class MainForm
                                                 System.Windows.Forms.MessageBoxIcon.Error)
         Else
             ' 処理時間表示
-            SeventhLabel.Text = SeventhLabel.Text + "   処理時間= " + CStr((System.Environment.TickCount And &H7FFFFFFF) - st) + "ms"
+            SeventhLabel.Text = SeventhLabel.Text + "   処理時間= " + CStr((System.Environment.TickCount And Integer.MaxValue) - st) + "ms"
             If ismode = 1 Then
                 NoteBox.Visible = False
                 ResultGrid.Visible = True

@@ -707,9 +707,7 @@ Partial Public Class ClsAtCom
                 End If
             Next
 
-            Dim result As String = New String(chars)
-
-            Return result
+            Return New String(chars)
         Catch ex As Exception
             Return SourceStr
         End Try

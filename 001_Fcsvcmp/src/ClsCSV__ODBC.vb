@@ -370,8 +370,7 @@ Public Class ClsCSV比較ODBC
     ''' <returns>ＣＳＶ</returns>
     ''' <remarks>2013.1</remarks>
     Public Function GetLineToCSV(ByVal pDGVNo As Integer, ByVal pLno As Integer) As String
-        Dim strCSV As String = _GetLineToCSV(pDGVNo, pLno)
-        Return strCSV
+        Return _GetLineToCSV(pDGVNo, pLno)
     End Function
 
 

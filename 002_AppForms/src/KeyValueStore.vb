@@ -1562,8 +1562,7 @@ ErrorHandler:
 
         Try
             WriteCommand.CommandText = strSQL
-            Dim oRet As Object = WriteCommand.ExecuteScalar()
-            Return oRet
+            Return WriteCommand.ExecuteScalar()
         Catch ex As Exception
             If Not IsNothing(asErr) Then
                 asErr = "GetValue の実行に失敗しました。 on _GetValue" & vbCrLf & strSQL & vbCrLf & ex.ToString
@@ -1581,8 +1580,7 @@ ErrorHandler:
 
         Try
             WriteCommand.CommandText = asSQL
-            Dim oRet As Object = WriteCommand.ExecuteScalar()
-            Return oRet
+            Return WriteCommand.ExecuteScalar()
         Catch ex As Exception
             If Not IsNothing(asErr) Then
                 asErr = "GetValueSQL の実行に失敗しました。 on _GetValueSQL" & vbCrLf & asSQL & vbCrLf & ex.ToString

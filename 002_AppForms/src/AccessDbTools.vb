@@ -248,7 +248,7 @@ Module AccessDbTools
             ' The database is opened shared and read-write, because both the exclusive and
             ' read-only arguments are False.
             dba = adb.OpenDatabase(pthSrc, False, False, prm)
-            ver = dba.Name.Trim()
+            ver = dba.Version.Trim()
             dba.Close()
             dba = Nothing
             adb = Nothing

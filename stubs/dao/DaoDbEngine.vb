@@ -1,12 +1,12 @@
 ' Stand-in for DAO's DBEngine coclass ("DAO.DBEngine.36" / ACE "DAO.DBEngine.120") and the Database
 ' object it returns, as AccessDbTools calls them (CreateDatabase, OpenDatabase, CompactDatabase,
-' Database.Name/Close), and for ADOX's Catalog.Create (AccessDatabaseHelper.CreateMdb).
+' Database.Version/Close), and for ADOX's Catalog.Create (AccessDatabaseHelper.CreateMdb).
 ' There is no Jet/ACE here: an Access database is an SQLite file reached through the Access ODBC
 ' stand-in (stubs/odbc, "Driver={Microsoft Access Driver (*.mdb)};DBQ=..."). Creating makes an empty
 ' file and opens it through that driver; compacting copies it with SQLite's VACUUM INTO. The file format asked for
 ' (dbVersion40 / dbVersion120) is kept in SQLite's user_version, and OpenDatabase reports it back as
-' "4.0" / "12.0". SQLite has no database password, so a "MS Access;PWD=...;" argument is accepted
-' and not applied.
+' "4.0" / "12.0". SQLite has no database password, so a password (";pwd=..." after the locale, or a
+' "MS Access;PWD=...;" argument) is accepted and not applied.
 Imports System.Data.Odbc
 Imports System.IO
 Imports System.Runtime.InteropServices
@@ -72,8 +72,8 @@ Namespace Global.DaoInterop
             _path = path
         End Sub
 
-        ''' <summary>The slot AccessDbTools reads as the version: "4.0" (Jet 4 .mdb) or "12.0" (ACE .accdb).</summary>
-        Public ReadOnly Property Name As String Implements DaoDatabase.Name
+        ''' <summary>The database's version: "4.0" (Jet 4 .mdb) or "12.0" (ACE .accdb).</summary>
+        Public ReadOnly Property Version As String Implements DaoDatabase.Version
             Get
                 Select Case DaoFiles.ReadVersion(_cn)
                     Case DatabaseFlags.dbVersion120 : Return "12.0"

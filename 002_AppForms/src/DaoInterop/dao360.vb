@@ -52,7 +52,7 @@ Public Interface DaoDatabase
     Sub _VtblGap1_8()
 
     <DispId(1610809351)> _
-    ReadOnly Property Name() As <MarshalAs(UnmanagedType.BStr)> String
+    ReadOnly Property Version() As <MarshalAs(UnmanagedType.BStr)> String
 
     <SpecialName()> _
     Sub _VtblGap2_1()

@@ -153,19 +153,19 @@ Partial Public Class CalendarConverter
     ''' <summary>
     ''' sourceKind must be 0 to 2, since it indexes sourceMasks and the bit arrays directly.
     ''' </summary>
-    Public Function IsHoliday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function IsHoliday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CheckHoliday(dateKey, sourceKind)
 
     End Function
 
-    Public Function IsWeekdayHoliday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function IsWeekdayHoliday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CheckWeekday(dateKey, sourceKind)
 
     End Function
 
-    Public Function GetHolidayStatus(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function GetHolidayStatus(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CheckAlternate(dateKey, sourceKind)
 
@@ -175,7 +175,7 @@ Partial Public Class CalendarConverter
     ''' kind 2 counts both end days, 1 only the end day and any other value neither. The result
     ''' is negative when startKey is later.
     ''' </summary>
-    Public Function CountHolidaysBetween(ByVal startKey As Integer, ByVal endKey As Integer, Optional ByVal kind As Integer = 2, Optional ByVal sourceKind As Integer = 0) As Integer
+    Public Function CountHolidaysBetween(ByVal startKey As Integer, ByVal endKey As Integer, Optional ByVal kind As Integer = 2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CountDays(startKey, endKey, kind, sourceKind)
 
@@ -187,7 +187,7 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Public Sub SetSourceMask(ByVal mask As Integer, Optional ByVal sourceKind As Integer = &H0)
+    Public Sub SetSourceMask(ByVal mask As Integer, Optional ByVal sourceKind As Integer = SourceKindBase)
 
         ' Masks are Shared, so a change affects every instance. Kinds outside 0 to 2 are
         ' ignored.
@@ -198,7 +198,7 @@ Partial Public Class CalendarConverter
 
     End Sub
 
-    Public Function GetSourceMask(Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function GetSourceMask(Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If sourceKind < SourceKindBase = True Or sourceKind > SourceKindOther = True Then
             Return &H0
@@ -219,13 +219,13 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Public Function GetDataFilePath(Optional ByVal sourceKind As Integer = &H0) As String
+    Public Function GetDataFilePath(Optional ByVal sourceKind As Integer = SourceKindBase) As String
 
         ' Unknown kinds fall back to the base file.
         Select Case sourceKind
-            Case &H1
+            Case SourceKindCompany
                 Return dataFolder & "\" & companyFileName
-            Case &H2
+            Case SourceKindOther
                 Return dataFolder & "\" & otherFileName
             Case Else
                 Return dataFolder & "\" & baseFileName
@@ -242,7 +242,7 @@ Partial Public Class CalendarConverter
     '日付から和暦を求める
     Public Function FormatDate(ByVal value As Date) As String
 
-        Return FormatDateKey(ToDateKey(value), 1)
+        Return FormatDateKey(ToDateKey(value), ParseStyleDotted)
 
     End Function
 
@@ -255,13 +255,13 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Public Function IsHolidayOn(ByVal value As Date, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function IsHolidayOn(ByVal value As Date, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CheckHoliday(ToDateKey(value), sourceKind)
 
     End Function
 
-    Public Function CountHolidaysBetweenDates(ByVal startDate As Date, ByVal endDate As Date, Optional ByVal kind As Integer = &H2, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function CountHolidaysBetweenDates(ByVal startDate As Date, ByVal endDate As Date, Optional ByVal kind As Integer = &H2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CountDays(ToDateKey(startDate), ToDateKey(endDate), kind, sourceKind)
 
@@ -273,7 +273,7 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Public Function FormatKey(ByVal dateKey As Integer, Optional ByVal style As Integer = &H1) As String
+    Public Function FormatKey(ByVal dateKey As Integer, Optional ByVal style As Integer = ParseStyleDotted) As String
 
         Return FormatDateKey(dateKey, style)
 
@@ -285,13 +285,13 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Public Function IsHolidayString(ByVal text As String, Optional ByVal style As Integer = DefaultParseStyle, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function IsHolidayString(ByVal text As String, Optional ByVal style As Integer = DefaultParseStyle, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CheckHoliday(ParseEraKey(text, style), sourceKind)
 
     End Function
 
-    Public Function CountHolidaysBetweenStrings(ByVal startText As String, ByVal endText As String, Optional ByVal style As Integer = DefaultParseStyle, Optional ByVal kind As Integer = 2, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Public Function CountHolidaysBetweenStrings(ByVal startText As String, ByVal endText As String, Optional ByVal style As Integer = DefaultParseStyle, Optional ByVal kind As Integer = 2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CountDays(ParseEraKey(startText, style), ParseEraKey(endText, style), kind, sourceKind)
 
@@ -342,7 +342,7 @@ Partial Public Class CalendarConverter
             ' 359, so columns run 0 to 360.
             ReDim holidayBits(HolidaySetCount - &H1, monthCount + &H1)
             ReDim alternateBits(HolidaySetCount - &H1, monthCount + &H1)
-            Dim setIndex As Integer = &H0
+            Dim setIndex As Integer = SourceKindBase
             Dim i As Integer
             Dim fileIndex As Integer
             Do
@@ -351,18 +351,18 @@ Partial Public Class CalendarConverter
                     alternateBits(setIndex, i) = &H0
                 Next i
                 setIndex += &H1
-            Loop While setIndex <= 2
+            Loop While setIndex <= SourceKindOther
 
             Select Case loadMode
                 Case LoadModeNone
                 Case LoadModeMdb
                     result = ReadHolidayDatabase(calendarStart, calendarEnd, source, holidayTable, eraTable)
                 Case LoadModeCsv
-                    fileIndex = &H0
+                    fileIndex = SourceKindBase
                     Do
                         result = ReadHolidayFile(fileIndex)
                         fileIndex += &H1
-                    Loop While fileIndex <= 2
+                    Loop While fileIndex <= SourceKindOther
                     '和暦ファイル
                     result = ReadWarekiFile()
                 Case LoadModeConnection
@@ -383,7 +383,7 @@ Partial Public Class CalendarConverter
     End Sub
 
     '戻り値＝0以外は祝日または指定日
-    Private Function CheckHoliday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Private Function CheckHoliday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         '範囲外Exit
         If dateKey < MinDateKey = True Or dateKey > MaxDateKey = True Then
@@ -410,7 +410,7 @@ Partial Public Class CalendarConverter
     End Function
 
     '戻り値＝0以外は曜日による休日
-    Private Function CheckWeekday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Private Function CheckWeekday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If dateKey < MinDateKey = True Or dateKey > MaxDateKey = True Then
             Return &H0
@@ -425,7 +425,7 @@ Partial Public Class CalendarConverter
     End Function
 
     '戻り値 3=祝日, 1=振替可能日, 0=それ以外
-    Private Function CheckAlternate(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Private Function CheckAlternate(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If dateKey < MinDateKey = True Or dateKey > MaxDateKey = True Then
             Return &H0
@@ -445,7 +445,7 @@ Partial Public Class CalendarConverter
     End Function
 
     '開始日から終了日までの祝日以外の日数
-    Private Function CountDays(ByVal startKey As Integer, ByVal endKey As Integer, Optional ByVal kind As Integer = &H2, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Private Function CountDays(ByVal startKey As Integer, ByVal endKey As Integer, Optional ByVal kind As Integer = &H2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         ' The current day is held as a digit string and compared after CDbl.
         Dim current As String
@@ -516,7 +516,7 @@ Partial Public Class CalendarConverter
         Do While (counted < target)
             current = AddDaysToKey(current, stepValue)
             ' Holidays come from source set 0 whatever the caller's settings.
-            If CheckHoliday(current, &H0) = &H0 Then
+            If CheckHoliday(current, SourceKindBase) = &H0 Then
                 counted += &H1
             End If
         Loop
@@ -525,7 +525,7 @@ Partial Public Class CalendarConverter
     End Function
 
     '　戻り値　0=対象外日付
-    Private Function SetDayBit(ByVal dateKey As Integer, Optional ByVal isHoliday As Boolean = True, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Private Function SetDayBit(ByVal dateKey As Integer, Optional ByVal isHoliday As Boolean = True, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         ' Keys outside the loaded calendar are not stored and return 0, so the readers do not
         ' count them. A non-numeric date field reads as 0 and is rejected here.
@@ -546,7 +546,7 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Private Function GetDayBit(ByVal dateKey As Integer, Optional ByVal isHoliday As Boolean = True, Optional ByVal sourceKind As Integer = &H0) As Integer
+    Private Function GetDayBit(ByVal dateKey As Integer, Optional ByVal isHoliday As Boolean = True, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If dateKey < calendarStart = True Or dateKey > calendarEnd = True Then
             Return &H0
@@ -659,7 +659,7 @@ Partial Public Class CalendarConverter
     End Function
 
     '祝祭日ファイルの読み込み
-    Private Function ReadHolidayFile(Optional ByVal sourceKind As Integer = &H0) As Integer
+    Private Function ReadHolidayFile(Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Dim status As Integer
         Dim result As Integer
@@ -677,11 +677,11 @@ Partial Public Class CalendarConverter
         flagText = ""
         result = &H0
         Select Case sourceKind
-            Case &H0
+            Case SourceKindBase
                 path = dataFolder & "\" & baseFileName
-            Case &H1
+            Case SourceKindCompany
                 path = dataFolder & "\" & companyFileName
-            Case &H2
+            Case SourceKindOther
                 path = dataFolder & "\" & otherFileName
         End Select
         'ファイルは実際にあるか確認する
@@ -803,7 +803,7 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Protected Function FormatDateKey(ByVal dateKey As Integer, Optional ByVal style As Integer = &H1) As String
+    Protected Function FormatDateKey(ByVal dateKey As Integer, Optional ByVal style As Integer = ParseStyleDotted) As String
 
         Return FormatWarekiText(dateKey, style, "", "", &H0, &H0, &H0)
 
@@ -916,30 +916,30 @@ Partial Public Class CalendarConverter
         ' 平成 26年 5月31日, 6 平成 26年  5月 31日, 7 26年 5月31日, &H14 05/31, &H15 " 5/31", &H19 平成 26年
         ' 5月.
         Select Case style
-            Case &H0
+            Case ParseStyleCompact
                 Return eraCode & "" & Right("   " & Trim(Format(eraYear, "00")), &H2) & "" & Right("   " & Trim(Format(monthNumber, "00")), &H2) & "" & Right("   " & Trim(Format(dayNumber, "00")), &H2) & ""
-            Case &H1
+            Case ParseStyleDotted
                 ' Str puts a leading space before non-negative numbers, hence the Trim.
                 Return eraCode & "." & Right("   " & Trim(Str(eraYear)), &H2) & "/" & Right("00" & Trim(Str(monthNumber)), &H2) & "/" & Right("00" & Trim(Str(dayNumber)), &H2) & ""
-            Case &H2
+            Case ParseStyleSlashed
                 Return eraCode & "" & Right("   " & Trim(Str(eraYear)), &H2) & "/" & Right("   " & Trim(Str(monthNumber)), &H2) & "/" & Right("   " & Trim(Str(dayNumber)), &H2) & ""
-            Case &H5
+            Case FormatStyleKanjiShort
                 If Trim(eraName) = "" = True Then
                     eraName = defaultEraName
                 End If
                 Return eraName & " " & Right("   " & yearText, &H2) & "年" & Right("   " & monthText, &H2) & "月" & Right("   " & dayText, &H2) & "日"
-            Case &H6
+            Case FormatStyleKanjiWide
                 If Trim(eraName) = "" = True Then
                     eraName = defaultEraName
                 End If
                 Return eraName & " " & Right("    " & yearText, &H2) & "年" & Right("    " & monthText, &H3) & "月" & Right("    " & dayText, &H3) & "日"
-            Case &H7
+            Case FormatStyleKanjiNumeric
                 Return Right("   " & yearText, &H2) & "年" & Right("   " & monthText, &H2) & "月" & Right("   " & dayText, &H2) & "日"
-            Case &H14
+            Case FormatStyleSlashShort
                 Return Right("00" & Trim(Str(monthNumber)), &H2) & "/" & Right("00" & Trim(Str(dayNumber)), &H2) & ""
-            Case &H15
+            Case FormatStyleSlashWide
                 Return Right("  " & Trim(Str(monthNumber)), &H2) & "/" & Right("  " & Trim(Str(dayNumber)), &H2) & ""
-            Case &H19
+            Case FormatStyleKanjiYearMonth
                 If Trim(eraName) = "" = True Then
                     eraName = defaultEraName
                 End If
@@ -1170,13 +1170,13 @@ Partial Public Class CalendarConverter
         ' Styles without a splitter, including DefaultParseStyle and the output-only styles
         ' &H14, &H15 and &H19, go to the free-format parser.
         Select Case style
-            Case &H0
+            Case ParseStyleCompact
                 SplitCompactDate(text, eraCode, yearText, monthText, dayText)
-            Case &H1, &H2
+            Case ParseStyleDotted, ParseStyleSlashed
                 SplitDottedDate(text, eraCode, yearText, monthText, dayText)
-            Case &H5, &H6
+            Case FormatStyleKanjiShort, FormatStyleKanjiWide
                 SplitKanjiDate(text, eraCode, yearText, monthText, dayText)
-            Case &H7
+            Case FormatStyleKanjiNumeric
                 SplitKanjiShortDate(text, eraCode, yearText, monthText, dayText)
             Case Else
                 ParseFreeFormatDate(text, eraCode, yearText, monthText, dayText)
@@ -1327,13 +1327,13 @@ Partial Public Class CalendarConverter
                     ' goes to the company set and O to the other set. A code with several
                     ' letters marks several sets.
                     If record.CountryCode = "" = True Or record.CountryCode.IndexOf("J") >= &H0 = True Or record.CountryCode.IndexOf("D") >= &H0 = True Then
-                        result = SetDayBit(record.HolidayDate, isHoliday, &H0)
+                        result = SetDayBit(record.HolidayDate, isHoliday, SourceKindBase)
                     End If
                     If record.CountryCode.IndexOf("C") >= &H0 = True Then
-                        result = SetDayBit(record.HolidayDate, isHoliday, &H1)
+                        result = SetDayBit(record.HolidayDate, isHoliday, SourceKindCompany)
                     End If
                     If record.CountryCode.IndexOf("O") >= &H0 = True Then
-                        result = SetDayBit(record.HolidayDate, isHoliday, &H2)
+                        result = SetDayBit(record.HolidayDate, isHoliday, SourceKindOther)
                     End If
                 Loop
                 Call reader.Close()

@@ -34,25 +34,25 @@ Partial Public Class CalendarConverter
     Public Const VersionText As String = "1.0.0.0,   2014/11/15"
 
     '日付フォーマット
-    Public Const ParseStyleCompact As Integer = &H0
-    Public Const ParseStyleDotted As Integer = &H1
-    Public Const ParseStyleSlashed As Integer = &H2
-    Public Const FormatStyleKanjiShort As Integer = &H5
-    Public Const FormatStyleKanjiWide As Integer = &H6
-    Public Const FormatStyleKanjiNumeric As Integer = &H7
+    Public Const ParseStyleCompact As Integer = 0
+    Public Const ParseStyleDotted As Integer = 1
+    Public Const ParseStyleSlashed As Integer = 2
+    Public Const FormatStyleKanjiShort As Integer = 5
+    Public Const FormatStyleKanjiWide As Integer = 6
+    Public Const FormatStyleKanjiNumeric As Integer = 7
     ''' <summary>
-    ''' &amp;H63 matches no splitter in ParseEraKey, so by default text goes to the free-format
+    ''' 99 matches no splitter in ParseEraKey, so by default text goes to the free-format
     ''' parser.
     ''' </summary>
-    Public Const DefaultParseStyle As Integer = &H63
-    Public Const FormatStyleSlashShort As Integer = &H14
-    Public Const FormatStyleSlashWide As Integer = &H15
-    Public Const FormatStyleKanjiYearMonth As Integer = &H19
+    Public Const DefaultParseStyle As Integer = 99
+    Public Const FormatStyleSlashShort As Integer = 20
+    Public Const FormatStyleSlashWide As Integer = 21
+    Public Const FormatStyleKanjiYearMonth As Integer = 25
 
     '祝日対象（祝日ファイル番号）
-    Public Const SourceKindBase As Integer = &H0
-    Public Const SourceKindCompany As Integer = &H1
-    Public Const SourceKindOther As Integer = &H2
+    Public Const SourceKindBase As Integer = 0
+    Public Const SourceKindCompany As Integer = 1
+    Public Const SourceKindOther As Integer = 2
 
     '曜日ビット
     Public Const WeekdayFlagSunday As Integer = &H1
@@ -68,9 +68,9 @@ Partial Public Class CalendarConverter
     ''' </summary>
     Public Const AlternateFlag As Integer = &H80
 
-    Public Const ScopeBase As Integer = &H0
-    Public Const ScopeCompany As Integer = &H1
-    Public Const ScopeOther As Integer = &H2
+    Public Const ScopeBase As Integer = 0
+    Public Const ScopeCompany As Integer = 1
+    Public Const ScopeOther As Integer = 2
 
     ''' <summary>
     ''' Rows of holidayBits and alternateBits, in order: base, company, other.
@@ -85,10 +85,10 @@ Partial Public Class CalendarConverter
     '193＝1+64+128
     Private Const DefaultHolidayMask As Integer = 193
 
-    Private Const LoadModeNone As Integer = &H0
-    Private Const LoadModeMdb As Integer = &H1
-    Private Const LoadModeCsv As Integer = &H2
-    Private Const LoadModeConnection As Integer = &H3
+    Private Const LoadModeNone As Integer = 0
+    Private Const LoadModeMdb As Integer = 1
+    Private Const LoadModeCsv As Integer = 2
+    Private Const LoadModeConnection As Integer = 3
 
     'テーブル名（祝祭日）
     Private Const DefaultHolidayTable As String = "sys0806"
@@ -113,9 +113,9 @@ Partial Public Class CalendarConverter
     Private defaultEraCode As String = "H"
 
     'カレンダー開始日
-    Private Shared calendarStart As Integer = &H0
+    Private Shared calendarStart As Integer = 0
     'カレンダー終了日
-    Private Shared calendarEnd As Integer = &H0
+    Private Shared calendarEnd As Integer = 0
     '祝祭日設定（祝日ビットチェック用データ）
     Private Shared holidayBits(,) As Integer = Nothing
     '祝祭日設定（振替休日等設定）
@@ -201,7 +201,7 @@ Partial Public Class CalendarConverter
     Public Function GetSourceMask(Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If sourceKind < SourceKindBase = True Or sourceKind > SourceKindOther = True Then
-            Return &H0
+            Return 0
         End If
         Return sourceMasks(sourceKind)
 
@@ -261,13 +261,13 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Public Function CountHolidaysBetweenDates(ByVal startDate As Date, ByVal endDate As Date, Optional ByVal kind As Integer = &H2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
+    Public Function CountHolidaysBetweenDates(ByVal startDate As Date, ByVal endDate As Date, Optional ByVal kind As Integer = 2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         Return CountDays(ToDateKey(startDate), ToDateKey(endDate), kind, sourceKind)
 
     End Function
 
-    Public Function ShiftDateByBusinessDays(ByVal value As Date, ByVal dayCount As Integer, Optional ByVal kind As Integer = &H0) As Integer
+    Public Function ShiftDateByBusinessDays(ByVal value As Date, ByVal dayCount As Integer, Optional ByVal kind As Integer = 0) As Integer
 
         Return ShiftDays(ToDateKey(value), dayCount, kind)
 
@@ -297,7 +297,7 @@ Partial Public Class CalendarConverter
 
     End Function
 
-    Public Function ShiftEraStringByDays(ByVal text As String, ByVal dayCount As Integer, Optional ByVal style As Integer = DefaultParseStyle, Optional ByVal kind As Integer = &H0) As Integer
+    Public Function ShiftEraStringByDays(ByVal text As String, ByVal dayCount As Integer, Optional ByVal style As Integer = DefaultParseStyle, Optional ByVal kind As Integer = 0) As Integer
 
         Return ShiftDays(ParseEraKey(text, style), dayCount, kind)
 
@@ -309,7 +309,7 @@ Partial Public Class CalendarConverter
     '           3=接続済DB
     Private Sub Initialize(ByVal holidayMask As Integer, ByVal startKey As Integer, ByVal endKey As Integer, Optional ByVal loadMode As Integer = LoadModeCsv, Optional ByVal source As String = "", Optional ByRef connection As System.Data.Odbc.OdbcConnection = Nothing, Optional ByVal holidayTable As String = DefaultHolidayTable, Optional ByVal eraTable As String = DefaultEraTable)
 
-        Dim result As Integer = &H0
+        Dim result As Integer = 0
         source = source.Trim
         ' holidayBits is Shared, so only the first instance in the process loads anything.
         ' Later constructors keep the existing calendar, masks and eras and ignore every
@@ -320,7 +320,7 @@ Partial Public Class CalendarConverter
                 ' A non-empty folder replaces dataFolder for the instance that loads from files.
                 dataFolder = source
             End If
-            If holidayMask > &H0 Then
+            If holidayMask > 0 Then
                 '既定祝祭日指定
                 sourceMasks(SourceKindBase) = holidayMask
             End If
@@ -340,17 +340,17 @@ Partial Public Class CalendarConverter
             ' Each row is a source set and each column is a month since calendarStart, holding
             ' one bit per day. With the default range 20000101 to 20291231, MonthIndex gives
             ' 359, so columns run 0 to 360.
-            ReDim holidayBits(HolidaySetCount - &H1, monthCount + &H1)
-            ReDim alternateBits(HolidaySetCount - &H1, monthCount + &H1)
+            ReDim holidayBits(HolidaySetCount - 1, monthCount + 1)
+            ReDim alternateBits(HolidaySetCount - 1, monthCount + 1)
             Dim setIndex As Integer = SourceKindBase
             Dim i As Integer
             Dim fileIndex As Integer
             Do
-                For i = &H0 To monthCount
-                    holidayBits(setIndex, i) = &H0
-                    alternateBits(setIndex, i) = &H0
+                For i = 0 To monthCount
+                    holidayBits(setIndex, i) = 0
+                    alternateBits(setIndex, i) = 0
                 Next i
-                setIndex += &H1
+                setIndex += 1
             Loop While setIndex <= SourceKindOther
 
             Select Case loadMode
@@ -361,7 +361,7 @@ Partial Public Class CalendarConverter
                     fileIndex = SourceKindBase
                     Do
                         result = ReadHolidayFile(fileIndex)
-                        fileIndex += &H1
+                        fileIndex += 1
                     Loop While fileIndex <= SourceKindOther
                     '和暦ファイル
                     result = ReadWarekiFile()
@@ -370,13 +370,13 @@ Partial Public Class CalendarConverter
             End Select
             ' These entries are used when neither the file nor the database supplied eras.
             ' They are in ascending start order, as FormatWarekiText requires.
-            If eras.Length < &H1 = True Then
-                ReDim eras(&H5 - &H1)
-                eras(&H0).Assign(&H1, "M", "明治", 18680910)
-                eras(&H1).Assign(&H2, "T", "大正", 19120730)
-                eras(&H2).Assign(&H3, "S", "昭和", 19261225)
-                eras(&H3).Assign(&H4, "H", "平成", 19890108)
-                eras(&H4).Assign(&H5, "R", "令和", 20190501)
+            If eras.Length < 1 = True Then
+                ReDim eras(5 - 1)
+                eras(0).Assign(1, "M", "明治", 18680910)
+                eras(1).Assign(2, "T", "大正", 19120730)
+                eras(2).Assign(3, "S", "昭和", 19261225)
+                eras(3).Assign(4, "H", "平成", 19890108)
+                eras(4).Assign(5, "R", "令和", 20190501)
             End If
         End If
 
@@ -387,23 +387,23 @@ Partial Public Class CalendarConverter
 
         '範囲外Exit
         If dateKey < MinDateKey = True Or dateKey > MaxDateKey = True Then
-            Return &H0
+            Return 0
         End If
         '振替休日か？（祝日）
-        If (sourceMasks(sourceKind) And AlternateFlag) > &H0 Then
-            If GetDayBit(dateKey, True, sourceKind) > &H0 Then
-                Return &H1
+        If (sourceMasks(sourceKind) And AlternateFlag) > 0 Then
+            If GetDayBit(dateKey, True, sourceKind) > 0 Then
+                Return 1
             End If
-            If GetDayBit(dateKey, False, sourceKind) > &H0 Then
-                Return &H0
+            If GetDayBit(dateKey, False, sourceKind) > 0 Then
+                Return 0
             End If
         End If
         Dim dayOfWeek As Integer = WeekdayOf(dateKey)
         ' Weekday numbers 1 (Sunday) to 7 (Saturday) shift to bits &H1 to &H40, the
         ' WeekdayFlag constants. Saturday, for example, gives 1 << 6 = &H40.
-        Dim weekdayBit As Integer = &H1 << (dayOfWeek - &H1)
-        If (sourceMasks(sourceKind) And weekdayBit) > &H0 Then
-            Return &H1
+        Dim weekdayBit As Integer = 1 << (dayOfWeek - 1)
+        If (sourceMasks(sourceKind) And weekdayBit) > 0 Then
+            Return 1
         End If
         Return 0
 
@@ -413,12 +413,12 @@ Partial Public Class CalendarConverter
     Private Function CheckWeekday(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If dateKey < MinDateKey = True Or dateKey > MaxDateKey = True Then
-            Return &H0
+            Return 0
         End If
         Dim dayOfWeek As Integer = WeekdayOf(dateKey)
-        Dim weekdayBit As Integer = &H1 << (dayOfWeek - &H1)
-        If (sourceMasks(sourceKind) And weekdayBit) > &H0 Then
-            Return &H1
+        Dim weekdayBit As Integer = 1 << (dayOfWeek - 1)
+        If (sourceMasks(sourceKind) And weekdayBit) > 0 Then
+            Return 1
         End If
         Return 0
 
@@ -428,36 +428,36 @@ Partial Public Class CalendarConverter
     Private Function CheckAlternate(ByVal dateKey As Integer, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If dateKey < MinDateKey = True Or dateKey > MaxDateKey = True Then
-            Return &H0
+            Return 0
         End If
-        If (sourceMasks(sourceKind) And AlternateFlag) > &H0 Then
-            If GetDayBit(dateKey, True, sourceKind) > &H0 Then
+        If (sourceMasks(sourceKind) And AlternateFlag) > 0 Then
+            If GetDayBit(dateKey, True, sourceKind) > 0 Then
                 ' Returns 3 for the holiday set, then 1 for the second set, tested in that
                 ' order.
-                Return &H3
+                Return 3
             End If
-            If GetDayBit(dateKey, False, sourceKind) > &H0 Then
-                Return &H1
+            If GetDayBit(dateKey, False, sourceKind) > 0 Then
+                Return 1
             End If
         End If
-        Return &H0
+        Return 0
 
     End Function
 
     '開始日から終了日までの祝日以外の日数
-    Private Function CountDays(ByVal startKey As Integer, ByVal endKey As Integer, Optional ByVal kind As Integer = &H2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
+    Private Function CountDays(ByVal startKey As Integer, ByVal endKey As Integer, Optional ByVal kind As Integer = 2, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         ' The current day is held as a digit string and compared after CDbl.
         Dim current As String
         Dim count As Integer
         Dim sign As Integer
         sign = +1
-        count = &H0
+        count = 0
         If startKey < MinDateKey = True Or startKey > MaxDateKey = True Then
-            Return &H0
+            Return 0
         End If
         If endKey < MinDateKey = True Or endKey > MaxDateKey = True Then
-            Return &H0
+            Return 0
         End If
         '開始/終了が逆なら戻り値が-になります
         If startKey > endKey Then
@@ -466,58 +466,58 @@ Partial Public Class CalendarConverter
             startKey = endKey
             endKey = CInt(current)
         End If
-        count = &H0
+        count = 0
         current = CStr(startKey)
         Do While (CDbl(current) <= endKey)
             ' kind 2 counts both end days, kind 1 only the end day, and any other value
             ' neither. A single-day range takes this branch, so it counts only under kind 2.
             ' Monday to Friday with mask 193 and no marked days gives 5, 4 or 3.
             If CDbl(current) = startKey Then
-                If kind = &H2 Then
-                    If CheckHoliday(CInt(current), sourceKind) = &H0 Then
-                        count += &H1
+                If kind = 2 Then
+                    If CheckHoliday(CInt(current), sourceKind) = 0 Then
+                        count += 1
                     End If
                 End If
             ElseIf CDbl(current) = endKey Then
-                If kind = &H2 Or kind = &H1 Then
-                    If CheckHoliday(CInt(current), sourceKind) = &H0 Then
-                        count += &H1
+                If kind = 2 Or kind = 1 Then
+                    If CheckHoliday(CInt(current), sourceKind) = 0 Then
+                        count += 1
                     End If
                 End If
-            ElseIf CheckHoliday(CInt(current), sourceKind) = &H0 Then
-                count += &H1
+            ElseIf CheckHoliday(CInt(current), sourceKind) = 0 Then
+                count += 1
             End If
-            current = CStr(AddDaysToKey(CInt(current), &H1))
+            current = CStr(AddDaysToKey(CInt(current), 1))
         Loop
         Return count * sign
 
     End Function
 
     '祝日以外の日数で加算（減算）した日付
-    Private Function ShiftDays(ByVal dateKey As Integer, ByVal dayCount As Integer, Optional ByVal kind As Integer = &H0) As Integer
+    Private Function ShiftDays(ByVal dateKey As Integer, ByVal dayCount As Integer, Optional ByVal kind As Integer = 0) As Integer
 
         Dim current As Integer = dateKey
         Dim counted As Integer
         Dim target As Integer = Math.Abs(dayCount)
-        counted = &H0
-        Dim stepValue As Integer = &H0
-        If dayCount > &H0 Then
-            stepValue = &H1
-        ElseIf dayCount < &H0 Then
+        counted = 0
+        Dim stepValue As Integer = 0
+        If dayCount > 0 Then
+            stepValue = 1
+        ElseIf dayCount < 0 Then
             stepValue = -1
         Else
             ' A zero shift returns the key unchanged, even when it is a holiday.
             Return dateKey
         End If
-        counted = &H0
+        counted = 0
         ' The start day is never counted, so a nonzero shift always lands on a day
         ' CheckHoliday returns 0 for. Friday +1 with Saturday and Sunday in the mask gives
         ' Monday.
         Do While (counted < target)
             current = AddDaysToKey(current, stepValue)
             ' Holidays come from source set 0 whatever the caller's settings.
-            If CheckHoliday(current, SourceKindBase) = &H0 Then
-                counted += &H1
+            If CheckHoliday(current, SourceKindBase) = 0 Then
+                counted += 1
             End If
         Loop
         Return current
@@ -530,7 +530,7 @@ Partial Public Class CalendarConverter
         ' Keys outside the loaded calendar are not stored and return 0, so the readers do not
         ' count them. A non-numeric date field reads as 0 and is rejected here.
         If dateKey < calendarStart = True Or dateKey > calendarEnd = True Then
-            Return &H0
+            Return 0
         End If
         Dim dayValue As Integer
         Dim monthPosition As Integer = MonthIndex(calendarStart, dateKey)
@@ -542,14 +542,14 @@ Partial Public Class CalendarConverter
             '振替可能日（FALSE）
             alternateBits(sourceKind, monthPosition) = SetBit(alternateBits(sourceKind, monthPosition), dayValue)
         End If
-        Return &H1
+        Return 1
 
     End Function
 
     Private Function GetDayBit(ByVal dateKey As Integer, Optional ByVal isHoliday As Boolean = True, Optional ByVal sourceKind As Integer = SourceKindBase) As Integer
 
         If dateKey < calendarStart = True Or dateKey > calendarEnd = True Then
-            Return &H0
+            Return 0
         End If
         Dim dayValue As Integer
         Dim monthPosition As Integer = MonthIndex(calendarStart, dateKey)
@@ -581,7 +581,7 @@ Partial Public Class CalendarConverter
 
         ' Day 1 maps to bit 0 and day 31 to bit 30, so a month fits in an Integer without the
         ' sign bit.
-        Return &H1 << (position - &H1)
+        Return 1 << (position - 1)
 
     End Function
 
@@ -596,14 +596,14 @@ Partial Public Class CalendarConverter
         Dim startMonthKey As Integer
         Dim result As Integer
         Dim swapValue As Integer
-        Dim sign As Integer = &H1
-        result = &H0
+        Dim sign As Integer = 1
+        result = 0
         ' CInt rounds instead of truncating, but the dropped fraction is day/100, at most
         ' 0.31, so this equals truncation: 20140531 gives 201405.
-        startMonthKey = CInt(startKey / &H64)
-        endMonthKey = CInt(endKey / &H64)
+        startMonthKey = CInt(startKey / 100)
+        endMonthKey = CInt(endKey / 100)
         If startMonthKey = endMonthKey = True Then
-            Return &H0
+            Return 0
         End If
         If startMonthKey > endMonthKey = True Then
             sign = -1
@@ -611,18 +611,18 @@ Partial Public Class CalendarConverter
             startMonthKey = endMonthKey
             endMonthKey = swapValue
         End If
-        startMonth = startMonthKey Mod &H64
-        endMonth = endMonthKey Mod &H64
+        startMonth = startMonthKey Mod 100
+        endMonth = endMonthKey Mod 100
         ' The fraction here is month/100, at most 0.12, so rounding again matches truncation.
-        startYear = CInt(startMonthKey / &H64)
-        endYear = CInt(endMonthKey / &H64)
+        startYear = CInt(startMonthKey / 100)
+        endYear = CInt(endMonthKey / 100)
         ' Borrowing a year keeps the month difference positive. 200011 to 200102 becomes (2000
         ' - 2000) * 12 + (14 - 11) = 3.
         If startMonth > endMonth Then
             endYear -= 1
-            endMonth += &HC
+            endMonth += 12
         End If
-        result = ((endYear - startYear) * &HC + (endMonth - startMonth)) * sign
+        result = ((endYear - startYear) * 12 + (endMonth - startMonth)) * sign
         Return result
 
     End Function
@@ -669,13 +669,13 @@ Partial Public Class CalendarConverter
         Dim path As String = ""
         text = ""
         ReDim fields(-1)
-        count = &H0
+        count = 0
         Dim lines() As String
         Dim flagText As String
-        Dim dateKey As Integer = &H0
+        Dim dateKey As Integer = 0
         Dim isHoliday As Boolean = True
         flagText = ""
-        result = &H0
+        result = 0
         Select Case sourceKind
             Case SourceKindBase
                 path = dataFolder & "\" & baseFileName
@@ -688,7 +688,7 @@ Partial Public Class CalendarConverter
         If System.IO.File.Exists(path) = True Then
         Else
             ' A missing file leaves its set empty and is not an error.
-            Return &H0
+            Return 0
         End If
         Try
             ' Calendar files are read as Shift_JIS.
@@ -702,21 +702,21 @@ Partial Public Class CalendarConverter
             Return status
         End Try
         lines = Split(text, vbCrLf)
-        count = &H0
+        count = 0
         '1行目は項目名
         Dim lineIndex As Integer
-        For lineIndex = &H1 To lines.Length - &H1
+        For lineIndex = 1 To lines.Length - 1
             lines(lineIndex) = lines(lineIndex).Trim
             If lines(lineIndex) = "" = False Then
                 fields = Split(lines(lineIndex), ",")
-                If fields.Length >= &H1 Then
+                If fields.Length >= 1 Then
                     ' Val reads a leading number and gives 0 for text, which SetDayBit
                     ' rejects.
-                    dateKey = CInt(Val(fields(&H0)))
+                    dateKey = CInt(Val(fields(0)))
                     isHoliday = True
-                    If fields.Length >= &H2 = True Then
+                    If fields.Length >= 2 = True Then
                         '祝日か振替可能日か
-                        flagText = fields(&H1).ToUpper.Trim
+                        flagText = fields(1).ToUpper.Trim
                         ' 1 or H marks a holiday, 2 or W marks the second set, and anything
                         ' else a holiday.
                         Select Case flagText
@@ -729,8 +729,8 @@ Partial Public Class CalendarConverter
                         End Select
                     End If
                     result = SetDayBit(dateKey, isHoliday, sourceKind)
-                    If result > &H0 = True Then
-                        count += &H1
+                    If result > 0 = True Then
+                        count += 1
                     End If
                 End If
             End If
@@ -749,13 +749,13 @@ Partial Public Class CalendarConverter
         Dim path As String = ""
         text = ""
         ReDim fields(-1)
-        count = &H0
+        count = 0
         Dim lines() As String
         path = dataFolder & "\" & warekiFileName
         'ファイルは実際にあるか確認する
         If System.IO.File.Exists(path) = True Then
         Else
-            Return &H0
+            Return 0
         End If
         ' The file may hold at most maxEraCount data rows. The table is replaced only when the
         ' file exists and can be read; otherwise the current one stays.
@@ -764,40 +764,40 @@ Partial Public Class CalendarConverter
                 text = reader.ReadToEnd
                 reader.Close()
             End Using
-            ReDim eras(maxEraCount - &H1)
+            ReDim eras(maxEraCount - 1)
         Catch ex As Exception
             MsgBox("ファイルの読み込みに失敗しました。 on   _HolidayFileRead" & vbCrLf & path & vbCrLf & ex.Message)
             status = -1
             Return status
         End Try
         lines = Split(text, vbCrLf)
-        count = &H0
+        count = 0
         '1行目は項目名
         Dim lineIndex As Integer
-        For lineIndex = &H1 To lines.Length - &H1
+        For lineIndex = 1 To lines.Length - 1
             If lines(lineIndex) = "" = False Then
                 fields = Split(lines(lineIndex), ",")
                 ClearEraEntry(eras(count))
                 '(番号,ヘッダ,和暦,開始日付)
-                If fields.Length >= &H1 Then
-                    eras(count).EraNumber = CInt(Val(fields(&H0)))
+                If fields.Length >= 1 Then
+                    eras(count).EraNumber = CInt(Val(fields(0)))
                 End If
-                If fields.Length >= &H2 Then
-                    eras(count).HeaderChar = fields(&H1)
+                If fields.Length >= 2 Then
+                    eras(count).HeaderChar = fields(1)
                 End If
-                If fields.Length >= &H3 Then
-                    eras(count).EraName = fields(&H2)
+                If fields.Length >= 3 Then
+                    eras(count).EraName = fields(2)
                 End If
-                If fields.Length >= &H4 Then
-                    eras(count).StartDateKey = CInt(Val(fields(&H3)))
+                If fields.Length >= 4 Then
+                    eras(count).StartDateKey = CInt(Val(fields(3)))
                 End If
-                count += &H1
+                count += 1
             End If
         Next lineIndex
         If count < eras.Length = True Then
             ' With no data rows this leaves an empty array, and Initialize then installs the
             ' built-in table.
-            ReDim Preserve eras(count - &H1)
+            ReDim Preserve eras(count - 1)
         End If
         Return count
 
@@ -805,7 +805,7 @@ Partial Public Class CalendarConverter
 
     Protected Function FormatDateKey(ByVal dateKey As Integer, Optional ByVal style As Integer = ParseStyleDotted) As String
 
-        Return FormatWarekiText(dateKey, style, "", "", &H0, &H0, &H0)
+        Return FormatWarekiText(dateKey, style, "", "", 0, 0, 0)
 
     End Function
 
@@ -816,14 +816,14 @@ Partial Public Class CalendarConverter
     'eraYear=戻り値:年
     'monthNumber=戻り値:月
     'dayNumber=戻り値:日
-    Protected Function FormatWarekiText(ByVal dateKey As Integer, ByVal style As Integer, Optional ByRef eraCode As String = "", Optional ByRef eraName As String = "", Optional ByRef eraYear As Integer = &H0, Optional ByRef monthNumber As Integer = &H0, Optional ByRef dayNumber As Integer = &H0) As String
+    Protected Function FormatWarekiText(ByVal dateKey As Integer, ByVal style As Integer, Optional ByRef eraCode As String = "", Optional ByRef eraName As String = "", Optional ByRef eraYear As Integer = 0, Optional ByRef monthNumber As Integer = 0, Optional ByRef dayNumber As Integer = 0) As String
 
         If dateKey < MinDateKey = True Then
             Return ""
         End If
         Dim eraIndex As Integer
         Dim i As Integer
-        Dim isBlank As Integer = &H0
+        Dim isBlank As Integer = 0
         Dim lookupKey As Integer
         Dim baseYear As Integer
         Dim westernYear As Integer
@@ -837,11 +837,11 @@ Partial Public Class CalendarConverter
             parsedYear = CInt(Int(dateKey / 10000))
             parsedMonth = CInt(Int(dateKey / 100)) Mod 100
             parsedDay = dateKey Mod 100
-        ElseIf dateKey = &H0 = True Then
-            parsedYear = &H0
-            parsedMonth = &H0
-            parsedDay = &H0
-            isBlank = &H1
+        ElseIf dateKey = 0 = True Then
+            parsedYear = 0
+            parsedMonth = 0
+            parsedDay = 0
+            isBlank = 1
         Else
             parsedYear = CInt(Int(dateKey / 100))
             parsedMonth = CInt(Int(dateKey / 100)) Mod 100
@@ -855,7 +855,7 @@ Partial Public Class CalendarConverter
         lookupKey = parsedYear * 10000
         ' A month of 0 looks up the era in force on a fixed day of that year. For 1989 the day
         ' 0109 falls after the built-in start 19890108.
-        If parsedMonth = &H0 = True Then
+        If parsedMonth = 0 = True Then
             If parsedYear = 1989 = True Then
                 lookupKey += 109
             Else
@@ -866,7 +866,7 @@ Partial Public Class CalendarConverter
         End If
         eraIndex = -1
         '現在の元号
-        For i = &H0 To eras.Length - &H1
+        For i = 0 To eras.Length - 1
             ' The last entry whose start is on or before the key wins, so eras must be in
             ' ascending start order. The database query sorts them; the CSV file is used in
             ' row order.
@@ -877,75 +877,75 @@ Partial Public Class CalendarConverter
         westernYear = parsedYear
         monthNumber = parsedMonth
         dayNumber = parsedDay
-        If eraIndex < &H0 And isBlank = &H0 Then
+        If eraIndex < 0 And isBlank = 0 Then
             ' When no entry has started by the key, the year is counted from 1989 under the
             ' default era.
             baseYear = 1989
-            eraYear = (westernYear - baseYear) + &H1
+            eraYear = (westernYear - baseYear) + 1
             eraName = "平成"
             eraCode = "H"
-        ElseIf isBlank = &H1 = True Then
+        ElseIf isBlank = 1 = True Then
             eraName = "    "
             eraCode = " "
-            eraYear = &H0
+            eraYear = 0
         Else
             baseYear = CInt(Int(eras(eraIndex).StartDateKey / 10000))
             ' For 20140531 with an era starting 19890108: 2014 - 1989 + 1 = 26, which style 1
             ' prints as H.26/05/31.
-            eraYear = (westernYear - baseYear) + &H1
+            eraYear = (westernYear - baseYear) + 1
             eraName = Trim(eras(eraIndex).EraName)
             eraCode = UCase(Trim(eras(eraIndex).HeaderChar))
         End If
-        If eraYear = &H0 Then
+        If eraYear = 0 Then
             yearText = ""
         Else
             yearText = Trim(CStr(Val(eraYear)))
         End If
-        If monthNumber = &H0 Then
+        If monthNumber = 0 Then
             monthText = ""
         Else
             monthText = Trim(CStr(Val(monthNumber)))
         End If
-        If dayNumber = &H0 Then
+        If dayNumber = 0 Then
             dayText = ""
         Else
             dayText = Trim(CStr(Val(dayNumber)))
         End If
         ' Right(..., 2) keeps only the last two characters, so era years must stay below 100;
         ' ValidateDateParts enforces this on input. For 20140531 the styles give: 0 H260531, 5
-        ' 平成 26年 5月31日, 6 平成 26年  5月 31日, 7 26年 5月31日, &H14 05/31, &H15 " 5/31", &H19 平成 26年
+        ' 平成 26年 5月31日, 6 平成 26年  5月 31日, 7 26年 5月31日, 20 05/31, 21 " 5/31", 25 平成 26年
         ' 5月.
         Select Case style
             Case ParseStyleCompact
-                Return eraCode & "" & Right("   " & Trim(Format(eraYear, "00")), &H2) & "" & Right("   " & Trim(Format(monthNumber, "00")), &H2) & "" & Right("   " & Trim(Format(dayNumber, "00")), &H2) & ""
+                Return eraCode & "" & Right("   " & Trim(Format(eraYear, "00")), 2) & "" & Right("   " & Trim(Format(monthNumber, "00")), 2) & "" & Right("   " & Trim(Format(dayNumber, "00")), 2) & ""
             Case ParseStyleDotted
                 ' Str puts a leading space before non-negative numbers, hence the Trim.
-                Return eraCode & "." & Right("   " & Trim(Str(eraYear)), &H2) & "/" & Right("00" & Trim(Str(monthNumber)), &H2) & "/" & Right("00" & Trim(Str(dayNumber)), &H2) & ""
+                Return eraCode & "." & Right("   " & Trim(Str(eraYear)), 2) & "/" & Right("00" & Trim(Str(monthNumber)), 2) & "/" & Right("00" & Trim(Str(dayNumber)), 2) & ""
             Case ParseStyleSlashed
-                Return eraCode & "" & Right("   " & Trim(Str(eraYear)), &H2) & "/" & Right("   " & Trim(Str(monthNumber)), &H2) & "/" & Right("   " & Trim(Str(dayNumber)), &H2) & ""
+                Return eraCode & "" & Right("   " & Trim(Str(eraYear)), 2) & "/" & Right("   " & Trim(Str(monthNumber)), 2) & "/" & Right("   " & Trim(Str(dayNumber)), 2) & ""
             Case FormatStyleKanjiShort
                 If Trim(eraName) = "" = True Then
                     eraName = defaultEraName
                 End If
-                Return eraName & " " & Right("   " & yearText, &H2) & "年" & Right("   " & monthText, &H2) & "月" & Right("   " & dayText, &H2) & "日"
+                Return eraName & " " & Right("   " & yearText, 2) & "年" & Right("   " & monthText, 2) & "月" & Right("   " & dayText, 2) & "日"
             Case FormatStyleKanjiWide
                 If Trim(eraName) = "" = True Then
                     eraName = defaultEraName
                 End If
-                Return eraName & " " & Right("    " & yearText, &H2) & "年" & Right("    " & monthText, &H3) & "月" & Right("    " & dayText, &H3) & "日"
+                Return eraName & " " & Right("    " & yearText, 2) & "年" & Right("    " & monthText, 3) & "月" & Right("    " & dayText, 3) & "日"
             Case FormatStyleKanjiNumeric
-                Return Right("   " & yearText, &H2) & "年" & Right("   " & monthText, &H2) & "月" & Right("   " & dayText, &H2) & "日"
+                Return Right("   " & yearText, 2) & "年" & Right("   " & monthText, 2) & "月" & Right("   " & dayText, 2) & "日"
             Case FormatStyleSlashShort
-                Return Right("00" & Trim(Str(monthNumber)), &H2) & "/" & Right("00" & Trim(Str(dayNumber)), &H2) & ""
+                Return Right("00" & Trim(Str(monthNumber)), 2) & "/" & Right("00" & Trim(Str(dayNumber)), 2) & ""
             Case FormatStyleSlashWide
-                Return Right("  " & Trim(Str(monthNumber)), &H2) & "/" & Right("  " & Trim(Str(dayNumber)), &H2) & ""
+                Return Right("  " & Trim(Str(monthNumber)), 2) & "/" & Right("  " & Trim(Str(dayNumber)), 2) & ""
             Case FormatStyleKanjiYearMonth
                 If Trim(eraName) = "" = True Then
                     eraName = defaultEraName
                 End If
-                Return eraName & " " & Right("   " & yearText, &H2) & "年" & Right("   " & monthText, &H2) & "月"
+                Return eraName & " " & Right("   " & yearText, 2) & "年" & Right("   " & monthText, 2) & "月"
             Case Else
-                Return eraCode & "" & Right("00" & Trim(Str(eraYear)), &H2) & "" & Right("00" & Trim(Str(monthNumber)), &H2) & "" & Right("00" & Trim(Str(dayNumber)), &H2) & ""
+                Return eraCode & "" & Right("00" & Trim(Str(eraYear)), 2) & "" & Right("00" & Trim(Str(monthNumber)), 2) & "" & Right("00" & Trim(Str(dayNumber)), 2) & ""
         End Select
 
     End Function
@@ -963,31 +963,31 @@ Partial Public Class CalendarConverter
         yearText = ""
         monthText = ""
         dayText = ""
-        parts(&H0) = ""
-        parts(&H1) = ""
-        parts(&H2) = ""
-        parts(&H3) = ""
+        parts(0) = ""
+        parts(1) = ""
+        parts(2) = ""
+        parts(3) = ""
         Dim prefix As String
-        For i = &H1 To Len(text)
-            ch = Mid(text, i, &H1)
+        For i = 1 To Len(text)
+            ch = Mid(text, i, 1)
             If ch >= "0" And ch <= "9" Then
                 firstDigit = i
                 Exit For
             End If
         Next i
-        If firstDigit < &H1 Then
+        If firstDigit < 1 Then
             Exit Sub
         End If
         '元号部分
-        prefix = UCase(Mid(text, &H1, firstDigit - &H1))
+        prefix = UCase(Mid(text, 1, firstDigit - 1))
         ' The first table entry that matches wins. An entry with an empty name or header
         ' matches every prefix, because IndexOf of an empty string returns 0.
-        For i = &H0 To eras.Length - &H1
-            If prefix.IndexOf(Trim(eras(i).EraName)) >= &H0 = True Then
+        For i = 0 To eras.Length - 1
+            If prefix.IndexOf(Trim(eras(i).EraName)) >= 0 = True Then
                 eraCode = UCase(Trim(eras(i).HeaderChar))
                 Exit For
             End If
-            If prefix.IndexOf(UCase(Trim(eras(i).HeaderChar))) >= &H0 = True Then
+            If prefix.IndexOf(UCase(Trim(eras(i).HeaderChar))) >= 0 = True Then
                 eraCode = UCase(Trim(eras(i).HeaderChar))
                 Exit For
             End If
@@ -995,38 +995,38 @@ Partial Public Class CalendarConverter
         If eraCode = "" = True Then
             eraCode = defaultEraCode
         End If
-        partIndex = &H0
+        partIndex = 0
         ' Digits and spaces extend the current part and any other character starts the next.
         ' 平成26年5月31日 gives 26, 5, 31 and an empty fourth part.
         For i = firstDigit To Len(text)
-            ch = Mid(text, i, &H1)
+            ch = Mid(text, i, 1)
             Select Case ch
                 Case " "
                     parts(partIndex) &= ch
                 Case "0" To "9"
                     parts(partIndex) &= ch
                 Case Else
-                    partIndex += &H1
+                    partIndex += 1
             End Select
         Next i
-        parts(&H0) = Trim(parts(&H0))
-        parts(&H1) = Trim(parts(&H1))
-        parts(&H2) = Trim(parts(&H2))
-        parts(&H3) = Trim(parts(&H3))
+        parts(0) = Trim(parts(0))
+        parts(1) = Trim(parts(1))
+        parts(2) = Trim(parts(2))
+        parts(3) = Trim(parts(3))
         ' This path needs exactly one prefix character before the digits and no separator:
         ' H260531 gives 26, 05, 31. 平成260531 starts its digits at position 3, so the whole run
         ' becomes the year and ValidateDateParts clears everything.
-        If parts(&H1) = "" And firstDigit = &H2 Then
+        If parts(1) = "" And firstDigit = 2 Then
             '区切りなしの年月日
-            yearText = SafeSubstring(parts(&H0), &H0, &H2)
-            monthText = SafeSubstring(parts(&H0), &H2, &H2)
-            dayText = SafeSubstring(parts(&H0), &H4, &H2)
+            yearText = SafeSubstring(parts(0), 0, 2)
+            monthText = SafeSubstring(parts(0), 2, 2)
+            dayText = SafeSubstring(parts(0), 4, 2)
             ValidateDateParts(eraCode, yearText, monthText, dayText)
             Exit Sub
         End If
-        yearText = parts(&H0)
-        monthText = parts(&H1)
-        dayText = parts(&H2)
+        yearText = parts(0)
+        monthText = parts(1)
+        dayText = parts(2)
         ValidateDateParts(eraCode, yearText, monthText, dayText)
 
     End Sub
@@ -1037,13 +1037,13 @@ Partial Public Class CalendarConverter
         ' The year must be 1 to 99. Month and day are checked only when present, and the day
         ' only against 31. Any failure clears all four outputs, eraCode included, so
         ' ParseEraKey returns 0.
-        If Val(yearText) < &H1 Or Val(yearText) > &H63 Then
+        If Val(yearText) < 1 Or Val(yearText) > 99 Then
             valid = False
         End If
-        If Not monthText = "" And (Val(monthText) < &H1 Or Val(monthText) > &HC) Then
+        If Not monthText = "" And (Val(monthText) < 1 Or Val(monthText) > 12) Then
             valid = False
         End If
-        If Not dayText = "" And (Val(dayText) < &H1 Or Val(dayText) > &H1F) Then
+        If Not dayText = "" And (Val(dayText) < 1 Or Val(dayText) > 31) Then
             valid = False
         End If
         If valid = False Then
@@ -1061,10 +1061,10 @@ Partial Public Class CalendarConverter
         ' Positions are fixed: character 0 is the era, 1-2 the year, 3-4 the month and 5-6 the
         ' day. Short text yields shorter or empty parts through SafeSubstring, with no range
         ' check here.
-        eraCode = UCase(SafeSubstring(text, &H0, &H1))
-        yearText = SafeSubstring(text, &H1, &H2)
-        monthText = SafeSubstring(text, &H3, &H2)
-        dayText = SafeSubstring(text, &H5, &H2)
+        eraCode = UCase(SafeSubstring(text, 0, 1))
+        yearText = SafeSubstring(text, 1, 2)
+        monthText = SafeSubstring(text, 3, 2)
+        dayText = SafeSubstring(text, 5, 2)
 
     End Sub
 
@@ -1072,31 +1072,31 @@ Partial Public Class CalendarConverter
     Protected Sub SplitDottedDate(ByVal text As String, ByRef eraCode As String, ByRef yearText As String, ByRef monthText As String, ByRef dayText As String)
 
         Dim parts(4) As String
-        parts(&H0) = ""
-        parts(&H1) = ""
-        parts(&H2) = ""
-        parts(&H3) = ""
+        parts(0) = ""
+        parts(1) = ""
+        parts(2) = ""
+        parts(3) = ""
         Dim ch As String
         Dim i As Integer
         Dim partIndex As Integer
         Dim separator As String = "/"
-        Dim header As String = UCase(Left(text, &H1))
-        partIndex = &H0
+        Dim header As String = UCase(Left(text, 1))
+        partIndex = 0
         ' After the era character, only / advances the part and only digits are kept. The dot
         ' and the padding spaces of style 2 are skipped, so H.26/05/31 gives 26, 05, 31.
-        For i = &H2 To Len(text)
-            ch = Mid(text, i, &H1)
+        For i = 2 To Len(text)
+            ch = Mid(text, i, 1)
             Select Case ch
                 Case separator
-                    partIndex += &H1
+                    partIndex += 1
                 Case "0" To "9"
                     parts(partIndex) = parts(partIndex) & ch
             End Select
         Next i
         eraCode = header
-        yearText = parts(&H0)
-        monthText = parts(&H1)
-        dayText = parts(&H2)
+        yearText = parts(0)
+        monthText = parts(1)
+        dayText = parts(2)
 
     End Sub
 
@@ -1111,12 +1111,12 @@ Partial Public Class CalendarConverter
         ' The era name is taken as exactly the first two characters, and 年 must appear at
         ' index 2 or later or Substring throws. An unmatched name stays as the era code, which
         ' ParseEraKey then rejects.
-        eraCode = text.Substring(&H0, &H2)
-        yearText = text.Substring(&H2, yearPos - &H2)
-        If monthPos >= &H0 Then
-            monthText = text.Substring(yearPos + &H1, monthPos - (yearPos + &H1))
-            If dayPos >= &H0 Then
-                dayText = text.Substring(monthPos + &H1, dayPos - (monthPos + &H1))
+        eraCode = text.Substring(0, 2)
+        yearText = text.Substring(2, yearPos - 2)
+        If monthPos >= 0 Then
+            monthText = text.Substring(yearPos + 1, monthPos - (yearPos + 1))
+            If dayPos >= 0 Then
+                dayText = text.Substring(monthPos + 1, dayPos - (monthPos + 1))
             Else
                 dayText = ""
             End If
@@ -1124,7 +1124,7 @@ Partial Public Class CalendarConverter
             monthText = ""
         End If
         Dim i As Integer
-        For i = &H0 To eras.Length - &H1
+        For i = 0 To eras.Length - 1
             If eraCode = Trim(eras(i).EraName) Then
                 eraCode = UCase(Trim(eras(i).HeaderChar))
             End If
@@ -1140,11 +1140,11 @@ Partial Public Class CalendarConverter
         Dim dayPos As Integer
         Dim monthPos As Integer = text.IndexOf("月")
         dayPos = text.IndexOf("日")
-        yearText = text.Substring(&H0, yearPos)
-        If monthPos >= &H0 Then
-            monthText = text.Substring(yearPos + &H1, monthPos - (yearPos + &H1))
-            If dayPos >= &H0 Then
-                dayText = text.Substring(monthPos + &H1, dayPos - (monthPos + &H1))
+        yearText = text.Substring(0, yearPos)
+        If monthPos >= 0 Then
+            monthText = text.Substring(yearPos + 1, monthPos - (yearPos + 1))
+            If dayPos >= 0 Then
+                dayText = text.Substring(monthPos + 1, dayPos - (monthPos + 1))
             Else
                 dayText = ""
             End If
@@ -1166,9 +1166,9 @@ Partial Public Class CalendarConverter
         Dim yearText As String = ""
         Dim monthText As String = ""
         dayText = ""
-        result = &H0
+        result = 0
         ' Styles without a splitter, including DefaultParseStyle and the output-only styles
-        ' &H14, &H15 and &H19, go to the free-format parser.
+        ' 20, 21 and 25, go to the free-format parser.
         Select Case style
             Case ParseStyleCompact
                 SplitCompactDate(text, eraCode, yearText, monthText, dayText)
@@ -1183,11 +1183,11 @@ Partial Public Class CalendarConverter
         End Select
         ' Parts cleared by ValidateDateParts end here with 0.
         If eraCode.Trim = "" Or yearText.Trim = "" Then
-            Return &H0
+            Return 0
         End If
         Dim baseYear As Integer
         Dim eraIndex As Integer = -1
-        For i = &H0 To eras.Length - 1
+        For i = 0 To eras.Length - 1
             ' The last match wins. With no match, the fixed start years below are used.
             If eraCode = UCase(Trim(eras(i).HeaderChar)) = True Then
                 eraIndex = i
@@ -1204,7 +1204,7 @@ Partial Public Class CalendarConverter
                 Case "M"
                     result = (1868 + CInt(Val(yearText)) - 1) * 10000 + CInt(Val(monthText)) * 100 + CInt(Val(dayText))
                 Case Else
-                    result = &H0
+                    result = 0
                     Return result
             End Select
         Else
@@ -1220,11 +1220,11 @@ Partial Public Class CalendarConverter
 
     Private Function SafeSubstring(ByVal text As String, ByVal startIndex As Integer, ByVal length As Integer) As String
 
-        If startIndex < &H0 Then
-            startIndex = &H0
+        If startIndex < 0 Then
+            startIndex = 0
         End If
-        If length < &H0 Then
-            length = &H0
+        If length < 0 Then
+            length = 0
         End If
         ' A start at or past the end returns "", and a length running past the end is
         ' shortened: ("H26053", 5, 2) gives "3".
@@ -1245,7 +1245,7 @@ Partial Public Class CalendarConverter
         Dim result As Integer
         Dim connection As System.Data.Odbc.OdbcConnection = Nothing
         Dim connectionString As String = "Driver={Microsoft Access Driver (*.mdb)};DBQ=" & databasePath.Trim & ";"
-        result = &H0
+        result = 0
         Try
             connection = New System.Data.Odbc.OdbcConnection(connectionString)
             connection.ConnectionString = connectionString
@@ -1268,7 +1268,7 @@ Partial Public Class CalendarConverter
         End If
         ' Once the connection opens, the result is 1 whatever the reads return; read failures
         ' show only as message boxes.
-        Return &H1
+        Return 1
 
     End Function
 
@@ -1278,7 +1278,7 @@ Partial Public Class CalendarConverter
 
         ' The caller owns the connection: it must already be open, and this method neither
         ' closes nor disposes it.
-        Dim result As Integer = &H0
+        Dim result As Integer = 0
         Dim sql As String = ""
         sql += "select * from " & holidayTable.Trim & " "
         ' The keys are Integers, so only digits enter the SQL here. Table names go in as
@@ -1290,19 +1290,19 @@ Partial Public Class CalendarConverter
         sql = "select * from " & eraTable.Trim & " order by StartDate"
         result = ReadEraRows(connection, sql)
 
-        Return &H1
+        Return 1
 
     End Function
 
     Private Function ReadHolidayRows(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal sql As String) As Integer
 
         Dim status As Integer
-        Dim count As Integer = &H0
+        Dim count As Integer = 0
         Dim result As Integer
         Dim record As HolidayRecord
         record = Nothing
         Dim isHoliday As Boolean = False
-        result = &H0
+        result = 0
         Try
             Using command As System.Data.Odbc.OdbcCommand = New System.Data.Odbc.OdbcCommand(sql, connection)
                 Dim reader As System.Data.Odbc.OdbcDataReader = command.ExecuteReader
@@ -1311,7 +1311,7 @@ Partial Public Class CalendarConverter
                     If command Is Nothing = False Then
                         Call command.Dispose()
                     End If
-                    Return &H0
+                    Return 0
                 End If
                 count = 0
                 Do While (reader.Read)
@@ -1326,13 +1326,13 @@ Partial Public Class CalendarConverter
                     ' An empty country code, or one containing J or D, goes to the base set; C
                     ' goes to the company set and O to the other set. A code with several
                     ' letters marks several sets.
-                    If record.CountryCode = "" = True Or record.CountryCode.IndexOf("J") >= &H0 = True Or record.CountryCode.IndexOf("D") >= &H0 = True Then
+                    If record.CountryCode = "" = True Or record.CountryCode.IndexOf("J") >= 0 = True Or record.CountryCode.IndexOf("D") >= 0 = True Then
                         result = SetDayBit(record.HolidayDate, isHoliday, SourceKindBase)
                     End If
-                    If record.CountryCode.IndexOf("C") >= &H0 = True Then
+                    If record.CountryCode.IndexOf("C") >= 0 = True Then
                         result = SetDayBit(record.HolidayDate, isHoliday, SourceKindCompany)
                     End If
-                    If record.CountryCode.IndexOf("O") >= &H0 = True Then
+                    If record.CountryCode.IndexOf("O") >= 0 = True Then
                         result = SetDayBit(record.HolidayDate, isHoliday, SourceKindOther)
                     End If
                 Loop
@@ -1352,7 +1352,7 @@ Partial Public Class CalendarConverter
 
     Private Sub ClearHolidayRecord(ByRef record As HolidayRecord)
 
-        record.HolidayDate = &H0
+        record.HolidayDate = 0
         record.HolidayName = ""
         record.CountryCode = ""
         record.WorkFlag = ""
@@ -1367,7 +1367,7 @@ Partial Public Class CalendarConverter
         ' in ReadHolidayRows always get a string.
         On Error GoTo ErrorHandler
         If IsDBNull(reader("Holiday")) = True Then
-            record.HolidayDate = &H0
+            record.HolidayDate = 0
         Else
             record.HolidayDate = CInt(reader("Holiday"))
         End If
@@ -1390,7 +1390,7 @@ Partial Public Class CalendarConverter
 ErrorHandler:
         ' Error 9, which a missing column name raises, resumes at the next statement, so that
         ' field keeps its cleared value.
-        If Err.Number = &H9 = True Then
+        If Err.Number = 9 = True Then
             Resume Next
         End If
         MsgBox("構造体セットエラー on _SetData エラー番号=" & Err.Number & "：" & Err.ToString)
@@ -1400,9 +1400,9 @@ ErrorHandler:
     Private Function ReadEraRows(ByRef connection As System.Data.Odbc.OdbcConnection, ByVal sql As String) As Integer
 
         Dim status As Integer
-        Dim count As Integer = &H0
+        Dim count As Integer = 0
         Dim result As Integer
-        result = &H0
+        result = 0
         Try
             Using command As System.Data.Odbc.OdbcCommand = New System.Data.Odbc.OdbcCommand(sql, connection)
                 Dim reader As System.Data.Odbc.OdbcDataReader = command.ExecuteReader
@@ -1411,21 +1411,21 @@ ErrorHandler:
                     If command Is Nothing = False Then
                         Call command.Dispose()
                     End If
-                    Return &H0
+                    Return 0
                 End If
                 ' The table is replaced only when the query returns rows.
-                ReDim eras(maxEraCount - &H1)
+                ReDim eras(maxEraCount - 1)
                 count = 0
                 Do While (reader.Read)
                     Call SetEraEntry(reader, eras(count))
-                    count += &H1
+                    count += 1
                     ' Rows past maxEraCount are ignored.
                     If count >= eras.Length = True Then
                         Exit Do
                     End If
                 Loop
                 If count < eras.Length = True Then
-                    ReDim Preserve eras(count - &H1)
+                    ReDim Preserve eras(count - 1)
                 End If
                 Call reader.Close()
                 If command Is Nothing = False Then
@@ -1444,10 +1444,10 @@ ErrorHandler:
     Private Sub ClearEraEntry(ByRef entry As EraEntry)
 
         '構造体クリア
-        entry.EraNumber = &H0
+        entry.EraNumber = 0
         entry.HeaderChar = ""
         entry.EraName = ""
-        entry.StartDateKey = &H0
+        entry.StartDateKey = 0
 
     End Sub
 
@@ -1456,7 +1456,7 @@ ErrorHandler:
         Call ClearEraEntry(entry)
         On Error GoTo ErrorHandler
         If IsDBNull(reader("番号")) = True Then
-            entry.EraNumber = &H0
+            entry.EraNumber = 0
         Else
             entry.EraNumber = CInt(reader("番号"))
         End If
@@ -1471,14 +1471,14 @@ ErrorHandler:
             entry.EraName = CStr(reader("Wareki"))
         End If
         If IsDBNull(reader("StartDate")) = True Then
-            entry.StartDateKey = &H0
+            entry.StartDateKey = 0
             Exit Sub
         End If
         entry.StartDateKey = CInt(reader("StartDate"))
         Exit Sub
 ErrorHandler:
         ' As in SetHolidayRecord, a missing column leaves its field cleared.
-        If Err.Number = &H9 = True Then
+        If Err.Number = 9 = True Then
             Resume Next
         End If
         MsgBox("構造体セットエラー on _SetData_atT002 エラー番号=" & Err.Number & "：" & Err.ToString)

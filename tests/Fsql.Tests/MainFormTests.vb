@@ -6,7 +6,7 @@ Imports System.Data.Odbc
 ''' </summary>
 Public Class MainFormTests
 
-    Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_m4_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _Dir As String = Path.Combine(Path.GetTempPath(), "fsql_main_" & Guid.NewGuid().ToString("N"))
     Private Const AccessDriver As String = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
 
     ''' <summary>

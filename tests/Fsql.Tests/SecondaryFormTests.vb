@@ -45,8 +45,8 @@ Public Class SecondaryFormTests
     <Fact>
     Public Sub 日本語の表を既定のままCSVにExportし別の表にInportすると同じ行になる()
         AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
-        File.WriteAllBytes(Path.Combine(_Dir, "n1.mdb"), {}) ' the Access driver opens only an existing file
-        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "n1.mdb") & ";")
+        File.WriteAllBytes(Path.Combine(_Dir, "csv.mdb"), {}) ' the Access driver opens only an existing file
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "csv.mdb") & ";")
             cn.Open()
             For Each Stmt In {"create table 商品 (コード integer, 品名 varchar(20))", "create table 商品2 (コード integer, 品名 varchar(20))",
                              "insert into 商品 values (1, 'りんご')", "insert into 商品 values (2, 'みかん 愛媛')", "insert into 商品 values (3, 'ぶどう')"}
@@ -100,10 +100,10 @@ Public Class SecondaryFormTests
     <Fact>
     Public Sub 連続InportはフォルダのCSVを各テーブルに読み込みLog表示で結果一覧を出す()
         AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
-        File.WriteAllBytes(Path.Combine(_Dir, "r1.mdb"), {})
+        File.WriteAllBytes(Path.Combine(_Dir, "continuous_import.mdb"), {})
         File.WriteAllText(Path.Combine(_Dir, "商品.csv"), "コード,品名,数量" & vbCrLf & "K1,かき,4" & vbCrLf & "K2,なし,2" & vbCrLf, Sjis)
         File.WriteAllText(Path.Combine(_Dir, "仕入.csv"), "コード,名称" & vbCrLf & "S1,りんご箱" & vbCrLf, Sjis)
-        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "r1.mdb") & ";")
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "continuous_import.mdb") & ";")
             cn.Open()
             For Each Stmt In {"create table 商品 (コード varchar(10), 品名 varchar(20), 数量 integer)", "create table 仕入 (コード varchar(10), 名称 varchar(20))"}
                 Exec(cn, Stmt)
@@ -139,8 +139,8 @@ Public Class SecondaryFormTests
     <Fact>
     Public Sub 連続Exportは一覧の各行を出力フォルダのCSVに書く()
         AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
-        File.WriteAllBytes(Path.Combine(_Dir, "y1.mdb"), {})
-        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "y1.mdb") & ";")
+        File.WriteAllBytes(Path.Combine(_Dir, "continuous_export.mdb"), {})
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "continuous_export.mdb") & ";")
             cn.Open()
             Exec(cn, "create table 商品 (コード integer, 品名 varchar(20))")
             Exec(cn, "insert into 商品 values (1, 'りんご')")

@@ -251,16 +251,6 @@ Public Class ClsAtFileIO
 
     End Function
 
-    Private Function MakeMask(ByVal pSrc As String) As String
-        Dim sResult As String = ""
-
-        sResult = _AtCom.atReplaceLS(pSrc, ".", "\.")
-        sResult = _AtCom.atReplaceLS(sResult, "*", ".*")
-
-        Return (sResult)
-
-    End Function
-
 #End Region
 
 #Region " ログ出力関係 "

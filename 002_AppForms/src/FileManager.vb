@@ -227,17 +227,6 @@ Public Class FileManager
         End Try
 
     End Function
-    Private Function MaskToPattern(ByVal mask As String) As String
-
-        Dim result As String
-        result = ""
-
-        result = _helper.atReplaceLS(mask, ".", "\.")
-        result = _helper.atReplaceLS(result, "*", ".*")
-
-        Return result
-
-    End Function
 
     '-------------------------------------------------------------------------------------------------
     '  機能    : ログ出力（ヘッダー付き可）

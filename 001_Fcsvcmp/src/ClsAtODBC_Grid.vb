@@ -889,16 +889,6 @@ Public Class ClsAtODBC_Grid
 
             Next i
 
-            If Not sCmd Is Nothing Then
-                sCmd.Dispose()
-            End If
-            If sCcn.State <> ConnectionState.Closed Then
-                sCcn.Close()
-            End If
-            If Not sCcn Is Nothing Then
-                sCcn.Dispose()
-            End If
-
         Catch ex As Exception
             ErrMsg = "エクセル出力に失敗しました。 on ODBCx_DGVToXls" & vbCrLf & vbCrLf & ex.Message
             MsgBox(ErrMsg)

@@ -543,7 +543,7 @@ Public Class OdbcCsvService
                             readCount = builder.atCSV分解(line, fields, quoteType, escapeType, ",")
                             ReDim rowValues(-1)
                             If specs Is Nothing = True Then
-                                ReDim rowValues(fields.Length)
+                                ReDim rowValues(fields.Length - 1)
                                 For col = 0 To fields.Length - 1
                                     rowValues(col) = fields(col)
                                 Next
@@ -565,6 +565,7 @@ Public Class OdbcCsvService
 
                             insertSql = " Insert Into " & tableName & " " & columnList & " Values ("
                             values = ""
+                            cmd.Parameters.Clear()
                             For col = 0 To fieldCount - 1
                                 If col > 0 Then values += ","
                                 typeName = typeNames(col)
@@ -578,19 +579,22 @@ Public Class OdbcCsvService
                                     If rowValues(col).Trim = "" Then
                                         values = values & "0"
                                     Else
-                                        values = values & rowValues(col)
+                                        values = values & "?"
+                                        cmd.Parameters.AddWithValue("", rowValues(col))
                                     End If
                                 ElseIf typeName = "BYTE" OrElse typeName = "INT16" OrElse typeName = "INT32" OrElse typeName = "INT64" Then
                                     If rowValues(col).Trim = "" Then
                                         values = values & "0"
                                     Else
-                                        values = values & rowValues(col)
+                                        values = values & "?"
+                                        cmd.Parameters.AddWithValue("", rowValues(col))
                                     End If
                                 ElseIf typeName = "BOOLEAN" Then
                                     If rowValues(col).Trim = "" Then
                                         values = values & "False"
                                     Else
-                                        values = values & rowValues(col)
+                                        values = values & "?"
+                                        cmd.Parameters.AddWithValue("", CBool(rowValues(col)))
                                     End If
                                 ElseIf typeName = "DATE" OrElse typeName = "DATETIME" OrElse typeName = "TIME" Then
                                     If convertDates = True Then
@@ -607,11 +611,17 @@ Public Class OdbcCsvService
                                         End If
                                     End If
                                 Else
-                                    values = values & rowValues(col)
+                                    values = values & "?"
+                                    cmd.Parameters.AddWithValue("", rowValues(col))
                                 End If
                             Next
                             insertSql = insertSql & values & ");"
                             ret = db.SQLExe(cmd, insertSql, Nothing)
+                            If ret < 0 Then
+                                transaction.Rollback()
+                                cmd.Dispose()
+                                Return -1
+                            End If
 
                         End If
                     End If
@@ -806,6 +816,7 @@ Public Class OdbcCsvService
                         valueList = ""
                         setList = ""
                         whereList = ""
+                        Dim values As New List(Of Object), keyValues As New List(Of Object)
                         For col = 0 To fieldCount - 1
                             If col > 0 Then
                                 valueList += ","
@@ -818,18 +829,27 @@ Public Class OdbcCsvService
                                     whereList = whereList & " " & columns(col).COLUMN_NAME & "='" & builder.atCutStringSQL(fields(col), columns(col).COLUMN_SIZE, False) & "' and"
                                 End If
                             Else
-                                valueList = valueList & fields(col)
-                                setList = setList & columns(col).COLUMN_NAME & "=" & fields(col)
+                                valueList = valueList & "?"
+                                setList = setList & columns(col).COLUMN_NAME & "=?"
+                                values.Add(If(columns(col).DATA_TYPE = -7, CObj(CBool(fields(col))), fields(col)))
                                 If columns(col).KeyOrder > 0 Then
-                                    whereList = whereList & " " & columns(col).COLUMN_NAME & "=" & fields(col) & " and"
+                                    whereList = whereList & " " & columns(col).COLUMN_NAME & "=? and"
+                                    keyValues.Add(values(values.Count - 1))
                                 End If
                             End If
                         Next
                         insertSql = insertSql & valueList & ");"
                         whereList = builder.atStrRightIsDell(whereList.Trim, "and")
                         updateSql = updateSql & setList & " Where " & whereList
+                        cmd.Parameters.Clear()
+                        For Each value As Object In values
+                            cmd.Parameters.AddWithValue("", value)
+                        Next
                         ret = db.SQLExe(cmd, insertSql, errText)
                         If ret <= -9 Then
+                            For Each value As Object In keyValues
+                                cmd.Parameters.AddWithValue("", value)
+                            Next
                             ret = db.SQLExe(cmd, updateSql, errText)
                             If ret <= -9 Then
                                 transaction.Rollback()

@@ -559,7 +559,7 @@ Public Class ContinuousImportForm
                     Lbx結果.Items.Add("成功  件数=" & WRet)
 
                 Else
-                    WRet = CsvExportImport.ImportFromCsv(_odbcConnection, _txtTableName.Text.Trim, _txtInFileName.Text, Nothing, chkインポート前にテーブルを削除する.Checked, QuoteType, CSVタイトルの行数, EscapeType, WAngou暗号化, WError, _lblStatusBar, 日付整数化, 後ろ空白削除)
+                    WRet = CsvExportImport.ImportFromCsv(_odbcConnection, SYUBETU, System.IO.Path.ChangeExtension(CSVファイル名, ".Fgz"), Nothing, chkインポート前にテーブルを削除する.Checked, QuoteType, CSVタイトルの行数, EscapeType, WAngou暗号化, WError, _lblStatusBar, 日付整数化, 後ろ空白削除)
 
                     If WRet < 0 Then
                         Lbx結果.Items.Add("失敗 ! ")

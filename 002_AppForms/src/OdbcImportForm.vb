@@ -509,11 +509,11 @@ Public Class OdbcImportForm
         Dim colms(Dgv.RowCount - 1) As OdbcCsvService.ColumnSpec
 
         For i As Integer = 0 To Dgv.RowCount - 1
-            ' Column 0 is the 空列 checkbox that Set_Conn inserts at index 0; column 1 is the first
-            ' column built from strFldInfo. Changing either layout shifts these indices.
+            ' Column 0 is the 空列 checkbox that Set_Conn inserts at index 0; columns 1 and 2 are the first
+            ' columns built from strFldInfo (ﾃﾞﾌｫﾙﾄ値, 前ゼロ). Changing either layout shifts these indices.
             colms(i).IsLiteral = Dgv(0, i).Value
             colms(i).LiteralValue = Trim(Dgv(1, i).Value)
-            colms(i).PadLength = [cStr].atCInt(Dgv(1, i).Value)
+            colms(i).PadLength = [cStr].atCInt(Dgv(2, i).Value)
         Next
 
 

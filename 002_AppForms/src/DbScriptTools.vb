@@ -84,14 +84,15 @@ Module DbScriptTools
 
 
                 ' コマンドの実行
+                errText = ""
                 execResult = db.SQLExe(wko_Com, sqlLine, errText)
                 ' Success or failure is taken from errText alone; execResult is only logged.
                 If errText.Trim <> "" Then
                     ' SQL実行失敗の場合
                     failCount = failCount + 1
                     ' With useTransaction the rollback is issued as soon as a statement fails,
-                    ' before stopOnError is checked.
-                    If useTransaction = True Then wko_Tran.Rollback()
+                    ' before stopOnError is checked, and a new transaction takes the statements after it.
+                    If useTransaction = True Then wko_Tran.Rollback() : wko_Tran = connection.BeginTransaction() : wko_Com.Transaction = wko_Tran
 
                     resultLog = resultLog & "★**********  SQL実行失敗  **********" & vbCrLf
                     resultLog = resultLog & errText & vbCrLf

@@ -282,7 +282,7 @@ Public Class ExportForm
     Private Sub btn参照_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         Using wkDlg As New OpenFileDialog
             '
-            wkDlg.InitialDirectory = Path.GetDirectoryName(Me.OutputFileTextBox.Text)
+            wkDlg.InitialDirectory = Me.OutputFileTextBox.Text
             '
             If wkDlg.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             '
@@ -292,9 +292,7 @@ Public Class ExportForm
     End Sub
 
     Private Sub btn出力先_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OutputFolderButton.Click
-        ' GetDirectoryName returns the parent of the folder in the text box. For example,
-        ' C:\out\data opens C:\out.
-        Dim DirAddress As String = System.IO.Path.GetDirectoryName(Me.OutputFileTextBox.Text)
+        Dim DirAddress As String = Me.OutputFileTextBox.Text
         ClsAtFileIO.at関連付け起動(DirAddress)
     End Sub
     Private Sub btn出力_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton.Click
@@ -424,20 +422,19 @@ Public Class ExportForm
         cntERR = 0
         '
         For i = 0 To OutData.Length - 1
-            ' Each line is split on commas. Exactly two fields means a table name followed by an
-            ' output file name. Otherwise only the text before the first comma is used, so a
-            ' SELECT line is taken only up to its first comma.
+            ' Each line is split on commas. A line holding SELECT is the query as a whole; otherwise
+            ' exactly two fields mean a table name followed by an output file name.
             OutRec = Split(OutData(i), ",")
 
             If OutRec(0).Trim <> "" Then
 
                 cntAll = cntAll + 1
-                If OutRec.Length = 2 Then   'テーブル名指定
+                If OutRec.Length = 2 And OutRec(0).ToUpper.IndexOf("SELECT") < 0 Then   'テーブル名指定
                     strSQL = "select * from " & OutRec(0)
                     strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.atStrRightIsDell(OutRec(1), ".csv") & ".csv"
                 ElseIf OutRec(0).ToUpper.IndexOf("SELECT") >= 0 Then
-                    strSQL = OutRec(0)
-                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.AtSQL_ファイル名作成(OutRec(0)) & ".csv"
+                    strSQL = OutData(i)
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.AtSQL_ファイル名作成(OutData(i)) & ".csv"
                 Else
                     strSQL = "select * from " & OutRec(0)
                     strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & OutRec(0).Trim & ".csv"
@@ -551,13 +548,13 @@ Public Class ExportForm
 
                 cntAll = cntAll + 1
 
-                If OutRec.Length = 2 Then   'テーブル名指定
+                If OutRec.Length = 2 And OutRec(0).ToUpper.IndexOf("SELECT") < 0 Then   'テーブル名指定
                     strSQL = "select * from " & OutRec(0)
                     ' The extension is always .XLS, whatever the version combo box shows.
                     strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.atStrRightIsDell(OutRec(1), ".XLS") & ".XLS"
                 ElseIf OutRec(0).ToUpper.IndexOf("SELECT") >= 0 Then
-                    strSQL = OutRec(0)
-                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.AtSQL_ファイル名作成(OutRec(0)) & ".XLS"
+                    strSQL = OutData(i)
+                    strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & _sqlBuilder.AtSQL_ファイル名作成(OutData(i)) & ".XLS"
                 Else
                     strSQL = "select * from " & OutRec(0)
                     strOUTFILENAME = _sqlBuilder.atStrRightIsDell(argOUT, "\") & "\" & OutRec(0).Trim & ".XLS"

@@ -1165,9 +1165,10 @@ Partial Public Class SqlMacroRunner
         pat_Sql = Nothing
         For li_i As Integer = 0 To lat_SqlDisLst.Length - 1
             If lat_SqlDisLst(li_i).Trim <> "" Then
-                ReDim Preserve pat_Sql(li_i)
-                pat_Sql(li_i).OriginalText = lat_SqlDisLst(li_i)
-                pat_Sql(li_i).DbNo = ExtractDbNo(pat_Sql(li_i).OriginalText, 0, pat_Sql(li_i).Sql)
+                Dim li_n As Integer = If(pat_Sql Is Nothing, 0, pat_Sql.Length)
+                ReDim Preserve pat_Sql(li_n)
+                pat_Sql(li_n).OriginalText = lat_SqlDisLst(li_i)
+                pat_Sql(li_n).DbNo = ExtractDbNo(pat_Sql(li_n).OriginalText, 0, pat_Sql(li_n).Sql)
             End If
         Next
     End Sub

@@ -42,6 +42,7 @@ Public Class TablePrinter
     Private MS_Dataset_title As String = ""    '明細部列定義
     Private mb_Mlrfgsda As Boolean = False     'データセットに伴う見出し文字セット済
     Private mb_TLTotalAri As Boolean = False   ''集計データ固有の行を作る場合TRUE
+    Private _totalRowAppended As Boolean = False
     Private _decimalPlaces As Integer = 0
     ''' <summary>
     ''' One "~!"-joined line per row; mal_dmrtLen is its last index, -1 when empty.
@@ -511,6 +512,7 @@ Public Class TablePrinter
         mb_TLTotalAri = False           ''集計データ固有の行を作る場合TRUE
         ReDim _rows(-1)
         mal_dmrtLen = -1
+        _totalRowAppended = False
         _reportTitle = ""
 
         MS_dataSet_Text = titles        '列名ヘッダー部
@@ -937,6 +939,7 @@ Public Class TablePrinter
     Private Sub SetupColumns(ByRef titles() As String)
         Dim title As String = ""
         mal_dmrtLen = -1
+        _totalRowAppended = False
         _columns = New PrintColumn(titles.Length - 1) {}
         ClearColumns(_columns)
         For i As Integer = 0 To titles.Length - 1
@@ -1197,9 +1200,10 @@ Public Class TablePrinter
         Dim pattern As String
         Dim width As Integer = 0
         line = ""
-        ' Runs only when ApplyColumnFormats flagged a totaled column. The totals line becomes
-        ' the last entry of _rows, which is how DrawRows recognises it.
-        If Not mb_TLTotalAri Then
+        ' Runs only when ApplyColumnFormats flagged a totaled column, once per loaded table (every
+        ' job starts here). The totals line becomes the last entry of _rows, which is how DrawRows
+        ' recognises it.
+        If Not mb_TLTotalAri OrElse _totalRowAppended Then
             Return
         End If
         For i As Integer = 0 To _columns.Length - 1
@@ -1242,6 +1246,7 @@ Public Class TablePrinter
         mal_dmrtLen += 1
         ReDim Preserve _rows(mal_dmrtLen)
         _rows(mal_dmrtLen) = line
+        _totalRowAppended = True
     End Sub
 
     ''' <summary>

@@ -260,6 +260,21 @@ Public Class DataFilesTests
     End Sub
 
     <Fact>
+    Public Sub 文の間の空の区切りは飛ばして続く文を実行する()
+        Dim master = CopyShipped("SQLExeMaster_org.mdb")
+        Dim template = Path.Combine(_Dir, "空の文.sql")
+        File.WriteAllText(template, "$(8) UPDATE ST901 SET 区分 = 1 WHERE 1 = 0;" & vbCrLf & ";" & vbCrLf & "$(8) SELECT COUNT(*) FROM ST901;" & vbCrLf,
+            Text.Encoding.GetEncoding("shift_jis"))
+        Dim runner As New SqlMacroRunner()
+        runner.ExecutionState = New TablePrinter()
+        runner.SetConnectionString(8, AccessDriver & master & ";")
+        Assert.True(runner.LoadSqlFile(template) > 0)
+        runner.ParseSqlStatements()
+        runner.ParseInputMacros()
+        Assert.Equal({"0"}, RunToScreen(runner))
+    End Sub
+
+    <Fact>
     Public Sub DB8はプログラムが組む接続文字列で同梱の表を開く()
         ' SqlMacroRunner joins the work folder and the file name with "\", as on Windows.
         Dim runner As New SqlMacroRunner()

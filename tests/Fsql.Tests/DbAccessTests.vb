@@ -126,6 +126,32 @@ Public Class DbAccessTests
         Dim Svc As New OdbcCsvService
         Assert.True(Svc.ImportCsv(_CnStr, "商品2", f, Specs, Msg) >= 0, Msg)
         Assert.Equal(Rows(_Cn, "select * from 商品 order by コード"), Rows(_Cn, "select * from 商品2 order by コード"))
+        ' A row that cannot be inserted (the same key twice) fails the whole import and leaves the table as it was.
+        File.WriteAllText(f, """コード"",""品名"",""単価""" & vbCrLf & "5,""もも"",1" & vbCrLf & "5,""なし"",2" & vbCrLf, Text.Encoding.Default)
+        Dim Done As Boolean = False
+        OnForm(Function(b) Not Done AndAlso b.GetType().Name = "MessageBoxForm", Sub(b) b.DialogResult = DialogResult.OK)
+        Dim Result = Svc.ImportCsv(_CnStr, "商品2", f, Specs, Msg)
+        Done = True
+        Assert.Equal(-1, Result)
+        Assert.Equal(Rows(_Cn, "select * from 商品 order by コード"), Rows(_Cn, "select * from 商品2 order by コード"))
+    End Sub
+
+    <Fact>
+    Public Sub 同期取込は無い行を足しある行をキーで書き換える()
+        Dim Svc As New OdbcCsvService
+        Assert.Equal(2, Svc.ImportCsvSync(_Cn, "商品", "1,りんご,150" & vbCrLf & "4,もも,200", False, 0, 0, 0, "", ""))
+        Assert.Equal({"1|りんご|150", "2|みかん|80", "3|ぶどう, 大粒|300", "4|もも|200"}, Rows(_Cn, "select * from 商品 order by コード").ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub トランザクションで流すSQLは失敗した文までを戻し後の文を確定する()
+        Dim Log As String = "", Errors As String = "", ErrorCount As Integer
+        Dim Sql = "insert into 商品 values (5, 'もも', 1);insert into 商品 values (5, 'なし', 2);insert into 商品 values (6, 'かき', 3)"
+        Assert.Equal(2, DbScriptTools.ExecuteSqlBatch(_Cn, Sql, Log, Errors, ErrorCount, False, True))
+        Assert.Equal({"6|かき|3"}, Rows(_Cn, "select * from 商品 where コード >= 5").ToArray())
+        ' Stopping at the failure rolls back all of it.
+        Assert.Equal(-1, DbScriptTools.ExecuteSqlBatch(_Cn, Sql.Replace("6", "7"), Log, Errors, ErrorCount, True, True))
+        Assert.Equal({"6|かき|3"}, Rows(_Cn, "select * from 商品 where コード >= 5").ToArray())
     End Sub
 
     <Fact>

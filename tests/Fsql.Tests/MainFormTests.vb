@@ -248,6 +248,25 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub 集計列の表はプレビューの後に印刷しても合計行が一つ()
+        ' As a template's print output: titles and a column format with totals (column 2, integer, totaled).
+        Dim Printer As New TablePrinter()
+        Printer.ResetData("コード,数量", "2/I/1")
+        Printer.AddRow("A,1")
+        Printer.AddRow("B,2")
+        OnForm(Of PrintPreviewDialog)(
+            Sub(p)
+                Dim Bar = p.Controls.OfType(Of ToolBar)().Single()
+                GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(Bar, {New ToolBarButtonClickEventArgs(Bar.Buttons(0))})
+                p.Close()
+            End Sub)
+        AssertPrinted(Sub() Printer.PreviewReport("集計"))
+        Dim Rows = DirectCast(GetType(TablePrinter).GetField("_rows", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Printer), String())
+        Assert.Equal({"A~!1", "B~!2", "~!3"}, Rows)
+    End Sub
+
+    <Fact>
     Public Sub 日付入力の参で開くカレンダーは決定で選んだ日付を返し主画面が使える()
         SetUpWorkFolder()
         File.WriteAllText(Path.Combine(_Dir, "SQLHina", "日付指定.sql"),

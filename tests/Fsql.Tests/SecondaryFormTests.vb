@@ -71,6 +71,26 @@ Public Class SecondaryFormTests
     End Sub
 
     <Fact>
+    Public Sub Inportは前ゼロ欄の桁数まで項目を0で埋める()
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        File.WriteAllBytes(Path.Combine(_Dir, "pad.mdb"), {})
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "pad.mdb") & ";")
+            cn.Open()
+            Exec(cn, "create table 伝票 (番号 varchar(10), 品名 varchar(20))")
+            File.WriteAllText(Path.Combine(_Dir, "伝票.csv"), "番号,品名" & vbCrLf & "7,りんご" & vbCrLf, Sjis)
+            Using m As New OdbcImportForm With {._connection = cn, ._lastDirectory = "select * from 伝票"}
+                m.Show()
+                Application.DoEvents()
+                m.TxtInFileName.Text = Path.Combine(_Dir, "伝票.csv")
+                m.Dgv(2, 0).Value = "3" ' 前ゼロ of 番号
+                AnswerMessageBox(DialogResult.Yes)
+                m.LoadButton.PerformClick()
+            End Using
+            Assert.Equal({"007|りんご"}, ReadRows(cn, "select * from 伝票"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 連続InportのFileList作成は読込フォルダのCSV名を一覧にする()
         For Each n In {"受注.csv", "得意先.CSV", "メモ.txt", "商品.XLS"}
             File.WriteAllText(Path.Combine(_Dir, n), "a" & vbCrLf, Sjis)
@@ -133,6 +153,35 @@ Public Class SecondaryFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub 連続InportはSP暗号のCSVも一覧の各テーブルに読み込む()
+        AppGlobals.MainIni = New ClsAtINIFileIO(Path.Combine(_Dir, "Fsql_initial.xml"))
+        File.WriteAllBytes(Path.Combine(_Dir, "encrypted_import.mdb"), {})
+        For Each Csv In {({"商品", "コード,品名" & vbCrLf & "K1,かき" & vbCrLf}), ({"仕入", "コード,名称" & vbCrLf & "S1,りんご箱" & vbCrLf})}
+            File.WriteAllText(Path.Combine(_Dir, "plain.csv"), Csv(1), Sjis)
+            Assert.True(New FileCipher(2).ConvertFile(Path.Combine(_Dir, "plain.csv"), Path.Combine(_Dir, Csv(0) & ".Fgz"), "pw", True, "", Nothing, True, True) >= 0)
+        Next
+        Using cn As New Data.Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};DBQ=" & Path.Combine(_Dir, "encrypted_import.mdb") & ";")
+            cn.Open()
+            Exec(cn, "create table 商品 (コード varchar(10), 品名 varchar(20))")
+            Exec(cn, "create table 仕入 (コード varchar(10), 名称 varchar(20))")
+            Using f As New ContinuousImportForm With {._currentFolder = "インスポート", ._odbcConnection = cn}
+                f.Show()
+                Application.DoEvents()
+                f._txtInFileName.Text = _Dir
+                f._txtTableName.Text = "商品" & vbLf & "仕入"
+                f.Cmb暗号化.SelectedIndex = 2
+                f._txtPassWord.Text = "pw"
+                AnswerMessageBox(DialogResult.Yes, Sub(t) AnswerMessageBox(DialogResult.OK)) ' 「作業 正常終了！」
+                f.btn読込.PerformClick()
+                AnswerMessageBox(DialogResult.Yes)
+                f.Close()
+            End Using
+            Assert.Equal({"K1|かき"}, ReadRows(cn, "select * from 商品"))
+            Assert.Equal({"S1|りんご箱"}, ReadRows(cn, "select * from 仕入"))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' 連続エクスポート as MainForm2 opens it: a list typed on two lines (LF under Mono) gives one CSV per line in the output folder.
     ''' </summary>
@@ -148,11 +197,21 @@ Public Class SecondaryFormTests
                 f.Show()
                 Application.DoEvents()
                 f.CsvRadioButton.Checked = True
-                f.SqlTextBox.Text = "商品" & vbLf & "商品,商品2"
-                AnswerMessageBox(DialogResult.OK) ' 「作業 正常終了！」
+                ' 参照 with the output box empty opens the file dialog (cancelled here); 出力先 opens the output folder.
+                f.OutputFileTextBox.Text = ""
+                OnForm(Function(d) d IsNot f, Sub(d) d.DialogResult = DialogResult.Cancel)
+                f.BrowseButton.PerformClick()
+                f.OutputFileTextBox.Text = _Dir
+                Dim From = OpenLogLength()
+                f.OutputFolderButton.PerformClick()
+                Assert.Contains(_Dir, OpenedSince(From, _Dir))
+                ' A SELECT line is run as a whole, commas and all, into the file named after its table.
+                f.SqlTextBox.Text = "商品" & vbLf & "商品,商品2" & vbLf & "select コード * 10, 品名 from 商品"
+                AnswerMessageBox(DialogResult.OK, Sub(t) If Not t.Contains("終了") Then AnswerMessageBox(DialogResult.OK)) ' 「作業 正常終了！」
                 f.ExportButton.PerformClick()
             End Using
         End Using
+        Assert.Contains("10", File.ReadAllText(Path.Combine(_Dir, "商品.csv"), Sjis))
         Assert.Contains("りんご", File.ReadAllText(Path.Combine(_Dir, "商品.csv"), Sjis))
         Assert.Contains("りんご", File.ReadAllText(Path.Combine(_Dir, "商品2.csv"), Sjis))
     End Sub

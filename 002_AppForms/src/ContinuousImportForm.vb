@@ -739,6 +739,7 @@ Public Class ContinuousImportForm
                             strSQL2 = " Insert Into " & テーブル名 & " " & strSQL & " Values ("
 
                             vareable = ""
+                            oDBCommand.Parameters.Clear()
                             For col = 0 To インポートテーブル属性 - 1
                                 If col > 0 Then
                                     vareable = vareable & ","
@@ -749,10 +750,12 @@ Public Class ContinuousImportForm
                                     If CheckDate Then
                                         vareable = vareable & Log標準.AtSQL_日付値(item_tence(col))
                                     Else
-                                        vareable = vareable & item_tence(col)
+                                        vareable = vareable & "?"
+                                        oDBCommand.Parameters.AddWithValue("", item_tence(col))
                                     End If
                                 Else
-                                    vareable = vareable & item_tence(col)
+                                    vareable = vareable & "?"
+                                    oDBCommand.Parameters.AddWithValue("", If(Read列属性(col).DATA_TYPE = -7, CObj(CBool(item_tence(col))), item_tence(col)))
                                 End If
                             Next
 

@@ -446,7 +446,7 @@ Friend Class FrmAtGuridFilterB
                     Seltext.Refresh()
                 End If
                 If .Rows(i1).Visible Then
-                    If 残す判定(_DGV(p絞込列, i1).Value.ToString, 絞込単語配列) > 0 Then
+                    If 残す判定(Convert.ToString(_DGV(p絞込列, i1).Value), 絞込単語配列) > 0 Then
                         残された数 += 1
                     Else
                         _DGV(追加先, i1).Value = p絞込回数

@@ -487,7 +487,7 @@ Friend Class FrmAtGuridFilterB
                     Seltext.Refresh()
                 End If
                 If .Rows(i1).Visible Then
-                    If 消す判定(_DGV(p絞込列, i1).Value.ToString, 絞込単語配列) > 0 Then
+                    If 消す判定(Convert.ToString(_DGV(p絞込列, i1).Value), 絞込単語配列) > 0 Then
                         _DGV(追加先, i1).Value = p絞込回数
                         .Rows(i1).Visible = False
                     Else
@@ -527,7 +527,7 @@ Friend Class FrmAtGuridFilterB
                     Seltext.Refresh()
                 End If
                 If .Rows(i1).Visible Then
-                    If どれかを含む判定(_DGV(p絞込列, i1).Value.ToString,
+                    If どれかを含む判定(Convert.ToString(_DGV(p絞込列, i1).Value),
                                   絞込単語配列) > 0 Then
                         残された数 += 1
                     Else
@@ -568,7 +568,7 @@ Friend Class FrmAtGuridFilterB
                     Seltext.Refresh()
                 End If
                 If .Rows(i1).Visible Then
-                    If すべてを含む判定(_DGV(p絞込列, i1).Value.ToString,
+                    If すべてを含む判定(Convert.ToString(_DGV(p絞込列, i1).Value),
                                   絞込単語配列) > 0 Then
                         残された数 += 1
                     Else

@@ -90,6 +90,37 @@ Public Class DbAnalysisFormTests
     End Sub
 
     <Fact>
+    Public Sub 空のセルがある列でも絞り込みの消すと残すは選んだ値で行を分ける()
+        SetUpDb8()
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8))
+            cn.Open()
+            Exec(cn, "INSERT INTO 商品 VALUES (3, NULL)")
+        End Using
+        Using f As New DbAnalysisForm
+            f.Show()
+            f.DbNumberComboBox.Text = "M"
+            OnForm(Of TableSelectDialog)(Sub(d)
+                                             d.ListGrid.CurrentCell = d.ListGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "商品").Cells(0)
+                                             d.SelectButton.PerformClick()
+                                         End Sub)
+            f.TableListButton.PerformClick()
+            ModCSV比較_Main.gAtReg = AppGlobals.Registry
+            Dim Visible = Function() f.DataGridView.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible AndAlso Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
+            For Each Pick In {"消す|りんご|2,3", "残す|みかん|2"}
+                Dim p = Pick.Split("|"c)
+                OnForm(Of FrmAtGuridFilterB)(Sub(g)
+                                                 g.ComSel.Text = p(0)
+                                                 g.FilterGuridView.CurrentCell = g.FilterGuridView.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = p(1)).Cells(0)
+                                                 g.btnOK.PerformClick()
+                                             End Sub)
+                RightClickHeader(f.DataGridView, 1) ' 品名
+                Assert.Equal(p(2), String.Join(",", Visible()))
+            Next
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SQL文実行はSELECTの行と件数を一覧に出しUPDATEを断り表の行は残る()
         SetUpDb8()
         Using f As New DbAnalysisForm

@@ -6,7 +6,7 @@ Public Class Frm_パスワード
 
 
     ''' <summary>
-    ''' 1 for OK, Enter or character 27; 0 for Cancel. Closing the window any other way leaves the
+    ''' 1 for OK or Enter; 0 for Cancel or Escape (character 27). Closing the window any other way leaves the
     ''' value unchanged.
     ''' </summary>
     Public pRt As Integer = 0
@@ -43,12 +43,16 @@ Public Class Frm_パスワード
     End Sub
 
     Private Sub txtAppPssWard_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtAppPssWard.KeyPress
-        ' Marking the key handled keeps it out of the box. It then stores the trimmed text exactly
-        ' as OK does.
-        If e.KeyChar = ControlChars.Cr OrElse e.KeyChar = Chr(27) Then
+        ' Marking the key handled keeps it out of the box. Enter then stores the trimmed text exactly
+        ' as OK does; Escape backs out as Cancel does.
+        If e.KeyChar = ControlChars.Cr Then
             e.Handled = True
             pPWD = txtAppPssWard.Text.Trim
             pRt = 1
+            Me.Close()
+        ElseIf e.KeyChar = Chr(27) Then
+            e.Handled = True
+            pRt = 0
             Me.Close()
         End If
     End Sub

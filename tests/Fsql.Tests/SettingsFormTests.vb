@@ -327,6 +327,28 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
+    Public Sub 管理パスワードの画面でEscapeを押すと詳細設定は開かない()
+        SetUpGlobals(False, True)
+        AppGlobals.EnvironmentText = "pw"
+        Dim Opened = False, Done = False
+        Using m As New MainForm
+            m.Show()
+            Pump()
+            OnForm(Of Frm_パスワード)(Sub(p)
+                                         p.txtAppPssWard.Text = "pw"
+                                         SendWindowMessage(p.txtAppPssWard, &H102, 27, 0) ' WM_CHAR Escape
+                                     End Sub)
+            OnForm(Function(f) Not Done AndAlso TypeOf f Is SettingsForm, Sub(s)
+                                                                            Opened = True
+                                                                            s.Close()
+                                                                        End Sub)
+            m.CheckMenuItem.PerformClick()
+            Done = True
+        End Using
+        Assert.False(Opened, "Escape confirmed the password and opened 詳細設定")
+    End Sub
+
+    <Fact>
     Public Sub 汎用テーブル編集は開いていないDBでは知らせた後に詳細設定を閉じメイン画面に戻る()
         SetUpGlobals(False, True)   ' behind the licence check
         AppGlobals.EnvironmentText = ""

@@ -637,8 +637,8 @@ Partial Public Class ClsAtCom
             Dim Rstr As String = ""
             Dim rLen As Integer = ReplaceStr.Length
 
-            ' 一緒なら終了
-            If SearchStr.ToUpper = ReplaceStr.ToUpper Then
+            ' 一緒なら終了 (an empty search matches everywhere and would insert the replacement forever)
+            If SearchStr = "" OrElse SearchStr.ToUpper = ReplaceStr.ToUpper Then
                 Return SourceStr
             End If
 

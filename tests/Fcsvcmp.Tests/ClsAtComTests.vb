@@ -86,6 +86,14 @@ Public Class ClsAtComTests
     End Sub
 
     <Fact>
+    Public Sub 置換は大文字小文字を区別せず置換後の文字を探さず空の検索では元のまま()
+        Assert.Equal("_Test_Test", c.atReplaceLS("testTEST", "Test", "_Test"))
+        Dim Work = Task.Run(Function() c.atReplaceLS("ab", "", "X"))
+        Assert.True(Work.Wait(5000), "an empty search string never ends")
+        Assert.Equal("ab", Work.Result)
+    End Sub
+
+    <Fact>
     Public Sub 数字は幅に右寄せで埋め長いものは切らず書式で文字にする()
         Assert.Equal("  7", c.atPadleft("7", 3, " "c))
         Assert.Equal("12345", c.atPadleft("12345", 3, " "c))

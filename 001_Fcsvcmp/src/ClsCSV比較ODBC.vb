@@ -199,9 +199,16 @@ Public Class ClsCSV比較ODBC
             Return _CmpColMax
         End Get
         Set(ByVal value As Integer)
-            ' Accepts 1 to 5000. The column flag array is sized once in the constructor and is not
-            ' resized here.
+            ' Accepts 1 to 5000. A value beyond the column flag array grows it, and the columns it
+            ' adds are compared, as the constructor sets them.
             If value > 0 And value <= 5000 Then
+                If value > UBound(_列比較FG) Then
+                    Dim OldMax As Integer = UBound(_列比較FG)
+                    ReDim Preserve _列比較FG(value)
+                    For i As Integer = OldMax To value - 1
+                        _列比較FG(i) = True
+                    Next
+                End If
                 _CmpColMax = value
             End If
         End Set

@@ -63,6 +63,28 @@ Public Class SettingsLicenceTests
     End Sub
 
     <Fact>
+    Public Sub 比較最大列数を増やすとその列数のファイルをすぐ比較できる()
+        Dim Row = String.Join(",", Enumerable.Range(0, 550))
+        Dim p = WriteCsv(_Dir, "w.csv", Row, Row)
+        Try
+            Using f As New CompareForm With {.SQLText = p, .CSVExt = p}
+                f.Show()
+                OpenSettings(f, Sub(s)
+                                    s.txt比較最大列数.Text = "600"
+                                    s.btn設定保存.PerformClick()
+                                End Sub)
+                f.btn読込L.PerformClick()
+                f.btn読込R.PerformClick()
+                f.btn比較.PerformClick()
+                Assert.Equal("部分一致=0  左のみ=0  右のみ=0  左行数=1  右行数=1", f.lbl結果.Text)
+            End Using
+        Finally
+            Dim g As New ClsCSV比較ODBC(New DataGridView, New DataGridView) With {.比較最大列数 = 500}
+            g.初期設定書込()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub 起動時のライセンス確認は未登録を示し解除キー画面は断れば再表示しない()
         Dim Dialogs As Integer = 0
         Dim HiddenShown As Boolean = True

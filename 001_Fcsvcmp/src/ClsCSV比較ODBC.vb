@@ -114,10 +114,9 @@ Public Class ClsCSV比較ODBC
     Sub New(ByRef pDGVL As DataGridView, ByRef pDGVR As DataGridView, ByVal pCmpColMax As Integer)
         _DGVL = pDGVL
         _DGVR = pDGVR
-        ' _初期化 reads CmpColMax from the registry (default 500) and replaces this value before the
-        ' array is sized.
-        _CmpColMax = pCmpColMax
         _初期化()
+        ' Set after _初期化, whose registry read (default 500) would otherwise replace it.
+        _CmpColMax = pCmpColMax
         _cellStyle初期化()
         ReDim _列比較FG(_CmpColMax)
 

@@ -77,6 +77,7 @@ Public Class SettingsLicenceTests
                 f.btn読込R.PerformClick()
                 f.btn比較.PerformClick()
                 Assert.Equal("部分一致=0  左のみ=0  右のみ=0  左行数=1  右行数=1", f.lbl結果.Text)
+                Assert.Equal(700, New ClsCSV比較ODBC(New DataGridView, New DataGridView, 700).比較最大列数) ' a given maximum beats the saved one
             End Using
         Finally
             Dim g As New ClsCSV比較ODBC(New DataGridView, New DataGridView) With {.比較最大列数 = 500}

@@ -888,11 +888,12 @@ Public Class CalendarForm
     End Function
 
     ''' <summary>
-    ''' Fires whenever focus leaves the date box and validation passes. Every control here except
-    ''' Cancel (CausesValidation False) triggers that, so clicking a grid or OK, or pressing Enter
-    ''' to move focus on, confirms the typed date and hides the form.
+    ''' Fires whenever focus leaves the date box and validation passes. Leaving it by the keyboard
+    ''' (Enter moves focus on) confirms the typed date and hides the form; a mouse press elsewhere
+    ''' leaves the box to that control's own action (navigation, cell selection, OK, Cancel).
     ''' </summary>
     Private Sub SelectedDateBox_Validated(sender As Object, e As EventArgs) Handles SelectedDateBox.Validated
+        If Control.MouseButtons <> MouseButtons.None Then Return
         DateConfirmed = 1
         SelectedDate = データ変換日付(SelectedDateBox.Text)
         Me.DialogResult = DialogResult.OK

@@ -294,6 +294,35 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub カレンダーは日付欄から矢印や日へ押し移っても閉じない()
+        SetUpWorkFolder()
+        File.WriteAllText(Path.Combine(_Dir, "SQLHina", "日付指定.sql"), "--# $(DAY) <$日付;1S;;日付;C$>" & vbCrLf & "$(8) SELECT 1;" & vbCrLf, Text.Encoding.GetEncoding("shift_jis"))
+        ' The window system's state of the mouse buttons, held while a button is down.
+        Dim Mouse = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("MouseState", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Using f As New MainForm
+            f.Show()
+            Application.DoEvents()
+            f.SelectorCombo.Text = "日付指定.sql"
+            f.ThirteenthButton.PerformClick()
+            f.SeventhEntryBox.Text = "20241015"
+            Dim Seen As New List(Of String)
+            OnForm(Of CalendarForm)(Sub(c)
+                                        For Each Target As Control In {c.NextButton, c.SecondMonthGrid}   ' 「>」, then the 4th of November
+                                            c.SelectedDateBox.Select()
+                                            Mouse.SetValue(Nothing, MouseButtons.Left)
+                                            PressMouse(Target, MouseButtons.Left, If(Target Is c.NextButton, New Drawing.Point(5, 5), c.SecondMonthGrid.GetCellDisplayRectangle(0, 1, False).Location + New Drawing.Size(5, 5)))
+                                            Mouse.SetValue(Nothing, MouseButtons.None)
+                                            Seen.Add(c.Visible & " " & c.SelectedDateBox.Text)
+                                        Next
+                                        c.btnキャンセル.PerformClick()
+                                    End Sub)
+            f.EleventhButton.PerformClick()
+            Assert.Equal({"True 2024/10/15", "True 2024/11/04"}, Seen.ToArray())
+            Assert.Equal("20241015", f.SeventhEntryBox.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 雛型をCSV出力するとOutに行が書かれメモ帳で開かれる()
         SetUpWorkFolder()
         Using f As New MainForm

@@ -169,6 +169,7 @@ Public Class CalendarForm
 
     ' 決定ボタン
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
+        If 初期化チェック日付(データ変換日付(SelectedDateBox.Text)) = False Then Return
         DateConfirmed = 1
         SelectedDate = データ変換日付(SelectedDateBox.Text)
         Me.DialogResult = DialogResult.OK
@@ -890,10 +891,12 @@ Public Class CalendarForm
     ''' <summary>
     ''' Fires whenever focus leaves the date box and validation passes. Leaving it by the keyboard
     ''' (Enter moves focus on) confirms the typed date and hides the form; a mouse press elsewhere
-    ''' leaves the box to that control's own action (navigation, cell selection, OK, Cancel).
+    ''' leaves the box to that control's own action (navigation, cell selection, OK, Cancel). An
+    ''' impossible date (month 13, day 45) is not confirmed, here or by OK; the form stays open.
     ''' </summary>
     Private Sub SelectedDateBox_Validated(sender As Object, e As EventArgs) Handles SelectedDateBox.Validated
         If Control.MouseButtons <> MouseButtons.None Then Return
+        If 初期化チェック日付(データ変換日付(SelectedDateBox.Text)) = False Then Return
         DateConfirmed = 1
         SelectedDate = データ変換日付(SelectedDateBox.Text)
         Me.DialogResult = DialogResult.OK

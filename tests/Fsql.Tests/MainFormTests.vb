@@ -294,7 +294,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub カレンダーは日付欄から矢印や日へ押し移っても閉じない()
+    Public Sub カレンダーは日付欄から矢印や日へ押し移っても閉じず打った無い日付は返さない()
         SetUpWorkFolder()
         File.WriteAllText(Path.Combine(_Dir, "SQLHina", "日付指定.sql"), "--# $(DAY) <$日付;1S;;日付;C$>" & vbCrLf & "$(8) SELECT 1;" & vbCrLf, Text.Encoding.GetEncoding("shift_jis"))
         ' The window system's state of the mouse buttons, held while a button is down.
@@ -314,10 +314,15 @@ Public Class MainFormTests
                                             Mouse.SetValue(Nothing, MouseButtons.None)
                                             Seen.Add(c.Visible & " " & c.SelectedDateBox.Text)
                                         Next
+                                        c.SelectedDateBox.Select()
+                                        c.SelectedDateBox.Text = "2024/13/45"
+                                        c.OkButton.Select()        ' on by the keyboard
+                                        c.OkButton.PerformClick()
+                                        Seen.Add(c.Visible.ToString())
                                         c.btnキャンセル.PerformClick()
                                     End Sub)
             f.EleventhButton.PerformClick()
-            Assert.Equal({"True 2024/10/15", "True 2024/11/04"}, Seen.ToArray())
+            Assert.Equal({"True 2024/10/15", "True 2024/11/04", "True"}, Seen.ToArray())
             Assert.Equal("20241015", f.SeventhEntryBox.Text)
         End Using
     End Sub

@@ -101,6 +101,7 @@ Public Class MainForm2
     Private Sub FrmDGV_ViewerODBC_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If MessageBox.Show("閉じますか?", "確認", MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.No Then
             e.Cancel = True
+            Return
         End If
 
         AppGlobals.Registry.AtRegistry画面表示位置保存(Me, _appName, CVB_DGV_IOP)

@@ -427,6 +427,17 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub 表の編集は閉じますかに否と答えた後も開いたDBに保存できる()
+        Assert.Equal({"1|りんご", "2|なつみかん", "3|ぶどう"},
+                     InDb8Editor(Function(m)
+                                     TestUi.AnswerMessageBox(DialogResult.No)
+                                     m.Close()
+                                     m.dgv_main(1, 1).Value = "なつみかん"
+                                     Return m.ToolStripMenu保存
+                                 End Function))
+    End Sub
+
+    <Fact>
     Public Sub 表の編集の削除はテーブルの行を全て消す()
         Assert.Empty(InDb8Editor(Function(m) m.ToolStripMenu削除))
     End Sub

@@ -303,8 +303,11 @@ Partial Public Class MasterEditForm
 
         GR = M_D.LoadByKey(PCODE, mes, UI)
 
-        ' idx桁数 and idx文字種 are only assigned here. When a purpose has no Option04, or GR <= 0,
-        ' they keep the values from the previously loaded purpose.
+        ' idx桁数 and idx文字種 are cleared here and set only from Option04 below, so a purpose without
+        ' Option04 (or without its type part), or GR <= 0, has no such check, whatever was read before.
+        idx桁数 = -1
+        idx文字種 = -1
+        CodeCheckMenuItem.Text = ""
         If GR > 0 Then
             If UI.Option01.Trim <> "" Then
                 MainGrid.Columns(1).HeaderText = UI.Option01

@@ -151,4 +151,55 @@ Public Class MaintenanceToolsTests
         Assert.Contains(Log.Replace("\", "/") & vbLf, Text.Encoding.UTF8.GetString(File.ReadAllBytes(Environment.GetEnvironmentVariable("STUB_OPEN_FILE")).Skip(CInt(LogFrom)).ToArray()))
     End Sub
 
+    ''' <summary>
+    ''' 汎用テーブル編集 on ST902 of DB 8 with pRows ("使用目的,pCode,名称,ST902_Y04") added: pAction runs once the
+    ''' purpose list is read, with the row of purpose pDrillIn read in by 読込; the form is closed after it if still open.
+    ''' </summary>
+    Private Sub InMasterEditor(pRows As String(), pDrillIn As String, pAction As Action(Of MasterEditForm))
+        SetUpFullEdition()
+        ModCSV比較_Main.gAtReg = AppGlobals.Registry   ' as Sub Main sets it for 001's list screen
+        Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8))
+            cn.Open()
+            For Each v In pRows
+                Exec(cn, "INSERT INTO ST902 (使用目的, pCode, 名称, ST902_Y04) VALUES (?, ?, ?, ?)", v.Split(","c))
+            Next
+        End Using
+        OnForm(Function(f) TypeOf f Is MasterEditForm AndAlso CType(f, MasterEditForm).StatusLabel.Text.StartsWith("読み込み終了"),
+            Sub(f)
+                Dim m = CType(f, MasterEditForm)
+                m.MainGrid.CurrentCell = m.MainGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = pDrillIn).Cells(1)
+                m.LoadButton.PerformClick()
+                pAction(m)
+                If m.Visible Then AnswerMessageBox(DialogResult.Yes) : m.Close()
+            End Sub)
+        OnMainMenu(Function(f) f.FifteenthMenuItem)
+    End Sub
+
+    <Fact>
+    Public Sub 汎用テーブル編集は選び直した使用目的に前の目的の桁数と文字種を当てない()
+        Dim First = ""
+        ' AREA: three-digit numeric codes; MEMO: no rule.
+        InMasterEditor({"ST999,AREA,地域,3_1", "ST999,MEMO,メモ,", "AREA,001,札幌,"}, "AREA",
+            Sub(m)
+                ' The purpose box's End key lists the purposes: MEMO is chosen.
+                OnForm(Function(x) x.GetType().Name = "Frm一覧選択ODBC" AndAlso AllControls(x).OfType(Of DataGridView)().First().RowCount > 2,
+                       Sub(x)
+                           Dim g = AllControls(x).OfType(Of DataGridView)().First()
+                           g.CurrentCell = g.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "MEMO").Cells(1)
+                           AllControls(x).OfType(Of Button)().First(Function(b) b.Name = "btn確定").PerformClick()
+                       End Sub)
+                GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.UsagePurposeTextBox, {New KeyEventArgs(Keys.End)})
+                m.AppendBlankRowMenuItem.PerformClick()
+                m.MainGrid(1, 0).Value = "M1"
+                m.MainGrid(2, 0).Value = "一行目"
+                AnswerMessageBox(DialogResult.Yes, Sub(t)
+                                                       First = t
+                                                       If t.Contains("保存しますか") Then AnswerMessageBox(DialogResult.OK)   ' 成功!
+                                                   End Sub)
+                m.SaveButton.PerformClick()
+            End Sub)
+        Assert.Contains("保存しますか", First)
+        Assert.Equal({"M1,一行目"}, QueryDb(8, "SELECT pCode, 名称 FROM ST902 WHERE 使用目的 = 'MEMO'", ","))
+    End Sub
+
 End Class

@@ -220,7 +220,7 @@ Partial Public Class MasterEditForm
 
         Try
             ' Drilling in works only from the system list, where column 1 holds purpose codes.
-            ' Errors such as having no current cell are swallowed.
+            ' Errors before the read, such as having no current cell, are swallowed.
             If CurrentCode = SYSTEM_CODE Then
                 str1 = MainGrid(C1_名称_CODE, MainGrid.CurrentCell.RowIndex).Value
                 ret = データ読み込み(str1)
@@ -237,7 +237,12 @@ Partial Public Class MasterEditForm
             End If
 
         Catch ex As Exception
-
+            ' An error inside the read may leave str1's rows in the grid while CurrentCode stays: the
+            ' rows of CurrentCode are read back, so a save cannot write str1's rows under it.
+            If str1 <> "" Then
+                データ読み込み(CurrentCode)
+                MessageBox.Show("データベースの読みに失敗しました。" & vbCrLf + vbCrLf + ex.Message + vbCrLf + "ＳＱＬ=" + str1, "ＤＢ読込", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         End Try
 
     End Sub

@@ -153,7 +153,8 @@ Public Class MaintenanceToolsTests
 
     ''' <summary>
     ''' 汎用テーブル編集 on ST902 of DB 8 with pRows ("使用目的,pCode,名称,ST902_Y04") added: pAction runs once the
-    ''' purpose list is read, with the row of purpose pDrillIn read in by 読込; the form is closed after it if still open.
+    ''' purpose list is read, with the row of purpose pDrillIn (if any) read in by 読込; the form is closed after it if
+    ''' still open.
     ''' </summary>
     Private Sub InMasterEditor(pRows As String(), pDrillIn As String, pAction As Action(Of MasterEditForm))
         SetUpFullEdition()
@@ -167,8 +168,10 @@ Public Class MaintenanceToolsTests
         OnForm(Function(f) TypeOf f Is MasterEditForm AndAlso CType(f, MasterEditForm).StatusLabel.Text.StartsWith("読み込み終了"),
             Sub(f)
                 Dim m = CType(f, MasterEditForm)
-                m.MainGrid.CurrentCell = m.MainGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = pDrillIn).Cells(1)
-                m.LoadButton.PerformClick()
+                If pDrillIn <> "" Then
+                    m.MainGrid.CurrentCell = m.MainGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = pDrillIn).Cells(1)
+                    m.LoadButton.PerformClick()
+                End If
                 pAction(m)
                 If m.Visible Then AnswerMessageBox(DialogResult.Yes) : m.Close()
             End Sub)
@@ -200,6 +203,32 @@ Public Class MaintenanceToolsTests
             End Sub)
         Assert.Contains("保存しますか", First)
         Assert.Equal({"M1,一行目"}, QueryDb(8, "SELECT pCode, 名称 FROM ST902 WHERE 使用目的 = 'MEMO'", ","))
+    End Sub
+
+    <Fact>
+    Public Sub 汎用テーブル編集は一覧に足したばかりの使用目的を読めないと知らせ一覧に戻る()
+        Dim Msg = "", Rows As String() = {}, Code = ""
+        InMasterEditor({"ST999,AREA,地域,"}, "",
+            Sub(m)
+                m.AppendBlankRowMenuItem.PerformClick()   ' a new purpose, not saved yet, has no row under ST999
+                Dim NewRow = m.MainGrid.Rows(m.MainGrid.RowCount - 1)
+                NewRow.Cells(1).Value = "NEW"
+                NewRow.Cells(2).Value = "新規"
+                m.MainGrid.CurrentCell = NewRow.Cells(1)
+                Dim Done = False   ' where no box comes, none is waited for after 読込
+                OnForm(Function(b) Not Done AndAlso b.GetType().Name = "MessageBoxForm",
+                       Sub(b)
+                           Msg = CStr(b.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(b))
+                           AllControls(b).OfType(Of Button)().First().PerformClick()
+                       End Sub)
+                m.LoadButton.PerformClick()
+                Done = True
+                Rows = GridRows(m.MainGrid, 1)
+                Code = m.UsagePurposeTextBox.Text
+            End Sub)
+        Assert.Contains("データベースの読みに失敗しました。", Msg)
+        Assert.Contains("AREA", Rows)
+        Assert.Equal("ST999", Code)
     End Sub
 
 End Class

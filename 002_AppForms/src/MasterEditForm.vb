@@ -233,6 +233,11 @@ Partial Public Class MasterEditForm
                     Me.UsagePurposeTextBox.Text = str1
 
                     UsagePurposeLabel.Text = gDb.GetValue(DbConnection, fix_sql, Nothing)
+                ElseIf Trim(str1) <> "" Then
+                    ' The read failed after putting str1's rows in the grid (e.g. an Option07 column
+                    ' spec it cannot parse): CurrentCode's rows are read back, as in the Catch below.
+                    データ読み込み(CurrentCode)
+                    MessageBox.Show("データベースの読みに失敗しました。" & vbCrLf + vbCrLf + vbCrLf + "ＳＱＬ=" + str1, "ＤＢ読込", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             End If
 

@@ -152,7 +152,7 @@ Public Class MaintenanceToolsTests
     End Sub
 
     ''' <summary>
-    ''' 汎用テーブル編集 on ST902 of DB 8 with pRows ("使用目的,pCode,名称,ST902_Y04") added: pAction runs once the
+    ''' 汎用テーブル編集 on ST902 of DB 8 with pRows ("使用目的,pCode,名称,ST902_Y04,ST902_Y07") added: pAction runs once the
     ''' purpose list is read, with the row of purpose pDrillIn (if any) read in by 読込; the form is closed after it if
     ''' still open.
     ''' </summary>
@@ -162,7 +162,7 @@ Public Class MaintenanceToolsTests
         Using cn As New OdbcConnection(AppGlobals.PathSettings.GetConnectionString(8))
             cn.Open()
             For Each v In pRows
-                Exec(cn, "INSERT INTO ST902 (使用目的, pCode, 名称, ST902_Y04) VALUES (?, ?, ?, ?)", v.Split(","c))
+                Exec(cn, "INSERT INTO ST902 (使用目的, pCode, 名称, ST902_Y04, ST902_Y07) VALUES (?, ?, ?, ?, ?)", v.Split(","c))
             Next
         End Using
         OnForm(Function(f) TypeOf f Is MasterEditForm AndAlso CType(f, MasterEditForm).StatusLabel.Text.StartsWith("読み込み終了"),
@@ -182,7 +182,7 @@ Public Class MaintenanceToolsTests
     Public Sub 汎用テーブル編集は選び直した使用目的に前の目的の桁数と文字種を当てない()
         Dim First = ""
         ' AREA: three-digit numeric codes; MEMO: no rule.
-        InMasterEditor({"ST999,AREA,地域,3_1", "ST999,MEMO,メモ,", "AREA,001,札幌,"}, "AREA",
+        InMasterEditor({"ST999,AREA,地域,3_1,", "ST999,MEMO,メモ,,", "AREA,001,札幌,,"}, "AREA",
             Sub(m)
                 ' The purpose box's End key lists the purposes: MEMO is chosen.
                 OnForm(Function(x) x.GetType().Name = "Frm一覧選択ODBC" AndAlso AllControls(x).OfType(Of DataGridView)().First().RowCount > 2,
@@ -208,7 +208,7 @@ Public Class MaintenanceToolsTests
     <Fact>
     Public Sub 汎用テーブル編集は一覧に足したばかりの使用目的を読めないと知らせ一覧に戻る()
         Dim Msg = "", Rows As String() = {}, Code = ""
-        InMasterEditor({"ST999,AREA,地域,"}, "",
+        InMasterEditor({"ST999,AREA,地域,,"}, "",
             Sub(m)
                 m.AppendBlankRowMenuItem.PerformClick()   ' a new purpose, not saved yet, has no row under ST999
                 Dim NewRow = m.MainGrid.Rows(m.MainGrid.RowCount - 1)
@@ -229,6 +229,22 @@ Public Class MaintenanceToolsTests
         Assert.Contains("データベースの読みに失敗しました。", Msg)
         Assert.Contains("AREA", Rows)
         Assert.Equal("ST999", Code)
+    End Sub
+
+    <Fact>
+    Public Sub 汎用テーブル編集は列設定を読めない使用目的からは一覧に戻る()
+        Dim Rows As String() = {}
+        ' AREA's column spec (ST902_Y07) names a column by its header instead of its number.
+        InMasterEditor({"ST999,AREA,地域,,名称", "AREA,001,札幌,,"}, "",
+            Sub(m)
+                m.MainGrid.CurrentCell = m.MainGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(1).Value) = "AREA").Cells(1)
+                Dim Done = False
+                OnForm(Function(b) Not Done AndAlso b.GetType().Name = "MessageBoxForm", Sub(b) AllControls(b).OfType(Of Button)().First().PerformClick())
+                m.LoadButton.PerformClick()
+                Done = True
+                Rows = GridRows(m.MainGrid, 0, 1)
+            End Sub)
+        Assert.Contains("ST999,AREA", Rows)
     End Sub
 
 End Class

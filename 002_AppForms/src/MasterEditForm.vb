@@ -539,7 +539,8 @@ Partial Public Class MasterEditForm
         Dim cc As Integer
 
         ' The buffer is sized to the current column count. Paste and overwrite accept it only
-        ' while that count is unchanged.
+        ' while that count is unchanged. With no row or no current cell there is nothing to copy.
+        If MainGrid.CurrentCell Is Nothing Then Exit Sub
         ReDim gBuff(MainGrid.ColumnCount - 1)
         Dim str1 As Integer = MainGrid.CurrentCell.RowIndex
 
@@ -555,6 +556,7 @@ Partial Public Class MasterEditForm
         Dim str1 As Integer
 
         ' The copied row is inserted above the current row, pushing that row down.
+        If MainGrid.CurrentCell Is Nothing Then Exit Sub
         If gBuff.Length = MainGrid.ColumnCount Then
 
             str1 = MainGrid.CurrentCell.RowIndex
@@ -574,6 +576,7 @@ Partial Public Class MasterEditForm
         Dim cc As Integer
         Dim str1 As Integer
 
+        If MainGrid.CurrentCell Is Nothing Then Exit Sub
         If gBuff.Length = MainGrid.ColumnCount Then
 
             str1 = MainGrid.CurrentCell.RowIndex
@@ -588,6 +591,7 @@ Partial Public Class MasterEditForm
     End Sub
 
     Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteRowMenuItem.Click
+        If MainGrid.CurrentCell Is Nothing Then Exit Sub
         Dim str1 As Integer = MainGrid.CurrentCell.RowIndex
 
         MainGrid.Rows.RemoveAt(str1)

@@ -247,4 +247,22 @@ Public Class MaintenanceToolsTests
         Assert.Contains("ST999,AREA", Rows)
     End Sub
 
+    <Fact>
+    Public Sub 汎用テーブル編集は行が無くなった後の行コピー挿入上書き削除で落ちない()
+        Dim Errors As New List(Of String)
+        InMasterEditor({"ST999,AREA,地域,,", "AREA,001,札幌,,"}, "AREA",
+            Sub(m)
+                m.CopyRowMenuItem.PerformClick()
+                m.DeleteRowMenuItem.PerformClick()   ' the last row: no current cell is left
+                For Each Item In {m.CopyRowMenuItem, m.InsertRowMenuItem, m.OverwriteRowMenuItem, m.DeleteRowMenuItem}
+                    Try
+                        Item.PerformClick()
+                    Catch ex As Exception
+                        Errors.Add(Item.Text & ": " & ex.GetType().Name)
+                    End Try
+                Next
+            End Sub)
+        Assert.Empty(Errors)
+    End Sub
+
 End Class

@@ -303,7 +303,7 @@ Partial Public Class SettingsForm
             Me.Show()
         Else
             MessageBox.Show(CStr(No) & "  ＤＢは、準備、又は、オープンされていません。", "エラーメッセージ", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Me.DialogResult = DialogResult.Cancel ' 隠したまま閉じる: Mono は Hide だけでは ShowDialog の呼び出し元を使えるように戻さない
+            Me.Show()
         End If
     End Sub
 

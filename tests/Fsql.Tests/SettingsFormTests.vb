@@ -349,11 +349,11 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
-    Public Sub 汎用テーブル編集は開いていないDBでは知らせた後に詳細設定を閉じメイン画面に戻る()
+    Public Sub 汎用テーブル編集は開いていないDBでは知らせた後に詳細設定に戻りその後メイン画面に戻る()
         SetUpGlobals(False, True)   ' behind the licence check
         AppGlobals.EnvironmentText = ""
         AppGlobals.PathSettings.SetConnectionString(7, "")
-        Dim Msg = ""
+        Dim Msg = "", Shown = False
         Using m As New MainForm
             m.Show()
             Pump()
@@ -362,9 +362,12 @@ Public Class SettingsFormTests
                                         s.ModeComboBox3.Text = "7"
                                         AnswerMessageBox(DialogResult.OK, Sub(t) Msg = t)
                                         s.ThirdReloadButton.PerformClick()   ' 汎用テーブル編集: hides 詳細設定
+                                        Shown = s.Visible
+                                        If Not s.IsDisposed Then s.ApplyButton.PerformClick()   ' キャンセル
                                     End Sub)
             m.CheckMenuItem.PerformClick()
             Assert.Contains("ＤＢは、準備、又は、オープンされていません。", Msg)
+            Assert.True(Shown, "詳細設定 was not shown again")
             Assert.True(m.Enabled, "the main window stayed disabled")
         End Using
     End Sub

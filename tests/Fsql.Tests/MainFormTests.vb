@@ -266,18 +266,24 @@ Public Class MainFormTests
         Assert.Equal({"A~!1", "B~!2", "~!3"}, Rows)
     End Sub
 
-    <Fact>
-    Public Sub 日付入力の参で開くカレンダーは決定で選んだ日付を返し主画面が使える()
+    ''' <summary>MainForm on the template 日付指定.sql, whose date input opens the calendar from 参, with 20241015 typed.</summary>
+    Private Function OpenDateTemplate() As MainForm
         SetUpWorkFolder()
         File.WriteAllText(Path.Combine(_Dir, "SQLHina", "日付指定.sql"),
             "--$ 日付を選ぶ" & vbCrLf & "--# $(DAY) <$日付;1S;;日付;C$>" & vbCrLf & "$(8) SELECT コード FROM 商品;" & vbCrLf,
             Text.Encoding.GetEncoding("shift_jis"))
-        Using f As New MainForm
-            f.Show()
-            Application.DoEvents()
-            f.SelectorCombo.Text = "日付指定.sql"
-            f.ThirteenthButton.PerformClick()
-            f.SeventhEntryBox.Text = "20241015"
+        Dim f As New MainForm
+        f.Show()
+        Application.DoEvents()
+        f.SelectorCombo.Text = "日付指定.sql"
+        f.ThirteenthButton.PerformClick()
+        f.SeventhEntryBox.Text = "20241015"
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub 日付入力の参で開くカレンダーは決定で選んだ日付を返し主画面が使える()
+        Using f = OpenDateTemplate()
             Dim Shown As String = ""
             OnForm(Of CalendarForm)(Sub(c)
                                         Shown = c.SelectedDateBox.Text
@@ -295,16 +301,9 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub カレンダーは日付欄から矢印や日へ押し移っても閉じず打った無い日付は返さない()
-        SetUpWorkFolder()
-        File.WriteAllText(Path.Combine(_Dir, "SQLHina", "日付指定.sql"), "--# $(DAY) <$日付;1S;;日付;C$>" & vbCrLf & "$(8) SELECT 1;" & vbCrLf, Text.Encoding.GetEncoding("shift_jis"))
         ' The window system's state of the mouse buttons, held while a button is down.
         Dim Mouse = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("MouseState", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Using f As New MainForm
-            f.Show()
-            Application.DoEvents()
-            f.SelectorCombo.Text = "日付指定.sql"
-            f.ThirteenthButton.PerformClick()
-            f.SeventhEntryBox.Text = "20241015"
+        Using f = OpenDateTemplate()
             Dim Seen As New List(Of String)
             OnForm(Of CalendarForm)(Sub(c)
                                         For Each Target As Control In {c.NextButton, c.SecondMonthGrid}   ' 「>」, then the 4th of November

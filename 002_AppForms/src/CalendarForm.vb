@@ -635,7 +635,7 @@ Public Class CalendarForm
         Try
             ' AddMonths clamps to the month's last day: 20240131 plus one month gives 20240229.
             ' Any failure returns today instead of raising.
-            Dim 日付 As DateTime = DateTime.Parse(数値日付取得(val))
+            Dim 日付 As DateTime = DateTime.Parse(数値日付取得(val), Globalization.CultureInfo.InvariantCulture)
             日付 = 日付.AddMonths(addmon)
             ret_val = 日付データ変換(日付.ToString("yyyyMMdd"))
         Catch ex As Exception
@@ -716,7 +716,7 @@ Public Class CalendarForm
         Dim ret_val As Integer
         Try
             ' Any failure returns today's date.
-            Dim 日付 As DateTime = DateTime.Parse(Me.数値日付取得(val))
+            Dim 日付 As DateTime = DateTime.Parse(Me.数値日付取得(val), Globalization.CultureInfo.InvariantCulture)
             日付 = 日付.AddDays(addmon)
             ret_val = 日付データ変換(日付.ToString("yyyyMMdd"))
         Catch ex As Exception
@@ -729,7 +729,7 @@ Public Class CalendarForm
     ' 曜日取得
     Private Function getDayOfWeek(ByVal val As Integer) As Integer
         Try
-            Dim 日付 As DateTime = DateTime.Parse(数値日付取得(val))
+            Dim 日付 As DateTime = DateTime.Parse(数値日付取得(val), Globalization.CultureInfo.InvariantCulture)
             Return Weekday(日付, FirstDayOfWeek.Sunday)
         Catch ex As Exception
             ' On failure this reports Sunday (1), which puts day 1 in column 6.

@@ -283,20 +283,26 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub 日付入力の参で開くカレンダーは決定で選んだ日付を返し主画面が使える()
-        Using f = OpenDateTemplate()
-            Dim Shown As String = ""
-            OnForm(Of CalendarForm)(Sub(c)
-                                        Shown = c.SelectedDateBox.Text
-                                        ' September 2024 (the first month shown) has a sixth week: the 30th.
-                                        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                                            Invoke(c.FirstMonthGrid, {New DataGridViewCellEventArgs(0, 5)})
-                                        c.OkButton.PerformClick()
-                                    End Sub)
-            f.EleventhButton.PerformClick()
-            Assert.Equal("2024/10/15", Shown)
-            Assert.Equal("20240930", f.SeventhEntryBox.Text)
-            Assert.True(f.Enabled)
-        End Using
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")   ' day before month: the months shown stay the same
+        Try
+            Using f = OpenDateTemplate()
+                Dim Shown As String = ""
+                OnForm(Of CalendarForm)(Sub(c)
+                                            Shown = c.SelectedDateBox.Text
+                                            ' September 2024 (the first month shown) has a sixth week: the 30th.
+                                            GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                                Invoke(c.FirstMonthGrid, {New DataGridViewCellEventArgs(0, 5)})
+                                            c.OkButton.PerformClick()
+                                        End Sub)
+                f.EleventhButton.PerformClick()
+                Assert.Equal("2024/10/15", Shown)
+                Assert.Equal("20240930", f.SeventhEntryBox.Text)
+                Assert.True(f.Enabled)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
     End Sub
 
     <Fact>

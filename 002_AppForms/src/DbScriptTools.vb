@@ -2264,9 +2264,8 @@ Module DbScriptTools
                 End If
 
                 ' The count command takes the old row's key values and runs against the new
-                ' database. A result of 0 or less, -1 from a failed count included, writes a
-                ' Delete.
-                If CountRows(CreateKeyCommand(newConn, "select count(*) as rd件数 from " & tableName, columns, mo_Data)) <= 0 Then
+                ' database. A result of 0 writes a Delete; -1 from a failed count writes nothing.
+                If CountRows(CreateKeyCommand(newConn, "select count(*) as rd件数 from " & tableName, columns, mo_Data)) = 0 Then
                     deleteSql = BuildDeleteStatement(tableName, columns, mo_Data, isAccess)
                     fileMgr.WriteLog(outputFile, deleteSql, True, False, "shift_jis")
                     If deleteFile IsNot Nothing Then

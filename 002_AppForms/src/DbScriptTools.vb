@@ -1243,7 +1243,8 @@ Module DbScriptTools
 
                         ' CodeSize is used as a Boolean here, so any non-zero value turns padding on
                         ' for a column where DatatypeGroup returns 1. And evaluates both operands.
-                        If (db.DatatypeGroup(columns(CntCom).DATA_TYPE) = 1 And columns(CntCom).CodeSize) Then
+                        ' A null value stays null.
+                        If (db.DatatypeGroup(columns(CntCom).DATA_TYPE) = 1 And columns(CntCom).CodeSize) AndAlso Not IsDBNull(data(CntCom)) Then
                             padValue = CStr(data(CntCom))
                             padValue = padValue.Trim
                             ' Only values no longer than CodeSize are padded. A run of zeros goes in

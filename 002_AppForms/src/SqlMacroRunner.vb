@@ -1844,8 +1844,8 @@ Partial Public Class SqlMacroRunner
                 If Not plbl_msg Is Nothing Then
                     plbl_msg.Text = ls_JtFldStr
                     plbl_msg.Refresh()
-                    Return 1
                 End If
+                Return 1
             End If
             If li_UseMode > 2 And pst_Sql.Sql.Trim.ToUpper.IndexOf(CmdShell) = 0 Then
                 '-------------------------------------------------------------

@@ -263,7 +263,7 @@ Public Class DataFilesTests
     Public Sub 文の間の空の区切りは飛ばして続く文を実行する()
         Dim master = CopyShipped("SQLExeMaster_org.mdb")
         Dim template = Path.Combine(_Dir, "空の文.sql")
-        File.WriteAllText(template, "$(8) UPDATE ST901 SET 区分 = 1 WHERE 1 = 0;" & vbCrLf & ";" & vbCrLf & "$(8) SELECT COUNT(*) FROM ST901;" & vbCrLf,
+        File.WriteAllText(template, "$(8) UPDATE ST901 SET 区分 = 1 WHERE 1 = 0;" & vbCrLf & ";" & vbCrLf & "$(STATUS) 件数;" & vbCrLf & "$(8) SELECT COUNT(*) FROM ST901;" & vbCrLf,
             Text.Encoding.GetEncoding("shift_jis"))
         Dim runner As New SqlMacroRunner()
         runner.ExecutionState = New TablePrinter()

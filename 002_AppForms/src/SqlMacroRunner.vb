@@ -764,6 +764,7 @@ Partial Public Class SqlMacroRunner
         Dim ls_InputText As String = ""
         Dim ls_DescText As String = ""
         li_Ret = ReadSqlFile(ps_JtmOne, ls_OrgText, ls_SqlText, ls_InputText, ls_DescText)
+        If li_Ret < 0 Then Return li_Ret
         lat_Ftx = Split(ls_SqlText, ";")
         Return ExecuteStatements(lat_Ftx, pat_enod, pi_JtmNo, pdg_dgv, ps_LogFile, _
                       ps_SqlTitle, plbl_msg, pvo_ErrMsgStr)

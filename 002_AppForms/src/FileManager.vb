@@ -246,11 +246,11 @@ Public Class FileManager
             header = header & System.DateTime.Now.ToString("yyyyMMdd") & ":" & System.DateTime.Now.ToString("HHmmss") _
                                                     & "  ----------------------"
             ' The header goes through the same retry path as the text and so becomes its own line
-            ' before it.
+            ' before it; the text is then appended after it.
             Me.WriteLogWithRetry(logPath, header, append, encodingName)
         End If
 
-        Me.WriteLogWithRetry(logPath, text, append, encodingName)
+        Me.WriteLogWithRetry(logPath, text, append Or withHeader, encodingName)
 
     End Sub
 

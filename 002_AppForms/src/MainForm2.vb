@@ -619,6 +619,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu行コピー_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu行コピー.Click
+        If dgv_main.CurrentCell Is Nothing Then Exit Sub
         ReDim FM_CopyBuff(dgv_main.ColumnCount - 1)
 
         Dim RowC As Integer = Me.dgv_main.CurrentCell.RowIndex
@@ -628,6 +629,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu行挿入_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu行挿入.Click
+        If dgv_main.CurrentCell Is Nothing Then Exit Sub
         If FM_CopyBuff.Length = dgv_main.ColumnCount Then
             Dim RowC As Integer = Me.dgv_main.CurrentCell.RowIndex
             Me.dgv_main.Rows.Insert(RowC)
@@ -639,6 +641,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu行上書_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu行上書.Click
+        If dgv_main.CurrentCell Is Nothing Then Exit Sub
         If FM_CopyBuff.Length = dgv_main.ColumnCount Then
             Dim RowC As Integer = Me.dgv_main.CurrentCell.RowIndex
             For colnum As Integer = 0 To dgv_main.ColumnCount - 1
@@ -648,6 +651,7 @@ Public Class MainForm2
     End Sub
 
     Private Sub ToolStripMenu行削除_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenu行削除.Click
+        If dgv_main.CurrentCell Is Nothing Then Exit Sub
         Dim RowC As Integer = Me.dgv_main.CurrentCell.RowIndex
 
         Me.dgv_main.Rows.RemoveAt(RowC)

@@ -410,6 +410,10 @@ Public Class MainFormTests
     Public Sub 表の編集の保存は編集した表の行でテーブルを置き換える()
         Assert.Equal({"1|りんご", "2|なつ'みかん", "3|ぶどう"},
                      InDb8Editor(Function(m)
+                                     m.dgv_main.CurrentCell = Nothing   ' the row menu with no current cell does nothing
+                                     For Each Item In {m.ToolStripMenu行コピー, m.ToolStripMenu行挿入, m.ToolStripMenu行上書, m.ToolStripMenu行削除}
+                                         Item.PerformClick()
+                                     Next
                                      m.dgv_main(1, 1).Value = "なつ'みかん"
                                      Return m.ToolStripMenu保存
                                  End Function))

@@ -273,7 +273,7 @@ Friend Class FrmAtGuridFilterB
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Dim Index As Integer = FilterGuridView.CurrentCell.RowIndex
+        Dim Index As Integer = If(FilterGuridView.CurrentCell Is Nothing, -1, FilterGuridView.CurrentCell.RowIndex)
         Dim SltWord As String = ""
         Dim slctRows = FilterGuridView.SelectedRows
 

@@ -209,6 +209,22 @@ Public Class DialogTests
                    Sub(f) Find(Of Button)(f, "btn中止").PerformClick())
             Assert.Equal(-1, MasterDataHelper.ShowMasterDialog(Cn, "select pCode, 名称 from ST902", Code, Name))
             Assert.Equal("", Code)
+
+            ' With no rows the filter lists no values: its OK asks for one.
+            Dim Asked As New List(Of String)
+            OnForm(Function(f) TypeOf f Is Frm一覧選択ODBC AndAlso Find(Of DataGridView)(f, "dgv").ColumnCount >= 2,
+                   Sub(f)
+                       OnForm(Of FrmAtGuridFilterB)(Sub(g)
+                                                        g.ComSel.Text = "残す"
+                                                        AnswerMessageBox(DialogResult.OK, AddressOf Asked.Add)
+                                                        g.btnOK.PerformClick()
+                                                        g.btnCancel.PerformClick()
+                                                    End Sub)
+                       RightClickHeader(Find(Of DataGridView)(f, "dgv"), 0)
+                       Find(Of Button)(f, "btn中止").PerformClick()
+                   End Sub)
+            MasterDataHelper.ShowMasterDialog(Cn, "select pCode, 名称 from ST902 where pCode = 'C3'", Code, Name)
+            Assert.Contains("絞り込み文言を選択して下さい。", Asked.Single())
         Finally
             Db.Close(Cn, "")
         End Try
